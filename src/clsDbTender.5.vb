@@ -1,0 +1,674 @@
+Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
+Partial Friend NotInheritable Class clsDbTender
+
+#Region "Public Shared Functions"
+
+	''' --------------------------------------------------------------------------------
+	''' <summary>
+	'''     Gets records from the Tender table.
+	''' </summary>
+	''' <param name="strOrderBy">the column name(s) to order the data by</param>
+	''' <param name="aspParams">
+	'''     zero or more SqlParameter objects which refer to columns in the Tender table,
+	'''     to be used in the Where clause
+	''' </param>
+	''' <returns>A clsDsTender containing the records retreived from the database.</returns>
+	''' <remarks>
+	'''     Retrieves records from the Tender table that match the Where clause determined by the supplied parameters
+	''' </remarks>
+	''' --------------------------------------------------------------------------------
+	''' 
+	Friend Shared Function GetDataSetLikeSort( _
+	 ByVal strOrderBy As String, _
+	 ByVal ParamArray aspParams() As SqlParameter) As clsDsTender
+
+		Try
+			Dim ConditionClauses As New List(Of String)
+
+			Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+			' Each parameter becomes one condition, and all conditions are joined with AND. An
+			' empty array gives no WHERE clause, so every row of Tender is returned.
+			For Each K_sprmParam In aspParams
+
+				' The parameter name, minus its '@', is used as the column name. It must therefore
+				' be '@' plus an exact Tender column, e.g. "@Code" for [Code]. An unknown column
+				' makes SQL Server reject the query, which surfaces as the wrapped
+				' ApplicationException.
+				If Not K_sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                End If
+
+                ' String values are matched with LIKE, so '%' and '_' in the value act as
+                ' wildcards: "CASH%" matches any value starting with CASH. A string with no
+                ' wildcards acts much like an equality test.
+                If TypeOf (K_sprmParam.Value) Is String Then
+                    ' Trim removes every leading and trailing '@', so "@Code" yields [Code].
+                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] LIKE " & K_sprmParam.ParameterName)
+                Else
+                    ' Non-string values, including DBNull.Value, are compared with '='. Under the
+                    ' default ANSI_NULLS setting a DBNull value therefore matches no rows rather
+                    ' than finding NULL columns.
+                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                End If
+
+            Next
+
+            If ConditionClauses.Count > 0 Then
+                ' For parameters "@Code" (a string) and "@Inactive" (a Boolean) this gives "[Code]
+                ' LIKE @Code AND [Inactive] = @Inactive".
+                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+            End If
+
+            ' The sort text goes into the SQL unparameterised, so it is limited to word
+            ' characters, whitespace, square brackets, commas and periods. "[DisplayOrder],
+            ' Description DESC" passes, while text containing a quote, semicolon, dash or
+            ' parenthesis is refused. An empty string also passes.
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+                Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            End If
+
+            K_strSQL &= " ORDER BY " & strOrderBy
+
+            ' This overload opens its own connection from Settings.RmsConnectionString. The Using
+            ' blocks dispose the connection, command and adapter even though Return leaves from
+            ' inside them.
+            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+
+                K_scRmsConnection.Open()
+
+                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+                    ' Fifteen seconds, half the SqlCommand default of 30. A timeout surfaces as
+                    ' the wrapped ApplicationException.
+                    K_scmdTender.CommandTimeout = 15
+                    ' A SqlParameter can belong to only one parameter collection, so the objects
+                    ' passed in cannot be added to a second command. Callers need new parameter
+                    ' objects for each call.
+                    K_scmdTender.Parameters.AddRange(aspParams)
+
+                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                        Dim K_dstTender As New clsDsTender()
+                        ' Rows go into the dataset's table named "Tender". A different name would
+                        ' make Fill add a separate, untyped table.
+                        K_sdaTender.Fill(K_dstTender, "Tender")
+
+                        Return K_dstTender
+
+                    End Using
+
+                End Using
+
+                K_scRmsConnection.Close()
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            ' A thread abort is rethrown as is, so it is not reported as a data error. Every other
+            ' exception is wrapped in an ApplicationException with the method name and the
+            ' original message, keeping the original as InnerException.
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataSet: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+	''' --------------------------------------------------------------------------------
+	''' <summary>
+	'''     Gets records from the Tender table.
+	''' </summary>
+	''' <param name="intID">
+	'''     value of ID, a key column
+	''' </param>
+	''' <returns>A clsDsTender containing the records retreived from the database.</returns>
+	''' <remarks>
+	'''     Retrieves records from the Tender table that contain the specified value of ID
+	''' </remarks>
+	''' --------------------------------------------------------------------------------
+	''' 
+	Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsTender
+
+		' Single-key lookup. An ID with no row gives a dataset whose Tender table is empty, not
+		' Nothing.
+		Try
+			Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+
+			Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+
+				K_scRmsConnection.Open()
+
+				Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+					K_scmdTender.CommandTimeout = 15
+
+					' The ID is bound as a parameter, not concatenated into the SQL. AddWithValue
+					' infers SqlDbType.Int from the Integer argument.
+					K_scmdTender.Parameters.AddWithValue("@ID", intID)
+
+					Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+						Dim K_dstTender As New clsDsTender()
+						K_sdaTender.Fill(K_dstTender, "Tender")
+
+						Return K_dstTender
+
+					End Using
+
+				End Using
+
+				K_scRmsConnection.Close()
+
+			End Using
+
+		Catch ex As Threading.ThreadAbortException
+			Throw
+		Catch ex As Exception
+			Throw New ApplicationException("clsDbTender.GetDataSet: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+		End Try
+
+    End Function
+
+    ''' --------------------------------------------------------------------------------
+    ''' <summary>
+    '''     Gets records from the Tender table.
+    ''' </summary>
+    ''' <param name="intID">
+    '''     value of ID, a key column
+    ''' </param>
+    ''' <returns>A clsDsTender containing the records retreived from the database.</returns>
+    ''' <remarks>
+    '''     Retrieves records from the Tender table that contain the specified value of ID
+    ''' </remarks>
+    ''' --------------------------------------------------------------------------------
+    ''' 
+    Friend Shared Function GetDataSetSort( _
+     ByVal strOrderBy As String, _
+     ByVal intID As Integer) As clsDsTender
+
+        Try
+            ' Same whitelist as GetDataSetLikeSort, checked here before the SQL is built.
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+                Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            End If
+
+            ' The ordering only affects the result if more than one row has this ID.
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID ORDER BY " & strOrderBy
+
+            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+
+                K_scRmsConnection.Open()
+
+                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+                    K_scmdTender.CommandTimeout = 15
+
+                    K_scmdTender.Parameters.AddWithValue("@ID", intID)
+
+                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                        Dim K_dstTender As New clsDsTender()
+                        K_sdaTender.Fill(K_dstTender, "Tender")
+
+                        Return K_dstTender
+
+                    End Using
+
+                End Using
+
+                K_scRmsConnection.Close()
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataSet: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+    ''' --------------------------------------------------------------------------------
+    ''' <summary>
+    '''     Gets records from the Tender table.
+    ''' </summary>
+    ''' <param name="intID">
+    '''     value of ID, a key column
+    ''' </param>
+    ''' <returns>A clsDsTender containing the records retreived from the database.</returns>
+    ''' <remarks>
+    '''     Retrieves records from the Tender table that contain the specified value of ID
+    ''' </remarks>
+    ''' --------------------------------------------------------------------------------
+    ''' 
+    Friend Shared Function GetRecord(ByVal intID As Integer) As clsDsTender
+
+        ' Runs the same query as GetDataSet(Integer) and returns a whole dataset, not a single
+        ' row.
+        Try
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+
+            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+
+                K_scRmsConnection.Open()
+
+                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+                    K_scmdTender.CommandTimeout = 15
+
+                    K_scmdTender.Parameters.AddWithValue("@ID", intID)
+
+                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                        Dim K_dstTender As New clsDsTender()
+                        K_sdaTender.Fill(K_dstTender, "Tender")
+
+                        Return K_dstTender
+
+                    End Using
+
+                End Using
+
+                K_scRmsConnection.Close()
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetRecord: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+    ''' --------------------------------------------------------------------------------
+    ''' <summary>
+    '''     Gets records from the Tender table.
+    ''' </summary>
+    ''' <param name="aspParams">
+    '''     zero or more SqlParameter objects which refer to columns in the Tender table,
+    '''     to be used in the Where clause
+    ''' </param>
+    ''' <returns>A clsDsTender containing the records retreived from the database.</returns>
+    ''' <remarks>
+    '''     Retrieves records from the Tender table that match the Where clause determined by the supplied parameters
+    ''' </remarks>
+    ''' --------------------------------------------------------------------------------
+    ''' 
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsTender
+
+        Try
+			Dim ConditionClauses As New List(Of String)
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+            ' Unlike the Like variants, every parameter here is compared with '='. String values
+            ' are matched exactly and '%' is taken literally.
+            For Each K_sprmParam In aspParams
+
+                If Not K_sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                End If
+
+                ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+
+            Next
+
+            If ConditionClauses.Count > 0 Then
+                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+            End If
+
+			Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+
+				K_scRmsConnection.Open()
+
+				Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+					K_scmdTender.CommandTimeout = 15
+
+					K_scmdTender.Parameters.AddRange(aspParams)
+
+					Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+						Dim K_dstTender As New clsDsTender()
+						K_sdaTender.Fill(K_dstTender, "Tender")
+
+						Return K_dstTender
+
+					End Using
+
+				End Using
+
+				K_scRmsConnection.Close()
+
+			End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetRecord: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+    ''' <summary>
+    ''' Same as GetRecord(ParamArray) except that string values are matched with LIKE, as in
+    ''' GetDataSetLikeSort, but with no sorting.
+    ''' </summary>
+    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsTender
+
+        Try
+            Dim ConditionClauses As New List(Of String)
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+            For Each K_sprmParam In aspParams
+
+                If Not K_sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                End If
+
+                If TypeOf (K_sprmParam.Value) Is String Then
+                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] LIKE " & K_sprmParam.ParameterName)
+                Else
+                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                End If
+
+            Next
+
+            If ConditionClauses.Count > 0 Then
+                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+            End If
+
+            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+
+                K_scRmsConnection.Open()
+
+                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+                    K_scmdTender.CommandTimeout = 15
+
+                    K_scmdTender.Parameters.AddRange(aspParams)
+
+                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                        Dim K_dstTender As New clsDsTender()
+                        K_sdaTender.Fill(K_dstTender, "Tender")
+
+                        Return K_dstTender
+
+                    End Using
+
+                End Using
+
+                K_scRmsConnection.Close()
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetRecord: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+#End Region
+
+#Region "Public Shared Functions"
+
+    ''' --------------------------------------------------------------------------------
+    ''' <summary>
+    '''     Gets a data row containing values from an existing row in the Tender table.
+    ''' </summary>
+    ''' <returns>A clsDrTender object containing values from a row of the Tender table, or Nothing.</returns>
+    ''' <remarks>
+    '''     Retrieves a row from the Tender table.
+    ''' </remarks>
+    ''' --------------------------------------------------------------------------------
+    ''' 
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDbTender.clsDrTender
+
+        ' Stays Nothing when no row matches, and that is what callers receive in that case.
+        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+
+        Try
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+            ' Uses the caller's connection and neither closes nor disposes it. If the connection
+            ' is closed, Fill opens it and closes it again afterwards, so the caller owns its
+            ' state.
+            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
+                K_scmdTender.CommandTimeout = 15
+
+                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                    Using K_dtTender As New clsDtTender()
+                        K_sdaTender.Fill(K_dtTender)
+
+                        ' Only the first row is kept. Without an ORDER BY, which row comes first
+                        ' when several match is not defined.
+                        If K_dtTender.Rows.Count > 0 Then
+                            ' The cast relies on clsDtTender creating clsDrTender rows. Any other
+                            ' row type throws InvalidCastException, which is wrapped below like
+                            ' every other error.
+                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+
+                        End If
+
+                    End Using
+                End Using
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataRow: " & _
+             "Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+        Return K_drReturnValue
+
+    End Function
+
+    ''' --------------------------------------------------------------------------------
+    ''' <summary>
+    '''     Gets a data row containing values from an existing row in the Tender table.
+    ''' </summary>
+    ''' <param name="aspParams">
+    '''     zero or more SqlParameter objects which refer to columns in the Tender table,
+    '''     to be used in the Where clause
+    ''' </param>
+    ''' <returns>A clsDrTender object containing values from a row of the Tender table, or Nothing.</returns>
+    ''' <remarks>
+    '''     Retrieves a row from the Tender table that matches the Where clause determined by the supplied parameters
+    ''' </remarks>
+    ''' --------------------------------------------------------------------------------
+    ''' 
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbTender.clsDrTender
+
+        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+
+        Try
+            Dim ConditionClauses As New List(Of String)
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+            For Each K_sprmParam In aspParams
+
+                If Not K_sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                End If
+
+                ' Every condition uses '=' here. GetDataRowLike is the variant that
+                ' pattern-matches string values.
+                ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+
+            Next
+
+            If ConditionClauses.Count > 0 Then
+                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+            End If
+
+            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
+                K_scmdTender.CommandTimeout = 15
+
+                K_scmdTender.Parameters.AddRange(aspParams)
+
+                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                    Using K_dtTender As New clsDtTender()
+                        K_sdaTender.Fill(K_dtTender)
+
+                        If K_dtTender.Rows.Count > 0 Then
+                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+
+                        End If
+
+                    End Using
+                End Using
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataRow: " & _
+             "Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+        Return K_drReturnValue
+
+    End Function
+
+    ''' <summary>
+    ''' As GetDataRow(SqlConnection, ParamArray), except that string values use LIKE. Only the first
+    ''' matching row is returned, on the caller's connection.
+    ''' </summary>
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbTender.clsDrTender
+
+        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+
+        Try
+            Dim ConditionClauses As New List(Of String)
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+            For Each K_sprmParam In aspParams
+
+                If Not K_sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                End If
+
+                If TypeOf (K_sprmParam.Value) Is String Then
+                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] LIKE " & K_sprmParam.ParameterName)
+                Else
+                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                End If
+
+            Next
+
+            If ConditionClauses.Count > 0 Then
+                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+            End If
+
+            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
+                K_scmdTender.CommandTimeout = 15
+
+                K_scmdTender.Parameters.AddRange(aspParams)
+
+                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                    Using K_dtTender As New clsDtTender()
+                        K_sdaTender.Fill(K_dtTender)
+
+                        If K_dtTender.Rows.Count > 0 Then
+                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+
+                        End If
+
+                    End Using
+                End Using
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataRow: " & _
+             "Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+        Return K_drReturnValue
+
+    End Function
+
+    ''' <summary>
+    ''' ID lookup on the caller's connection. Returns Nothing when no row has this ID.
+    ''' </summary>
+    Friend Shared Function GetDataRow( _
+     ByVal scConnection As SqlConnection, _
+     ByVal intID As Integer) As clsDbTender.clsDrTender
+
+        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+
+        Try
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+
+            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
+                K_scmdTender.CommandTimeout = 15
+
+                K_scmdTender.Parameters.AddWithValue("@ID", intID)
+
+                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                    Using K_dtTender As New clsDtTender()
+                        K_sdaTender.Fill(K_dtTender)
+
+                        If K_dtTender.Rows.Count > 0 Then
+                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+
+                        End If
+
+                    End Using
+
+                End Using
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataRow: " & _
+             "Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+        Return K_drReturnValue
+
+    End Function
+
+    ''' --------------------------------------------------------------------------------
+    ''' <summary>
+    '''     Gets records from the Tender table.
+    ''' </summary>
+    ''' <returns>A clsDtTender containing the records retreived from the database.</returns>
+    ''' <remarks>
+    '''     Retrieves records from the Tender table.
+    ''' </remarks>
+    ''' --------------------------------------------------------------------------------
+    ''' 
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDbTender.clsDtTender
+
+        ' Returns every row of Tender, unfiltered and unsorted, using the caller's connection. An
+        ' empty Tender table gives an empty data table rather than Nothing.
+        Try
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+
+            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
+                K_scmdTender.CommandTimeout = 15
+
+                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                    ' Not disposed here; the returned table passes to the caller.
+                    Dim K_dtTender As New clsDtTender()
+                    K_sdaTender.Fill(K_dtTender)
+
+                    Return K_dtTender
+
+                End Using
+
+            End Using
+
+        Catch ex As Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbTender.GetDataTable: Error retrieving data from table ""Tender"": " & ex.Message, ex)
+        End Try
+
+    End Function
+
+#End Region
+
+End Class

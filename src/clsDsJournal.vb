@@ -1,0 +1,267 @@
+Imports System.Runtime.Serialization
+Imports System.Xml
+
+''' <summary>
+''' Typed data set holding one Journal table, with its schema carried through cloning and
+''' serialization.
+''' </summary>
+Friend Class clsDsJournal
+    Inherits System.Data.DataSet
+    
+    Private dtJournal As clsDbJournal.clsDtJournal
+    
+    Private _schemaSerializationMode As System.Data.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Public Sub New()
+        MyBase.New
+        ' BeginInit and EndInit wrap InitClass so the schema is built as one initialisation.
+        Me.BeginInit
+        Me.InitClass
+        Dim schemaChangedHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
+        AddHandler MyBase.Tables.CollectionChanged, schemaChangedHandler
+        AddHandler MyBase.Relations.CollectionChanged, schemaChangedHandler
+        Me.EndInit
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
+        ' Passing false stops the base constructor from building the schema. This constructor
+        ' reads the schema itself.
+        MyBase.New(info, context, false)
+        ' With binary serialization the base has already restored the tables, so only the field is
+        ' rebound, without calling the table's InitVars.
+        If (Me.IsBinarySerialized(info, context) = true) Then
+            Me.InitVars(false)
+            Dim schemaChangedHandler1 As System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
+            AddHandler Me.Tables.CollectionChanged, schemaChangedHandler1
+            AddHandler Me.Relations.CollectionChanged, schemaChangedHandler1
+            Return
+        End If
+        Dim strSchema As String = CType(info.GetValue("XmlSchema", GetType(String)),String)
+        If (Me.DetermineSchemaSerializationMode(info, context) = System.Data.SchemaSerializationMode.IncludeSchema) Then
+            Dim ds As System.Data.DataSet = New System.Data.DataSet
+            ds.ReadXmlSchema(New System.Xml.XmlTextReader(New System.IO.StringReader(strSchema)))
+            ' If the stored schema has no Journal table, none is added and the Journal property
+            ' returns Nothing.
+            If (Not (ds.Tables("Journal")) Is Nothing) Then
+                ' The typed table is added before Merge, so rows land in clsDtJournal rather than
+                ' in a plain DataTable created by the merge.
+                MyBase.Tables.Add(New clsDbJournal.clsDtJournal(ds.Tables("Journal")))
+            End If
+            Me.DataSetName = ds.DataSetName
+            Me.Prefix = ds.Prefix
+            Me.Namespace = ds.Namespace
+            Me.Locale = ds.Locale
+            Me.CaseSensitive = ds.CaseSensitive
+            Me.EnforceConstraints = ds.EnforceConstraints
+            ' MissingSchemaAction.Add brings in any other tables or columns the stored schema
+            ' defines.
+            Me.Merge(ds, false, System.Data.MissingSchemaAction.Add)
+            Me.InitVars
+        Else
+            Me.ReadXmlSchema(New System.Xml.XmlTextReader(New System.IO.StringReader(strSchema)))
+        End If
+        ' Row data is loaded only after the schema is in place.
+        Me.GetSerializationData(info, context)
+        Dim schemaChangedHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
+        AddHandler MyBase.Tables.CollectionChanged, schemaChangedHandler
+        AddHandler Me.Relations.CollectionChanged, schemaChangedHandler
+    End Sub
+    
+    <System.ComponentModel.Browsable(false),  _
+     System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>  _
+    Public ReadOnly Property Journal() As clsDbJournal.clsDtJournal
+        Get
+            Return Me.dtJournal
+        End Get
+    End Property
+    
+    <System.ComponentModel.BrowsableAttribute(true),  _
+     System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Visible)>  _
+    Public Overrides Property SchemaSerializationMode() As System.Data.SchemaSerializationMode
+        Get
+            Return Me._schemaSerializationMode
+        End Get
+        Set
+            Me._schemaSerializationMode = value
+        End Set
+    End Property
+    
+    <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)>  _
+    Public Shadows ReadOnly Property Tables() As System.Data.DataTableCollection
+        Get
+            Return MyBase.Tables
+        End Get
+    End Property
+    
+    <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)>  _
+    Public Shadows ReadOnly Property Relations() As System.Data.DataRelationCollection
+        Get
+            Return MyBase.Relations
+        End Get
+    End Property
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Protected Overrides Sub InitializeDerivedDataSet()
+        Me.BeginInit
+        Me.InitClass
+        Me.EndInit
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Public Overrides Function Clone() As System.Data.DataSet
+        ' The clone has its own Journal table, so the field must be rebound to it. The mode is
+        ' copied because it lives in a private field here.
+        Dim cln As clsDsJournal = CType(MyBase.Clone,clsDsJournal)
+        cln.InitVars
+        cln.SchemaSerializationMode = Me.SchemaSerializationMode
+        Return cln
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Protected Overrides Function ShouldSerializeTables() As Boolean
+        ' Tables and Relations are kept out of designer serialization. InitClass rebuilds them.
+        Return false
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Protected Overrides Function ShouldSerializeRelations() As Boolean
+        Return false
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Protected Overrides Sub ReadXmlSerializable(ByVal reader As System.Xml.XmlReader)
+        If (Me.DetermineSchemaSerializationMode(reader) = System.Data.SchemaSerializationMode.IncludeSchema) Then
+            ' Reset drops the current tables first, so the Journal table is re-added rather than
+            ' duplicated.
+            Me.Reset
+            Dim ds As System.Data.DataSet = New System.Data.DataSet
+            ds.ReadXml(reader)
+            If (Not (ds.Tables("Journal")) Is Nothing) Then
+                MyBase.Tables.Add(New clsDbJournal.clsDtJournal(ds.Tables("Journal")))
+            End If
+            Me.DataSetName = ds.DataSetName
+            Me.Prefix = ds.Prefix
+            Me.Namespace = ds.Namespace
+            Me.Locale = ds.Locale
+            Me.CaseSensitive = ds.CaseSensitive
+            Me.EnforceConstraints = ds.EnforceConstraints
+            Me.Merge(ds, false, System.Data.MissingSchemaAction.Add)
+            Me.InitVars
+        Else
+            Me.ReadXml(reader)
+            Me.InitVars
+        End If
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Protected Overrides Function GetSchemaSerializable() As System.Xml.Schema.XmlSchema
+        Dim stream As System.IO.MemoryStream = New System.IO.MemoryStream
+        Me.WriteXmlSchema(New System.Xml.XmlTextWriter(stream, Nothing))
+        ' The stream is rewound so the schema just written can be read back.
+        stream.Position = 0
+        Return System.Xml.Schema.XmlSchema.Read(New System.Xml.XmlTextReader(stream), Nothing)
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Friend Overloads Sub InitVars()
+        Me.InitVars(true)
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Friend Overloads Sub InitVars(ByVal initTable As Boolean)
+        ' Yields Nothing when no Journal table exists. It throws if a table with that name is not
+        ' a clsDtJournal.
+        Me.dtJournal = CType(MyBase.Tables("Journal"),clsDbJournal.clsDtJournal)
+        If (initTable = true) Then
+            If (Not (Me.dtJournal) Is Nothing) Then
+                Me.dtJournal.InitVars
+            End If
+        End If
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitClass()
+        Me.DataSetName = "Journal"
+        Me.Prefix = ""
+        Me.Namespace = "http://tempuri.org/Journal.xsd"
+        Me.EnforceConstraints = true
+        Me.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
+        Me.dtJournal = New clsDbJournal.clsDtJournal
+        MyBase.Tables.Add(Me.dtJournal)
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Function ShouldSerializeJournal() As Boolean
+        Return false
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub SchemaChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+        ' Only removals rebind the field, so dtJournal never keeps pointing at a table that has
+        ' left the set.
+        If (e.Action = System.ComponentModel.CollectionChangeAction.Remove) Then
+            Me.InitVars
+        End If
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Public Shared Function GetTypedDataSetSchema(ByVal xs As System.Xml.Schema.XmlSchemaSet) As System.Xml.Schema.XmlSchemaComplexType
+        Dim ds As clsDsJournal = New clsDsJournal
+        Dim type As System.Xml.Schema.XmlSchemaComplexType = New System.Xml.Schema.XmlSchemaComplexType
+        Dim sequence As System.Xml.Schema.XmlSchemaSequence = New System.Xml.Schema.XmlSchemaSequence
+        Dim any As System.Xml.Schema.XmlSchemaAny = New System.Xml.Schema.XmlSchemaAny
+        any.Namespace = ds.Namespace
+        sequence.Items.Add(any)
+        type.Particle = sequence
+        Dim dsSchema As System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
+        ' Only schemas with the same target namespace are checked. A match returns early, so the
+        ' set is left unchanged; otherwise dsSchema is added below.
+        If xs.Contains(dsSchema.TargetNamespace) Then
+            Dim s1 As System.IO.MemoryStream = New System.IO.MemoryStream
+            Dim s2 As System.IO.MemoryStream = New System.IO.MemoryStream
+            Try 
+                Dim schema As System.Xml.Schema.XmlSchema = Nothing
+                dsSchema.Write(s1)
+                Dim schemas As System.Collections.IEnumerator = xs.Schemas(dsSchema.TargetNamespace).GetEnumerator
+                Do While schemas.MoveNext
+                    schema = CType(schemas.Current,System.Xml.Schema.XmlSchema)
+                    ' s2 is reused for every candidate, so it is cleared before each write.
+                    ' Otherwise bytes from the previous schema would remain.
+                    s2.SetLength(0)
+                    schema.Write(s2)
+                    ' Schemas whose serialized lengths differ are never compared byte by byte.
+                    If (s1.Length = s2.Length) Then
+                        s1.Position = 0
+                        s2.Position = 0
+                        
+                        ' Each candidate is compared byte by byte. The loop stops at the first
+                        ' mismatch or at the end of s1.
+                        Do While ((s1.Position <> s1.Length)  _
+                                    AndAlso (s1.ReadByte = s2.ReadByte))
+                            
+                            
+                        Loop
+                        If (s1.Position = s1.Length) Then
+                            Return type
+                        End If
+                    End If
+                    
+                Loop
+            Finally
+                If (Not (s1) Is Nothing) Then
+                    s1.Close
+                End If
+                If (Not (s2) Is Nothing) Then
+                    s2.Close
+                End If
+            End Try
+        End If
+        xs.Add(dsSchema)
+        Return type
+    End Function
+    
+    Public Delegate Sub JournalRowChangeEventHandler(ByVal sender As Object, ByVal e As clsDbJournal.clsDtJournalRowChangeEventArgs)
+    
+End Class

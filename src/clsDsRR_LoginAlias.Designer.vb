@@ -1,0 +1,300 @@
+Option Strict Off
+Option Explicit On
+
+Imports System
+
+Friend Class clsDsRR_LoginAlias
+    Inherits System.Data.DataSet
+    
+    Private dtRR_LoginAlias As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+    
+    Private _schemaSerializationMode As System.Data.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Public Sub New()
+        MyBase.New
+        Me.BeginInit
+        Me.InitClass
+        Dim schemaChangedHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
+        AddHandler MyBase.Tables.CollectionChanged, schemaChangedHandler
+        AddHandler MyBase.Relations.CollectionChanged, schemaChangedHandler
+        Me.EndInit
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
+        MyBase.New(info, context, false)
+        If (Me.IsBinarySerialized(info, context) = true) Then
+            Me.InitVars(false)
+            Dim schemaChangedHandler1 As System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
+            AddHandler Me.Tables.CollectionChanged, schemaChangedHandler1
+            AddHandler Me.Relations.CollectionChanged, schemaChangedHandler1
+            Return
+        End If
+        Dim strSchema As String = CType(info.GetValue("XmlSchema", GetType(String)),String)
+        If (Me.DetermineSchemaSerializationMode(info, context) = System.Data.SchemaSerializationMode.IncludeSchema) Then
+            Dim ds As System.Data.DataSet = New System.Data.DataSet()
+            ds.ReadXmlSchema(New System.Xml.XmlTextReader(New System.IO.StringReader(strSchema)))
+            If (Not (ds.Tables("RR_LoginAlias")) Is Nothing) Then
+                MyBase.Tables.Add(New clsDbRR_LoginAlias.clsDtRR_LoginAlias(ds.Tables("RR_LoginAlias")))
+            End If
+            Me.DataSetName = ds.DataSetName
+            Me.Prefix = ds.Prefix
+            Me.Namespace = ds.Namespace
+            Me.Locale = ds.Locale
+            Me.CaseSensitive = ds.CaseSensitive
+            Me.EnforceConstraints = ds.EnforceConstraints
+            Me.Merge(ds, false, System.Data.MissingSchemaAction.Add)
+            Me.InitVars
+        Else
+            Me.ReadXmlSchema(New System.Xml.XmlTextReader(New System.IO.StringReader(strSchema)))
+        End If
+        Me.GetSerializationData(info, context)
+        Dim schemaChangedHandler As System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
+        AddHandler MyBase.Tables.CollectionChanged, schemaChangedHandler
+        AddHandler Me.Relations.CollectionChanged, schemaChangedHandler
+    End Sub
+    
+    <System.ComponentModel.Browsable(false),  _
+     System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Content)>  _
+    Public ReadOnly Property RR_LoginAlias() As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+        Get
+            Return Me.dtRR_LoginAlias
+        End Get
+    End Property
+    
+    <System.ComponentModel.BrowsableAttribute(true),  _
+     System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Visible)>  _
+    Public Overrides Property SchemaSerializationMode() As System.Data.SchemaSerializationMode
+        Get
+            Return Me._schemaSerializationMode
+        End Get
+        Set
+            Me._schemaSerializationMode = value
+        End Set
+    End Property
+    
+    <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)>  _
+    Public Shadows ReadOnly Property Tables() As System.Data.DataTableCollection
+        Get
+            Return MyBase.Tables
+        End Get
+    End Property
+    
+    <System.ComponentModel.DesignerSerializationVisibilityAttribute(System.ComponentModel.DesignerSerializationVisibility.Hidden)>  _
+    Public Shadows ReadOnly Property Relations() As System.Data.DataRelationCollection
+        Get
+            Return MyBase.Relations
+        End Get
+    End Property
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Protected Overrides Sub InitializeDerivedDataSet()
+        Me.BeginInit
+        Me.InitClass
+        Me.EndInit
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Public Overrides Function Clone() As System.Data.DataSet
+        Dim cln As clsDsRR_LoginAlias = CType(MyBase.Clone,clsDsRR_LoginAlias)
+        cln.InitVars
+        cln.SchemaSerializationMode = Me.SchemaSerializationMode
+        Return cln
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Protected Overrides Function ShouldSerializeTables() As Boolean
+        Return false
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Protected Overrides Function ShouldSerializeRelations() As Boolean
+        Return false
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Protected Overrides Sub ReadXmlSerializable(ByVal reader As System.Xml.XmlReader)
+        If (Me.DetermineSchemaSerializationMode(reader) = System.Data.SchemaSerializationMode.IncludeSchema) Then
+            Me.Reset
+            Dim ds As System.Data.DataSet = New System.Data.DataSet()
+            ds.ReadXml(reader)
+            If (Not (ds.Tables("RR_LoginAlias")) Is Nothing) Then
+                MyBase.Tables.Add(New clsDbRR_LoginAlias.clsDtRR_LoginAlias(ds.Tables("RR_LoginAlias")))
+            End If
+            Me.DataSetName = ds.DataSetName
+            Me.Prefix = ds.Prefix
+            Me.Namespace = ds.Namespace
+            Me.Locale = ds.Locale
+            Me.CaseSensitive = ds.CaseSensitive
+            Me.EnforceConstraints = ds.EnforceConstraints
+            Me.Merge(ds, false, System.Data.MissingSchemaAction.Add)
+            Me.InitVars
+        Else
+            Me.ReadXml(reader)
+            Me.InitVars
+        End If
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Protected Overrides Function GetSchemaSerializable() As System.Xml.Schema.XmlSchema
+        Dim stream As System.IO.MemoryStream = New System.IO.MemoryStream()
+        Me.WriteXmlSchema(New System.Xml.XmlTextWriter(stream, Nothing))
+        stream.Position = 0
+        Return System.Xml.Schema.XmlSchema.Read(New System.Xml.XmlTextReader(stream), Nothing)
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Friend Overloads Sub InitVars()
+        Me.InitVars(true)
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Friend Overloads Sub InitVars(ByVal initTable As Boolean)
+        Me.dtRR_LoginAlias = CType(MyBase.Tables("RR_LoginAlias"),clsDbRR_LoginAlias.clsDtRR_LoginAlias)
+        If (initTable = true) Then
+            If (Not (Me.dtRR_LoginAlias) Is Nothing) Then
+                Me.dtRR_LoginAlias.InitVars
+            End If
+        End If
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Private Sub InitClass()
+        Me.DataSetName = "RR_LoginAlias"
+        Me.Prefix = ""
+        Me.Namespace = "http://tempuri.org/RR_LoginAlias.xsd"
+        Me.EnforceConstraints = true
+        Me.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
+        Me.dtRR_LoginAlias = New clsDbRR_LoginAlias.clsDtRR_LoginAlias()
+        MyBase.Tables.Add(Me.dtRR_LoginAlias)
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Private Function ShouldSerializeRR_LoginAlias() As Boolean
+        Return false
+    End Function
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Private Sub SchemaChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+        If (e.Action = System.ComponentModel.CollectionChangeAction.Remove) Then
+            Me.InitVars
+        End If
+    End Sub
+    
+    <System.Diagnostics.DebuggerStepThrough()>  _
+    Public Shared Function GetTypedDataSetSchema(ByVal xs As System.Xml.Schema.XmlSchemaSet) As System.Xml.Schema.XmlSchemaComplexType
+        Dim ds As clsDsRR_LoginAlias = New clsDsRR_LoginAlias()
+        Dim type As System.Xml.Schema.XmlSchemaComplexType = New System.Xml.Schema.XmlSchemaComplexType()
+        Dim sequence As System.Xml.Schema.XmlSchemaSequence = New System.Xml.Schema.XmlSchemaSequence()
+        Dim any As System.Xml.Schema.XmlSchemaAny = New System.Xml.Schema.XmlSchemaAny()
+        any.Namespace = ds.Namespace
+        sequence.Items.Add(any)
+        type.Particle = sequence
+        Dim dsSchema As System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
+        If xs.Contains(dsSchema.TargetNamespace) Then
+            Dim s1 As System.IO.MemoryStream = New System.IO.MemoryStream()
+            Dim s2 As System.IO.MemoryStream = New System.IO.MemoryStream()
+            Try 
+                Dim schema As System.Xml.Schema.XmlSchema = Nothing
+                dsSchema.Write(s1)
+                Dim schemas As System.Collections.IEnumerator = xs.Schemas(dsSchema.TargetNamespace).GetEnumerator
+                Do While schemas.MoveNext
+                    schema = CType(schemas.Current,System.Xml.Schema.XmlSchema)
+                    s2.SetLength(0)
+                    schema.Write(s2)
+                    If (s1.Length = s2.Length) Then
+                        s1.Position = 0
+                        s2.Position = 0
+                        
+                        Do While ((s1.Position <> s1.Length)  _
+                                    AndAlso (s1.ReadByte = s2.ReadByte))
+                            
+                            
+                        Loop
+                        If (s1.Position = s1.Length) Then
+                            Return type
+                        End If
+                    End If
+                    
+                Loop
+            Finally
+                If (Not (s1) Is Nothing) Then
+                    s1.Close
+                End If
+                If (Not (s2) Is Nothing) Then
+                    s2.Close
+                End If
+            End Try
+        End If
+        xs.Add(dsSchema)
+        Return type
+    End Function
+    
+    Public Delegate Sub RR_LoginAliasRowChangeEventHandler(ByVal sender As Object, ByVal e As clsDbRR_LoginAlias.clsDtRR_LoginAliasRowChangeEventArgs)
+End Class
+
+Partial Friend NotInheritable Class clsDbRR_LoginAlias
+    
+    Partial Friend Class clsDrRR_LoginAlias
+        Inherits System.Data.DataRow
+        
+        Private m_dtRR_LoginAlias As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+        
+        Public Property ID() As Integer
+            Get
+                Return CType(Me(Me.m_dtRR_LoginAlias.IDColumn),Integer)
+            End Get
+            Set
+                Me(Me.m_dtRR_LoginAlias.IDColumn) = value
+            End Set
+        End Property
+        
+        Public Property SID() As String
+            Get
+                Return CType(Me(Me.m_dtRR_LoginAlias.SIDColumn),String)
+            End Get
+            Set
+                Me(Me.m_dtRR_LoginAlias.SIDColumn) = value
+            End Set
+        End Property
+        
+        Public Property LoginID() As Integer
+            Get
+                Return CType(Me(Me.m_dtRR_LoginAlias.LoginIDColumn),Integer)
+            End Get
+            Set
+                Me(Me.m_dtRR_LoginAlias.LoginIDColumn) = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Row event argument class
+    '''</summary>
+    Friend Class clsDtRR_LoginAliasRowChangeEventArgs
+        Inherits System.EventArgs
+        
+        Private eventRow As clsDbRR_LoginAlias.clsDrRR_LoginAlias
+        
+        Private eventAction As System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As clsDbRR_LoginAlias.clsDrRR_LoginAlias, ByVal action As System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As clsDbRR_LoginAlias.clsDrRR_LoginAlias
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
+End Class
