@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' a closed connection and closes it again. Returns the first row of the whole table, or
 	''' Nothing when it is empty.
 	''' </summary>
-	Friend Shared Function [GetDataRow]( _
+	Friend Shared Overloads Function [GetDataRow]( _
 	 ByVal scConnection As SqlClient.SqlConnection _
 	 ) As clsDbAccounting.clsDrAccounting
 
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' Returns the first row matching every parameter exactly, or Nothing when none match. With no
 	''' parameters it behaves like the overload above.
 	''' </summary>
-	Friend Shared Function [GetDataRow]( _
+	Friend Shared Overloads Function [GetDataRow]( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ParamArray ByVal aspParams() As SqlClient.SqlParameter _
 	 ) As clsDbAccounting.clsDrAccounting
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' Like the overload above, but string values match with LIKE. Only the first matching row is
 	''' returned, so a broad pattern gives an arbitrary one of them.
 	''' </summary>
-	Friend Shared Function [GetDataRowLike]( _
+	Friend Shared Overloads Function [GetDataRowLike]( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ParamArray ByVal aspParams() As SqlClient.SqlParameter _
 	 ) As clsDbAccounting.clsDrAccounting
@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' <summary>
 	''' Lookup by primary key. Returns Nothing when no row has this ID.
 	''' </summary>
-	Friend Shared Function [GetDataRow]( _
+	Friend Shared Overloads Function [GetDataRow]( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal [intID] As System.Int32 _
 	 ) As clsDbAccounting.clsDrAccounting
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' Returns every mapping row in server order. The caller owns the returned table, and the
 	''' connection follows the Fill open/close rule.
 	''' </summary>
-	Friend Shared Function [GetDataTable]( _
+	Friend Shared Overloads Function [GetDataTable]( _
 	 ByVal scConnection As SqlClient.SqlConnection _
 	 ) As clsDbAccounting.clsDtAccounting
 
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' strOrderBy is placed into the SQL as text, not as a parameter. It must be a column list,
 	''' optionally with ASC/DESC, built by code, for example "[DisplayPosition], [ID]".
 	''' </summary>
-	Friend Shared Function [GetDataTableSort](ByVal strOrderBy As String, _
+	Friend Shared Overloads Function [GetDataTableSort](ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection _
 	 ) As clsDbAccounting.clsDtAccounting
 
@@ -339,7 +339,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' Returns all rows matching every parameter exactly. The result is an empty table, not
 	''' Nothing, when none match.
 	''' </summary>
-	Friend Shared Function [GetDataTable]( _
+	Friend Shared Overloads Function [GetDataTable]( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ParamArray ByVal aspParams() As SqlClient.SqlParameter _
 	 ) As clsDbAccounting.clsDtAccounting
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 
 	End Function
 
-	Friend Shared Function [GetDataTableSort](ByVal strOrderBy As String, _
+	Friend Shared Overloads Function [GetDataTableSort](ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ParamArray ByVal aspParams() As SqlClient.SqlParameter _
 	 ) As clsDbAccounting.clsDtAccounting
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' Returns all rows where string parameters match by LIKE and others by =. An empty parameter
 	''' list returns the whole table.
 	''' </summary>
-	Friend Shared Function [GetDataTableLike]( _
+	Friend Shared Overloads Function [GetDataTableLike]( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ParamArray ByVal aspParams() As SqlClient.SqlParameter _
 	 ) As clsDbAccounting.clsDtAccounting
@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' Combines the LIKE filtering of GetDataTableLike with the verbatim ORDER BY text. The same
 	''' column-list rule for strOrderBy applies.
 	''' </summary>
-	Friend Shared Function [GetDataTableLikeSort](ByVal strOrderBy As String, _
+	Friend Shared Overloads Function [GetDataTableLikeSort](ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ParamArray ByVal aspParams() As SqlClient.SqlParameter _
 	 ) As clsDbAccounting.clsDtAccounting

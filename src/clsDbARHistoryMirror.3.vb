@@ -10,12 +10,14 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
     ''' square brackets, commas and dots. For example "[StoreID] DESC, [ID]" passes but "ID;"
     ''' does not. An empty string also fails, because the pattern needs at least one character.
     ''' </summary>
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Only column names, brackets, commas, dots and sort keywords are allowed.
         If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
     End Sub
+#End If
 
     ''' <summary>
     ''' Reads ARHistoryMirror into a new typed dataset on its own connection. String parameters

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'*******************************************************************************
 	'Select functions
 	'*******************************************************************************
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrARHistoryMirror
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrARHistoryMirror
 		Dim drData As clsDrARHistoryMirror = Nothing
 
 		Try
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Same as GetDataRow, except that string values are matched with LIKE.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrARHistoryMirror
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrARHistoryMirror
 		Dim drData As clsDrARHistoryMirror = Nothing
 
 		Try
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Reads every row of the table, in no fixed order.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtARHistoryMirror
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Reads every row of the table, sorted by strOrderBy.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtARHistoryMirror
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' Returns all rows where every parameter equals its column. An empty result is an empty table,
 	''' not Nothing.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Filters by exact match like GetDataTable, then sorts by strOrderBy.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
@@ -285,7 +285,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Same as GetDataTable, but string values are matched with LIKE.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' LIKE filter on string values, as in GetDataTableLike, followed by the checked ORDER BY.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Reads every row into the typed data set.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsARHistoryMirror
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsARHistoryMirror
 		Dim dsData As clsDsARHistoryMirror
 
 		Try
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Whole table into the data set, sorted by strOrderBy once the sort text passes the check.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsARHistoryMirror
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsARHistoryMirror
 		Dim dsData As clsDsARHistoryMirror
 
 		Try
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	''' <summary>
 	''' Exact-match filter, as in GetDataTable, with the results placed in a data set.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsARHistoryMirror
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsARHistoryMirror
 		Dim dsData As clsDsARHistoryMirror
 
 		Try

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'			, stTransaction	The database transaction to plug into the retrieval command
 	'			, aspParams		  Command parameters, used to build the WHERE clause
 	'Returns:	Filled dataset
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 			ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'			, stTransaction	The database transaction to plug into the retrieval command
 	'			, aspParams		  Command parameters, used to build the WHERE clause
 	'Returns:	Filled dataset
-	Friend Overloads Shared Function GetDataSetLike( _
+	Friend Shared Function GetDataSetLike( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal ParamArray aspParams() As SqlParameter) _
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'			, stTransaction	The database transaction to plug into the retrieval command
 	'			, aspParams		  Command parameters, used to build the WHERE clause
 	'Returns:	Filled dataset
-	Friend Overloads Shared Function GetDataSetLikeSort( _
+	Friend Shared Function GetDataSetLikeSort( _
 			ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'Inputs:	, scConnection	The database connection to plug into the retrieval command
 	'			, stTransaction	The database transaction to plug into the retrieval command
 	'Returns:	Filled dataset
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction) _
 			As clsDsARHistoryMirror
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'			, stTransaction	The database transaction to plug into the retrieval command
 	'			, aspParams		  Command parameters, used to build the WHERE clause
 	'Returns:	Filled dataset
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal ParamArray aspParams() As SqlParameter) _
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 	'			, stTransaction	The database transaction to plug into the retrieval command
 	'			, aspParams		  Command parameters, used to build the WHERE clause
 	'Returns:	Filled dataset
-	Friend Overloads Shared Function GetRecordLike( _
+	Friend Shared Function GetRecordLike( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal ParamArray aspParams() As SqlParameter) _

@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Returns a single record.
     ''' If there are no records, returns null.
     '''</summary>
-    Friend Overloads Shared Function GetDataRow() As clsDrAccountReceivable
+    Friend Shared Function GetDataRow() As clsDrAccountReceivable
 
         Dim drAccountReceivable As clsDrAccountReceivable = Nothing
 
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Returns a single record.
     ''' If there are no records, returns null.
     '''</summary>
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrAccountReceivable
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrAccountReceivable
 
         Dim drAccountReceivable As clsDrAccountReceivable = Nothing
 
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Returns a single record.
     ''' If there are no records, returns null.
     '''</summary>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrAccountReceivable
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrAccountReceivable
 
         Dim drAccountReceivable As clsDrAccountReceivable = Nothing
 
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Returns a single record.
     ''' If there are no records, returns null.
     '''</summary>
-    Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) As clsDrAccountReceivable
+    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrAccountReceivable
 
         Dim drAccountReceivable As clsDrAccountReceivable = Nothing
 
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Executes the SELECT statement contained in strSQL.
     ''' Returns a DataTable of matching records.
     '''</summary>
-    Friend Overloads Shared Function GetDataTable() As clsDtAccountReceivable
+    Friend Shared Function GetDataTable() As clsDtAccountReceivable
 
         Dim dt As clsDtAccountReceivable
 
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Executes the SELECT statement contained in strSQL.
     ''' Returns a DataTable of matching records.
     '''</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtAccountReceivable
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtAccountReceivable
 
         Dim dt As clsDtAccountReceivable
 
@@ -380,7 +380,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Executes the SELECT statement contained in strSQL.
     ''' Returns a DataTable of matching records.
     '''</summary>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
 
         Dim dt As clsDtAccountReceivable
 
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Executes the SELECT statement contained in strSQL.
     ''' Returns a DataTable of matching records.
     '''</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
 
         Dim dt As clsDtAccountReceivable
 
@@ -476,7 +476,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Executes the SELECT statement contained in strSQL.
     ''' Returns a DataTable of matching records.
     '''</summary>
-    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
+    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
 
         Dim dt As clsDtAccountReceivable
 

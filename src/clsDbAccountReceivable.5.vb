@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' <param name="strOrderBy">Sorting expression for the query</param>
     ''' <param name="scConnection">Current SQL connection</param>
     ''' <param name="aspParams">Filtering parameters</param>
-    Friend Overloads Shared Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivable
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Returns the rows whose ID equals intID as a typed table. The table has no rows when nothing
     ''' matches.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ByVal scConnection As SqlConnection, _
         ByVal intID As Integer) As clsDtAccountReceivable
         Try
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Same as GetDataTable by ID, with an ORDER BY. The sort expression is checked before any SQL
     ''' is built.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal intID As Integer) As clsDtAccountReceivable
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' <summary>
     ''' Returns every row of AccountReceivable, unfiltered and unsorted, in the typed dataset.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection) As clsDsAccountReceivable
         Try
             Dim strSql As String = "SELECT " & _
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' <summary>
     ''' Returns every row, sorted. The sort expression is checked before the SQL is built.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection) As clsDsAccountReceivable
         Try
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Filters on every parameter with "=", including string values. A string here must match
     ''' exactly, with no wildcards. Use GetDataSetLike for pattern matching.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivable
         Try
@@ -321,7 +321,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Equality filter on each parameter, then sorted. The sort check runs after the filter text is
     ''' built, so a bad parameter name is reported before a bad sort expression.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivable
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Like the parameter form of GetDataSet, except that string values are matched with LIKE.
     ''' Non-string values still use "=".
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLike( _
+    Friend Shared Function GetDataSetLike( _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivable
         Try
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' Pattern filter as in GetDataSetLike, then sorted by strOrderBy. This is the dataset
     ''' counterpart of GetDataTableLikeSort.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLikeSort( _
+    Friend Shared Function GetDataSetLikeSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivable
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' <summary>
     ''' Returns the rows whose ID equals intID in the typed dataset.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlConnection, _
         ByVal intID As Integer) As clsDsAccountReceivable
         Try
@@ -538,7 +538,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' ID lookup with an ORDER BY appended. The sort is checked first, so an invalid expression
     ''' throws before the command is created.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlConnection, _
         ByVal intID As Integer) As clsDsAccountReceivable
@@ -583,7 +583,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' <summary>Retrieves a record given the primary key.</summary>
     ''' <param name="scConnection">A connection to the catalogue</param>
     ''' <param name="intID">The requested record</param>
-    Friend Overloads Shared Function GetRecord( _
+    Friend Shared Function GetRecord( _
             ByVal scConnection As SqlConnection, _
             ByVal intID As Integer) As clsDsAccountReceivable
         ' The dataset's table is empty when no row has this ID. Callers must check the row count
@@ -626,7 +626,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
     ''' <summary>Retrieves a record given a list of parameters.</summary>
     ''' <param name="scConnection">A connection to the catalogue</param>
     ''' <param name="aspParams">The query parameters</param>
-    Friend Overloads Shared Function GetRecord( _
+    Friend Shared Function GetRecord( _
             ByVal scConnection As SqlConnection, _
             ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivable
         ' Each parameter becomes an exact "=" match on the column named after it, and all

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbAccounting
     ''' <param name="strCreditAccount">Input: Table column CreditAccount nvarchar(30) value.</param>
     ''' <param name="intStoreID">Input: Table column StoreID integer value.</param>
     ''' <param name="intDisplayPosition">Input: Table column DisplayPosition integer value.</param>
-    Friend Shared Overloads Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+    Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
      ByVal intID As Integer, ByVal strTableName As String, ByVal strFieldName As String, ByVal intDetailID As Integer, ByVal strDescription As String, _
      ByVal strDebitAccount As String, ByVal strCreditAccount As String, ByVal intStoreID As Integer, ByVal intDisplayPosition As Integer)
         Try
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class clsDbAccounting
     ''' <param name="stTransaction">SqlTransaction the connection uses to handle updating of the database.</param>
     ''' <param name="intID">Input Table column ID integer value used to select the record to update.</param>
     ''' <param name="aspParams">SqlParameters array containing one or more update values.</param>
-    Friend Shared Overloads Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
+    Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
      ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         Dim lstUpdateFields As New List(Of String)
         Try

@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' </summary>
 	''' <returns>clsDataTable</returns>
 	''' -----------------------------------------------------------------------------
-	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+	Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, _
 						 ByVal ParamArray aspParams As SqlParameter()) As clsDtAccounting
 		Try
 			Dim strSQL As String
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' </summary>
 	''' <returns>clsDataTable</returns>
 	''' -----------------------------------------------------------------------------
-	Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtAccounting
+	Friend Shared Overloads Function GetDataTable(ByVal intID As Integer) As clsDtAccounting
 		Try
 			Dim strSQL As String
 
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 	''' </summary>
 	''' <returns>clsDataTable</returns>
 	''' -----------------------------------------------------------------------------
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtAccounting
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtAccounting
 		Try
 			Dim strSQL As String
 

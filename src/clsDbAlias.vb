@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class clsDbAlias
     ''' <remarks>
     ''' If the SQL query returns no records, a Nothing value is returned.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRow() As clsDbAlias.clsDrAlias
+    Friend Shared Function GetDataRow() As clsDbAlias.clsDrAlias
         ' Reads the whole table without a filter and keeps only the first row. Without ORDER BY
         ' the server decides which row comes first. Returns Nothing when the table is empty.
         Dim drAlias As clsDbAlias.clsDrAlias = Nothing
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbAlias
     ''' <remarks>
     ''' If the SQL query returns no records, a Nothing value is returned.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDbAlias.clsDrAlias
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDbAlias.clsDrAlias
         ' Returns the first row that matches all parameters, joined with AND; with no parameters
         ' it behaves like GetDataRow(). Row order is not defined, so when several rows match, the
         ' server decides which one is returned.
@@ -484,7 +484,7 @@ Partial Friend NotInheritable Class clsDbAlias
     ''' <remarks>
     ''' If the SQL query returns no records, a Nothing value is returned.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDbAlias.clsDrAlias
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDbAlias.clsDrAlias
         ' Like GetDataRow with parameters, but string values are compared with LIKE, so callers
         ' supply their own wildcards. For example, "@Alias" with "ABC%" gives "[Alias] LIKE
         ' @Alias" and matches aliases beginning with ABC.

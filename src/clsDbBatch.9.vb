@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 
 
 Partial Friend NotInheritable Class clsDbBatch
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtBatch
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtBatch
         Try
             Dim aList As New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' Works like GetDataTableSort without sorting, except that String-valued parameters are
     ''' compared with LIKE. Rows come back in whatever order the server returns them.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtBatch
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtBatch
         Try
             Dim aList As New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' <summary>
     ''' Combines the LIKE matching of GetDataTableLike with the ORDER BY of GetDataTableSort.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtBatch
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtBatch
         Try
             Dim aList As New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' Returns the rows whose BatchNumber equals intBatchNumber. A number with no rows gives an
     ''' empty table.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intBatchNumber As Int32) As clsDtBatch
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intBatchNumber As Int32) As clsDtBatch
         Try
             Dim strSQL As String = _
              "SELECT " & _
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' Sorted form of the batch-number lookup. strOrderBy follows the same rules as in the
     ''' parameter-based sort.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intBatchNumber As Int32) As clsDtBatch
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intBatchNumber As Int32) As clsDtBatch
         Try
             Dim strSQL As String = _
              "SELECT " & _
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' <summary>
     ''' Returns every Batch row in a clsDsBatch, with no filter and no ordering.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsBatch
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsBatch
         Try
             Dim strSQL As String = _
              "SELECT " & _
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' Returns unfiltered rows in the order given by strOrderBy, which is placed after ORDER BY as
     ''' written.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsBatch
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsBatch
         Try
             Dim strSQL As String = _
              "SELECT " & _
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' DataSet counterpart of the unsorted exact-match filter. Only "=" is used, even for string
     ''' values.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsBatch
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsBatch
         Try
             Dim aList As New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -576,7 +576,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' DataSet counterpart of GetDataTableSort: exact matches joined with AND, then ordered by
     ''' strOrderBy.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsBatch
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsBatch
         Try
             Dim aList As New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -648,7 +648,7 @@ Partial Friend NotInheritable Class clsDbBatch
     ''' DataSet counterpart of GetDataTableLike: String values match by LIKE, all other values by
     ''' "=", with no sorting.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsBatch
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsBatch
         Try
             Dim aList As New List(Of String)
             For Each spParam As SqlParameter In aspParams

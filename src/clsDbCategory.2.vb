@@ -11,6 +11,7 @@ Partial Friend NotInheritable Class clsDbCategory
 	''' brackets, dots, commas and parentheses. A null or empty string comes back unchanged and does
 	''' not throw.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		' For example "[Name] DESC, [ID]" passes, while "Name;" or "Name--" throws, because ';'
 		' and '-' are outside the allowed set.
@@ -19,6 +20,7 @@ Partial Friend NotInheritable Class clsDbCategory
 		End If
 		Return strOrderBy
 	End Function
+#End If
 
 #Region "Public Methods that Return clsDrCategory (first match)"
 

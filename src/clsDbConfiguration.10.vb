@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' Returns every row of Configuration. An empty table gives an empty clsDtConfiguration, not
     ''' Nothing.
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDtConfiguration
+    Friend Shared Overloads Function GetDataTable() As clsDtConfiguration
 
         Dim dtData As clsDtConfiguration
 
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' wildcards have no effect. Calling with no arguments resolves to the parameterless overload
     ''' above.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtConfiguration
+    Friend Shared Overloads Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtConfiguration
 
         Dim dtData As clsDtConfiguration
 

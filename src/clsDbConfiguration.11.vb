@@ -155,7 +155,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <remarks>
     ''' For use with <see cref="clsBllConfiguration" />
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal intID As Integer _
     ) As clsDtConfiguration

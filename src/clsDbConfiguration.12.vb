@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 			End Try
 		End Function
 
-		Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsConfiguration
+		Friend Shared Overloads Function GetDataSet(ByVal intID As Integer) As clsDsConfiguration
 			Try
 				Dim strSQL As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], " & _
 				 "[HQCreationDate], [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], " & _
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 		''' Selects by [ID] like GetDataSet and orders by strOrderBy. Here the sort text is
 		''' validated before the SQL string is built.
 		''' </summary>
-		Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As _
+		Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As _
 		 clsDsConfiguration
 			Try
 				' This is the same pattern check as in GetDataSetLikeSort, and any character

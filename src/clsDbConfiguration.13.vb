@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 	''' Returns the first row of the Configuration table as a clsDrConfiguration object.
 	''' </summary>
 	''' <returns>clsDrConfiguration</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrConfiguration
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrConfiguration
 
 		Dim drData As clsDrConfiguration = Nothing
 
@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 	''' Returns the first row of the Configuration table whose columns equal the given parameters.
 	''' </summary>
 	''' <returns>clsDrConfiguration</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
 	  ByVal ParamArray aspParams As SqlParameter()) _
 	  As clsDrConfiguration
 
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 	''' Returns the first row of the Configuration table matching the given parameters, using LIKE for string values.
 	''' </summary>
 	''' <returns>clsDrConfiguration</returns>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
 	  ByVal ParamArray aspParams As SqlParameter()) _
 	  As clsDrConfiguration
 
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 	''' Returns the row of the Configuration table with the given ID.
 	''' </summary>
 	''' <returns>clsDrConfiguration</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
 	  ByVal intID As Integer) _
 	  As clsDrConfiguration
 
@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 	''' <summary>
 	''' Returns a clsDtConfiguration object filled with the data from the Configuration table, sorted by the given columns.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
 	  ByVal scConnection As SqlConnection) As clsDtConfiguration
 
 		Dim dtData As clsDtConfiguration

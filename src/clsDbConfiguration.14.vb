@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <param name="scConnection">Connection to use for the read</param>
     ''' <param name="aspParams">Array of SqlParameter for the where clause</param>
     ''' <returns>clsDbConfiguration.clsDtConfiguration object</returns>
-    Friend Shared Function GetDataTableLikeSort( _
+    Friend Shared Overloads Function GetDataTableLikeSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlConnection, _
             ByVal ParamArray aspParams() As SqlParameter) _
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' </summary>
     ''' <param name="scConnection">Connection to use for the read</param>
     ''' <returns>clsDbConfiguration.clsDtConfiguration object</returns>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
             ByVal scConnection As SqlConnection, _
             ByVal intID As Int32) _
                     As clsDbConfiguration.clsDtConfiguration
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' </summary>
     ''' <param name="scConnection">Connection to use for the read</param>
     ''' <returns>clsDsConfiguration object</returns>
-    Friend Shared Function GetDataSet( _
+    Friend Shared Overloads Function GetDataSet( _
             ByVal scConnection As SqlConnection) As clsDsConfiguration
         Try
             ' There is no WHERE clause: every row of [Configuration] is returned.
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <param name="strOrderBy">Comma-delimited list of fields to order by including ASC or DESC after field name</param>
     ''' <param name="scConnection">Connection to use for the read</param>
     ''' <returns>clsDsConfiguration object</returns>
-    Friend Shared Function GetDataSetSort( _
+    Friend Shared Overloads Function GetDataSetSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlConnection) As clsDsConfiguration
         Try
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <param name="scConnection">Connection to use for the read</param>
     ''' <param name="aspParams">Array of SqlParameter for the where clause</param>
     ''' <returns>clsDsConfiguration object</returns>
-    Friend Shared Function GetDataSet( _
+    Friend Shared Overloads Function GetDataSet( _
             ByVal scConnection As SqlConnection, _
             ByVal ParamArray aspParams() As SqlParameter) As clsDsConfiguration
         ' When called with zero parameters, this returns the same rows as the GetDataSet

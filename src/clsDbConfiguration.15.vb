@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 #Region " Static Get Methods "
 
 
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsConfiguration
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsConfiguration
         Try
             Dim aList As New List(Of String)
             ' This column list is repeated in every query of the class. Change it in all of
@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' Returns the rows whose ID equals intID. If none match, the Configuration table is empty
     ''' rather than the result being Nothing.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsConfiguration
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsConfiguration
         Try
             Dim strSelect As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate], [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase], [LimitTimeFrame], [LimitType], [SerialNumber], [StoreCountry], [StoreID], [StoreState], [SyncID], [TaxSystem], [VATRegistrationNumber], [ID], [StoreName], [StoreAddress1], [StoreAddress2], [StoreCity], [StoreZip], [StorePhone], [StoreFax], [QuoteExpirationDays], [BackOrderExpirationDays], [LayawayExpirationDays], [WorkOrderDueDays], [LayawayFee], [ReceiptCount], [ReceiptCount2], [EDCTimeout], [WorkOrderDeposit], [PriceCalculationRule], [Options], [StoreEmail], [TaxBasis], [TaxField], [ItemTaxID], [DBTimeStamp], [DefaultTenderID], [Options2], [VoucherExpirationDays], [EnableGlobalCustomers], [DefaultGlobalCustomer], [SoftwareValidation1], [SoftwareValidation2], [SoftwareValidation3], [SoftwareValidation4], [SoftwareValidation5], [VATDetailID], [Options3], [Options4], [NextAutoAccountNumber], [AccountingInterface], [BillPostingAccount], [AccountingFilename], [AccountingCompany], [PasswordExpireCheck], [PasswordWillExpire], [ReminderPeriod], [KeepPasswordHistory], [AccountLockedCheck], [LockOutAttempts], [LockOutPeriod], [ComplexityRequired], [PasswordLength], [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], [DefaultDistributionMethod], [UseLandedCost], [BackorderDeposit], [NumberFormat], [NextNumber], [useAutonumberConfig] FROM [Configuration] WHERE [ID] = @ID"
             Using scmdGet As New SqlCommand(strSelect, scConnection)
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' Same as GetDataSet by ID with strOrderBy appended. The sort text goes through
     ''' CheckOrderBy before it reaches the SQL.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsConfiguration
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsConfiguration
         Try
             Dim strSelect As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate], [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase], [LimitTimeFrame], [LimitType], [SerialNumber], [StoreCountry], [StoreID], [StoreState], [SyncID], [TaxSystem], [VATRegistrationNumber], [ID], [StoreName], [StoreAddress1], [StoreAddress2], [StoreCity], [StoreZip], [StorePhone], [StoreFax], [QuoteExpirationDays], [BackOrderExpirationDays], [LayawayExpirationDays], [WorkOrderDueDays], [LayawayFee], [ReceiptCount], [ReceiptCount2], [EDCTimeout], [WorkOrderDeposit], [PriceCalculationRule], [Options], [StoreEmail], [TaxBasis], [TaxField], [ItemTaxID], [DBTimeStamp], [DefaultTenderID], [Options2], [VoucherExpirationDays], [EnableGlobalCustomers], [DefaultGlobalCustomer], [SoftwareValidation1], [SoftwareValidation2], [SoftwareValidation3], [SoftwareValidation4], [SoftwareValidation5], [VATDetailID], [Options3], [Options4], [NextAutoAccountNumber], [AccountingInterface], [BillPostingAccount], [AccountingFilename], [AccountingCompany], [PasswordExpireCheck], [PasswordWillExpire], [ReminderPeriod], [KeepPasswordHistory], [AccountLockedCheck], [LockOutAttempts], [LockOutPeriod], [ComplexityRequired], [PasswordLength], [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], [DefaultDistributionMethod], [UseLandedCost], [BackorderDeposit], [NumberFormat], [NextNumber], [useAutonumberConfig] FROM [Configuration] WHERE [ID] = @ID ORDER BY " & CheckOrderBy(strOrderBy)
             Using scmdGet As New SqlCommand(strSelect, scConnection)
@@ -217,12 +217,14 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' "[StoreName] DESC, [ID]" passes, while text with quotes, semicolons, dashes or
     ''' parentheses throws. Text that passes is returned unchanged.
     ''' </summary>
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' Null or empty text skips the pattern test and is returned as given.
         If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
         If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\].,]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         Return strOrderBy
     End Function
+#End If
 
 
 #End Region

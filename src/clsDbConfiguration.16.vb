@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' Returns every Configuration row in a new table. The table is not disposed here and belongs
     ''' to the caller.
     ''' </summary>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
     ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction) As clsDbConfiguration.clsDtConfiguration
         Dim strSql As String

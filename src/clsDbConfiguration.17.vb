@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <param name="aspParams">Variable number of SqlParameter objects whose names and values are used to construct WHERE clause for SELECT SQL statement.</param>
     ''' <returns>DataTable containing records in the Configuration table that match the conditions in the SqlParameter list.</returns>
     ''' <remarks>To be used to retrieve multiple records from table Configuration according to user-specified conditions.</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlConnection, _
                                                       ByVal stTransaction As SqlTransaction, _
                                                       ByVal ParamArray aspParams() As SqlParameter) _
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <param name="aspParams">Variable number of SqlParameter objects whose names and values are used to construct WHERE clause for SELECT SQL statement.</param>
     ''' <returns>DataTable containing records in the Configuration table that match the conditions in the SqlParameter list.</returns>
     ''' <remarks>To be used to retrieve multiple records from table Configuration according to user-specified conditions.</remarks>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
                                                       ByVal stTransaction As SqlTransaction, _
                                                       ByVal ParamArray aspParams() As SqlParameter) _
                                                       As clsDtConfiguration
@@ -699,7 +699,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     ''' <param name="intID">Field with same name used for WHERE clause in SELECT SQL statement.</param>
     ''' <returns>DataTable containing selected records in the Configuration table.</returns>
     ''' <remarks>To be used to retrieve multiple records from table Configuration to perform same action on each returned record.</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlConnection, _
                                                       ByVal stTransaction As SqlTransaction, _
                                                       ByVal intID As Integer) _

@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     '' <param name="scConnection"></param><param name="stTransaction"></param>
     '' <param name="aspParams">Parameters to WHERE</param>
     '' <returns>DataSet containing requested data</returns>
-    Friend Overloads Shared Function GetDataSetLike(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter) As clsDsConfiguration
+    Friend Shared Function GetDataSetLike(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter) As clsDsConfiguration
         Dim dsData As clsDsConfiguration
 
         Try
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     '' <param name="scConnection"></param><param name="stTransaction"></param>
     '' <param name="aspParams">Parameters to WHERE</param>
     '' <returns>DataSet containing requested data</returns>
-    Friend Overloads Shared Function GetDataSetLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter) As clsDsConfiguration
+    Friend Shared Function GetDataSetLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter) As clsDsConfiguration
         Dim dsData As clsDsConfiguration
 
         Try
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     '' <param name="scConnection"></param><param name="stTransaction"></param>
     '' <param name="intID">ID of record to load</param>
     '' <returns>DataSet containing requested record</returns>
-    Friend Overloads Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDsConfiguration
+    Friend Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDsConfiguration
         ' Runs the same query as the GetDataSet overload that takes an ID. Only the method
         ' named in the error message differs.
         Dim dsData As clsDsConfiguration

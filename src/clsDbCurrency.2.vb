@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     ' Returns the first matching row, or Nothing if not found.
     ' Each parameter is matched with "=" against the column of the same name (without the leading "@").
     ' Throws exceptions.
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDrCurrency
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDrCurrency
 
         ' Stays Nothing when no row matches. A caller must test for Nothing rather than expect an
         ' exception.
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     ' Returns the first matching row, or Nothing if not found.
     ' Parameters with string values are matched with LIKE, all others with "=".
     ' Throws exceptions.
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDrCurrency
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDrCurrency
 
         ' Same contract as GetDataRow(aspParams), except in how string values are compared.
         Dim drReturn As clsDrCurrency = Nothing      ' Return value of this function.
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     ' a data row. The returned value will be "Nothing" if
     ' no result was found. 
     ' PK = ID
-    Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) As clsDrCurrency
+    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrCurrency
 
         ' The lookup is by ID through a parameter, so no name checks are needed. Returns Nothing
         ' when the ID is not present.
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     End Function        ' GetDataRow(intID)
 
     ' Return a list of Currency as DataTable.
-    Friend Overloads Shared Function GetDataTable() As clsDtCurrency
+    Friend Shared Function GetDataTable() As clsDtCurrency
 
         Try
 
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     End Function        ' GetDataTable
 
     ' Return a list of Currency as DataTable, sorted by the sort key.
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtCurrency
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtCurrency
 
         Try
 
@@ -407,7 +407,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     ' Returns a list of Currency as DataTable.
     ' Each parameter is matched with "=" against the column of the same name (without the leading "@").
     ' Throws exceptions.
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDtCurrency
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDtCurrency
 
         Try
 
@@ -490,7 +490,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     ' Returns a list of Currency as DataTable, sorted by the sort key.
     ' Each parameter is matched with "=" against the column of the same name (without the leading "@").
     ' Throws exceptions.
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDtCurrency
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter()) As clsDtCurrency
 
         Try
 
@@ -757,7 +757,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 
     ' Return a list of Currency as DataTable.
     ' PK = ID
-    Friend Overloads Shared Function GetDataTable(ByVal intID As Integer) As clsDtCurrency
+    Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtCurrency
 
         Try
 
@@ -817,7 +817,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 
     ' Return a list of Currency as DataTable, sorted by the sort key.
     ' PK = ID
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtCurrency
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtCurrency
 
         Try
 
@@ -878,7 +878,7 @@ Partial Friend NotInheritable Class clsDbCurrency
     End Function        ' GetDataTableSort(strOrderBy, intID)
 
     ' Return a list of Currency as DataSet.
-    Friend Overloads Shared Function GetDataSet() As clsDsCurrency
+    Friend Shared Function GetDataSet() As clsDsCurrency
 
         Try
 

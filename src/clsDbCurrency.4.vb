@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 	''' <remarks>Example usage: <code>Dim ta As New clsDtCurrency
 	'''  ta = clsDbCurrency.GetDataTableLike(YourOpenConnection, _
 	'''             New SqlParameter("@IDCurrency", YourValue))</code></remarks>
-	Friend Shared Function GetDataTableLike(scConnection As SqlConnection, ParamArray aspParams() As SqlParameter) As clsDtCurrency
+	Friend Shared Overloads Function GetDataTableLike(scConnection As SqlConnection, ParamArray aspParams() As SqlParameter) As clsDtCurrency
 
 		Dim dtReturn As clsDtCurrency
 
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 	''' <remarks>Example usage: <code>Dim ta As New clsDtCurrency
 	'''  ta = clsDbCurrency.GetDataTableLikeSort("IDCurrency", YourOpenConnection, _
 	'''             New SqlParameter("@IDCurrency", YourValue))</code></remarks>
-	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, scConnection As SqlConnection, ParamArray aspParams() As SqlParameter) As clsDtCurrency
+	Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, scConnection As SqlConnection, ParamArray aspParams() As SqlParameter) As clsDtCurrency
 
 		Dim dtReturn As clsDtCurrency
 

@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
 	' Insert
 
-	Friend Shared Function Insert( _
+	Friend Shared Overloads Function Insert( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal strAccountNumber As String, _
 	 ByVal intAccountTypeID As Integer, _
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
 	' Insert ID
 
-	Friend Shared Sub Insert( _
+	Friend Shared Overloads Sub Insert( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal strAccountNumber As String, _
 	 ByVal intAccountTypeID As Integer, _

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbCustomer
     ''' closes itself. Each parameter name is the column name with a leading "@". With no parameters
     ''' there is no WHERE clause and every customer is returned.
     ''' </summary>
-    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsCustomer
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsCustomer
         Dim dsCustomer As clsDsCustomer
 
         Try
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class clsDbCustomer
     ''' the caller's connection and does not open it. A closed connection is opened and closed again
     ''' by SqlDataAdapter.Fill.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrCustomer
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrCustomer
         Dim drReturn As clsDrCustomer = Nothing
 
         Try
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class clsDbCustomer
         Return drReturn
     End Function
 
-    Friend Overloads Shared Function GetDataRow _
+    Friend Shared Function GetDataRow _
                                             (ByVal scConnection As SqlConnection, _
    ByVal ParamArray aspParams() As SqlParameter) As clsDrCustomer
         Dim drReturn As clsDrCustomer = Nothing
@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class clsDbCustomer
     ''' Row version of GetRecordLike. String values use LIKE, other values use "=". The first
     ''' matching row is returned, or Nothing when none match.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
   ByVal ParamArray aspParams() As SqlParameter) As clsDrCustomer
         Dim drReturn As clsDrCustomer = Nothing
 
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbCustomer
     ''' Looks up one customer by its primary key [ID]. Returns Nothing when no customer has that ID,
     ''' so callers must check for Nothing before using the row.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDrCustomer
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDrCustomer
         Dim drReturn As clsDrCustomer = Nothing
 
         Try
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbCustomer
     ''' Returns every customer in a typed table on the caller's connection. An empty [Customer]
     ''' table gives an empty table, not Nothing.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtCustomer
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtCustomer
         Dim dtReturn As clsDtCustomer
 
         Try
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class clsDbCustomer
     ''' [FirstName] DESC". An empty or invalid list makes the statement fail, and the error is
     ''' wrapped below.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtCustomer
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtCustomer
         Dim dtReturn As clsDtCustomer
 
         Try
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbCustomer
         Return dtReturn
     End Function
 
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtCustomer
         Dim dtReturn As clsDtCustomer
 
         Try

@@ -5,6 +5,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
 	''' <summary>Reject sort expressions that could change the meaning of the query.</summary>
 	''' <param name="strOrderBy">Sort order of returned data.</param>
 	''' <returns>The sort expression, unchanged.</returns>
+#If False Then
 	Private Shared Function ValidateOrderByClause(ByVal strOrderBy As String) As String
 		If strOrderBy Is Nothing Then Return strOrderBy
 		' Only statement separators, comment openers and single quotes are rejected. Anything
@@ -17,6 +18,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
 		End If
 		Return strOrderBy
 	End Function
+#End If
 
 	'------------------------------------------------------------------------------------------
 	'clsDbDORREZO_Config.GetDataTableSort

@@ -16,6 +16,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	''' <param name="strOrderBy">An SQL ORDER BY clause.</param>
 	''' <returns>String</returns>
 	''' ------------------------------------------------------------------------------------
+#If False Then
 	Private Shared Function CheckOrderBy(strOrderBy As String) As String
 
 		' The pattern admits only letters, digits, underscores, whitespace, square brackets,
@@ -30,6 +31,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 		Return strOrderBy
 
 	End Function
+#End If
 
 	''' ------------------------------------------------------------------------------------
 	''' <summary>

@@ -8,6 +8,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	#Region "Retrieval"
 	
 	''' <summary>Rejects ORDER BY text that could end or extend the statement.</summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		' Only these four sequences are screened, and the text is otherwise appended to the
 		' statement verbatim. A Nothing value is returned as is.
@@ -16,6 +17,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 		End If
 		Return strOrderBy
 	End Function
+#End If
 	
 	''' <summary>Retrieves a single row from table "DORREZO_DimDetail".</summary>
 	Friend Shared Function GetDataRow(scConnection As System.Data.SqlClient.SqlConnection, _

@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' </summary>
 		''' <param name="scConnection">A SqlConnection to the Web database.</param>
 		''' <returns>Returns a clsDtDORREZO_Item containing all records in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataTable( _
+		Friend Shared Function GetDataTable( _
 		 ByVal scConnection As SqlConnection _
 		 ) As clsDbDORREZO_Item.clsDtDORREZO_Item
 
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' order of the returned DataTable.</param>
 		''' <param name="scConnection">A SqlConnection to the Web database.</param>
 		''' <returns>Returns a clsDtDORREZO_Item containing all records in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataTableSort( _
+		Friend Shared Function GetDataTableSort( _
 		 ByVal strOrderBy As String, _
 		 ByVal scConnection As SqlConnection _
 		 ) As clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' parameters of the SQL query.</param>
 		''' <returns>Returns a clsDtDORREZO_Item containing all records matching the supplied WHERE 
 		''' clause in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataTable( _
+		Friend Shared Function GetDataTable( _
 		 ByVal scConnection As SqlConnection, _
 		 ByVal ParamArray aspParams() As SqlParameter _
 		 ) As clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' parameters of the SQL query.</param>
 		''' <returns>Returns a clsDtDORREZO_Item containing all records matching the supplied WHERE 
 		''' clause in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataTableSort( _
+		Friend Shared Function GetDataTableSort( _
 		 ByVal strOrderBy As String, _
 		 ByVal scConnection As SqlConnection, _
 		 ByVal ParamArray aspParams() As SqlParameter _
@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' parameters of the SQL query.</param>
 		''' <returns>Returns a clsDtDORREZO_Item containing all records matching the supplied WHERE 
 		''' clause in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataTableLike( _
+		Friend Shared Function GetDataTableLike( _
 	   ByVal scConnection As SqlConnection, _
 	   ByVal ParamArray aspParams() As SqlParameter _
 	   ) As clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -567,7 +567,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' parameters of the SQL query.</param>
 		''' <returns>Returns a clsDtDORREZO_Item containing all records matching the supplied WHERE 
 		''' clause in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataTableLikeSort( _
+		Friend Shared Function GetDataTableLikeSort( _
 	   ByVal strOrderBy As String, _
 	   ByVal scConnection As SqlConnection, _
 	   ByVal ParamArray aspParams() As SqlParameter _
@@ -674,7 +674,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' </summary>
 		''' <param name="scConnection">A SqlConnection to the Web database.</param>
 		''' <returns>Returns a clsDtDORREZO_Item filtered on the ID key.</returns>
-		Friend Overloads Shared Function GetDataTable( _
+		Friend Shared Function GetDataTable( _
 		 ByVal scConnection As SqlConnection, _
 		 ByVal intID As Integer _
 		 ) As clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -766,7 +766,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' order of the returned DataTable.</param>
 		''' <param name="scConnection">A SqlConnection to the Web database.</param>
 		''' <returns>Returns a clsDtDORREZO_Item filtered on the ID key.</returns>
-		Friend Overloads Shared Function GetDataTableSort( _
+		Friend Shared Function GetDataTableSort( _
 		 ByVal strOrderBy As String, _
 		 ByVal scConnection As SqlConnection, _
 		 ByVal intID As Integer _
@@ -857,7 +857,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' </summary>
 		''' <param name="scConnection">A SqlConnection to the Web database.</param>
 		''' <returns>Returns a clsDsDORREZO_Item containing all records in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataSet( _
+		Friend Shared Function GetDataSet( _
 		 ByVal scConnection As SqlConnection _
 		 ) As clsDsDORREZO_Item
 
@@ -946,7 +946,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		''' order of the returned DataTable.</param>
 		''' <param name="scConnection">A SqlConnection to the Web database.</param>
 		''' <returns>Returns a clsDsDORREZO_Item containing all records in the DORREZO_Item table.</returns>
-		Friend Overloads Shared Function GetDataSetSort( _
+		Friend Shared Function GetDataSetSort( _
 		 ByVal strOrderBy As String, _
 		 ByVal scConnection As SqlConnection _
 		 ) As clsDsDORREZO_Item

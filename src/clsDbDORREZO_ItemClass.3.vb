@@ -18,6 +18,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 	''' <summary>
 	''' Accepts only a list of column names, each optionally followed by ASC or DESC.
 	''' </summary>
+#If False Then
 	Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
 		' Nothing, an empty string and blank text are all rejected, so every Sort overload needs
 		' at least one column.
@@ -28,6 +29,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 		End If
 		Return strOrderBy
 	End Function
+#End If
 
 #Region "Get Typed Lists/DataTables"
 

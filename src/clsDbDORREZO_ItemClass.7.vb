@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' connection and closes it again, so the connection need be open only when a transaction is
     ''' passed.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Returns every row of DORREZO_ItemClass, unsorted. An empty table gives a dataset with no rows,
     ''' not an error.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction _
     ) As clsDsDORREZO_ItemClass
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Returns every row, sorted by strOrderBy. strOrderBy may hold only column names, commas and
     ''' sort keywords such as DESC.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction _
@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Returns the rows where every parameter's column equals its value, with the conditions joined
     ''' by AND. Each parameter name must be "@" followed by a column name.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal ParamArray aspParams As SqlClient.SqlParameter() _
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Same filtering as the parameter overload of GetDataSet, with the result sorted by
     ''' strOrderBy.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Same as the parameter overload of GetDataSet, except that String values are matched as LIKE
     ''' patterns.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLike( _
+    Friend Shared Function GetDataSetLike( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal ParamArray aspParams As SqlClient.SqlParameter() _
@@ -391,7 +391,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' <summary>
     ''' Same as GetDataSetLike, with the result sorted by strOrderBy.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetLikeSort( _
+    Friend Shared Function GetDataSetLikeSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Returns the rows whose ID equals intID. When no row matches, the dataset's table is empty
     ''' and no exception is raised.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal intID As Integer _
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' When no row has this ID, the table comes back empty rather than throwing, so callers must
     ''' test the row count before reading a row.
     ''' </summary>
-    Friend Overloads Shared Function GetRecord( _
+    Friend Shared Function GetRecord( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal intID As Integer _
@@ -562,7 +562,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' Builds the same equality filter as the parameter overload of GetDataSet. Several rows can
     ''' match, so the result is not limited to one record.
     ''' </summary>
-    Friend Overloads Shared Function GetRecord( _
+    Friend Shared Function GetRecord( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal ParamArray aspParams As SqlClient.SqlParameter() _
@@ -625,7 +625,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
     ''' <summary>
     ''' Builds the same filter as GetDataSetLike: LIKE for String values and "=" for all others.
     ''' </summary>
-    Friend Overloads Shared Function GetRecordLike( _
+    Friend Shared Function GetRecordLike( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal ParamArray aspParams As SqlClient.SqlParameter() _

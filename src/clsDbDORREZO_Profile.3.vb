@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' Returns an empty table, not Nothing, when there are no rows. The caller owns the returned
 	''' table.
 	''' </summary>
-	Friend Shared Function GetDataTable() As clsDtDORREZO_Profile
+	Friend Shared Overloads Function GetDataTable() As clsDtDORREZO_Profile
 
 		Dim dtData As clsDtDORREZO_Profile
 
@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 
 		Return dtData
 	End Function
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtDORREZO_Profile
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtDORREZO_Profile
 
 		Dim dtData As clsDtDORREZO_Profile
 

@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' <summary>
 	''' Get a strongly typed dataset of clsDsDORREZO_Profile containing all records.
 	''' </summary>
-    Friend Overloads Shared Function GetDataSet() As clsDsDORREZO_Profile
+    Friend Shared Function GetDataSet() As clsDsDORREZO_Profile
 
 		' A call with no arguments resolves to this overload rather than the ParamArray one. Both
 		' return every row.
@@ -366,7 +366,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' Get a strongly typed dataset of clsDsDORREZO_Profile containing all records.
 	''' </summary>
 	''' <param name="strOrderBy">The "order by" SQL Clause.</param>
-    Friend Overloads Shared Function GetDataSetSort(strOrderBy As String) As clsDsDORREZO_Profile
+    Friend Shared Function GetDataSetSort(strOrderBy As String) As clsDsDORREZO_Profile
 
 		Try
 			
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' Get a strongly typed dataset of clsDsDORREZO_Profile containing matching records.
 	''' </summary>
 	''' <param name="aspParams">Data access parameters.</param>
-    Friend Overloads Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDsDORREZO_Profile
+    Friend Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDsDORREZO_Profile
 
 		' Uses the same equality-only filter as GetDataTable but fills the dataset's DORREZO_Profile
 		' table.

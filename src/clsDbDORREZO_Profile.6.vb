@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' "SqlParameter" is an alias for "System.Data.SqlClient.SqlParameter".</param>
 	''' <returns>A clsDrDORREZO_Profile object which contains the first matching record, or null if there is
 	''' no match.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
 	ParamArray aspParams() As SqlParameter) As clsDrDORREZO_Profile
 
 		' Stays Nothing unless a row matched, which is how the caller tells "not found" from a
@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' "SqlParameter" is an alias for "System.Data.SqlClient.SqlParameter".</param>
 	''' <returns>A clsDrDORREZO_Profile object which contains the first matching record, or null if there is
 	''' no match.</returns>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
 	ParamArray aspParams() As SqlParameter) As clsDrDORREZO_Profile
 
 		Dim aResult As clsDrDORREZO_Profile = Nothing
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' <param name="scConnection">The SqlConnection object that is used to access the database.</param>
 	''' <param name="intID">The value of the "ID" field that determines the record to be read. (Primary Key.)</param>
 	''' <returns>A clsDrDORREZO_Profile object which contains the requested record, or null if it is not found.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
 	 ByVal intID As Integer) As clsDrDORREZO_Profile
 
 		Dim aResult As clsDrDORREZO_Profile = Nothing

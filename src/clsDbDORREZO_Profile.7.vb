@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	''' Returns the typed table, not a dataset, holding only rows whose [ID] equals intID, sorted by
 	''' strOrderBy. When no row matches, the result is an empty table rather than Nothing.
 	''' </summary>
-	Friend Shared Function GetDataTableSort( _
+	Friend Shared Overloads Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal intID As Integer) _

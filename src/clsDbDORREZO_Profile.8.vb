@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
     ''' <summary>
     ''' Returns every row of DORREZO_Profile in the order SQL Server returns them.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
                                         ByVal stTransaction As SqlClient.SqlTransaction) As clsDbDORREZO_Profile.clsDtDORREZO_Profile
         Try
 
@@ -560,7 +560,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
     ''' as "[Code], [ID] DESC". Its column names are not checked here. An empty string leaves a bare
     ''' ORDER BY, which SQL Server rejects, and the error is wrapped below.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
                                             ByVal scConnection As SqlClient.SqlConnection, _
                                             ByVal stTransaction As SqlClient.SqlTransaction) As clsDbDORREZO_Profile.clsDtDORREZO_Profile
         Try
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
     ''' Returns every row equal to all of the given parameters. With no parameters, it returns the
     ''' whole table, and it returns an empty table when nothing matches.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlConnection, _
                                         ByVal stTransaction As SqlTransaction, _
                                         ByVal ParamArray aspParams As SqlParameter()) _
                                         As clsDbDORREZO_Profile.clsDtDORREZO_Profile
@@ -725,7 +725,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
     ''' Equality filter plus caller-supplied ordering. strOrderBy follows the same rules as in the
     ''' other GetDataTableSort.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
                                             ByVal scConnection As SqlConnection, _
                                             ByVal stTransaction As SqlTransaction, _
                                             ByVal ParamArray aspParams As SqlParameter()) _
@@ -820,7 +820,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
     ''' Returns all matching rows as a table, with String values matched by LIKE and others by
     ''' equality. It returns an empty table when nothing matches.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlConnection, _
                                             ByVal stTransaction As SqlTransaction, _
                                             ByVal ParamArray aspParams As SqlParameter()) _
                                             As clsDbDORREZO_Profile.clsDtDORREZO_Profile

@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
 	''' <summary>
 	''' Like the exact filter, but string values are matched with LIKE.
 	''' </summary>
-	Friend Shared Function GetDataTableLike( _
+	Friend Shared Overloads Function GetDataTableLike( _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDtDORREZO_UserField
 
 		Dim oDt As clsDtDORREZO_UserField
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
 	''' <summary>
 	''' Pattern filter as in GetDataTableLike, then sorted by strOrderBy.
 	''' </summary>
-	Friend Shared Function GetDataTableLikeSort( _
+	Friend Shared Overloads Function GetDataTableLikeSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDtDORREZO_UserField
 

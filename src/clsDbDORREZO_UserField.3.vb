@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' caller supplies the wildcards: "Cust%" matches every value starting with "Cust". There is no
     ''' ORDER BY, so row order is not fixed.
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDORREZO_UserField
+    Friend Shared Overloads Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDORREZO_UserField
 
         Try
 

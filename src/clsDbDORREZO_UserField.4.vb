@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' Returns every row of DORREZO_UserField in no guaranteed order. An empty table yields an empty
     ''' typed table, never Nothing.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
                             ByVal scConnection As SqlClient.SqlConnection _
                             ) As clsDtDORREZO_UserField
 
@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
 
     ''' <param name="strOrderBy">controls the order the records are returned in the data table</param>
     ''' <param name="scConnection">SQL Server connection to use</param>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
                                         ByVal strOrderBy As String, _
                                         ByVal scConnection As SqlClient.SqlConnection _
                                         ) As clsDtDORREZO_UserField
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
 #Region " GetDataTable( scConnection, aspParams ) " 
 
 
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
                             ByVal scConnection As SqlClient.SqlConnection, _
                             ByVal ParamArray aspParams() As SqlClient.SqlParameter _
                             ) As clsDtDORREZO_UserField
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' <summary>
     ''' Same equality filter as GetDataTable with parameters, followed by the checked ORDER BY.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
                             ByVal strOrderBy As String, _
                             ByVal scConnection As SqlClient.SqlConnection, _
                             ByVal ParamArray aspParams() As SqlClient.SqlParameter _
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' Returns the rows whose Number equals intNumber. No match gives an empty table, not Nothing
     ''' or an error.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
                                 ByVal scConnection As SqlClient.SqlConnection, _
                                 ByVal intNumber As Integer) _
                                     As clsDtDORREZO_UserField
@@ -572,7 +572,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' <param name="intNumber">
     ''' Value of type int for the Number column.
     ''' </param>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
                                         ByVal strOrderBy As String, _
                                         ByVal scConnection As SqlClient.SqlConnection, _
                                         ByVal intNumber As Integer) _
@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' Same query as GetDataTable, but the rows are filled into the DORREZO_UserField table of a typed
     ''' data set.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
                             ByVal scConnection As SqlClient.SqlConnection _
                             ) As clsDsDORREZO_UserField
 
@@ -701,7 +701,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' controls the order the records are returned in the data set
     ''' </param>
     ''' <param name="scConnection">SQL Server connection to use</param>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
                                         ByVal strOrderBy As String, _
                                         ByVal scConnection As SqlClient.SqlConnection _
                                         ) As clsDsDORREZO_UserField
@@ -762,7 +762,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' Data set counterpart of GetDataTable with parameters, with the same WHERE clause and the
     ''' same rules for parameter names.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
                             ByVal scConnection As SqlClient.SqlConnection, _
                             ByVal ParamArray aspParams() As SqlClient.SqlParameter _
                             ) As clsDsDORREZO_UserField
@@ -847,7 +847,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
     ''' controls the order the records are returned in the data set
     ''' </param>
     ''' <param name="scConnection">SQL Server connection to use</param>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
                             ByVal strOrderBy As String, _
                             ByVal scConnection As SqlClient.SqlConnection, _
                             ByVal ParamArray aspParams() As SqlClient.SqlParameter _

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     '''<summary>Gets a filled Data Row object from the database table.</summary>
     '''<param name="aspParams">Search criteria.</param>
     '''<remarks>Uses LIKE for string values.</remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrDailySales
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrDailySales
 
         'Initialise the default return value.
         GetDataRowLike = Nothing
@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     End Function 'GetDataRow
 
     '''<summary>Gets a filled Data Table object from the database.</summary>
-    Friend Overloads Shared Function GetDataTable() As clsDtDailySales
+    Friend Shared Function GetDataTable() As clsDtDailySales
 
         Try
 
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     End Function 'GetDataTable
 
     '''<summary>Gets a filled Data Table object from the database, sorted as specified.</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtDailySales
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtDailySales
 
         Try
 
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbDailySales
 
     '''<summary>Gets a filled Data Table object from the database table.</summary>
     '''<param name="aspParams">Search criteria.</param>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtDailySales
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtDailySales
 
         Try
 
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     '''<summary>Gets a filled Data Table object from the database table and sorts it.</summary>
     '''<param name="strOrderBy">The field(s) to sort by.</param>
     '''<param name="aspParams">Search criteria.</param>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDailySales
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDailySales
 
         Try
 
@@ -395,7 +395,7 @@ Partial Friend NotInheritable Class clsDbDailySales
 
     '''<summary>Gets a filled Data Table object from the database table.</summary>
     '''<param name="intID">Search criteria.</param>
-    Friend Overloads Shared Function GetDataTable(ByVal intID As Integer) As clsDtDailySales
+    Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtDailySales
 
         Try
 
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     '''<summary>Gets a filled Data Table object from the database table.</summary>
     '''<param name="strOrderBy">The field(s) to sort by.</param>
     '''<param name="intID">Search criteria.</param>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtDailySales
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtDailySales
 
         Try
 

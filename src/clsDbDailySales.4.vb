@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     ''' Retrieves a record from table "DailySales" using an arbitrary SELECT WHERE built from parameters passed in with field names as the
     ''' parameter name preceded by a '@'.
     ''' </remarks>
-    Friend Shared Function GetDataTableLike( _
+    Friend Shared Overloads Function GetDataTableLike( _
      ByVal scConnection As SqlConnection, _
      ByVal ParamArray aspParams As SqlParameter() _
     ) As clsDtDailySales
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbDailySales
 
     End Function
 
-    Friend Shared Function GetDataTableLikeSort( _
+    Friend Shared Overloads Function GetDataTableLikeSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal ParamArray aspParams As SqlParameter() _

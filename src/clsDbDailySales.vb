@@ -555,7 +555,7 @@ Partial Friend NotInheritable Class clsDbDailySales
     ''' This loads the whole table and returns its first row, or Nothing when the table is empty.
     ''' There is no ORDER BY, so which row comes first is not defined.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow() As clsDrDailySales
+    Friend Shared Function GetDataRow() As clsDrDailySales
 
         Try
             Dim strSql As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], " & _
@@ -590,7 +590,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         End Try
     End Function
 
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrDailySales
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrDailySales
 
         Try
             Dim alColumns As New List(Of String)

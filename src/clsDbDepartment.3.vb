@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' </summary>
     ''' <param name="intID">Query parameter: ID.</param>
     ''' <returns>clsDsDepartment</returns>
-    Friend Shared Function GetRecord(ByVal intID As Int32) As clsDsDepartment
+    Friend Shared Overloads Function GetRecord(ByVal intID As Int32) As clsDsDepartment
         ' Runs the same query as GetDataSet(intID). A missing ID gives an empty table, not
         ' Nothing.
         Try
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' </summary>
     ''' <param name="aspParams">Query parameters.</param>
     ''' <returns>clsDsDepartment</returns>
-    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsDepartment
+    Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsDepartment
         ' Unlike GetRecordLike, string values are also compared with "=", so a value such as
         ' "Gro%" matches only that exact text.
         Try
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' </summary>
     ''' <param name="aspParams">Query parameters.</param>
     ''' <returns>clsDsDepartment</returns>
-    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDepartment
+    Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDepartment
         ' Applies the same rules as GetDataSetLike: LIKE for string values and "=" for all others.
         Try
             ' Build WHERE clause.

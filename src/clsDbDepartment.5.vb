@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="scConnection">SqlConnection</param>
     ''' <param name="intID">Department ID</param>
     ''' <returns>clsDsDepartment</returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsDepartment
 
         ' Declare
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="scConnection">SqlConnection</param>
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <returns>clsDrDepartment</returns>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction) As clsDbDepartment.clsDrDepartment
 
         ' Declare
@@ -393,7 +393,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <param name="aspParams">Zero or more SQL parameters</param>
     ''' <returns>clsDrDepartment</returns>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDrDepartment
 
         ' Declare
@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <param name="aspParams">Zero or more SQL parameters</param>
     ''' <returns>clsDrDepartment</returns>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDrDepartment
 
         ' Declare
@@ -563,7 +563,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <param name="intID">Department ID</param>
     ''' <returns>clsDrDepartment</returns>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDbDepartment.clsDrDepartment
 
         ' Declare
@@ -634,7 +634,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="scConnection">SqlConnection</param>
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <returns>clsDtDepartment</returns>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction) As clsDbDepartment.clsDtDepartment
 
         ' Declare
@@ -694,7 +694,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="scConnection">SqlConnection</param>
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <returns>clsDtDepartment</returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbDepartment.clsDtDepartment
 
         ' Declare
@@ -753,7 +753,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <param name="aspParams">Zero or more SQL parameters</param>
     ''' <returns>clsDtDepartment</returns>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDtDepartment
 
         ' Declare
@@ -825,7 +825,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <param name="aspParams">Zero or more SQL parameters</param>
     ''' <returns>clsDtDepartment</returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
     ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDtDepartment
 
@@ -903,7 +903,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ''' <param name="stTransaction">SqlTransaction</param>
     ''' <param name="aspParams">Zero or more SQL parameters</param>
     ''' <returns>clsDtDepartment</returns>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDtDepartment
 
         ' Declare

@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' <summary>
     ''' Returns the whole table, unfiltered and in no guaranteed order.
     ''' </summary>
-    Friend Shared Function [GetDataTable]() As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTable]() As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             Dim strQuery As String = "SELECT [Id], [Attribute], [Code], [DisplayOrder], [DimensionId], [DBTimeStamp] FROM [DimensionAttribute]"
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' Returns the whole table in the given order. The clause is validated before the query is
     ''' built, because it is concatenated into the SQL text rather than bound.
     ''' </summary>
-    Friend Shared Function [GetDataTableSort](ByVal strOrderBy As String) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTableSort](ByVal strOrderBy As String) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             ' A rejected clause throws here, before any connection is opened.
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' Returns all rows that match every parameter exactly. This is an empty table, not
     ''' Nothing, when there are no matches, and the whole table when no parameters are given.
     ''' </summary>
-    Friend Shared Function [GetDataTable](ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTable](ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             Dim aryWhereItems As New List(Of String)
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     End Function
 
 
-    Friend Shared Function [GetDataTableSort](ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTableSort](ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             Dim aryWhereItems As New List(Of String)
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' <summary>
     ''' Returns every matching row. String parameters use LIKE and the rest use "=".
     ''' </summary>
-    Friend Shared Function [GetDataTableLike](ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTableLike](ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             Dim aryWhereItems As New List(Of String)
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' Combines the LIKE filter of GetDataTableLike with the validated ORDER BY of
     ''' GetDataTableSort.
     ''' </summary>
-    Friend Shared Function [GetDataTableLikeSort](ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTableLikeSort](ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             Dim aryWhereItems As New List(Of String)
@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' <summary>
     ''' Returns a table rather than a row. It is empty, not Nothing, when no row has this Id.
     ''' </summary>
-    Friend Shared Function [GetDataTable](ByVal intId As Int32) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTable](ByVal intId As Int32) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             Dim strQuery As String = "SELECT [Id], [Attribute], [Code], [DisplayOrder], [DimensionId], [DBTimeStamp] FROM [DimensionAttribute] WHERE [Id] = @Id"
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     ''' The ORDER BY still passes through CheckOrderBy even though the result is filtered to a
     ''' single Id.
     ''' </summary>
-    Friend Shared Function [GetDataTableSort](ByVal strOrderBy As String, ByVal intId As Int32) As clsDtDimensionAttribute
+    Friend Shared Overloads Function [GetDataTableSort](ByVal strOrderBy As String, ByVal intId As Int32) As clsDtDimensionAttribute
         Dim dtData As clsDtDimensionAttribute
         Try
             CheckOrderBy(strOrderBy)
@@ -403,6 +403,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
     End Function
 
     ' Allows only column names, brackets, dots, commas and whitespace (e.g. "[Code] DESC, DisplayOrder")
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Nothing and "" both pass, because the pattern allows an empty match. That leaves a
         ' bare "ORDER BY", which the server rejects, and the caller sees it as an
@@ -411,6 +412,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
         ' word characters.
         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End Sub
+#End If
 
 #End Region ' Select
 

@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' </summary>
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection) As clsDtDimensionAttribute
+		Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection) As clsDtDimensionAttribute
 			Dim strCommand As String = Nothing
 			Dim dtTable As clsDtDimensionAttribute = Nothing
 
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="strOrderBy">An SQL order by clause, which will be inserted into the SQL which is run. For example, "Id DESC, LastName ASC".</param>
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+		Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
 											    ByVal scConnection As SqlClient.SqlConnection _
 											    ) As clsDtDimensionAttribute
 			Dim strCommand As String = Nothing
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <param name="aspParams">Required. One or more SqlParameters to filter the returned rows.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtDimensionAttribute
+		Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtDimensionAttribute
 			Dim lstParams As List(Of String) = Nothing
 			Dim strCommand As String = Nothing
 			Dim dtTable As clsDtDimensionAttribute = Nothing
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <param name="aspParams">Required. One or more SqlParameters to filter the returned rows.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+		Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
 											    ByVal scConnection As SqlClient.SqlConnection, _
 											    ByVal ParamArray aspParams() As SqlClient.SqlParameter _
 											    ) As clsDtDimensionAttribute
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <param name="aspParams">Required. One or more SqlParameters to filter the returned rows.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtDimensionAttribute
+		Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtDimensionAttribute
 			Dim lstParams As List(Of String) = Nothing
 			Dim strCommand As String = Nothing
 			Dim dtTable As clsDtDimensionAttribute = Nothing
@@ -458,7 +458,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <param name="aspParams">Required. One or more SqlParameters to filter the returned rows.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+		Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, _
 										   ByVal scConnection As SqlClient.SqlConnection, _
 										   ByVal ParamArray aspParams() As SqlClient.SqlParameter _
 										   ) As clsDtDimensionAttribute
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <param name="intId">Required. The value of the primary key parameter of the rows to retrieve.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
+		Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, _
 										  ByVal intId As Int32 _
 										  ) As clsDtDimensionAttribute
 			Dim strCommand As String = Nothing
@@ -563,7 +563,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		''' <param name="scConnection">Required. An open and valid SqlConnection.</param>
 		''' <param name="intId">Required. The value of the primary key parameter of the rows to retrieve.</param>
 		''' <returns>The retrieved data as an instance of DimensionAttributeDataTable.</returns>
-		Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+		Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
 										  ByVal scConnection As SqlClient.SqlConnection, _
 										  ByVal intId As Int32 _
 										  ) As clsDtDimensionAttribute

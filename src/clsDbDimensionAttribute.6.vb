@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 	''' <para>Throws exception on error.</para>
 	''' <para>Returns Nothing if row not found.</para>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal intId As Integer) As clsDrDimensionAttribute
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 	''' <para>Throws exception on error.</para>
 	''' <para>Returns a DataSet which has a clsDtDimensionAttribute in its Table collection.</para>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction) As clsDsDimensionAttribute
 
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 	''' <para>Throws exception on error.</para>
 	''' <para>Returns a DataSet which has a clsDtDimensionAttribute in its Table collection.</para>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction) As clsDsDimensionAttribute
@@ -598,7 +598,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 	''' <para>Throws exception on error.</para>
 	''' <para>Returns a DataSet which has a clsDtDimensionAttribute in its Table collection.</para>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsDimensionAttribute
@@ -652,7 +652,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 	''' <para>Throws exception on error.</para>
 	''' <para>Returns a DataSet which has a clsDtDimensionAttribute in its Table collection.</para>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, _

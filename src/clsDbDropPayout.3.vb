@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Every DropPayout row, unfiltered and unsorted, all loaded into memory at once.
 	''' </summary>
-	Friend Shared Function GetDataSet() As clsDsDropPayout
+	Friend Shared Overloads Function GetDataSet() As clsDsDropPayout
 		Dim strCommand As String
 		Dim cnSql As SqlConnection
 		Dim cmSql As SqlCommand
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 		End Try
 	End Function
 
-	Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
+	Friend Shared Overloads Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
 		Dim liWhere As List(Of String)
 		Dim spParam As SqlParameter
 		Dim strCommand As String
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 		End Try
 	End Function
 
-	Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
+	Friend Shared Overloads Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
 		Dim liWhere As List(Of String)
 		Dim spParam As SqlParameter
 		Dim strCommand As String
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Pattern-matching filter as in GetDataSetLike, followed by the checked sort clause.
 	''' </summary>
-	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
+	Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
 		Dim liWhere As List(Of String)
 		Dim spParam As SqlParameter
 		Dim strCommand As String
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Rows whose ID equals intID, in the order the server returns them.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsDropPayout
+	Friend Shared Overloads Function GetDataSet(ByVal intID As Integer) As clsDsDropPayout
 		Dim strCommand As String
 		Dim cnSql As SqlConnection
 		Dim cmSql As SqlCommand
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' Rows whose ID equals intID. The result is a data set whose table may hold zero rows, so
 	''' callers must check the row count rather than expect a value.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal intID As Integer) As clsDsDropPayout
+	Friend Shared Overloads Function GetRecord(ByVal intID As Integer) As clsDsDropPayout
 		Dim strCommand As String
 		Dim cnSql As SqlConnection
 		Dim cmSql As SqlCommand
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' Exact-match filter as in GetDataSet with parameters. With no parameters this returns every
 	''' row, not a single record.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
+	Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
 		Dim liWhere As List(Of String)
 		Dim spParam As SqlParameter
 		Dim strCommand As String
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' Pattern-matching filter as in GetDataSetLike. More than one row can match, and every match
 	''' is returned.
 	''' </summary>
-	Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
+	Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsDropPayout
 		Dim liWhere As List(Of String)
 		Dim spParam As SqlParameter
 		Dim strCommand As String

@@ -707,7 +707,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
     ''' Returns all rows inside a clsDsDropPayout rather than a bare table. The caller owns the
     ''' returned data set.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) _
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection) _
      As clsDsDropPayout
         Const strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [Time], [CashierID], [Amount], [Comment], [Recipient], [DBTimeStamp], [ReasonCodeID] FROM [DropPayout]"
         Dim sCommand As SqlCommand

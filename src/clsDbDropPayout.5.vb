@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
   ''' <returns></returns>
   ''' <remarks>
   ''' </remarks>
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                    ByVal scConnection As SqlConnection) _
               As clsDsDropPayout
     ' Reads the whole table with no WHERE clause. strOrderBy is a comma-separated list of column
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
   ''' Requires import of the System.Data.SqlClient namespace.
   ''' Uses the name of each SqlParameter to create the search predicate.
   ''' </remarks>
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                                   ByVal scConnection As SqlConnection, _
                                                   ByVal ParamArray aspParams() As SqlParameter) _
                                                   As clsDsDropPayout
@@ -606,7 +606,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
   ''' </summary>
   ''' <param name="intID"></param>
   ''' <returns></returns>
-  Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                                   ByVal scConnection As SqlConnection, _
                                                   ByVal intID As Int32) _
               As clsDsDropPayout
@@ -933,7 +933,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
   ''' <remarks>
   ''' Throws exceptions to be handled by the calling procedure.
   ''' </remarks>
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction) _
               As clsDbDropPayout.clsDrDropPayout
     'Declare the record to be returned.
@@ -1013,7 +1013,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
   ''' Throws exceptions to be handled by the calling procedure.
   ''' Uses the list of SqlParameters passed in to build the WHERE clause.
   ''' </remarks>
-  Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+  Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                               ByVal stTransaction As SqlTransaction, _
                                               ByVal ParamArray aspParams() As SqlParameter) _
               As clsDbDropPayout.clsDrDropPayout

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 
 #Region "Read DataRow, DataTable and DataSet"
 
-	Friend Overloads Shared Function GetDataRowLike( _
+	Friend Shared Function GetDataRowLike( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
 	 ByVal ParamArray aspParams As SqlClient.SqlParameter()) _
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Exact lookup by [ID]. Returns Nothing when no row has that ID.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
 	 ByVal intID As Integer) _
@@ -115,7 +115,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Reads every row of [DropPayout] with no filter or order.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction) _
 	 As clsDtDropPayout
@@ -155,7 +155,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' must be a complete ORDER BY list. An empty string leaves "ORDER BY" with nothing after it,
 	''' the query fails, and the error is wrapped below.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction) _
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' variants, String values are compared with =, so % and _ are taken literally. With no
 	''' parameters, every row is returned.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
 	 ByVal ParamArray aspParams As SqlClient.SqlParameter()) _
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' Same filter as the parameter GetDataTable, with strOrderBy appended verbatim after the
 	''' WHERE.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Same filter rules as GetDataRowLike, but every matching row is returned.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLike( _
+	Friend Shared Function GetDataTableLike( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
 	 ByVal ParamArray aspParams As SqlClient.SqlParameter()) _
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' LIKE filter for String values and = for the rest, then strOrderBy appended verbatim after
 	''' the WHERE.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLikeSort( _
+	Friend Shared Function GetDataTableLikeSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
@@ -387,7 +387,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' <summary>
 	''' Returns a table rather than a row. It has no rows when the ID is not found.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
 	 ByVal intID As Integer) _
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 	''' names are converted into known strings and DO NOT PASS LIVE USER INPUT INTO THIS STRING.</param>
 	''' <param name="scConnection">Connection</param>
 	''' <param name="stTransaction">Transaction</param>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal stTransaction As SqlClient.SqlTransaction, _

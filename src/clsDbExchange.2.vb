@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	''' <returns>
 	'''   A populated DataRow from the "Exchange" table.
 	'''	</returns>
-	Friend Shared Function GetDataRow( _
+	Friend Shared Overloads Function GetDataRow( _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDrExchange
 		' Works like GetDataRowLike, except every parameter, strings included, is matched with
 		' "=".
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	''' <returns>
 	'''   A populated DataRow from the "Exchange" table.
 	'''	</returns>
-	Friend Shared Function GetDataRow( _
+	Friend Shared Overloads Function GetDataRow( _
 	 ByVal intID As Integer) As clsDrExchange
 		' Returns Nothing when no row has this ID.
 		Dim drThis As clsDrExchange = Nothing ' DataRow

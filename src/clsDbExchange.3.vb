@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbExchange
     ''' Load a DataSet with records from table "Exchange" filtered according to specified parameters
     ''' with those expressed as strings being matched with keyword "LIKE" instead of "=".
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsExchange
+    Friend Shared Overloads Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsExchange
 
         ' String values are matched with LIKE, so callers put wildcards in the value, for example
         ' "ABC%". Without wildcards, LIKE compares the whole value. Values of any other type use
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class clsDbExchange
     ''' with those expressed as strings being matched with keyword "LIKE" instead of "=", and sorted
     ''' as specified.
     ''' </summary>
-    Friend Shared Function GetDataSetLikeSort( _
+    Friend Shared Overloads Function GetDataSetLikeSort( _
       ByVal strOrderBy As String, _
       ByVal ParamArray aspParams() As SqlClient.SqlParameter _
     ) As clsDsExchange
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbExchange
     ''' <summary>
     ''' Load a DataSet with the row from table "Exchange" with the specified ID.
     ''' </summary>
-    Friend Shared Function GetRecord( _
+    Friend Shared Overloads Function GetRecord( _
       ByVal intID As Integer _
     ) As clsDsExchange
 
@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class clsDbExchange
     ''' Load a DataSet with records from table "Exchange" filtered according to specified
     ''' parameters.
     ''' </summary>
-    Friend Shared Function GetRecord( _
+    Friend Shared Overloads Function GetRecord( _
       ByVal ParamArray aspParams() As SqlClient.SqlParameter _
     ) As clsDsExchange
 
@@ -562,7 +562,7 @@ Partial Friend NotInheritable Class clsDbExchange
     ''' parameters with those expressed as strings being matched with keyword "LIKE"
     ''' instead of "=".
     ''' </summary>
-    Friend Shared Function GetRecordLike( _
+    Friend Shared Overloads Function GetRecordLike( _
       ByVal ParamArray aspParams() As SqlClient.SqlParameter _
     ) As clsDsExchange
 

@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbExchange
   ''' </summary>
   ''' <param name="intID">Required int ID</param>
   ''' <param name="scConnection">Required connection to the ACTIVE Data Source</param>
-  Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDrExchange
+  Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDrExchange
 
     Dim drData As clsDrExchange = Nothing
     Try

@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	''' <summary>
 	''' Returns DSExchange containing the requested record
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection _
 	  , ByVal intID As Integer _
 	 ) As clsDsExchange
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbExchange
 		End Try
 	End Function
 
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String _
 	  , ByVal scConnection As SqlConnection _
 	  , ByVal intID As Integer _
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	''' <summary>
 	''' Returns DRExchange containing requested record
 	''' </summary>
-	Friend Overloads Shared Function GetDataRowLike( _
+	Friend Shared Function GetDataRowLike( _
 	 ByVal scConnection As SqlConnection _
 	 , ByVal stTransaction As SqlTransaction _
 	 , ByVal ParamArray aspParams() As SqlParameter _
@@ -563,7 +563,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	''' <summary>
 	''' Returns DTExchange containing all records
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection _
 	 , ByVal stTransaction As SqlTransaction _
 	 ) As clsDbExchange.clsDtExchange
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class clsDbExchange
 		Return m_Result
 	End Function
 
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String _
 	 , ByVal scConnection As SqlConnection _
 	 , ByVal stTransaction As SqlTransaction _

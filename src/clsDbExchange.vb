@@ -737,7 +737,7 @@ Partial Friend NotInheritable Class clsDbExchange
     ''' <summary>
     ''' Reads the Exchange table and returns its first row, or Nothing when the table is empty.
     ''' </summary>
-    Friend Shared Function GetDataRow() As clsDrExchange
+    Friend Shared Overloads Function GetDataRow() As clsDrExchange
         Dim drTable As clsDrExchange = Nothing
         Dim strSql As String
         Dim cnSql As SqlConnection

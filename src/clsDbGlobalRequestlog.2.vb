@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     ''' transaction. Commit or rollback is left to the caller. An argument that is Nothing or has no
     ''' value is stored as SQL NULL.
     ''' </summary>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal decRequestID As Decimal, ByVal strRequestType As String, ByVal decVoucherOnlineID As Nullable(Of Decimal), ByVal decRegister As Nullable(Of Decimal), ByVal decStoreID As Nullable(Of Decimal), ByVal decAmount As Nullable(Of Decimal), ByVal decBalance As Nullable(Of Decimal), ByVal decErrorCode As Nullable(Of Decimal), ByVal decItemHQID As Nullable(Of Decimal), ByVal strSerialNumber As String, ByVal dtLastUpdated As Nullable(Of Date))
+    Friend Shared Overloads Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal decRequestID As Decimal, ByVal strRequestType As String, ByVal decVoucherOnlineID As Nullable(Of Decimal), ByVal decRegister As Nullable(Of Decimal), ByVal decStoreID As Nullable(Of Decimal), ByVal decAmount As Nullable(Of Decimal), ByVal decBalance As Nullable(Of Decimal), ByVal decErrorCode As Nullable(Of Decimal), ByVal decItemHQID As Nullable(Of Decimal), ByVal strSerialNumber As String, ByVal dtLastUpdated As Nullable(Of Date))
         Try
             Dim strSQLUpdate As String = "UPDATE [GlobalRequestlog] SET [RequestID] = @RequestID, [RequestType] = @RequestType, [VoucherOnlineID] = @VoucherOnlineID, [Register] = @Register, [StoreID] = @StoreID, [Amount] = @Amount, [Balance] = @Balance, [ErrorCode] = @ErrorCode, [ItemHQID] = @ItemHQID, [SerialNumber] = @SerialNumber, [LastUpdated] = @LastUpdated"
             Using cmdUpdate As New SqlCommand(strSQLUpdate, scConnection, stTransaction)
@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
             Throw New ApplicationException("clsDbGlobalRequestlog.Update: Error updating record in table ""GlobalRequestlog"": " & ex.Message, ex)
         End Try
     End Sub
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlClient.SqlParameter())
+    Friend Shared Overloads Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlClient.SqlParameter())
         Dim strParams As New List(Of String)
         Try
             For Each p As SqlClient.SqlParameter In aspParams

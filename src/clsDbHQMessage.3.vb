@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     ''' using the specified <see cref="SqlConnection"/> object.
     ''' </summary>
     ''' <returns>A populated DataTable object containing all column values from the "HQMessage" table.</returns>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrHQMessage
+    Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrHQMessage
 
         Try
 
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     ''' </summary>
     ''' <param name="aspParams">Array of SqlParameters used to filter returned record.</param>
     ''' <returns>A populated DataTable object containing all column values from the "HQMessage" table matching supplied parameters.</returns>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrHQMessage
+    Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrHQMessage
 
         Try
 

@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbImport
 	''' Returns the first row whose ID matches, or Nothing when none does. Any failure other than a
 	''' thread abort comes back as an ApplicationException.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDbImport.clsDrImport
+	Friend Shared Overloads Function GetDataRow(ByVal intID As Integer) As clsDbImport.clsDrImport
 		Dim drResult As clsDbImport.clsDrImport = Nothing
 
 		Try

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="aspParams">Name-value pairs used in the where clause. All must start with @ sign.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetDataSetLike(ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
+    Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
         ' Each parameter both names a column and supplies its value: "@Type" holding "INV%"
         ' becomes "[Type] LIKE @Type". With no parameters no WHERE clause is built, and every row
         ' of Import is returned.
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="aspParams">Name-value pairs used in the where clause. All must start with @ sign.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
         ' Builds the same WHERE clause as GetDataSetLike, then appends ORDER BY. strOrderBy must
         ' name at least one column: Nothing or an empty string passes CheckImportOrderBy and
         ' leaves a bare "ORDER BY", which SQL Server rejects.
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="intID">ID of the record used in the where clause.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetDataSet(ByVal intID As Integer) As clsDsImport
+    Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsImport
         ' An ID with no matching row gives an empty Import table, not an error.
         Try
             'Start with basic select statement
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="intID">ID of the record used in the where clause.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsImport
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsImport
         ' The order by follows the ID filter, and the same strOrderBy rule as GetDataSetLikeSort
         ' applies. A rejected clause is thrown inside this Try and arrives wrapped.
         Try
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="intID">ID of the record used in the where clause.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetRecord(ByVal intID As Integer) As clsDsImport
+    Friend Shared Function GetRecord(ByVal intID As Integer) As clsDsImport
         ' An ID with no matching row gives an empty Import table, not an error.
         Try
             'Start with basic select statement
@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="aspParams">Name-value pairs used in the where clause. All must start with @ sign.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
         ' Unlike the Like methods, strings are matched with "=" here, so %, _ and [ in a value are
         ' taken literally. No parameters returns every row.
         Try
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="aspParams">Name-value pairs used in the where clause. All must start with @ sign.</param>
     ''' <remarks>clsDsImport.Import</remarks>
-    Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
+    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams As SqlParameter()) As clsDsImport
         ' Same matching as GetDataSetLike: strings use LIKE, everything else "=". No parameters
         ' returns every row.
         Try
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="scConnection">SQL Server connection</param>
     ''' <remarks>clsDbImport.clsDtImport</remarks>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
     ByVal scConnection As SqlConnection) As clsDbImport.clsDtImport
         ' Returns every row of Import, or an empty table. The connection is left in the state the
         ' caller passed it in, since Fill only opens and closes it when it arrives closed.
@@ -567,7 +567,7 @@ Partial Friend NotInheritable Class clsDbImport
     ''' </summary>
     ''' <param name="scConnection">SQL Server connection</param>
     ''' <remarks>clsDbImport.clsDtImport</remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
     ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection) As clsDbImport.clsDtImport
         ' strOrderBy must name at least one column, as in GetDataSetLikeSort. Nothing or an empty

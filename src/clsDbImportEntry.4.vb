@@ -3,6 +3,7 @@ Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbImportEntry
     'Guard the ORDER BY text against injected SQL
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Only word characters, whitespace, square brackets, commas and dots pass. "[ItemID] DESC,
         ' ID" is accepted, while semicolons, quotes, parentheses and dashes are rejected. Nothing
@@ -12,6 +13,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub
+#End If
 
     'Get data row
     Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrImportEntry

@@ -696,7 +696,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
   '   clsDrImportEntry instance
   ' </returns>
   ' **********************************************************************************
-  Friend Overloads Shared Function GetDataRow() As clsDrImportEntry
+  Friend Shared Function GetDataRow() As clsDrImportEntry
 
     ' There is no WHERE or ORDER BY, so the whole table is read and only the first row kept. Which
     ' row comes first is left to the server.

@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Return a strong-typed data set with all columns and the matching rows from the table.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLike( _
+	Friend Shared Function GetDataSetLike( _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction, _
 		ByVal ParamArray aspParams() As SqlParameter _
@@ -98,7 +98,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Return a strong-typed data set with all columns and the matching rows from the table.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLikeSort( _
+	Friend Shared Function GetDataSetLikeSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction, _
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Return a strong-typed data set with all columns and the matching rows from the table.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction, _
 		ByVal intID As Integer _
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Returns a data structure with data from a single record in Item.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction, _
 		ByVal intID As Integer _
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Returns a data structure with data from a single record in Item.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction, _
 		ByVal ParamArray aspParams() As SqlParameter _
@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class clsDbItem
 	''' <summary>
 	''' Returns a data structure with data from a single record in Item.
 	''' </summary>
-	Friend Overloads Shared Function GetRecordLike( _
+	Friend Shared Function GetRecordLike( _
 		ByVal scConnection As SqlConnection, _
 		ByVal stTransaction As SqlTransaction, _
 		ByVal ParamArray aspParams() As SqlParameter _

@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 Partial Friend NotInheritable Class clsDbItem
 
    '''<summary>Save to database.</summary>
-   Friend Overloads Shared Sub Update(ByVal strBinLocation As String, _
+   Friend Shared Sub Update(ByVal strBinLocation As String, _
                                       ByVal decBuydownPrice As Decimal, _
                                       ByVal dblBuydownQuantity As Double, _
                                       ByVal decCommissionAmount As Decimal, _
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbItem
    '''<summary>
    ''' Save specified values to database.
    '''</summary>
-   Friend Overloads Shared Sub Update(ByVal intID As Int32, ByVal ParamArray aspParams() As SqlParameter)
+   Friend Shared Sub Update(ByVal intID As Int32, ByVal ParamArray aspParams() As SqlParameter)
       ' Only the columns named by aspParams are written. Each parameter name without its '@'
       ' becomes the column name, so names must match Item columns exactly apart from the '@'.
       Dim oSetClause As New List(Of String)

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' matches. String values are compared with LIKE and all others with equality. There is no
     ''' sort, so which matching row comes first is up to the server.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrItemClass
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrItemClass
 
         Dim drRow As clsDrItemClass = Nothing
 
@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Returns the row whose ID equals intID, or Nothing when there is none.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As System.Int32) As clsDrItemClass
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As System.Int32) As clsDrItemClass
 
         Dim drRow As clsDrItemClass = Nothing
 
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' Returns every ItemClass row in no guaranteed order. The table is empty, not Nothing, when
     ''' there are no rows.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtItemClass
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Returns every ItemClass row sorted by strOrderBy.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtItemClass
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' Unlike the Like variants, every parameter here is compared with "=", String values included.
     ''' A % or _ in a String value is therefore matched as a literal character.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' Same filter as GetDataTable with parameters, all compared by equality, then sorted by
     ''' strOrderBy.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' Same filter rules as GetDataRowLike, but every matching row is returned. The table is empty
     ''' when none match.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Same as GetDataTableLike, with strOrderBy appended after the WHERE clause.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Returns a table holding the rows whose ID equals intID. It is empty when none match.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As System.Int32) As clsDtItemClass
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As System.Int32) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Same as GetDataTable by ID, with strOrderBy appended after the ID filter.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As System.Int32) As clsDtItemClass
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As System.Int32) As clsDtItemClass
 
         Dim dt As clsDtItemClass
 
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Returns a dataset whose ItemClass table holds every row of the table.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDsItemClass
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDsItemClass
 
         Dim ds As clsDsItemClass
 
@@ -469,7 +469,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     ''' <summary>
     ''' Same as GetDataSet, with the rows sorted by strOrderBy.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDsItemClass
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDsItemClass
 
         Dim ds As clsDsItemClass
 

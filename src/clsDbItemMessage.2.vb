@@ -67,7 +67,7 @@ End Function
 ''' </summary>
 ''' <returns>Strongly typed data row from the table.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataRow(intID As Integer) As clsDrItemMessage
+Friend Shared Function GetDataRow(intID As Integer) As clsDrItemMessage
 Try
 ' Lookup by [ID] alone. The result is the first matching row, or Nothing when none matches.
 Dim sSQL As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage] WHERE [ID] = @ID"
@@ -101,7 +101,7 @@ End Function
 ''' </summary>
 ''' <returns>Strongly-typed data table containing all records.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataTable() As clsDtItemMessage
+Friend Shared Function GetDataTable() As clsDtItemMessage
 Try
 Dim sSQL As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 Using dbConn As New SqlConnection(Settings.RmsConnectionString)
@@ -130,7 +130,7 @@ End Function
 ''' <param name="strOrderBy">Field(s) to sort by. Do not include "ORDER BY" in this string.</param>
 ''' <returns>Strongly-typed data table containing all records.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataTableSort(strOrderBy As String) As clsDtItemMessage
+Friend Shared Function GetDataTableSort(strOrderBy As String) As clsDtItemMessage
 Try
 ' strOrderBy is appended as given, so it must be a valid sort list without the keywords, e.g.
 ' "[Title], [ID] DESC". An empty string leaves "ORDER BY " with nothing after it, and the query
@@ -160,7 +160,7 @@ End Function
 ''' </summary>
 ''' <returns>Strongly-typed data table containing all records.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataTable(ParamArray aspParams() As SqlParameter) As clsDtItemMessage
+Friend Shared Function GetDataTable(ParamArray aspParams() As SqlParameter) As clsDtItemMessage
 Try
 Dim aList As New List(Of String)
 Dim sSQL As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
@@ -201,7 +201,7 @@ End Function
 ''' <param name="strOrderBy">Field(s) to sort by. Do not include "ORDER BY" in this string.</param>
 ''' <returns>Strongly-typed data table containing all records.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, _
+Friend Shared Function GetDataTableSort(strOrderBy As String, _
                   ParamArray aspParams() As SqlParameter) As clsDtItemMessage
 Try
 Dim aList As New List(Of String)
@@ -321,7 +321,7 @@ End Function
 ''' </summary>
 ''' <returns>Strongly-typed data table containing the records.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataTable(intID As Integer) As clsDtItemMessage
+Friend Shared Function GetDataTable(intID As Integer) As clsDtItemMessage
 Try
 ' The result is a table rather than a row, so an ID that does not exist gives an empty table
 ' instead of Nothing.
@@ -352,7 +352,7 @@ End Function
 ''' <param name="strOrderBy">Field(s) to sort by. Do not include "ORDER BY" in this string.</param>
 ''' <returns>Strongly-typed data table containing the records.</returns>
 ''' <remarks>Throws an exception if an error occurs.</remarks>
-Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, _
+Friend Shared Function GetDataTableSort(strOrderBy As String, _
                   intID As Integer) As clsDtItemMessage
 Try
 ' Sorting only affects the order if more than one row can share the same [ID].

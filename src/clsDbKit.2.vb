@@ -468,12 +468,14 @@ Partial Friend NotInheritable Class clsDbKit
 #Region " Private Methods "
 
     ''' <summary>Allows only column names, brackets, commas, dots and ASC/DESC in a sort expression</summary>
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' The pattern allows only word characters, brackets, whitespace, commas and dots. For
         ' example, "[Quantity] DESC, ID" passes, while quotes, semicolons, parentheses and "--"
         ' fail. The "*" lets an empty string through, and Nothing skips the check entirely.
         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
     End Sub
+#End If
 
 #End Region
 

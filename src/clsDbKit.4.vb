@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbKit
     ''' Same as GetDataSet, except that String values are matched with LIKE, so the caller supplies
     ''' any wildcards.
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsKit
+    Friend Shared Overloads Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsKit
         Try
             ' Build SQL Statement, including parameters for filtering data
             Dim arsFilter As New List(Of String)
@@ -486,7 +486,7 @@ Partial Friend NotInheritable Class clsDbKit
     ''' <summary>
     ''' Pattern matching as in GetDataSetLike, then sorted by the validated strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsKit
+    Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsKit
         Try
             If strOrderBy IsNot Nothing AndAlso Not IsValidKitOrderBy(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)

@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbKit
 	''' <summary>
 	''' Same as GetRecord, except that string parameters match with LIKE.
 	''' </summary>
-	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsKit
+	Friend Shared Overloads Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams As SqlParameter()) As clsDsKit
 
 		Try
 

@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' Looks up one row by SyncID and returns Nothing when it is absent. Duplicate IDs would yield
     ''' whichever row SQL Server returns first.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow(ByVal intSyncID As Integer) As clsDrMRS_Sync
+    Friend Shared Function GetDataRow(ByVal intSyncID As Integer) As clsDrMRS_Sync
         Dim drFilled As clsDrMRS_Sync = Nothing
 
         Try
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' <summary>
     ''' Reads the whole table in no guaranteed order. Use GetDataTableSort when order matters.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable() As clsDtMRS_Sync
+    Friend Shared Function GetDataTable() As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' The sort text is checked while the query string is built, before any connection is opened,
     ''' so a bad sort costs no round trip.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtMRS_Sync
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 
 #Region "GetDataTable"
 
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -276,7 +276,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 
     End Function
 
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 
 #Region "GetDataTableLike"
 
-    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
+    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' <summary>
     ''' LIKE filtering as above, followed by the checked ORDER BY.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -429,7 +429,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' Table form of GetDataRow. It holds every row with this SyncID, and is empty rather than
     ''' Nothing when there is none.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal intSyncID As Integer) As clsDtMRS_Sync
+    Friend Shared Function GetDataTable(ByVal intSyncID As Integer) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -462,7 +462,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' The sort order only matters if more than one row shares the SyncID. The sort text is still
     ''' checked and can throw.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intSyncID As Integer) As clsDtMRS_Sync
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intSyncID As Integer) As clsDtMRS_Sync
         Dim dtFilled As clsDtMRS_Sync
 
         Try
@@ -504,7 +504,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' <summary>
     ''' Returns a new clsDsMRS_Sync holding the whole table.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSet() As clsDsMRS_Sync
+    Friend Shared Function GetDataSet() As clsDsMRS_Sync
         Dim dsFilled As clsDsMRS_Sync
 
         Try
@@ -537,7 +537,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
     ''' Same as GetDataSet but ordered by the checked sort text. A bad sort throws before the
     ''' connection opens.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsMRS_Sync
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsMRS_Sync
         Dim dsFilled As clsDsMRS_Sync
 
         Try

@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <summary>
 	''' Combines the LIKE filter of GetDataSetLike with the checked ORDER BY of GetDataSetSort.
 	''' </summary>
-	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
+	Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
 		Dim dsDataSet As clsDsMRS_Sync
 
 		Try
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <summary>
 	''' Returns the whole dataset, not a single row. It runs the same query as GetDataSet(Integer).
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal intSyncID As Integer) As clsDsMRS_Sync
+	Friend Shared Overloads Function GetRecord(ByVal intSyncID As Integer) As clsDsMRS_Sync
 		Dim dsDataSet As clsDsMRS_Sync
 
 		Try
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 		Return dsDataSet
 	End Function
 
-	Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
+	Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
 		Dim dsDataSet As clsDsMRS_Sync
 
 		Try
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <summary>
 	''' Pattern-match form of GetRecord, with the same rules as GetDataSetLike.
 	''' </summary>
-	Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
+	Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
 		Dim dsDataSet As clsDsMRS_Sync
 
 		Try

@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <returns>DataRow</returns>
 	''' <remarks>Values in aspParams must be passed by reference to avoid SQL injection.
 	''' For string fields, LIKE condition applies which is much slower than =.</remarks>
-	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrMRS_Sync
+	Friend Shared Overloads Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrMRS_Sync
 
 		' Stays Nothing when no row matches.
 		Dim drData As clsDrMRS_Sync = Nothing

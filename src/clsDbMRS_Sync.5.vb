@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <param name="scConnection">An open SQL Connection.</param>
 	''' <param name="aspParams">An array of 0 or more SqlParameters, each defining a parameter name, 
 	''' value and SqlDbType. Eg: New SqlParameter("@fieldName", value), value must be assignable to SqlDbType.</param>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
 
 		Try
 			Dim dsT As clsDsMRS_Sync
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <param name="scConnection">An open SQL Connection.</param>
 	''' <param name="aspParams">An array of 0 or more SqlParameters, each defining a parameter name, 
 	''' value and SqlDbType. Eg: New SqlParameter("@fieldName", value), value must be assignable to SqlDbType.</param>
-	Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
+	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Sync
 
 		Try
 			Dim dsT As clsDsMRS_Sync
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <para>[SyncID], [MachineName], [Timestamp], [Operation]</para></returns>
 	''' <param name="scConnection">An open SQL Connection.</param>
 	''' <param name="intSyncID">Primary Key value.</param>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intSyncID As Integer) As clsDsMRS_Sync
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intSyncID As Integer) As clsDsMRS_Sync
 
 		' The key is sent as a parameter, never appended to the SQL text.
 		Try
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <param name="intSyncID">Primary Key value.</param>
 	''' <param name="strOrderBy">A string to define the sort order</param>
 	''' <param name="scConnection">An open SQL Connection.</param>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intSyncID As Integer) As clsDsMRS_Sync
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intSyncID As Integer) As clsDsMRS_Sync
 
 		Try
 			Dim dsT As clsDsMRS_Sync
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <summary>
 	''' Returns the first record read from table [MRS_Sync]. May return Nothing.</summary>
 	''' <param name="scConnection">An open SQL Connection.</param>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrMRS_Sync
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrMRS_Sync
 
 		GetDataRow = Nothing
 		Try
@@ -394,7 +394,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <param name="scConnection">An open SQL Connection.</param>
 	''' <param name="aspParams">An array of 0 or more SqlParameters, each defining a parameter name, 
 	''' value and SqlDbType. Eg: New SqlParameter("@fieldName", value), value must be assignable to SqlDbType.</param>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrMRS_Sync
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrMRS_Sync
 
 		GetDataRow = Nothing
 		Try
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' Returns the first record read from table [MRS_Sync] with the supplied Primary Key value(s). May return Nothing.</summary>
 	''' <param name="scConnection">An open SQL Connection.</param>
 	''' <param name="intSyncID">Primary Key value.</param>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intSyncID As Integer) As clsDrMRS_Sync
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intSyncID As Integer) As clsDrMRS_Sync
 
 		GetDataRow = Nothing
 		Try
@@ -527,7 +527,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' <summary>
 	''' Returns an updateable typed DataTable containing all records in table [MRS_Sync].</summary>
 	''' <param name="scConnection">An open SQL Connection.</param>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtMRS_Sync
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtMRS_Sync
 
 		Try
 			Dim strSql As String = "SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]"

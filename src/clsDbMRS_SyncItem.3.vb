@@ -10,6 +10,7 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
     ''' Sort text is concatenated into the SQL because ORDER BY cannot take a parameter, so it is
     ''' limited to letters, digits, underscores, square brackets, whitespace, commas and dots.
     ''' </summary>
+#If False Then
     Private Shared Sub CheckOrderBy(strOrderBy As String)
         ' For example "[InvoiceNumber] DESC, Total" passes, because ASC and DESC are plain words,
         ' while text with a quote, semicolon or hyphen throws. Nothing skips the check.
@@ -17,6 +18,7 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
     End Sub
+#End If
 
     ''' <summary>
     ''' Fills the typed table directly rather than a dataset. The result has one row, or zero rows

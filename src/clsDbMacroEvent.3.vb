@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		End Try
 	End Function
 
-	Friend Overloads Shared Function GetDataSet(ParamArray ByVal aspParams() As SqlParameter) As clsDsMacroEvent
+	Friend Shared Function GetDataSet(ParamArray ByVal aspParams() As SqlParameter) As clsDsMacroEvent
 
 		Dim strWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' <summary>
 	''' Returns the rows whose ID equals intID; the dataset is empty if none match.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal intID As Int32) As clsDsMacroEvent
+	Friend Shared Function GetDataSet(ByVal intID As Int32) As clsDsMacroEvent
 
 		Const strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
 		 " FROM [MacroEvent]" &
@@ -297,11 +297,13 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' quote, semicolon, dash or parenthesis throws, as do Nothing and the empty string, because
 	''' the pattern needs at least one character.
 	''' </summary>
+#If False Then
 	Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
 		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\s,\[\]\.]+$") Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 	End Sub
+#End If
 
 #End Region
 
@@ -434,7 +436,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' read but only the first row is returned, or Nothing when there are no rows. With no ORDER
 	''' BY, which row comes first is up to the server.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDbMacroEvent.clsDrMacroEvent
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDbMacroEvent.clsDrMacroEvent
 
 		GetDataRow = Nothing
 
@@ -460,7 +462,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		End Try
 	End Function
 
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbMacroEvent.clsDrMacroEvent
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbMacroEvent.clsDrMacroEvent
 
 		Dim strWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter

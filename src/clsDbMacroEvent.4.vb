@@ -609,7 +609,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' <returns>clsDsMacroEvent object or Nothing</returns>
 	''' <remarks></remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As _
+	Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As _
 	 clsDsMacroEvent
 
 		Dim dsSelected As clsDsMacroEvent

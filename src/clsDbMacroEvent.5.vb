@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 
 #Region " Generated Code "
 
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
+	Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 		Try
 			Dim lstFields As New List(Of String)
 			Dim spParam As SqlParameter
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		End Try
 	End Function
 
-	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
+	Friend Shared Overloads Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 		Try
 			Dim lstFields As New List(Of String)
 			Dim spParam As SqlParameter
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' <summary>
 	''' Combines the LIKE or "=" filter of GetDataSetLike with the caller's ORDER BY text.
 	''' </summary>
-	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
+	Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 		Try
 			Dim lstFields As New List(Of String)
 			Dim spParam As SqlParameter
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		End Try
 	End Function
 
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsMacroEvent
+	Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsMacroEvent
 		Try
 			' The ORDER BY text is appended after the ID filter, so it only orders the rows that
 			' share this ID.
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' <summary>
 	''' Returns a data set whose MacroEvent table is empty when no row has this ID.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsMacroEvent
+	Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsMacroEvent
 		Try
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent] WHERE [ID] = @ID"
 
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' With no parameters this returns every row in the table, the same as an unfiltered
 	''' GetDataSet.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
+	Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 		Try
 			Dim lstFields As New List(Of String)
 			Dim spParam As SqlParameter
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' String parameters become LIKE patterns and all others become equality tests, combined with
 	''' AND.
 	''' </summary>
-	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
+	Friend Shared Overloads Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 		Try
 			Dim lstFields As New List(Of String)
 			Dim spParam As SqlParameter

@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' Populate a single drMessage object with values from the database,
 	''' using LIKE for all columns with string datatypes.
 	''' </summary>
-	Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrMessage
+	Friend Shared Overloads Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrMessage
 
 		Dim drMessage As clsDrMessage = Nothing
 		Dim listWhere As New List(Of String)
@@ -181,6 +181,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' <summary>
 	''' Accept only a list of column names, each optionally followed by ASC or DESC, as a sort expression.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
 		' ORDER BY cannot take column names as parameters, so the sort text is concatenated into
@@ -193,11 +194,12 @@ Partial Friend NotInheritable Class clsDbMessage
 
 		Return strOrderBy
 	End Function
+#End If
 
 	''' <summary>
 	''' Retrieve all rows as a DataTable.
 	''' </summary>
-	Friend Shared Function GetDataTable() As clsDtMessage
+	Friend Shared Overloads Function GetDataTable() As clsDtMessage
 
 		' Not initialised here: every path either assigns it in the Using block or throws, so it
 		' is never returned unset.
@@ -230,7 +232,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' <summary>
 	''' Retrieve all rows as a DataTable, sorted according to strOrderBy
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtMessage
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		' CheckOrderBy runs here, before the Try, so an invalid sort expression throws its own
@@ -261,7 +263,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' <summary>
 	''' Retrieve selected rows as a DataTable.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
+	Friend Shared Overloads Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		Dim listWhere As New List(Of String)
@@ -299,7 +301,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' <summary>
 	''' Retrieve selected rows as a DataTable, sorted according to strOrderBy
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		Dim listWhere As New List(Of String)
@@ -340,7 +342,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' Retrieve selected rows as a DataTable,
 	''' using LIKE for all columns with string datatypes.
 	''' </summary>
-	Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
+	Friend Shared Overloads Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		Dim listWhere As New List(Of String)
@@ -383,7 +385,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' Retrieve selected rows as a DataTable, sorted according to strOrderBy
 	''' using LIKE for all columns with string datatypes.
 	''' </summary>
-	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
+	Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		Dim listWhere As New List(Of String)
@@ -427,7 +429,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' <summary>
 	''' Retrieve as DataTable, filtered by our primary key
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal intID As Int32) As clsDtMessage
+	Friend Shared Overloads Function GetDataTable(ByVal intID As Int32) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		Const strSqlCmd As String = "SELECT [ID], [FromCashierID], [ToCashierID], [Title], [Text], [DateSent], [DateRead], [Deleted], [DBTimeStamp], [StoreID] FROM [Message] WHERE [ID] = @ID"
@@ -457,7 +459,7 @@ Partial Friend NotInheritable Class clsDbMessage
 	''' <summary>
 	''' Retrieve as DataTable, filtered by our primary key, sorted according to strOrderBy
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDtMessage
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDtMessage
 
 		Dim dtMessage As clsDtMessage
 		' The sort expression is appended after this text, so it must end with "ORDER BY ".

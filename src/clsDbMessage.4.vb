@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbMessage
     '            table row as selected from the database.
     ' Notes    : Returns Nothing if no matching record is found.
     ' *****************************************************************************
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
                                                 ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDbMessage.clsDrMessage
         Dim dr As clsDbMessage.clsDrMessage = Nothing
         Try
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbMessage
     '            table row as selected from the database.
     ' Notes    : Returns Nothing if no matching record is found.
     ' *****************************************************************************
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
                                       ByVal intID As Integer) As clsDbMessage.clsDrMessage
         Dim dr As clsDbMessage.clsDrMessage = Nothing
         Try
@@ -518,7 +518,7 @@ Partial Friend NotInheritable Class clsDbMessage
     '            table rows as selected from the database.
     ' Notes    : No error is thrown if no matching records are found.
     ' *****************************************************************************
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDsMessage
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDsMessage
         Dim ds As clsDsMessage
         Try
             Dim strSql As String = "SELECT [ID], [FromCashierID], [ToCashierID], [Title], [Text], [DateSent]" & _
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class clsDbMessage
     '            table rows as selected from the database.
     ' Notes    : No error is thrown if no matching records are found.
     ' *****************************************************************************
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
                                     ByVal scConnection As SqlClient.SqlConnection) As clsDsMessage
         Dim ds As clsDsMessage
         Try

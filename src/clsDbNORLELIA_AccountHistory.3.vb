@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' Returns NOTHING if row not found.
     ''' </summary>
     ''' <returns>Strongly typed data row</returns>
-    Friend Overloads Shared Function GetDataRow( _
+    Friend Shared Function GetDataRow( _
         ByVal ParamArray aspParams() As SqlParameter _
         ) As clsDrNORLELIA_AccountHistory
 
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' Returns NOTHING if row not found.
     ''' </summary>
     ''' <returns>Strongly typed data row</returns>
-    Friend Overloads Shared Function GetDataRowLike( _
+    Friend Shared Function GetDataRowLike( _
         ByVal ParamArray aspParams() As SqlParameter _
         ) As clsDrNORLELIA_AccountHistory
 
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' column values inside of each row as typed DataRow objects.
     ''' </summary>
     ''' <returns>Strongly typed data table</returns>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ) As clsDtNORLELIA_AccountHistory
 
         ' Assigned only inside the Using blocks. Every failure path throws, so the Return below is
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' column values inside of each row as typed DataRow objects.
     ''' </summary>
     ''' <returns>Strongly typed data table</returns>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String _
         ) As clsDtNORLELIA_AccountHistory
 
@@ -349,7 +349,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' column values inside of each row as typed DataRow objects.
     ''' </summary>
     ''' <returns>Strongly typed data table</returns>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ByVal ParamArray aspParams() As SqlParameter _
         ) As clsDtNORLELIA_AccountHistory
 
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' column values inside of each row as typed DataRow objects.
     ''' </summary>
     ''' <returns>Strongly typed data table</returns>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal ParamArray aspParams() As SqlParameter _
         ) As clsDtNORLELIA_AccountHistory
@@ -532,7 +532,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' column values inside of each row as typed DataRow objects.
     ''' </summary>
     ''' <returns>Strongly typed data table</returns>
-    Friend Overloads Shared Function GetDataTableLike( _
+    Friend Shared Function GetDataTableLike( _
         ByVal ParamArray aspParams() As SqlParameter _
         ) As clsDtNORLELIA_AccountHistory
 
@@ -620,7 +620,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' column values inside of each row as typed DataRow objects.
     ''' </summary>
     ''' <returns>Strongly typed data table</returns>
-    Friend Overloads Shared Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
         ByVal strOrderBy As String, _
         ByVal ParamArray aspParams() As SqlParameter _
         ) As clsDtNORLELIA_AccountHistory
@@ -711,7 +711,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     ''' from System.Data.DataSet.
     ''' </summary>
     ''' <returns>Strongly typed data set</returns>
-    Friend Overloads Shared Function GetDataSet() As clsDsNORLELIA_AccountHistory
+    Friend Shared Function GetDataSet() As clsDsNORLELIA_AccountHistory
 
         Dim dsNORLELIA_AccountHistory As clsDsNORLELIA_AccountHistory
 

@@ -170,6 +170,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 	''' passes, but "ID + 1" and "t.ID" throw. An empty string also throws. The text comes back
 	''' unchanged, and SQL Server checks the column names when the query runs.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		For Each sItem As String In Split(strOrderBy, ",")
 			If Not Regex.IsMatch(sItem.Trim, "^\[?[A-Za-z_][A-Za-z0-9_]*\]?(\s+(ASC|DESC))?$", RegexOptions.IgnoreCase) Then
@@ -178,6 +179,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 		Next
 		Return strOrderBy
 	End Function
+#End If
 
 	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtNORLELIA_BudgetPeriod
 		Try

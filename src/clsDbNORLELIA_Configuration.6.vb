@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="stTransaction">SQLTransaction</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsNORLELIA_Configuration
 
         ' strOrderBy is appended as written after ORDER BY, so it must be valid SQL such as
         ' "[RegisterID] DESC". An empty value leaves a dangling ORDER BY and the query fails
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="aspParams">List of SQLParameters to filter data by with values to search for</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
 
         ' Each parameter adds one equality condition. Only the parameter names go into the
         ' statement text; their values are sent to the server separately.
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="aspParams">List of SQLParameters to filter data by with values to search for</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
 
         Const strMETHOD_NAME As String = "clsDbNORLELIA_Configuration.GetDataSet"
 
@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="aspParams">List of SQLParameters to filter data by with values to search for</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
 
         ' This works like GetDataSet, except that string values are matched with LIKE.
         Const strMETHOD_NAME As String = "clsDbNORLELIA_Configuration.GetDataSet"
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="aspParams">List of SQLParameters to filter data by with values to search for</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
 
         ' This combines the LIKE matching of GetDataSetLike with the caller-supplied ORDER BY.
         Const strMETHOD_NAME As String = "clsDbNORLELIA_Configuration.GetDataSet"
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="stTransaction">SQLTransaction</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsNORLELIA_Configuration
 
         ' With no filter this returns every row of the table. Nothing restricts the result to
         ' a single record.
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="aspParams">List of SQLParameters to filter data by with values to search for</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
 
         Const strMETHOD_NAME As String = "clsDbNORLELIA_Configuration.GetRecord"
 
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
     ''' <param name="aspParams">List of SQLParameters to filter data by with values to search for</param>
     ''' <returns>clsDsNORLELIA_Configuration</returns>
     ''' <remarks>A cleanup sub should be run with the retuned DataSet to strip it of extra properties</remarks>
-    Friend Shared Overloads Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
+    Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_Configuration
 
         ' String values are matched with LIKE as in GetDataSetLike, so several rows can come
         ' back.

@@ -9,12 +9,14 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 	''' [ID]" passes, while "ID; x" is rejected at the semicolon. An empty string matches, and
 	''' Nothing is returned without being checked.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		Return strOrderBy
 	End Function
+#End If
 
 	''' <summary>
 	''' Returns the row whose ID equals intID, or Nothing when no row matches, so callers must test

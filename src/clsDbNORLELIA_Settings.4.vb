@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
 '    //================================================================
 ' Get the NORLELIA_Setting DAO object
 '    //================================================================
-    Friend Shared Overloads Function GetDataRow( _
+    Friend Shared Function GetDataRow( _
     ByVal ParamArray aspParams() As SqlParameter) _
     As clsDrNORLELIA_Settings
 
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' <summary>
     ''' Same as GetDataRow, except that string-valued parameters are matched with LIKE.
     ''' </summary>
-    Friend Shared Overloads Function GetDataRowLike( _
+    Friend Shared Function GetDataRowLike( _
     ByVal ParamArray aspParams() As SqlParameter) _
     As clsDrNORLELIA_Settings
 
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' <summary>
     ''' Reads the whole table, unfiltered and in server order.
     ''' </summary>
-    Friend Shared Overloads Function GetDataTable() As clsDtNORLELIA_Settings
+    Friend Shared Function GetDataTable() As clsDtNORLELIA_Settings
 
         Dim dtObject As clsDtNORLELIA_Settings
 
@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' Reads the whole table ordered by strOrderBy, which is checked against the pattern before it
     ''' is added to the SQL text.
     ''' </summary>
-    Friend Shared Overloads Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
     ByVal strOrderBy As String) _
     As clsDtNORLELIA_Settings
 
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' <summary>
     ''' Returns all rows matching every column = value parameter, or an empty table when none match.
     ''' </summary>
-    Friend Shared Overloads Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
     ByVal ParamArray aspParams() As SqlParameter) _
     As clsDtNORLELIA_Settings
 
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' <summary>
     ''' Filters as GetDataTable does, then orders by strOrderBy.
     ''' </summary>
-    Friend Shared Overloads Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
     ByVal strOrderBy As String, _
     ByVal ParamArray aspParams() As SqlParameter) _
     As clsDtNORLELIA_Settings
@@ -426,7 +426,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' <summary>
     ''' Returns all rows where string parameters match by LIKE and other parameters by "=".
     ''' </summary>
-    Friend Shared Overloads Function GetDataTableLike( _
+    Friend Shared Function GetDataTableLike( _
     ByVal ParamArray aspParams() As SqlParameter) _
     As clsDtNORLELIA_Settings
 
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
     ''' <summary>
     ''' Filters as GetDataTableLike does, then orders by strOrderBy.
     ''' </summary>
-    Friend Shared Overloads Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
     ByVal strOrderBy As String, _
       ByVal ParamArray aspParams() As SqlParameter) _
     As clsDtNORLELIA_Settings

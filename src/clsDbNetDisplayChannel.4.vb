@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="scConnection">An open and valid SqlConnection object</param>
 	''' <param name="aspParams">A variable number of SqlParameter objects containing the conditions to be met</param>
 	''' <returns>clsDrNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDrNetDisplayChannel
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <param name="intID">Primary key value</param>
 	''' <returns>clsDrNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 		ByVal scConnection As SqlConnection, _
 		ByVal intID As Integer _
 	) As clsDrNetDisplayChannel
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' </summary>
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		ByVal scConnection As SqlConnection _
 	) As clsDtNetDisplayChannel
 
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' </summary>
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection _
 	) As clsDtNetDisplayChannel
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <param name="aspParams">A variable number of SqlParameter objects containing the conditions to be met</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDtNetDisplayChannel
@@ -380,7 +380,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <param name="aspParams">A variable number of SqlParameter objects containing the conditions to be met</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter _
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="aspParams">A variable number of SqlParameter objects containing the conditions to be met</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
 	''' <remarks>Automatically uses the LIKE operator for matching</remarks>
-	Friend Overloads Shared Function GetDataTableLike( _
+	Friend Shared Function GetDataTableLike( _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDtNetDisplayChannel
@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="aspParams">A variable number of SqlParameter objects containing the conditions to be met</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
 	''' <remarks>Automatically uses the LIKE operator for matching</remarks>
-	Friend Overloads Shared Function GetDataTableLikeSort( _
+	Friend Shared Function GetDataTableLikeSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter _
@@ -575,7 +575,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <param name="intID">Primary key value</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		ByVal scConnection As SqlConnection, _
 		ByVal intID As Integer _
 	) As clsDtNetDisplayChannel
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="scConnection">Open and valid SqlConnection object</param>
 	''' <param name="intID">Primary key value</param>
 	''' <returns>clsDtNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal intID As Integer _
@@ -680,7 +680,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' </summary>
 	''' <param name="scConnection">An open and valid sql database connection</param>
 	''' <returns>clsDsNetDisplayChannel</returns>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsNetDisplayChannel
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsNetDisplayChannel
 
 		Dim dsData As clsDsNetDisplayChannel
 

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>DataSet containing matching record(s).</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDsNetDisplayChannel
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>DataSet containing matching record(s).</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>DataSet containing matching record(s).</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataSetLike( _
+	Friend Shared Function GetDataSetLike( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDsNetDisplayChannel
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>DataSet containing matching record(s).</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataSetLikeSort( _
+	Friend Shared Function GetDataSetLikeSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="intID">table: NetDisplayChannel; column: ID</param>
 	''' <returns>Single row.</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal intID As Integer _
 	 ) As clsDsNetDisplayChannel
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="intID">table: NetDisplayChannel; column: ID</param>
 	''' <returns>Single row.</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal intID As Integer _
@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="intID">table: NetDisplayChannel; column: ID</param>
 	''' <returns>Single row.</returns>
 	''' <remarks>Useful for getting one record only.</remarks>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal intID As Integer _
 	 ) As clsDsNetDisplayChannel
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>DataSet containing matching record(s).</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDsNetDisplayChannel
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>DataSet containing matching record(s).</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetRecordLike( _
+	Friend Shared Function GetRecordLike( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDsNetDisplayChannel
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' <param name="stTransaction">The database transaction.</param>
 	''' <returns>First record, or Nothing if none.</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataRow _
+	Friend Shared Function GetDataRow _
 	 (ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction) As clsDbNetDisplayChannel.clsDrNetDisplayChannel
 
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>Single matching record, or Nothing if none.</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal ParamArray aspParams() As SqlParameter _
@@ -572,7 +572,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	''' The caller must ensure these match columns in the table and also that the connection is open.</param>
 	''' <returns>Single matching record, or Nothing if none.</returns>
 	''' <remarks>Generated code.</remarks>
-	Friend Overloads Shared Function GetDataRowLike( _
+	Friend Shared Function GetDataRowLike( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal ParamArray aspParams() As SqlParameter _

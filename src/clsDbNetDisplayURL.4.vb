@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' WHERE  [ParamName] = ParamValue [ AND ... ]</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrNetDisplayURL
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrNetDisplayURL
 
 		' This stays Nothing when no row matches, so callers must check for Nothing rather than
 		' expect an exception.
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' WHERE  [ParamName] LIKE ParamValue [ AND ... ]</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrNetDisplayURL
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrNetDisplayURL
 
 		Dim drNetDisplayURL As clsDrNetDisplayURL = Nothing
 
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' WHERE [ID] = @ID</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 		ByVal scConnection As SqlConnection, _
 		ByVal intID As Int32 _
 		) As clsDrNetDisplayURL
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' </code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtNetDisplayURL
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtNetDisplayURL
 
 		Dim dtNetDisplayURL As clsDtNetDisplayURL
 
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' ORDER BY <em>Passed order by SQL String</em></code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection) As clsDtNetDisplayURL
 
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' WHERE  [ParamName] = ParamValue [ AND ... ]</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter) As clsDtNetDisplayURL
 
@@ -371,7 +371,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' WHERE  [ParamName] = ParamValue [ AND ... ] 
 	''' ORDER BY <em>Passed order by SQL String</em></code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter) As clsDtNetDisplayURL
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' WHERE  [ParamName] LIKE ParamValue [ AND ... ]</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableLike( _
+	Friend Shared Function GetDataTableLike( _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter) As clsDtNetDisplayURL
 
@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' WHERE  [ParamName] LIKE ParamValue [ AND ... ] 
 	''' ORDER BY <em>Passed order by SQL String</em></code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableLikeSort( _
+	Friend Shared Function GetDataTableLikeSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal ParamArray aspParams() As SqlParameter) As clsDtNetDisplayURL
@@ -569,7 +569,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' WHERE [ID] = @ID</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		ByVal scConnection As SqlConnection, _
 		ByVal intID As Int32 _
 		) As clsDtNetDisplayURL
@@ -614,7 +614,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' WHERE [ID] = @ID
 	''' ORDER BY <em>Passed order by SQL String</em></code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection, _
 		ByVal intID As Int32) As clsDtNetDisplayURL
@@ -664,7 +664,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	'''</code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsNetDisplayURL
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsNetDisplayURL
 
 		Dim dsNetDisplayURL As clsDsNetDisplayURL
 
@@ -704,7 +704,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 	''' FROM [NetDisplayURL]
 	''' ORDER BY <em>Passed order by SQL String</em></code>
 	''' </remarks>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 		ByVal strOrderBy As String, _
 		ByVal scConnection As SqlConnection) As clsDsNetDisplayURL
 

@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
     ''' <remarks>Uses the Settings.RmsConnectionString connection string.</remarks>
     ''' --------------------------------------------------------------------------------
 
-    Friend Shared Overloads Function GetRecord( _
+    Friend Shared Function GetRecord( _
      ByVal intID As Integer) As clsDsNonTenderTransaction
 
         ' This runs the same query as GetDataSet(intID); only the error message prefix
@@ -555,7 +555,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
     ''' <remarks>Uses the Settings.RmsConnectionString connection string.</remarks>
     ''' --------------------------------------------------------------------------------
 
-    Friend Shared Overloads Function GetRecord( _
+    Friend Shared Function GetRecord( _
      ByVal ParamArray aspParams() As SqlParameter) As clsDsNonTenderTransaction
 
         ' Called with no parameters, this returns every row of the table. Nothing here limits
@@ -617,7 +617,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
     ''' <remarks>Uses the Settings.RmsConnectionString connection string.</remarks>
     ''' --------------------------------------------------------------------------------
 
-    Friend Shared Overloads Function GetRecordLike( _
+    Friend Shared Function GetRecordLike( _
      ByVal ParamArray aspParams() As SqlParameter) As clsDsNonTenderTransaction
 
         ' Called with no parameters, this returns every row. String values are matched with
@@ -741,6 +741,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
     ''' <returns>The unchanged sort expression.</returns>
     ''' --------------------------------------------------------------------------------
 
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
         ' These names must stay in step with the SELECT lists above. A column left out here
@@ -784,6 +785,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
         Return strOrderBy
 
     End Function
+#End If
 #End Region
 
 End Class

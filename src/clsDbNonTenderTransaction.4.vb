@@ -415,6 +415,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 #End Region
 
     ' Allows only column names, brackets, dots, commas and sort keywords in an ORDER BY clause
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' An empty string fails the match because "+" needs at least one character, and a null
         ' value makes IsMatch throw. "[Time] DESC, ID" passes, while anything containing ';',
@@ -422,5 +423,6 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
         If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
         Return strOrderBy
     End Function
+#End If
 
 End Class

@@ -709,6 +709,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 	''' <summary>
 	''' Ensures an ORDER BY list holds only column names, commas and sort keywords.
 	''' </summary>
+#If False Then
 	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 		' Allows only word characters, whitespace, square brackets, commas and dots. So "[Time]
 		' DESC, [ID]" passes, but quotes, semicolons, dashes and parentheses are rejected. An
@@ -719,6 +720,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 	End Sub	' CheckOrderBy
+#End If
 #End Region
 
 End Class	' clsDbNonTenderTransaction

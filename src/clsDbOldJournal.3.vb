@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
     ''' Returns the first OldJournal row matching all the given parameters, using LIKE for string
     ''' values and "=" for the rest.
     ''' </summary>
-    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrOldJournal
+    Friend Shared Overloads Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrOldJournal
 
         Dim drOldJournal As clsDrOldJournal = Nothing
 
@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
     ''' <summary>
     ''' Returns the row with the given ID, or Nothing when no row has that ID.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDrOldJournal
+    Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDrOldJournal
 
         Dim drOldJournal As clsDrOldJournal = Nothing
 
@@ -457,7 +457,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
     #Region "Select DataSet"
 
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsOldJournal
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsOldJournal
 
         Dim ds As clsDsOldJournal
 
@@ -487,7 +487,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
     End Function
 
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsOldJournal
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsOldJournal
 
         Dim ds As clsDsOldJournal
 
@@ -519,7 +519,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
     ''' Returns a data set whose OldJournal table holds the rows in which every parameter's column
     ''' equals its value.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsOldJournal
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsOldJournal
 
         Dim ds As clsDsOldJournal
 

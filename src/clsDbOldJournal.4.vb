@@ -616,7 +616,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 	''' <Param name="scConnection">A valid SqlConnection</Param>
 	''' <Param name="stTransaction">A valid SqlTransaction</Param>
 	''' <Remarks></Remarks>
-	Friend Overloads Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDbOldJournal.clsDtOldJournal
+	Friend Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDbOldJournal.clsDtOldJournal
 
 		Try
 

@@ -696,7 +696,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
     ''' </summary>
     ''' <returns>A filled clsDrOldJournal object.</returns>
     ''' <remarks>Creates a new SqlConnection and disposes it before returning.</remarks>
-    Friend Shared Function GetDataRow() As clsDbOldJournal.clsDrOldJournal
+    Friend Shared Overloads Function GetDataRow() As clsDbOldJournal.clsDrOldJournal
         ' This stays Nothing unless a row is found, so callers must test the result before use.
         Dim drRow As clsDbOldJournal.clsDrOldJournal = Nothing
 

@@ -504,7 +504,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' <summary>
     ''' Returns a DataTable containing the entire database table
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDtOrder
+    Friend Shared Overloads Function GetDataTable() As clsDtOrder
         Dim dtTemp As clsDtOrder
 
         Const strSQL As String = _
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' Returns a DataTable containing the entire database table;
     ''' the results are ordered by the specified column and/or expressions
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtOrder
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtOrder
         Dim dtTemp As clsDtOrder
 
         ' strOrderBy is placed into the SQL text as it is, not as a parameter, so it must be a
@@ -638,7 +638,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' Returns a DataTable containing the requested data
     ''' </summary>
     ''' <param name="aspParams">Zero or more parameters to filter the search (e.g. intID, intStoreID)</param>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
+    Friend Shared Overloads Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
         Dim dtTemp As clsDtOrder
         Dim strWhere As New List(Of String)
         Dim strSQL As String = _

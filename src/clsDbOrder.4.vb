@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbOrder
 
 #Region " Get Data "
 
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
 
         Dim dtOrder As clsDtOrder
 
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class clsDbOrder
 
     End Function
 
-    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
+    Friend Shared Overloads Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
 
         Dim dtOrder As clsDtOrder
 
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' Combines the LIKE rules of GetDataTableLike with the sorting of GetDataTableSort. The WHERE
     ''' clause must come before ORDER BY, so the order of these two steps must stay as it is.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
 
         Dim dtOrder As clsDtOrder
 
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' Returns the order or orders with the given ID. If no row matches, the table comes back empty
     ''' rather than Nothing, so callers check Rows.Count.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtOrder
+    Friend Shared Overloads Function GetDataTable(ByVal intID As Integer) As clsDtOrder
 
         Dim dtOrder As clsDtOrder
 
@@ -303,7 +303,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' Same lookup as GetDataTable(intID) with an ORDER BY added. The sort only affects the result
     ''' when more than one row shares the ID.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtOrder
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtOrder
 
         Dim dtOrder As clsDtOrder
 

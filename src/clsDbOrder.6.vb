@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbOrder
 	''' <summary>
 	''' Returns every row of [Order] inside the typed data set instead of as a standalone table.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(
+	Friend Shared Function GetDataSet(
 	 ByVal scConnection As SqlClient.SqlConnection) As clsDsOrder
 
 		Try
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbOrder
 	''' <summary>
 	''' Same as GetDataSet, with strOrderBy appended as-is after FROM [Order].
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String,
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String,
 	 ByVal scConnection As SqlClient.SqlConnection) As clsDsOrder
 
 		Try
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class clsDbOrder
 	''' Exact-match filter built the same way as in GetDataTable, with the result returned in the
 	''' data set's "Order" table.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(
+	Friend Shared Function GetDataSet(
 	 ByVal scConnection As SqlClient.SqlConnection,
 	 ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsOrder
 

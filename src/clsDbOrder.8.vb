@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbOrder
         ''' <remarks>String parameter values are compared with an SQL 'LIKE' clause, so a <c>%</c> 
         ''' in them acts as a wildcard.</remarks>
         ''' <exception cref="ApplicationException">Thrown when an SQL error occurs.</exception>
-        Friend Overloads Shared Function GetDataRowLike( _
+        Friend Shared Function GetDataRowLike( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
          ByVal ParamArray aspParams() As SqlParameter) As clsDrOrder
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbOrder
         ''' </summary>
         ''' <returns>Returns an Order data row.</returns>
         ''' <exception cref="ApplicationException">Thrown when an SQL error occurs.</exception>
-        Friend Overloads Shared Function GetDataRow( _
+        Friend Shared Function GetDataRow( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction, _
          ByVal intID As Integer) As clsDrOrder
@@ -634,7 +634,7 @@ Partial Friend NotInheritable Class clsDbOrder
         ''' </summary>
         ''' <returns>Returns an instance of an Order table wrapped in a data set.</returns>
         ''' <exception cref="ApplicationException">Thrown when an SQL error occurs.</exception>
-        Friend Overloads Shared Function GetDataSet( _
+        Friend Shared Function GetDataSet( _
          ByVal scConnection As SqlConnection, _
          ByVal stTransaction As SqlTransaction) As clsDsOrder
 

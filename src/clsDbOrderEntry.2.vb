@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     ''' Inserts one line using the ID the caller supplies. It runs on the caller's connection and
     ''' transaction, and nothing is committed or closed here.
     ''' </summary>
-    Friend Shared Sub Insert( _
+    Friend Shared Overloads Sub Insert( _
             ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal decCost As Decimal, _

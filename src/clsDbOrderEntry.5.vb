@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   '''   The SqlClient.SqlConnection on which this DataTable is based.
   ''' </param>
   ''' <exception cref="System.ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataRow( _
+  Friend Shared Function GetDataRow( _
     ByVal scConnection As SqlConnection _
     ) As clsDbOrderEntry.clsDrOrderEntry
 
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   ''' <exception cref="System.ApplicationException">
   '''   If parameter name does not start with '@'.
   ''' </exception>
-  Friend Overloads Shared Function GetDataRow( _
+  Friend Shared Function GetDataRow( _
     ByVal scConnection As SqlConnection, _
     ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter() _
     ) As clsDbOrderEntry.clsDrOrderEntry
@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   ''' <exception cref="System.ApplicationException">
   '''   If parameter name does not start with '@'.
   ''' </exception>
-  Friend Overloads Shared Function GetDataRowLike( _
+  Friend Shared Function GetDataRowLike( _
     ByVal scConnection As SqlConnection, _
     ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter() _
     ) As clsDbOrderEntry.clsDrOrderEntry
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   ''' <param name="scConnection">
   '''   The SqlClient.SqlConnection on which this DataTable is based.
   ''' </param>
-  Friend Overloads Shared Function GetDataRow( _
+  Friend Shared Function GetDataRow( _
     ByVal scConnection As SqlConnection, _
     ByVal intID As Integer _
     ) As clsDbOrderEntry.clsDrOrderEntry
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   ''' <param name="scConnection">
   '''   The SqlClient.SqlConnection on which this DataTable is based.
   ''' </param>
-  Friend Overloads Shared Function GetDataTable( _
+  Friend Shared Function GetDataTable( _
     ByVal scConnection As SqlConnection _
     ) As clsDbOrderEntry.clsDtOrderEntry
 
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   '''   Get a strongly-typed DataTable object from the database "as is."
   ''' </summary>
   ''' <exception cref="System.ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTableSort( _
+  Friend Shared Function GetDataTableSort( _
     ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection _
     ) As clsDbOrderEntry.clsDtOrderEntry
@@ -577,7 +577,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   ''' <exception cref="System.ApplicationException">
   '''   If parameter name does not start with '@'.
   ''' </exception>
-  Friend Overloads Shared Function GetDataTable( _
+  Friend Shared Function GetDataTable( _
     ByVal scConnection As SqlConnection, _
     ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter() _
     ) As clsDbOrderEntry.clsDtOrderEntry
@@ -654,7 +654,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   '''   The SqlClient.SqlConnection on which this DataTable is based.
   ''' </param>
   ''' <exception cref="System.ApplicationException"></exception>
-  Friend Overloads Shared Function GetDataTableSort( _
+  Friend Shared Function GetDataTableSort( _
     ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection, _
     ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter() _
@@ -770,7 +770,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
   ''' <exception cref="System.ApplicationException">
   '''   If parameter name does not start with '@'.
   ''' </exception>
-  Friend Overloads Shared Function GetDataTableLike( _
+  Friend Shared Function GetDataTableLike( _
     ByVal scConnection As SqlConnection, _
     ByVal ParamArray aspParams As System.Data.SqlClient.SqlParameter() _
     ) As clsDbOrderEntry.clsDtOrderEntry

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDrOrderHistory</b> object 
     '''  with the first matching row from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrOrderHistory
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrOrderHistory
         Dim drData As clsDrOrderHistory = Nothing
 
         Try
@@ -64,7 +64,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDrOrderHistory</b> object 
     '''  with the first matching row from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataRow _
+    Friend Shared Function GetDataRow _
      (ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrOrderHistory
 
         Dim drData As clsDrOrderHistory = Nothing
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDrOrderHistory</b> object 
     '''  with the first matching row from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataRowLike _
+    Friend Shared Function GetDataRowLike _
      (ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrOrderHistory
 
         Dim drData As clsDrOrderHistory = Nothing
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDrOrderHistory</b> object 
     '''  with the first matching row from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection _
     , ByVal intID As Int32) As clsDrOrderHistory
 
         Dim drData As clsDrOrderHistory = Nothing
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) _
      As clsDtOrderHistory
 
         Dim dtData As clsDtOrderHistory
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String _
     , ByVal scConnection As SqlConnection) As clsDtOrderHistory
 
         Dim dtData As clsDtOrderHistory
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTable _
+    Friend Shared Function GetDataTable _
      (ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
      As clsDtOrderHistory
 
@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String _
     , ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
      As clsDtOrderHistory
 
@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTableLike _
+    Friend Shared Function GetDataTableLike _
      (ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
      As clsDtOrderHistory
 
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String _
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String _
     , ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
      As clsDtOrderHistory
 
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection _
     , ByVal intID As Int32) As clsDtOrderHistory
 
         Dim dtData As clsDtOrderHistory
@@ -538,7 +538,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String _
     , ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtOrderHistory
 
         Dim dtData As clsDtOrderHistory
@@ -577,7 +577,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
     '''<summary>Populates a strongly typed <b>clsDsOrderHistory</b> object 
     '''  with data from table "OrderHistory".</summary>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) _
      As clsDsOrderHistory
 
         Dim dsData As clsDsOrderHistory

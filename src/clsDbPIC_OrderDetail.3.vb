@@ -18,6 +18,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     Private Const ORDER_BY_PATTERN As String = "^\s*" & ORDER_BY_COLUMN & "\s*(,\s*" & ORDER_BY_COLUMN & "\s*)*$"
 
     ' Only known columns with an optional sort direction may be used in ORDER BY.
+#If False Then
     Private Shared Function CheckOrderBy(strOrderBy As String) As String
         If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, ORDER_BY_PATTERN, RegexOptions.IgnoreCase) Then
             ' Every caller here runs this inside its Try, so this error reaches the caller as the
@@ -28,6 +29,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         ' into the SQL text.
         Return strOrderBy
     End Function
+#End If
 
     #Region " SELECT Methods "
 

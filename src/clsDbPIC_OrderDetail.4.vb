@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   If aspParams are given, this builds a WHERE clause using AND.  String
 	'''   parameters are compared using LIKE.
 	''' </remarks>
-	Friend Overloads Shared Function GetRecordLike(ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
+	Friend Shared Function GetRecordLike(ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
 		Try
 			Dim slstWhere As New List(Of String)
 			Dim strSQL As String =
@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' </summary>
 	''' <param name="scConnection">The SqlConnection for the SqlCommand.</param>
 	''' <returns>Returns a clsDrPIC_OrderDetail object or Nothing for no record.</returns>
-	Friend Overloads Shared Function GetDataRow(scConnection As SqlConnection) As clsDrPIC_OrderDetail
+	Friend Shared Function GetDataRow(scConnection As SqlConnection) As clsDrPIC_OrderDetail
 		Try
 			Dim dr As clsDrPIC_OrderDetail = Nothing
 			Dim strSQL As String = _
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   If no SqlParameters are given, the SELECT will not use a WHERE clause.
 	''' </param>
 	''' <returns>Returns a clsDrPIC_OrderDetail object or Nothing for no record.</returns>
-	Friend Overloads Shared Function GetDataRow(scConnection As SqlConnection, _
+	Friend Shared Function GetDataRow(scConnection As SqlConnection, _
 		ParamArray aspParams() As SqlParameter) As clsDrPIC_OrderDetail
 		Try
 			Dim dr As clsDrPIC_OrderDetail = Nothing
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   If no SqlParameters are given, the SELECT will not use a WHERE clause.
 	''' </param>
 	''' <returns>Returns a clsDrPIC_OrderDetail object or Nothing for no record.</returns>
-	Friend Overloads Shared Function GetDataRowLike(scConnection As SqlConnection, _
+	Friend Shared Function GetDataRowLike(scConnection As SqlConnection, _
 		ParamArray aspParams() As SqlParameter) As clsDrPIC_OrderDetail
 		Try
 			Dim dr As clsDrPIC_OrderDetail = Nothing
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' <param name="scConnection">The SqlConnection for the SqlCommand.</param>
 	''' <param name="intID">The ID for the record used in the WHERE clause.</param>
 	''' <returns>Returns a clsDrPIC_OrderDetail object or Nothing for no record.</returns>
-	Friend Overloads Shared Function GetDataRow(scConnection As SqlConnection, _
+	Friend Shared Function GetDataRow(scConnection As SqlConnection, _
 		intID As Integer) As clsDrPIC_OrderDetail
 		' An Integer argument selects this overload instead of the ParamArray one.
 		Try
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' </summary>
 	''' <param name="scConnection">The SqlConnection for the SELECT query.</param>
 	''' <returns>A clsDtPIC_OrderDetail datatable.</returns>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		scConnection As SqlConnection) As clsDtPIC_OrderDetail
 		Try
 			Dim strSQL As String = _
@@ -389,7 +389,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' <param name="strOrderBy">The column sort order.</param>
 	''' <param name="scConnection">The SqlConnection for the SELECT query.</param>
 	''' <returns>A clsDtPIC_OrderDetail datatable.</returns>
-	Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, _
+	Friend Shared Function GetDataTableSort(strOrderBy As String, _
 		scConnection As SqlConnection) As clsDtPIC_OrderDetail
 		Try
 			Dim strSQL As String = _
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   WHERE clause. For Column_Name = NULL, specify DBNull.Value for the parameter.
 	'''   This builds a WHERE clause using logical AND.
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 		scConnection As SqlConnection, _
 		ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderDetail
 		Try
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   WHERE clause. For Column_Name = NULL, specify DBNull.Value for the parameter.
 	'''   This builds a WHERE clause using logical AND.
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, _
+	Friend Shared Function GetDataTableSort(strOrderBy As String, _
 		scConnection As SqlConnection, _
 		ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderDetail
 		Try
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   This builds a WHERE clause using logical AND.  If a parameter is a string
 	'''   type, it will use LIKE for the comparison.
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableLike( _
+	Friend Shared Function GetDataTableLike( _
 		scConnection As SqlConnection, _
 		ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderDetail
 		Try
@@ -638,7 +638,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	'''   This builds a WHERE clause using logical AND.  If a parameter is a string
 	'''   type, it will use LIKE for the comparison.
 	''' </remarks>
-	Friend Overloads Shared Function GetDataTableLikeSort(strOrderBy As String, _
+	Friend Shared Function GetDataTableLikeSort(strOrderBy As String, _
 		scConnection As SqlConnection, _
 		ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderDetail
 		Try

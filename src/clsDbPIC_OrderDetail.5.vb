@@ -439,6 +439,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' pattern; the query then ends in a bare ORDER BY and fails at the server, reaching the caller
     ''' as the wrapped ApplicationException.
     ''' </summary>
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         If strOrderBy Is Nothing OrElse _
             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$") Then
@@ -446,5 +447,6 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         End If
         Return strOrderBy
     End Function
+#End If
 
 End Class

@@ -396,6 +396,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' <summary>
 	''' Accepts only column names, brackets, commas, dots and sort keywords in an ORDER BY list.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(strOrderBy As String) As String
 		' Only letters, digits, underscores, whitespace, square brackets, commas and dots pass. So
 		' "[DateOut] DESC, [ID]" is accepted, while any text with a quote, semicolon, dash or
@@ -406,6 +407,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 		End If
 		Return strOrderBy
 	End Function
+#End If
 
 #End Region
 

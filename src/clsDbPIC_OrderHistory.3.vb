@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     ''' uses a "LIKE" SQL expression for string params, and
     ''' an "=" SQL expression for other types.
     '''</summary>
-    Friend Shared Function GetDataRowLike( _
+    Friend Shared Overloads Function GetDataRowLike( _
     ByVal scConnection As SqlClient.SqlConnection, _
     ByVal ParamArray aspParams() As SqlClient.SqlParameter _
     ) As clsDrPIC_OrderHistory
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     '''<summary>
     ''' Retrieve all data from table PIC_OrderHistory
     '''</summary>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
     ByVal scConnection As SqlClient.SqlConnection _
     ) As clsDtPIC_OrderHistory
         Dim dtWritable As clsDtPIC_OrderHistory
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     '''<summary>
     ''' Retrieve some rows of data, from table PIC_OrderHistory
     '''</summary>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
     ByVal scConnection As SqlClient.SqlConnection, _
     ByVal ParamArray aspParams() As SqlClient.SqlParameter _
     ) As clsDtPIC_OrderHistory
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     ''' Similar to GetDataTable(scConnection, aspParams), but
     ''' uses a "LIKE" SQL expression for string params.
     '''</summary>
-    Friend Shared Function GetDataTableLike( _
+    Friend Shared Overloads Function GetDataTableLike( _
     ByVal scConnection As SqlClient.SqlConnection, _
     ByVal ParamArray aspParams() As SqlClient.SqlParameter _
     ) As clsDtPIC_OrderHistory
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     ''' Similar to GetDataTableSort(strOrderBy, scConnection, aspParams), but
     ''' uses a "LIKE" SQL expression for string params.
     '''</summary>
-    Friend Shared Function GetDataTableLikeSort( _
+    Friend Shared Overloads Function GetDataTableLikeSort( _
     ByVal strOrderBy As String, _
     ByVal scConnection As SqlClient.SqlConnection, _
     ByVal ParamArray aspParams() As SqlClient.SqlParameter _
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     '''<summary>
     ''' Retrieve some rows of data, from table PIC_OrderHistory
     '''</summary>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
     ByVal scConnection As SqlClient.SqlConnection, _
     ByVal intID As Integer _
     ) As clsDtPIC_OrderHistory

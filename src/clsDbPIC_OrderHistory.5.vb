@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	''' <summary>
 	''' Looks up a row by its ID value. Returns Nothing when no row has that ID.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
 	 ByVal intID As Integer) As clsDrPIC_OrderHistory
 
 		Dim drData As clsDrPIC_OrderHistory = Nothing
@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	''' Same as the unsorted overload, but the rows are ordered by a list that ValidateOrderBy has
 	''' checked. An invalid list throws before anything is sent to the server.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction _
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction _
 	  ) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	#End Region
 
 	#Region " GetDataTableSort - Returns clsDtPIC_OrderHistory containing data table rows that match the Where conditions. "
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
 	  ByVal ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	#End Region
 
 	#Region " GetDataTableSort - Returns clsDtPIC_OrderHistory containing data table rows that match the KeyWhere conditions. "
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
 	  ByVal intID As Integer) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
 	#Region " GetDataSet - Returns clsDsPIC_OrderHistory containing a clsDtPIC_OrderHistory populated with all table data. "
 	''' <summary>Returns clsDsPIC_OrderHistory containing a clsDtPIC_OrderHistory populated with all table data.</summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction _
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction _
 	  ) As clsDsPIC_OrderHistory
 
 		Dim dsData As clsDsPIC_OrderHistory
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
 	#Region " GetDataSetSort - Returns clsDsPIC_OrderHistory containing a clsDtPIC_OrderHistory populated with all table data. "
 	''' <summary>Returns clsDsPIC_OrderHistory containing a clsDtPIC_OrderHistory populated with all table data.</summary>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction _
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction _
 	  ) As clsDsPIC_OrderHistory
 
 		Dim dsData As clsDsPIC_OrderHistory
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
 	#Region " GetDataSet - Returns clsDsPIC_OrderHistory containing a clsDtPIC_OrderHistory populated with data table rows that match the Where conditions. "
 	''' <summary>Returns clsDsPIC_OrderHistory containing a clsDtPIC_OrderHistory populated with data table rows that match the Where conditions.</summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
 	  ByVal ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderHistory
 
 		Dim dsData As clsDsPIC_OrderHistory

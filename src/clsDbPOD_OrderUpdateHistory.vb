@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
   ''' <summary>
   ''' Return typed datarow from table "POD_OrderUpdateHistory".
   ''' </summary>
-  Friend Overloads Shared Function GetDataRow() As clsDrPOD_OrderUpdateHistory
+  Friend Shared Function GetDataRow() As clsDrPOD_OrderUpdateHistory
     ' Stays Nothing when the table is empty, so callers must check for Nothing before use.
     Dim drRow As clsDrPOD_OrderUpdateHistory = Nothing
     Try
@@ -389,7 +389,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
   ''' <summary>
   ''' Return typed datarow from table "POD_OrderUpdateHistory".
   ''' </summary>
-  Friend Overloads Shared Function GetDataRow(ParamArray aspParams() As SqlClient.SqlParameter) As clsDrPOD_OrderUpdateHistory
+  Friend Shared Function GetDataRow(ParamArray aspParams() As SqlClient.SqlParameter) As clsDrPOD_OrderUpdateHistory
     ' Each parameter adds an equality test on the column of the same name, and the tests are
     ' joined with AND. For example, @ID and @RMSID give "WHERE [ID] = @ID AND [RMSID] = @RMSID".
     Dim drRow As clsDrPOD_OrderUpdateHistory = Nothing
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
   ''' <summary>
   ''' Return typed datarow from table "POD_OrderUpdateHistory".
   ''' </summary>
-  Friend Overloads Shared Function GetDataRowLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDrPOD_OrderUpdateHistory
+  Friend Shared Function GetDataRowLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDrPOD_OrderUpdateHistory
     ' Same as GetDataRow, except that string-valued parameters are compared with LIKE.
     Dim drRow As clsDrPOD_OrderUpdateHistory = Nothing
     Try
@@ -502,7 +502,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
   ''' <summary>
   ''' Return typed datatable from table "POD_OrderUpdateHistory".
   ''' </summary>
-  Friend Overloads Shared Function GetDataTable() As clsDtPOD_OrderUpdateHistory
+  Friend Shared Function GetDataTable() As clsDtPOD_OrderUpdateHistory
     ' Opens its own connection and returns every row of the table, in no fixed order.
     Dim dtTable As clsDtPOD_OrderUpdateHistory
     Try
@@ -537,7 +537,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
   ''' <summary>
   ''' Return typed datatable from table "POD_OrderUpdateHistory".
   ''' </summary>
-  Friend Overloads Shared Function GetDataTableSort(strOrderBy As String) As clsDtPOD_OrderUpdateHistory
+  Friend Shared Function GetDataTableSort(strOrderBy As String) As clsDtPOD_OrderUpdateHistory
     Dim dtTable As clsDtPOD_OrderUpdateHistory
     ' The sort text goes directly into the SQL, so it may hold only letters, digits, underscores,
     ' brackets, dots, commas and whitespace. For example, "[LastUpdated] DESC, ID" passes, and any

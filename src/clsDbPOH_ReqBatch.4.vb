@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
     ''' Pattern filter: string values use LIKE and all others use "=". All conditions are joined
     ''' with AND.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlConnection, _
                                             ByVal ParamArray aspParams() As SqlParameter) _
                                             As clsDtPOH_ReqBatch
 
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
     ''' <summary>
     ''' Pattern filter as in GetDataTableLike, then sorted by the validated ORDER BY list.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, _
                                                 ByVal scConnection As SqlConnection, _
                                                 ByVal ParamArray aspParams() As SqlParameter) _
                                                 As clsDtPOH_ReqBatch

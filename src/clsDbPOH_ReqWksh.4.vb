@@ -721,6 +721,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
   ' ------------------------------------------------------------------------- '
   ' Allow only column names, brackets, commas, dots and sort keywords         '
   ' ------------------------------------------------------------------------- '
+#If False Then
   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
     ' Only letters, digits, underscore, whitespace, brackets, commas and dots pass, so
     ' "[BatchID] DESC, ItemID" is accepted while anything with quotes, semicolons, dashes or
@@ -733,6 +734,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     ' statement.
     Return strOrderBy
   End Function
+#End If
 #End Region
 
 End Class

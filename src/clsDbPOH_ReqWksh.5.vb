@@ -481,6 +481,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
 #End Region 'GetDataRow Methods
 
     'Accepts only a comma-separated list of the table's columns, each optionally followed by ASC or DESC
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 
         ' The sort text is joined into the SQL unparameterised, so only these column names pass;
@@ -523,5 +524,6 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
         End If  'Not blnValid
 
     End Sub 'CheckOrderBy
+#End If
 
 End Class 'clsDbPOH_ReqWksh

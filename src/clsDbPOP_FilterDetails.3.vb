@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 	End Function
 
 	''' <param name="aspParams">Where clause parameters</param>
-	Friend Overloads Shared Function GetRecordLike( _
+	Friend Shared Function GetRecordLike( _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDsPOP_FilterDetails
 
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 #Region " GetDataRow functions "
 
 	''' <param name="scConnection">SqlConnection instance for reading</param>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) _
 	 As clsDbPOP_FilterDetails.clsDrPOP_FilterDetails
 
 		' Stays Nothing when no row matches, so callers must check for Nothing.
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
 	''' <param name="scConnection">SqlConnection instance for reading</param>
 	''' <param name="aspParams">Where clause parameters</param>
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDbPOP_FilterDetails.clsDrPOP_FilterDetails
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
 	''' <param name="scConnection">SqlConnection instance for reading</param>
 	''' <param name="aspParams">Where clause parameters</param>
-	Friend Overloads Shared Function GetDataRowLike( _
+	Friend Shared Function GetDataRowLike( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDbPOP_FilterDetails.clsDrPOP_FilterDetails
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 #Region " GetDataTable functions "
 
 	''' <param name="scConnection">SqlConnection instance for reading</param>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) _
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) _
 	 As clsDbPOP_FilterDetails.clsDtPOP_FilterDetails
 
 		Try
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
 	''' <param name="strOrderBy">e.g. "ColumnName [ASC|DESC][, ColumnName [ASC|DESC]...]"</param>
 	''' <param name="scConnection">SqlConnection instance for reading</param>
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection _
 	) As clsDbPOP_FilterDetails.clsDtPOP_FilterDetails
@@ -530,7 +530,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
 	''' <param name="scConnection">SqlConnection instance for reading</param>
 	''' <param name="aspParams">Where clause parameters</param>
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal ParamArray aspParams() As SqlParameter _
 	) As clsDbPOP_FilterDetails.clsDtPOP_FilterDetails

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 	'====================================================================================================
 	'GetDataTable Methods
 	'====================================================================================================
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtPOP_FilterDetails
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtPOP_FilterDetails
 
 		' Returns rows where every parameter's column equals its value, joined with AND, and
 		' sorted by strOrderBy. With no parameters there is no WHERE clause and every row is
@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 	''' here, so the caller puts % or _ into the value. "Cust%" matches "Customer A", while "Cust"
 	''' alone matches only "Cust".
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtPOP_FilterDetails
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtPOP_FilterDetails
 
 		Dim dtPOP_FilterDetails As clsDtPOP_FilterDetails
 		Dim strSQL As String
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 	''' Same LIKE or "=" matching as GetDataTableLike, followed by the ORDER BY from strOrderBy.
 	''' That text is inserted as it stands and must not be empty.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtPOP_FilterDetails
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtPOP_FilterDetails
 
 		Dim dtPOP_FilterDetails As clsDtPOP_FilterDetails
 		Dim strSQL As String
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 	'====================================================================================================
 	'GetDataSet Methods
 	'====================================================================================================
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsPOP_FilterDetails
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsPOP_FilterDetails
 
 		' Returns every row in a typed DataSet, unfiltered and without ORDER BY, so row order is
 		' whatever SQL Server returns.
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
 	End Function
 
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsPOP_FilterDetails
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsPOP_FilterDetails
 
 		' Every row, sorted by strOrderBy, which is appended straight after ORDER BY with no
 		' checks.
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 	End Function
 
 	'====================================================================================================
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPOP_FilterDetails
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPOP_FilterDetails
 
 		' Exact "=" matching on every parameter, joined with AND. Zero parameters returns the
 		' whole table.
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
     End Function
 
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPOP_FilterDetails
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPOP_FilterDetails
 
 		' Exact "=" matching as in GetDataSet, then sorted by strOrderBy. An empty strOrderBy
 		' makes the query fail.

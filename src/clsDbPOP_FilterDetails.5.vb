@@ -988,6 +988,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     ''' commas, periods and spaces.
     ''' </summary>
     ''' <param name="strOrderBy">The sort clause to check.</param>
+#If False Then
     Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
         ' Nothing returns without a check, and an empty string passes the loop as well. In
         ' both cases the callers still append the text after ORDER BY.
@@ -1007,6 +1008,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
             End If
         Next
     End Sub
+#End If
 
 #End Region
 

@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     ''' Gets a collection of data stored in table "POP_FilterDetails".
     ''' </summary>
     ''' <returns>A collection of data.</returns>
-    Friend Shared Function GetDataSetLike( _
+    Friend Shared Overloads Function GetDataSetLike( _
     ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter _
     ) As clsDsPOP_FilterDetails
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     ''' Gets a collection of data stored in table "POP_FilterDetails" and sorted by specified fields.
     ''' </summary>
     ''' <returns>A collection of data.</returns>
-    Friend Shared Function GetDataSetLikeSort( _
+    Friend Shared Overloads Function GetDataSetLikeSort( _
     ByVal strOrderBy As String, _
     ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter _
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     ''' Gets a collection of data stored in table "POP_FilterDetails".
     ''' </summary>
     ''' <returns>A collection of data.</returns>
-    Friend Shared Function GetRecord( _
+    Friend Shared Overloads Function GetRecord( _
     ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction _
     ) As clsDsPOP_FilterDetails
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     ''' Gets a collection of data stored in table "POP_FilterDetails".
     ''' </summary>
     ''' <returns>A collection of data.</returns>
-    Friend Shared Function GetRecord( _
+    Friend Shared Overloads Function GetRecord( _
     ByVal scConnection As SqlConnection, _
     ByVal stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter _
     ) As clsDsPOP_FilterDetails

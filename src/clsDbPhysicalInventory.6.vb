@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <returns>A clsDrPhysicalInventory row if one exists, or Nothing otherwise.</returns>
 	''' <remarks>This is designed to be used when you know there's only 1 record in the table (or if only 1 record in the table
 	''' meets your criteria).  If no records are found it returns Nothing.</remarks>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrPhysicalInventory
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrPhysicalInventory
 		Dim drRow As clsDrPhysicalInventory = Nothing
 
 		Try
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <param name="aspParams">Fields and values to match as WHERE condition.</param>
 	''' <returns>A clsDrPhysicalInventory row if one exists, or Nothing otherwise.</returns>
 	''' <remarks>Does use full string comparison rather than LIKE operator.</remarks>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrPhysicalInventory
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrPhysicalInventory
 		Dim drRow As clsDrPhysicalInventory = Nothing
 
 		Try
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <param name="stTransaction">An SQLTransaction to use, or Nothing if no transaction is desired.</param>
 	''' <param name="intID">The value to match for field "ID".</param>
 	''' <returns>A Physical Inventory row if one exists, or Nothing otherwise.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDrPhysicalInventory
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDrPhysicalInventory
 		Dim drRow As clsDrPhysicalInventory = Nothing
 
 		Try
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <param name="stTransaction">An SQLTransaction to use, or Nothing if no transaction is desired.</param>
 	''' <returns>A clsDtPhysicalInventory containing all the records in the table.</returns>
 	''' <remarks>Any or all parameters can be left empty (or Nothing) if not required.</remarks>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtPhysicalInventory
 
 		Try
 
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <param name="stTransaction">An SQLTransaction to use, or Nothing if no transaction is desired.</param>
 	''' <returns>A clsDtPhysicalInventory containing all the records in the table.</returns>
 	''' <remarks>Any or all parameters can be left empty (or Nothing) if not required.</remarks>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtPhysicalInventory
 
 		Try
 
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <returns>A clsDtPhysicalInventory containing all the records from the table that match the conditions supplied.</returns>
 	''' <remarks>Any or all parameters can be left empty (or Nothing) if not required.
 	''' Only rows that exactly match all given field values will be returned — there is no pattern matching with wildcards and LIKE.</remarks>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
 
 		Try
 
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <returns>A clsDtPhysicalInventory containing all the records from the table that match the conditions supplied.</returns>
 	''' <remarks>Any or all parameters can be left empty (or Nothing) if not required.
 	''' Only rows that exactly match all given field values will be returned — there is no pattern matching with wildcards and LIKE.</remarks>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
 
 		Try
 
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <returns>A clsDtPhysicalInventory containing all the records from the table that match the conditions supplied.</returns>
 	''' <remarks>Any or all parameters can be left empty (or Nothing) if not required.
 	''' Only records that have values LIKE those supplied in the given fields will be returned.</remarks>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
 
 		Try
 
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <returns>A clsDtPhysicalInventory containing all the records from the table that match the conditions supplied.</returns>
 	''' <remarks>Any or all parameters can be left empty (or Nothing) if not required.
 	''' Only records that have values LIKE those supplied in the given fields will be returned.</remarks>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtPhysicalInventory
 
 		Try
 
@@ -531,7 +531,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 	''' <param name="stTransaction">An SQLTransaction to use, or Nothing if no transaction is desired.</param>
 	''' <param name="intID">The value to match for field "ID".</param>
 	''' <returns>A clsDtPhysicalInventory containing the matching records.</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtPhysicalInventory
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtPhysicalInventory
 
 		Try
 

@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection _
 	 ) As clsDbPhysicalInventoryEntry.clsDrPhysicalInventoryEntry
 
 		' Returns the first row of the whole table, or Nothing when the table is empty. There is
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection _
 	 , ByVal ParamArray aspParams() As SqlParameter) As clsDbPhysicalInventoryEntry.clsDrPhysicalInventoryEntry
 
 		' Uses the same exact-match filter as GetDataTable but returns only the first matching
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataRowLike(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection _
 	 , ByVal ParamArray aspParams() As SqlParameter) As clsDbPhysicalInventoryEntry.clsDrPhysicalInventoryEntry
 
 		' Returns the first row matching the same LIKE-or-= rules as GetRecordLike, using the
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection _
 	 , ByVal intID As Integer) As clsDbPhysicalInventoryEntry.clsDrPhysicalInventoryEntry
 
 		' Looks up a row by key and returns Nothing when no row has this ID.
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection _
 	 ) As clsDbPhysicalInventoryEntry.clsDtPhysicalInventoryEntry
 
 		' Reads every row of the table in server order, using the caller's connection.
@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String _
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String _
 	 , ByVal scConnection As SqlConnection) As clsDbPhysicalInventoryEntry.clsDtPhysicalInventoryEntry
 
 		Dim dt As clsDbPhysicalInventoryEntry.clsDtPhysicalInventoryEntry
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection _
 	 , ByVal ParamArray aspParams() As SqlParameter) As clsDbPhysicalInventoryEntry.clsDtPhysicalInventoryEntry
 
 		' Exact-match filter on the caller's connection: each parameter becomes "[Column] =
@@ -487,7 +487,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String _
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String _
 	 , ByVal scConnection As SqlConnection _
 	 , ByVal ParamArray aspParams() As SqlParameter) As clsDbPhysicalInventoryEntry.clsDtPhysicalInventoryEntry
 
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 	''' <remarks>
 	''' </remarks>
 	''' ---------------------------------------------------------------------------------
-	Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlConnection _
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection _
 	 , ByVal ParamArray aspParams() As SqlParameter) As clsDbPhysicalInventoryEntry.clsDtPhysicalInventoryEntry
 
 		' Uses the same LIKE-or-= rules as GetRecordLike but runs on the caller's connection and

@@ -90,7 +90,7 @@ Partial Class clsDbPhysicalInventoryEntry
     ''' <param name="aspParams">An array of parameters to be applied to the SQL query.</param>
     ''' <returns>Data set containing retrieved data.</returns>
     ''' <remarks>
-    Friend Shared Function GetRecordLike( _
+    Friend Shared Overloads Function GetRecordLike( _
             ByVal scConnection As SqlConnection, _
             ByVal ParamArray aspParams() As SqlParameter) _
             As clsDsPhysicalInventoryEntry

@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ''' No WHERE or ORDER BY is used, so this returns whichever row the server yields first, or
     ''' Nothing when the table is empty.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow() _
+    Friend Shared Function GetDataRow() _
      As clsDbPoleDisplayMessage.clsDrPoleDisplayMessage
         'retrieves a data row from table "PoleDisplayMessage"
         Dim drFound As clsDbPoleDisplayMessage.clsDrPoleDisplayMessage = Nothing
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Return drFound
     End Function
 
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) _
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) _
      As clsDbPoleDisplayMessage.clsDrPoleDisplayMessage
         'retrieves a data row from table "PoleDisplayMessage"
         'aspParams contains pairs of column name and patameter value
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ''' supplies any wildcards, e.g. "%sale%", and LIKE pattern characters in the value are
     ''' interpreted. Values of other types are compared with "=".
     ''' </summary>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) _
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) _
      As clsDbPoleDisplayMessage.clsDrPoleDisplayMessage
         'retrieves a data row from table "PoleDisplayMessage"
         'aspParams contains pairs of column name and patameter value
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ''' <summary>
     ''' Returns the row with this ID, or Nothing when there is none.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) _
+    Friend Shared Function GetDataRow(ByVal intID As Integer) _
      As clsDbPoleDisplayMessage.clsDrPoleDisplayMessage
         'retrieves a data row from table "PoleDisplayMessage"
         Dim drFound As clsDbPoleDisplayMessage.clsDrPoleDisplayMessage = Nothing

@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ''' Overwrites every column, including StoreID, of the row whose ID matches. If no row matches,
     ''' ExecuteNonQuery affects 0 rows, and that count is ignored, so no error is raised.
     ''' </summary>
-    Friend Shared Sub Update(ByVal intID As Integer, ByVal strDescription As String, ByVal strMessageLine1 As String, ByVal shtEffectLine1 As Short, ByVal shtUpdateRateLine1 As Short, ByVal blnDateAndTimeLine1 As Boolean, ByVal shtScrollChangeSizeLine1 As Short, ByVal strMessageLine2 As String, ByVal shtEffectLine2 As Short, ByVal shtUpdateRateLine2 As Short, ByVal blnDateAndTimeLine2 As Boolean, ByVal shtScrollChangeSizeLine2 As Short, ByVal intStoreID As Integer)
+    Friend Shared Overloads Sub Update(ByVal intID As Integer, ByVal strDescription As String, ByVal strMessageLine1 As String, ByVal shtEffectLine1 As Short, ByVal shtUpdateRateLine1 As Short, ByVal blnDateAndTimeLine1 As Boolean, ByVal shtScrollChangeSizeLine1 As Short, ByVal strMessageLine2 As String, ByVal shtEffectLine2 As Short, ByVal shtUpdateRateLine2 As Short, ByVal blnDateAndTimeLine2 As Boolean, ByVal shtScrollChangeSizeLine2 As Short, ByVal intStoreID As Integer)
 
         Try
             ' Every column is set, so a value left at its default by the caller, such as an empty
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         End Try
     End Sub
 
-    Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
+    Friend Shared Overloads Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
         Dim lstUpdate As New List(Of String)
 

@@ -783,6 +783,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 	''' Accepts only column names, brackets, commas, dots and
 	''' sort keywords in a sort order clause.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		' The pattern lets through only letters, digits, underscore, whitespace, square brackets,
 		' commas and dots, so "[PriceFrom] DESC, ID" passes while "ID;" or "LEN(ID)" throws.
@@ -795,6 +796,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 		' BY.
 		Return strOrderBy
 	End Function
+#End If
 
 #End Region
 

@@ -356,7 +356,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' Returns a filtered list of PurchaseOrder records ordered by the specified field(s)
 	''' </summary>
 	''' <returns>clsDsPurchaseOrder object populated with matching records</returns>
-	Friend Shared Function GetDataSetLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
+	Friend Shared Overloads Function GetDataSetLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
 		Try
 			Dim listSqlWhere As New List(Of String)
 			Dim strSqlWhere As String
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' clsDsPurchaseOrder object with a single table named "PurchaseOrder" 
 	''' </summary>
 	''' <returns>clsDsPurchaseOrder object populated with matching records</returns>
-	Friend Shared Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDsPurchaseOrder
+	Friend Shared Overloads Function GetRecord(scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDsPurchaseOrder
 		Try
 			Const strSelect As String = "SELECT [LastUpdated], [POTitle], [POType], [StoreID], [WorksheetID], [ID], [PONumber], [Status], [DateCreated], " & _
 				"[To], [ShipTo], [Requisitioner], [ShipVia], [FOBPoint], [Terms], [TaxRate], [Shipping], " & _

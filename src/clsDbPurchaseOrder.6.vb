@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' </summary>
 	''' <param name="intID">PurchaseOrder ID.</param>
 	''' <exception cref="System.ApplicationException"></exception>
-	Friend Overloads Shared Function GetDataSet(ByVal intID As Integer) As clsDsPurchaseOrder
+	Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsPurchaseOrder
 		Try
 			Dim sSQL As String = "SELECT [LastUpdated], [POTitle], [POType], [StoreID], [WorksheetID], [ID], [PONumber], [Status], [DateCreated], [To], [ShipTo], [Requisitioner], [ShipVia], [FOBPoint], [Terms], [TaxRate], [Shipping], [Freight], [RequiredDate], [ConfirmingTo], [Remarks], [SupplierID], [DBTimeStamp], [OtherStoreID], [CurrencyID], [ExchangeRate], [OtherPOID], [InventoryLocation], [IsPlaced], [DatePlaced], [BatchNumber], [EstShipping], [CurrentShipping], [EstOtherFees], [CurrentOtherFees], [OtherFees], [CostDistributionMethod], [ParentPOId], [RootPOId], [OriginPOId], [MasterPO], [DiscrepancyStatus] FROM [PurchaseOrder] WHERE [ID] = @ID"
 
@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' <param name="strOrderBy">Column names (comma delimited) to sort by.</param>
 	''' <param name="intID">PurchaseOrder ID.</param>
 	''' <exception cref="System.ApplicationException"></exception>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsPurchaseOrder
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsPurchaseOrder
 		Try
 			' Only rows with this ID are returned, and the sort applies among them. strOrderBy
 			' goes into the SQL text as it is and must name valid columns.
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' </summary>
 	''' <param name="scConnection">The connection to use to retrieve the row.</param>
 	''' <exception cref="System.ApplicationException"></exception>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrPurchaseOrder
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrPurchaseOrder
 		' Stays Nothing when no row matches, so callers must test for Nothing.
 		GetDataRow = Nothing
 		Try
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' <c>ParameterName</c> is the name of the column and Value is the value to select
 	''' by.</param>
 	''' <exception cref="System.ApplicationException"></exception>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrder
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrder
 		GetDataRow = Nothing
 		Try
 			Dim alsConditions As New List(Of String)
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' <exception cref="System.ApplicationException"></exception>
 	''' <note>A "LIKE" condition will be used if the Value is a string,
 	''' otherwise an "=" condition will be used.</note>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrder
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrder
 		GetDataRowLike = Nothing
 		Try
 			Dim alsConditions As New List(Of String)

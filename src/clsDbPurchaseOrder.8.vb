@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     ''' <param name="scConnection">SQL Connection</param>
     ''' <param name="aspParams">Search criteria</param>
     ''' <returns>A clsDsPurchaseOrder containing matching records</returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
 
         ' Exact-match search. Each parameter becomes one equality test on the column it names,
         ' and the result is always a new dataset, even when no row matches.
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     ''' <param name="scConnection">SQL Connection</param>
     ''' <param name="aspParams">Search criteria</param>
     ''' <returns>A clsDsPurchaseOrder containing matching records, sorted in the specified order</returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
 
         ' Same as the exact-match GetDataSet, with strOrderBy appended after any WHERE clause.
         Dim dsReturn As clsDsPurchaseOrder
@@ -162,7 +162,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     ''' <param name="scConnection">SQL Connection</param>
     ''' <param name="aspParams">Search criteria</param>
     ''' <returns>A clsDsPurchaseOrder containing matching records</returns>
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrder
 
         ' Same as the exact-match GetDataSet, except that String values are compared with
         ' LIKE.
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     ''' </summary>
     ''' <param name="scConnection">SQL Connection</param>
     ''' <returns>A clsDsPurchaseOrder containing matching records</returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPurchaseOrder
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPurchaseOrder
 
         ' Lookup by ID. If no row has that ID, an empty dataset is returned rather than
         ' Nothing.
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     ''' <param name="strOrderBy">Column (and sort order) to sort by</param>
     ''' <param name="scConnection">SQL Connection</param>
     ''' <returns>A clsDsPurchaseOrder containing matching records, sorted in the specified order</returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPurchaseOrder
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPurchaseOrder
 
         ' Same ID lookup, with strOrderBy appended after the WHERE clause. The sort only
         ' affects the result when more than one row shares the ID.
@@ -532,7 +532,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     ''' <param name="scConnection">SQL Connection</param>
     ''' <param name="stTransaction">SQL Transaction</param>
     ''' <returns>A clsDrPurchaseOrder containing a single record</returns>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrPurchaseOrder
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDrPurchaseOrder
 
         ' This stays Nothing when the table has no rows, so callers must check for Nothing.
         Dim drReturn As clsDrPurchaseOrder = Nothing

@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     ''' WHERE or ORDER BY, the server decides which row comes first, and every row is loaded before
     ''' one is kept.
     ''' </summary>
-    Friend Overloads Shared Function GetDataRow() As clsDrPurchaseOrderEntry
+    Friend Shared Function GetDataRow() As clsDrPurchaseOrderEntry
         Dim drDataRow As clsDrPurchaseOrderEntry = Nothing
         Try
             ' DBTimeStamp is read here although no Update in this class writes it.
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
         Return drDataRow
     End Function
 
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrderEntry
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrderEntry
         Dim drDataRow As clsDrPurchaseOrderEntry = Nothing
         Try
             Dim colFilters As List(Of String) = New List(Of String)()

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns a datatable with the specified records
     '***************************************************************
-    Friend Overloads Shared Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns a datatable with the specified records
     '***************************************************************
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal intID As Int32) _
         As clsDtPurchaseOrderEntry
@@ -153,7 +153,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns a datatable with the specified records
     '***************************************************************
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal intID As Int32) _
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns all records in the table
     '***************************************************************
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlClient.SqlConnection) _
         As clsDsPurchaseOrderEntry
 
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns all records in the table
     '***************************************************************
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlClient.SqlConnection) _
         As clsDsPurchaseOrderEntry
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns only the feilds that match the criteria
     '***************************************************************
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
         As clsDsPurchaseOrderEntry
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns only the feilds that match the criteria
     '***************************************************************
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
@@ -418,7 +418,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns only the feilds that match the criteria
     '***************************************************************
-    Friend Overloads Shared Function GetDataSetLike( _
+    Friend Shared Function GetDataSetLike( _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
         As clsDsPurchaseOrderEntry
@@ -481,7 +481,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns only the feilds that match the criteria
     '***************************************************************
-    Friend Overloads Shared Function GetDataSetLikeSort( _
+    Friend Shared Function GetDataSetLikeSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns a dataset with the specified records
     '***************************************************************
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal intID As Int32) _
         As clsDsPurchaseOrderEntry
@@ -594,7 +594,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns a dataset with the specified records
     '***************************************************************
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
         ByVal strOrderBy As String, _
         ByVal scConnection As SqlClient.SqlConnection, _
         ByVal intID As Int32) _
@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     '***************************************************************
     ' Returns a dataset with the specified record
     '***************************************************************
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Int32) As clsDsPurchaseOrderEntry
+    Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Int32) As clsDsPurchaseOrderEntry
         ' Same query as GetDataSet by ID. The returned dataset's table is empty when no row has
         ' that ID.
         Try

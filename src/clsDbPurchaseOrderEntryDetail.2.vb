@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 #Region "GetDataRow Methods"
 
     ''' <summary>Return the first row from a table.</summary>
-    Friend Overloads Shared Function GetDataRow() As clsDrPurchaseOrderEntryDetail
+    Friend Shared Function GetDataRow() As clsDrPurchaseOrderEntryDetail
 
         ' Reads on its own connection built from Settings, outside any transaction passed to
         ' Update. Rows locked by an uncommitted Update may hold this read until the 15 second
@@ -147,7 +147,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
     End Function
 
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrderEntryDetail
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrderEntryDetail
 
         Dim drNew As clsDrPurchaseOrderEntryDetail = Nothing
 
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     End Function
 
     ''' <summary>Return the first row on a table with the given parameters.</summary>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrderEntryDetail
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrPurchaseOrderEntryDetail
 
         Dim drNew As clsDrPurchaseOrderEntryDetail = Nothing
 
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
     End Function
 
-    Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) As clsDrPurchaseOrderEntryDetail
+    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrPurchaseOrderEntryDetail
 
         Dim drNew As clsDrPurchaseOrderEntryDetail = Nothing
 
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' <summary>
     ''' Loads every row of the table into memory.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable() As clsDtPurchaseOrderEntryDetail
+    Friend Shared Function GetDataTable() As clsDtPurchaseOrderEntryDetail
 
         Dim dtNew As clsDtPurchaseOrderEntryDetail
 
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' <summary>
     ''' Filters are combined with AND, and with no parameters every row is returned.
     ''' </summary>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtPurchaseOrderEntryDetail
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtPurchaseOrderEntryDetail
 
         Dim dtNew As clsDtPurchaseOrderEntryDetail
 

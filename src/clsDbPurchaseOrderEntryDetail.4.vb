@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' DESC". An empty string leaves a bare ORDER BY and the call fails. This method opens and
     ''' closes its own connection.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsPurchaseOrderEntryDetail
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsPurchaseOrderEntryDetail
 
         Dim dsTable As clsDsPurchaseOrderEntryDetail
         Dim strSql As String
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' strOrderBy is appended after ORDER BY exactly as given. It must be a valid sort list for
     ''' this table; an empty or invalid one makes Fill fail with an ApplicationException.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtPurchaseOrderEntryDetail
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtPurchaseOrderEntryDetail
 
         Dim dtTable As clsDtPurchaseOrderEntryDetail
         Dim strSql As String

@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
    ''' Returns the row with the given ID. An ID with no row gives an empty table, not Nothing or an
    ''' error.
    ''' </summary>
-   Friend Overloads Shared Function GetDataTable(ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal intID As System.Int32) As clsDbPurchaseOrderEntryDetail.clsDtPurchaseOrderEntryDetail
+   Friend Shared Function GetDataTable(ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal intID As System.Int32) As clsDbPurchaseOrderEntryDetail.clsDtPurchaseOrderEntryDetail
       Try
          Dim strSQL As String = _
                     "SELECT " & _

@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 	''' <param name="intID">ID of the PurchaseOrderEntryDetail record to retrieve.</param>
 	''' <returns>The matching PurchaseOrderEntryDetail records in dataset form.</returns>
 	''' <remarks>Forces a given sort order.</remarks>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPurchaseOrderEntryDetail
+	Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPurchaseOrderEntryDetail
 		' Any failure here, including a bad sort string, is rethrown as an ApplicationException
 		' with the original as InnerException. A ThreadAbortException is rethrown unchanged so
 		' that aborts are not wrapped.
@@ -604,7 +604,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 	''' <param name="stTransaction">Active Database Transaction to run sql on. May be null.</param>
 	''' <returns>The PurchaseOrderEntryDetail records in datatable form.</returns>
 	''' <remarks>Forces a given sort order.</remarks>
-	Friend Shared Function GetDataTableSort _
+	Friend Shared Overloads Function GetDataTableSort _
 	 (ByVal strOrderBy As String, _
 	 ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction) As clsDtPurchaseOrderEntryDetail

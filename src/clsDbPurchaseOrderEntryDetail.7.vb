@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' parameters it returns the whole table sorted. Calling it with an Integer as the last
     ''' argument binds to the ID overload below instead.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
                                    ByVal scConnection As SqlClient.SqlConnection, _
                              ByVal stTransaction As SqlClient.SqlTransaction, _
                                    ByVal ParamArray aspParams() _
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Returns unsorted rows matching every parameter. String values are compared with LIKE and all
     ''' other values with equality. With no parameters it returns the whole table.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlClient.SqlConnection, _
                              ByVal stTransaction As SqlClient.SqlTransaction, _
                                    ByVal ParamArray aspParams() _
                                    As SqlClient.SqlParameter) _
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Same filtering as GetDataTableLike, with LIKE for strings and equality otherwise, then
     ''' sorted by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, _
                                    ByVal scConnection As SqlClient.SqlConnection, _
                              ByVal stTransaction As SqlClient.SqlTransaction, _
                                    ByVal ParamArray aspParams() _
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Same lookup by ID with an ORDER BY added. An Integer fourth argument selects this overload
     ''' rather than the ParamArray one.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, _
                                        ByVal scConnection As SqlClient.SqlConnection, _
                                  ByVal stTransaction As SqlClient.SqlTransaction, _
                                      ByVal intID As Integer) _
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' <summary>
     ''' Returns every row of the table, unsorted, in a typed data set.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
       ByVal stTransaction As SqlClient.SqlTransaction) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim strSql As String = "" _
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Returns every row of the table in a typed data set, sorted by strOrderBy, which is inserted
     ''' into the SQL text unchanged.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, _
                              ByVal scConnection As SqlClient.SqlConnection, _
                        ByVal stTransaction As SqlClient.SqlTransaction) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
@@ -456,7 +456,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Returns rows matching every parameter by exact equality, in a typed data set. A call with no
     ''' parameters binds to the parameterless overload above, which returns the same rows.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
       ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Returns rows matching every parameter by exact equality, sorted by strOrderBy, in a typed
     ''' data set. With no parameters it binds to the overload without a ParamArray.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, _
                        ByVal scConnection As SqlClient.SqlConnection, _
                  ByVal stTransaction As SqlClient.SqlTransaction, _
                  ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
@@ -590,7 +590,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Returns unsorted rows in a typed data set. String values are compared with LIKE and all
     ''' other values with equality.
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Overloads Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, _
       ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
@@ -661,7 +661,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Same filtering as GetDataSetLike, with LIKE for strings and equality otherwise, then sorted
     ''' by strOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
             ByVal stTransaction As SqlClient.SqlTransaction, _
             ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".

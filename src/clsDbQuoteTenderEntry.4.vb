@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 
   End Function
 
-  Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsQuoteTenderEntry
+  Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsQuoteTenderEntry
 
     Try
 

@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <param name="stTransaction">A valid SqlTransaction</param>
 	''' <returns>A <symbol ref="T:DsQuoteTenderEntry.QuoteTenderEntryDataTable">QuoteTenderEntryDataTable</symbol> containing the data.</returns>
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
 			Const strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <param name="stTransaction">A valid SqlTransaction</param>
 	''' <returns>A <symbol ref="T:DsQuoteTenderEntry.QuoteTenderEntryDataTable">QuoteTenderEntryDataTable</symbol> containing the data.</returns>
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
 			' The sort order is checked before the command is built, so an invalid one throws here
 			' without a query being sent.
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <param name="aspParams">SQL parameters to query the recordset. e.g. @Param="value" (don't forget the @)</param>
 	''' <returns>A <symbol ref="T:DsQuoteTenderEntry.QuoteTenderEntryDataTable">QuoteTenderEntryDataTable</symbol> containing the data.</returns>
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
 			Dim strWhere As New List(Of String)
 
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <param name="aspParams">SQL parameters to query the recordset. e.g. @Param="value" (don't forget the @)</param>
 	''' <returns>A <symbol ref="T:DsQuoteTenderEntry.QuoteTenderEntryDataTable">QuoteTenderEntryDataTable</symbol> containing the data.</returns>
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
 			Dim strWhere As New List(Of String)
 
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <param name="aspParams">SQL parameters to query the recordset. e.g. @Param="value" (don't forget the @)</param>
 	''' <returns>A <symbol ref="T:DsQuoteTenderEntry.QuoteTenderEntryDataTable">QuoteTenderEntryDataTable</symbol> containing the data.</returns>
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
 			Dim strWhere As New List(Of String)
 
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <param name="aspParams">SQL parameters to query the recordset. e.g. @Param="value" (don't forget the @)</param>
 	''' <returns>A <symbol ref="T:DsQuoteTenderEntry.QuoteTenderEntryDataTable">QuoteTenderEntryDataTable</symbol> containing the data.</returns>
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
 			Dim strWhere As New List(Of String)
 

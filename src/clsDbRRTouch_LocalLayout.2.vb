@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' so with several matches the row returned depends on the order the server returns them
     ''' in.
     ''' </summary>
-    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRRTouch_LocalLayout
 
         Dim drData As clsDrRRTouch_LocalLayout = Nothing
 
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <summary>
     ''' Returns a filled-in, typed DataTable.
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDtRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataTable() As clsDtRRTouch_LocalLayout
 
         Dim dtData As clsDtRRTouch_LocalLayout
 
@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <summary>
     ''' Returns a filled-in, typed DataTable.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtRRTouch_LocalLayout
 
         Dim dtData As clsDtRRTouch_LocalLayout
 
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' Exact-match variant. Every parameter is compared with '=', even strings, so '%' and '_'
     ''' in a value are compared as literal characters rather than wildcards.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
 
         Dim dtData As clsDtRRTouch_LocalLayout = Nothing
 
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <summary>
     ''' Returns a filled-in, typed DataTable.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
 
         Dim dtData As clsDtRRTouch_LocalLayout = Nothing
 
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' Same filtering rules as GetDataRowLike, but returns every matching row. When nothing
     ''' matches, the result is an empty table, not Nothing.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
 
         Dim dtData As clsDtRRTouch_LocalLayout = Nothing
 
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' Combines the LIKE filtering of GetDataTableLike with a caller-supplied sort, which is
     ''' checked by SafeOrderBy after the WHERE clause is built.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRRTouch_LocalLayout
 
         Dim dtData As clsDtRRTouch_LocalLayout = Nothing
 

@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     '  Description:		Retrieve records from table
     '   MAY THROW EXCEPTION
     ' *********************************************************************
-    Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsRRTouch_LocalLayout
+    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsRRTouch_LocalLayout
 
         ' Filters by pattern the same way as GetDataSetLike and returns a data set.
         Try

@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <c>MyData = clsDbRRTouch_LocalLayout.GetDataSet(scConnection)</c><br/><br/>
     ''' </remarks>
     '''<returns>DataSet containing found records</returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDsRRTouch_LocalLayout
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection) As clsDsRRTouch_LocalLayout
 
         Try
 
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <c>MyData = clsDbRRTouch_LocalLayout.GetDataSetSort("Id DESC", scConnection)</c><br/><br/>
     ''' </remarks>
     '''<returns>DataSet containing found records</returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDsRRTouch_LocalLayout
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDsRRTouch_LocalLayout
 
         Try
 
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <c>MyData = clsDbRRTouch_LocalLayout.GetDataSet(scConnection)</c><br/><br/>
     ''' </remarks>
     '''<returns>DataSet containing found records</returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsRRTouch_LocalLayout
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsRRTouch_LocalLayout
 
         Try
 
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <c>MyData = clsDbRRTouch_LocalLayout.GetDataSetSort("Id DESC", scConnection)</c><br/><br/>
     ''' </remarks>
     '''<returns>DataSet containing found records</returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsRRTouch_LocalLayout
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsRRTouch_LocalLayout
 
         Try
 

@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' Parameters with String values will be searched
     ''' using LIKE instead of =
     ''' </summary>
-    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         Try
             Dim alQueder As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' Parameters with String values will be searched
     ''' using LIKE instead of =
     ''' </summary>
-    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         ' This combines the LIKE filtering of GetDataSetLike with a caller-supplied sort order.
         Try
             Dim alQueder As New List(Of String)
@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <summary>
     ''' Gets a datatable containing all the records
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsRRTouch_LocalLayout
+    Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsRRTouch_LocalLayout
         Try
             ' Without parameters this returns every row, the same as GetDataSet with none.
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' <summary>
     ''' Gets a datatable containing all the records
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
+    Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         Try
             Dim alQueder As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"

@@ -609,7 +609,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ' GetDataRow Routines
     ' ***********************************************************************************
     ' 
-    Friend Shared Function GetDataRow() As clsDrRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataRow() As clsDrRRTouch_LocalLayout
 
         ' Stays Nothing when the table is empty, so callers must check for Nothing before using
         ' the result.
@@ -681,7 +681,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' Returns the first row matching all the parameters, or Nothing when none match; with no
     ''' parameters no WHERE is added and it behaves like the unfiltered version.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRRTouch_LocalLayout
+    Friend Shared Overloads Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRRTouch_LocalLayout
 
         Dim rtnRow As clsDrRRTouch_LocalLayout = Nothing
 

@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	#Region "GetDataTable Methods"
 
-	Friend Overloads Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDtRRTouch_VersionHistory
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDtRRTouch_VersionHistory
 
 		Try
 			' Validate first, because the sort text is concatenated directly into the statement.
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
 			Dim strWhere As New List(Of String)
@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
 			Dim strWhere As New List(Of String)
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTableLike(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTableLike(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
 			Dim strWhere As New List(Of String)
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTableLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTableLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
 			Dim strWhere As New List(Of String)
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDtRRTouch_VersionHistory
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory] WHERE [ID] = @ID"
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDtRRTouch_VersionHistory
+	Friend Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, intID As Integer) As clsDtRRTouch_VersionHistory
 
 		Try
 			CheckVersionHistoryOrderBy(strOrderBy)
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	#Region "GetDataSet Methods"
 
-	Friend Overloads Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDsRRTouch_VersionHistory
+	Friend Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDsRRTouch_VersionHistory
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
@@ -266,7 +266,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataSetSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDsRRTouch_VersionHistory
+	Friend Shared Function GetDataSetSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction) As clsDsRRTouch_VersionHistory
 
 		Try
 			CheckVersionHistoryOrderBy(strOrderBy)
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	''' Same filtering as the GetDataTable parameter overload, but the rows are loaded into the
 	''' typed data set.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDsRRTouch_VersionHistory
+	Friend Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDsRRTouch_VersionHistory
 
 		Try
 			Dim strWhere As New List(Of String)
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 
 	End Function
 
-	Friend Overloads Shared Function GetDataSetSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDsRRTouch_VersionHistory
+	Friend Shared Function GetDataSetSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDsRRTouch_VersionHistory
 
 		Try
 			Dim strWhere As New List(Of String)

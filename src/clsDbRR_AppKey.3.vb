@@ -415,6 +415,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
   ''' The sort text is concatenated into the SQL, so only a plain list of column names, each with an
   ''' optional ASC or DESC, is let through. Nothing, an empty string or anything else throws.
   ''' </summary>
+#If False Then
   Private Shared Function ValidateOrderByClause(ByVal strOrderBy As String) As String
     ' For example, "[Name] DESC, KeyDate" and "dbo.Code asc" pass. "Name;", "Name DESC DESC" and
     ' "Name)" fail. Word characters, dots and square brackets are the only name characters
@@ -426,6 +427,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
     End If
     Return strOrderBy
   End Function
+#End If
 
 #End Region
 

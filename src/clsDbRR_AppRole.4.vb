@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed dataset containing the qualifying records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_AppRole
+	Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_AppRole
 		Try
 			' Filters the RR_AppRole table by the given parameters, using LIKE for strings and "="
 			' otherwise, and returns the matches in a new typed dataset.
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	' Returns: A populated clsDrRR_AppRole record representing the record
 	'			from the table.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrRR_AppRole
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrRR_AppRole
 		' With no WHERE and no ORDER BY, this returns whichever row the server sends first. It
 		' returns Nothing when the table is empty.
 		Dim drItem As clsDrRR_AppRole = Nothing
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	' Returns: A populated clsDrRR_AppRole representing the record
 	'			from the table or NOTHING.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrRR_AppRole
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrRR_AppRole
 		' Exact-match version: every parameter is compared with "=", including string values.
 		Dim drItem As clsDrRR_AppRole = Nothing
 
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	' Returns: A populated clsDrRR_AppRole representing the record
 	'			from the table or NOTHING.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrRR_AppRole
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrRR_AppRole
 		' Same as the exact-match overload, except that string values are compared with LIKE. When
 		' several rows match, the first one returned wins.
 		Dim drItem As clsDrRR_AppRole = Nothing
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	' Returns: A populated clsDrRR_AppRole representing the record
 	'			from the table or NOTHING.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDrRR_AppRole
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDrRR_AppRole
 		' The ID value is the only criterion. The result is Nothing when no row has that ID.
 		Dim drItem As clsDrRR_AppRole = Nothing
 
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing all records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtRR_AppRole
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtRR_AppRole
 		' Returns every row, or an empty table when RR_AppRole has none. Fill opens a closed
 		' connection and closes it again, and it leaves an open one open.
 		Try
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing all records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtRR_AppRole
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtRR_AppRole
 		' Same rows as GetDataTable, sorted on the server by strOrderBy.
 		Try
 			' Build basic select command
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing qualifying records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
 		' Every parameter becomes an "[Column] = @Column" test, joined with AND. With no
 		' parameters, all rows are returned.
 		Try
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing qualifying records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
 		' Exact-match filter followed by a server-side sort. Strings are compared with "=" here,
 		' not LIKE.
 		Try
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing qualifying records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
 		' Like GetDataTable with parameters, except that string values use LIKE, so wildcards in
 		' them take effect.
 		Try
@@ -580,7 +580,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing qualifying records.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_AppRole
 		' Combines the LIKE/"=" filter of GetDataTableLike with the raw ORDER BY text of
 		' GetDataTableSort.
 		Try
@@ -639,7 +639,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 	'
 	' Returns: A strongly-typed data table containing the matching record.
 	' *******************************************************************************
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtRR_AppRole
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtRR_AppRole
 		' Returns a table holding the rows whose ID equals intID, or an empty table when none
 		' match.
 		Try

@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
     ''' Runs the same query as GetDataSet and returns a data set, not a single row. No match gives
     ''' an empty table, not Nothing.
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal bytType As System.Byte, _
+    Friend Shared Overloads Function GetRecord(ByVal bytType As System.Byte, _
                                      ByVal intID As System.Int32, _
                                      ByVal strSID As System.String) As clsDsRR_LoginAlias
         Dim dsData As clsDsRR_LoginAlias
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
     ''' <summary>
     ''' Filters with '=' on every supplied column. With no parameters, all rows come back.
     ''' </summary>
-    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_LoginAlias
+    Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_LoginAlias
         Dim dsData As clsDsRR_LoginAlias
         Try
             Dim lstParamClauses As New List(Of String)
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
     ''' <summary>
     ''' Like GetRecord, except that String values are matched with LIKE.
     ''' </summary>
-    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_LoginAlias
+    Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_LoginAlias
         Dim dsData As clsDsRR_LoginAlias
         Try
             Dim lstParamClauses As New List(Of String)

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 #Region " Select Functions "
 
 	' Select records into a clsDsRR_LoginAlias typed DataSet by Primary Key parameters.
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal bytType As Byte, ByVal intID As Int32, ByVal strSID As String) As clsDsRR_LoginAlias
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal bytType As Byte, ByVal intID As Int32, ByVal strSID As String) As clsDsRR_LoginAlias
 
 		Try
 
@@ -64,7 +64,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 
 	' Select records into a clsDsRR_LoginAlias typed DataSet by Primary Key parameters.
 	' The DataSet is sorted by a specified column.
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal bytType As Byte, ByVal intID As Int32, ByVal strSID As String) As clsDsRR_LoginAlias
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal bytType As Byte, ByVal intID As Int32, ByVal strSID As String) As clsDsRR_LoginAlias
 
 		Try
 
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Select the first record of the table.
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
 
 		Try
 
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Select a single record based upon a list of columns and values
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
 
 		Try
 
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	'	- aspParams(): An array of SqlParameter objects.
 	' Returns: A clsDrRR_LoginAlias data row.
 	' Usage: Dim drRR_LoginAlias As clsDrRR_LoginAlias = clsDbRR_LoginAlias.GetDataRowLike(scConnection, stTransaction, New SqlParameter("@ColumnName", strColumnValue)[, ...])
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
 
 		Try
 
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Single-record Select by Primary Key parameters.
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal bytType As Byte, ByVal intID As Int32, ByVal strSID As String) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal bytType As Byte, ByVal intID As Int32, ByVal strSID As String) As clsDbRR_LoginAlias.clsDrRR_LoginAlias
 
 		' The key columns select at most one row, so the first row is the match.
 		Try
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Select records into a clsDtRR_LoginAlias data table unsorted.
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
 
 		Try
 
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Select records into a clsDtRR_LoginAlias data table sorted by a specified column.
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
 
 		Try
 
@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Create a clsDtRR_LoginAlias data table based upon a list of columns and values
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
 
 		Try
 
@@ -591,7 +591,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 	End Function
 
 	' Create a clsDtRR_LoginAlias data table based upon a list of columns and values, sorted by a specified column.
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbRR_LoginAlias.clsDtRR_LoginAlias
 
 		Try
 

@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	End Function
 
 	'----------------------------------------------------------------------------------------------------
-	Friend Shared Function GetRecord(ByVal intLoginID As Integer, ByVal intAppID As Integer) As clsDsRR_LoginRole
+	Friend Shared Overloads Function GetRecord(ByVal intLoginID As Integer, ByVal intAppID As Integer) As clsDsRR_LoginRole
 		Dim dsDataSet As clsDsRR_LoginRole = Nothing
 		Try
 			Dim strSql As String = "SELECT [LoginID], [AppID], [RoleID] FROM [RR_LoginRole]" & _
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	End Function
 
 	'----------------------------------------------------------------------------------------------------
-	Friend Shared Function GetRecord(ByVal ParamArray aspParams As SqlParameter()) As clsDsRR_LoginRole
+	Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams As SqlParameter()) As clsDsRR_LoginRole
 		Dim dsDataSet As clsDsRR_LoginRole = Nothing
 		Try
 			Dim alCriteria As New List(Of String)
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	End Function
 
 	'----------------------------------------------------------------------------------------------------
-	Friend Shared Function GetRecordLike(ByVal ParamArray aspParams As SqlParameter()) As clsDsRR_LoginRole
+	Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams As SqlParameter()) As clsDsRR_LoginRole
 		Dim dsDataSet As clsDsRR_LoginRole = Nothing
 		Try
 			Dim alCriteria As New List(Of String)

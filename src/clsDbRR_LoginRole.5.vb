@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	''' as "[RoleID] DESC". An empty string gives a syntax error, which reaches the caller as
 	''' the wrapped ApplicationException.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal intLoginID As Integer, ByVal intAppID As Integer) As clsDsRR_LoginRole
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal intLoginID As Integer, ByVal intAppID As Integer) As clsDsRR_LoginRole
 		Try
 			Dim strSQL As String = "SELECT [LoginID], [AppID], [RoleID] FROM [RR_LoginRole] WHERE [LoginID] = @LoginID AND [AppID] = @AppID ORDER BY " & strOrderBy
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	''' stTransaction may be Nothing. If the connection has a pending transaction it must be
 	''' passed here, otherwise SqlCommand will not execute.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDrRR_LoginRole
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDrRR_LoginRole
 		Dim drResults As clsDrRR_LoginRole = Nothing
 		Try
 			Dim strSQL As String = "SELECT [LoginID], [AppID], [RoleID] FROM [RR_LoginRole]"
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	End Function
 
 	'Version that allows additional parameters to be added to WHERE clause
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As sqlClient.SqlParameter) As clsDrRR_LoginRole
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As sqlClient.SqlParameter) As clsDrRR_LoginRole
 		' Uses the same WHERE rules as GetRecord, with one equality test per parameter.
 		' Returns the first matching row, or Nothing when no row matches.
 		Dim drResults As clsDrRR_LoginRole = Nothing
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	''' <summary>
 	''' Returns Nothing when no row exists for this login and application.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intLoginID As Integer, ByVal intAppID As Integer) As clsDrRR_LoginRole
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intLoginID As Integer, ByVal intAppID As Integer) As clsDrRR_LoginRole
 		Dim drResults As clsDrRR_LoginRole = Nothing
 		Try
 			Dim strSQL As String = "SELECT [LoginID], [AppID], [RoleID] FROM [RR_LoginRole] WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	''' <summary>
 	''' Returns every row. When there are none the result is an empty table, never Nothing.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtRR_LoginRole
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtRR_LoginRole
 		Try
 			Dim strSQL As String = "SELECT [LoginID], [AppID], [RoleID] FROM [RR_LoginRole]"
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	''' strOrderBy is added to the SQL text unchanged, the same as in GetDataSetSort, so it must
 	''' be a valid ORDER BY list.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtRR_LoginRole
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtRR_LoginRole
 		Try
 			Dim strSQL As String = "SELECT [LoginID], [AppID], [RoleID] FROM [RR_LoginRole] ORDER BY " & strOrderBy
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	End Function
 
 	'Version that allows additional parameters to be added to WHERE clause
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As sqlClient.SqlParameter) As clsDtRR_LoginRole
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As sqlClient.SqlParameter) As clsDtRR_LoginRole
 		' Uses the same WHERE rules as GetRecord. With no parameters, every row is returned.
 		Try
 			Dim lstParamList As New List(Of String)
@@ -339,7 +339,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 	End Function
 
 	'Version that allows additional parameters to be added to WHERE clause
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As sqlClient.SqlParameter) As clsDtRR_LoginRole
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As sqlClient.SqlParameter) As clsDtRR_LoginRole
 		' Uses the same WHERE rules as GetDataTable, with the caller's parameters attached to
 		' the command.
 		Try

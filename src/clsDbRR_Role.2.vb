@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' </summary>
     ''' <remarks>When passing in arguments, ensure that they match the database column type. For example, int for an Integer and nvarchar or varchar for a String. Use "selectcase typename(argumentname)" if unsure of type.</remarks>
     ''' <returns>clsDbRR_Role.clsDrRR_Role</returns>
-    Friend Shared Overloads Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRR_Role
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRR_Role
         ' This stays Nothing only when no row matches. A failure never returns Nothing, because
         ' every exception is rethrown.
         GetDataRow = Nothing
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' </summary>
     ''' <returns>clsDbRR_Role.clsDrRR_Role</returns>
     ''' <remarks>When passing in arguments, ensure that they match the database column type. For example, int for an Integer and nvarchar or varchar for a String. Use "selectcase typename(argumentname)" if unsure of type.</remarks>
-    Friend Shared Overloads Function GetDataRow(ByVal intID As Integer) As clsDrRR_Role
+    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrRR_Role
         GetDataRow = Nothing
         Try
             Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role] WHERE [ID] = @ID"
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' Example: Dim dt As clsDbRR_Role.clsDtRR_Role = clsDbRR_Role.GetDataTable()
     ''' </summary>
     ''' <returns>clsDbRR_Role.clsDtRR_Role</returns>
-    Friend Overloads Shared Function GetDataTable() As clsDtRR_Role
+    Friend Shared Function GetDataTable() As clsDtRR_Role
         Try
             Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' </summary>
     ''' <remarks>When passing in arguments, ensure that they match the database column type. For example, int for an Integer and nvarchar or varchar for a String. Use "selectcase typename(argumentname)" if unsure of type.</remarks>
     ''' <returns>clsDbRR_Role.clsDtRR_Role</returns>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_Role
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_Role
         Try
             'Add each parameter to a generic List(of String) for use in building the WHERE clause.
             Dim lstWhere As New List(Of String)
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' </summary>
     ''' <returns>clsDbRR_Role.clsDtRR_Role</returns>
     ''' <remarks>When passing in arguments, ensure that they match the database column type. For example, int for an Integer and nvarchar or varchar for a String. Use "selectcase typename(argumentname)" if unsure of type.</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal intID As Integer) As clsDtRR_Role
+    Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtRR_Role
         Try
             Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role] WHERE [ID] = @ID"
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -494,6 +494,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' <summary>
     ''' Rejects sort clauses that contain anything other than column names, brackets, dots, commas and whitespace.
     ''' </summary>
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Only word characters, whitespace, square brackets, commas and dots are allowed. So "Name
         ' ASC, ID DESC" and "[Role Name] DESC" pass, while quotes, semicolons, hyphens and
@@ -503,6 +504,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
             Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub
+#End If
 
 #End Region
 
@@ -513,7 +515,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' Example: Dim ds As clsDsRR_Role = clsDbRR_Role.GetDataSet()
     ''' </summary>
     ''' <returns>clsDsRR_Role</returns>
-    Friend Overloads Shared Function GetDataSet() As clsDsRR_Role
+    Friend Shared Function GetDataSet() As clsDsRR_Role
         Try
             Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)

@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	''' <param name="scConnection">Connection object to use for database access</param>
 	''' <returns>An instantiated clsDtRR_Role object if successful, otherwise throws an exception</returns>
 	''' <remarks>The calling code should handle any exceptions</remarks>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtRR_Role
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	''' a prepended at sign) and case as the database field being compared.
 	''' For example: @GivenName would be used to search a field named 
 	''' "GivenName". Separate parameters with commas.</remarks>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_Role
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	''' "GivenName". Separate parameters with commas. The condition between the database 
 	''' field and the parameter will be "LIKE" when the parameter value is a string, 
 	''' otherwise "=".</remarks>
-	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_Role
+	Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	''' a prepended at sign) and case as the database field being compared.
 	''' For example: @GivenName would be used to search a field named 
 	''' "GivenName". Separate parameters with commas.</remarks>
-	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_Role
+	Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
@@ -374,7 +374,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	''' <param name="intID">Unique record identifier</param>
 	''' <returns>An instantiated clsDtRR_Role object if successful, otherwise throws an exception</returns>
 	''' <remarks>The calling code should handle any exceptions</remarks>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtRR_Role
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try

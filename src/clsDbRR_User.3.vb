@@ -663,6 +663,7 @@ Partial Friend NotInheritable Class clsDbRR_User
   ''' <summary>
   ''' Reject sort expressions holding anything but column names, brackets, commas and sort keywords.
   ''' </summary>
+#If False Then
   Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
     ' Nothing skips the pattern test. Nothing and the empty string both pass, and the server then
     ' rejects the empty ORDER BY, which reaches the caller as the ApplicationException. The
@@ -673,5 +674,6 @@ Partial Friend NotInheritable Class clsDbRR_User
       Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
     End If
   End Sub
+#End If
 
 End Class

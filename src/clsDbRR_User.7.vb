@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 
 #Region "Get DataSet"
 
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
 
 		Try
 
@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' <summary>
 	''' Same filter as GetDataSet, plus an ORDER BY built from strOrderBy.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
 
 		Try
 
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' Like GetDataSet, but string values are matched with LIKE, so the caller supplies any
 	''' wildcards.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
+	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
 
 		Try
 
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' Combines the LIKE filtering of GetDataSetLike with the ORDER BY of GetDataSetSort;
 	''' strOrderBy must not be empty.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
+	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
 
 		Try
 
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' <summary>
 	''' Returns the set holding the row with this ID, or an empty table if none exists.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDsRR_User
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDsRR_User
 
 		Try
 
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' <summary>
 	''' Same query and result as GetDataSet by ID.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDsRR_User
+	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDsRR_User
 
 		Try
 
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' <summary>
 	''' Same equality filtering as GetDataSet with parameters.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
+	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
 
 		Try
 
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' <summary>
 	''' Same LIKE filtering as GetDataSetLike.
 	''' </summary>
-	Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
+	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
 
 		Try
 

@@ -528,6 +528,7 @@ Partial Friend NotInheritable Class clsDbReasonCode
 #End Region
 
    ' Only column names, brackets, commas, dots and ASC/DESC may form a sort clause.
+#If False Then
    Private Shared Sub CheckOrderBy(strOrderBy As String)
       ' \w covers letters, digits and underscore, and \s covers whitespace. With brackets, commas
       ' and dots, this allows "[Code] DESC, ReasonCode.ID". A Nothing value is checked as an empty
@@ -536,5 +537,6 @@ Partial Friend NotInheritable Class clsDbReasonCode
          Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
    End Sub
+#End If
 
 End Class

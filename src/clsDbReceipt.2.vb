@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbReceipt
 
     ''' <summary>Return all records from the "Receipt" table, 
     ''' with no WHERE clause.</summary>
-    Friend Overloads Shared Function GetDataTable() As clsDtReceipt
+    Friend Shared Function GetDataTable() As clsDtReceipt
         Dim dtReceipt As clsDtReceipt
         Try
             Const strSQL As String = "SELECT [ID], [Description], [Title]" &
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' <summary>Return all records from the "Receipt" table, 
     ''' sorted as specified, with no WHERE clause.</summary>
     ''' <param name="strOrderBy">The sort expression placed after ORDER BY.</param>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As _
      clsDtReceipt
         Dim dtReceipt As clsDtReceipt
         Try
@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' with a WHERE clause built in to the select command.</summary>
     ''' <param name="aspParams">Array of SQL parameters.</param>
     ''' <returns>An instance of the data table object containing the selected rows.</returns>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As _
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As _
      SqlParameter) As clsDtReceipt
         Dim dtReceipt As clsDtReceipt
         Try
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' <param name="strOrderBy">The sort expression placed after ORDER BY.</param>
     ''' <param name="aspParams">Array of SQL parameters.</param>
     ''' <returns>An instance of the data table object containing the selected rows.</returns>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String,
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String,
      ByVal ParamArray aspParams() As SqlParameter) As clsDtReceipt
         Dim dtReceipt As clsDtReceipt
         Try

@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbReceipt
 #Region "Methods"
 
     ''' <summary>Fill a new DataSet of type clsDsReceipt, with data from the "Receipt" table.</summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDsReceipt
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDsReceipt
         Try
             ' Form SQL command text.
             Const strSqlBase As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt] WHERE [ID] = @ID ORDER BY "
@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     End Function
 
     ''' <summary>Get a single row of data from table [Receipt].</summary>
-    Friend Overloads Shared Function GetRecord(ByVal intID As Int32) As clsDsReceipt
+    Friend Shared Function GetRecord(ByVal intID As Int32) As clsDsReceipt
         Try
 
             ' Initialise objects
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     End Function
 
     ''' <summary>Get record(s) from table [Receipt].</summary>
-    Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsReceipt
+    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsReceipt
         Try
 
             ' Prepare SQL statement.
@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     End Function
 
     ''' <summary>Get record(s) from table [Receipt].</summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtReceipt
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtReceipt
         Try
 
             ' Prepare SQL statement.
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     End Function
 
     ''' <summary>Get record(s) from table [Receipt] and sort by specified column.</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtReceipt
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtReceipt
         Try
 
             ' Prepare SQL statement.
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     End Function
 
     ''' <summary>Get record(s) from table [Receipt].</summary>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtReceipt
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtReceipt
         Try
 
             ' Prepare SQL statement.
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     End Function
 
     ''' <summary>Get record(s) from table [Receipt] and sort by specified column.</summary>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtReceipt
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtReceipt
         Try
 
             ' Prepare SQL statement.

@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' The caller therefore supplies any wildcards, for example "Sale%" for values starting with
     ''' "Sale". Values of any other type, including Nothing and DBNull, are compared with "=".
     ''' </summary>
-    Friend Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsReceipt
+    Friend Shared Overloads Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsReceipt
 
         Try
 
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' is no ORDER BY, so SQL Server does not guarantee which row comes first when there are
     ''' several. All rows are read into the table before one is taken.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDrReceipt
+    Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDrReceipt
 
         'Declare variables
         Dim drReturn As clsDrReceipt = Nothing
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' conditions are joined with AND. The result is the first matching row, or Nothing when no row
     ''' matches.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrReceipt
+    Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrReceipt
 
         'Declare variables
         Dim drReturn As clsDrReceipt = Nothing
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' Same as the filtered GetDataRow, except that String values are matched with LIKE. A wildcard
     ''' pattern can match several rows, and only the first is returned, in no guaranteed order.
     ''' </summary>
-    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrReceipt
+    Friend Shared Overloads Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrReceipt
 
         'Declare variables
         Dim drReturn As clsDrReceipt = Nothing
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbReceipt
     ''' Looks up a row by [ID]. intID is passed as a parameter, and AddWithValue infers an integer
     ''' type from it. The result is Nothing when no row has this ID.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer) As clsDrReceipt
+    Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer) As clsDrReceipt
 
         'Declare variables
         Dim drReturn As clsDrReceipt = Nothing

@@ -569,7 +569,7 @@ Partial Friend NotInheritable Class clsDbReceipt
   ''' If no row matches, nothing changes and no error is raised, because the affected-row count is
   ''' not checked.
   ''' </summary>
-  Friend Shared Sub Update( _
+  Friend Shared Overloads Sub Update( _
       ByVal intID As Integer, _
       ByVal strDescription As String, _
       ByVal strTitle As String, _
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbReceipt
 
   End Sub ' Update
 
-  Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
+  Friend Shared Overloads Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
     Dim strFieldName As New List(Of String)
     Try
 
@@ -691,7 +691,7 @@ Partial Friend NotInheritable Class clsDbReceipt
   ''' open. No transaction is attached, so the connection must not have a pending local transaction.
   ''' A missing row changes nothing and raises no error.
   ''' </summary>
-  Friend Shared Sub Update( _
+  Friend Shared Overloads Sub Update( _
       ByVal scConnection As SqlConnection, _
       ByVal intID As Integer, _
       ByVal strDescription As String, _

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
 
     ' Official Method for Adding ONE Row to the Table, Returns NEW ID
-    Friend Overloads Shared Function Insert(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Shared Function Insert(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
         ByVal strDescription As String, ByVal blnPoleDisplayEnabled As Boolean, _
         ByVal intReceipt2ID As Int32, ByVal blnScaleEnabled As Boolean, _
         ByVal dblScaleTimeout As Double, ByVal blnScannerEnabled As Boolean, _
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbRegister
     End Function
 
     ' Official Method for Adding ONE Row to the Table
-    Friend Overloads Shared Sub Insert(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Shared Sub Insert(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
             ByVal strDescription As String, ByVal blnPoleDisplayEnabled As Boolean, _
             ByVal intReceipt2ID As Int32, ByVal blnScaleEnabled As Boolean, _
             ByVal dblScaleTimeout As Double, ByVal blnScannerEnabled As Boolean, _

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' </summary>
     ''' <returns>Filled Register data table.</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.GetAvailable</remarks>
-    Friend Overloads Shared Function GetDataTable() As clsDtRegister
+    Friend Shared Function GetDataTable() As clsDtRegister
         Try
             ' A Const is possible because nothing is appended at run time. The other five methods
             ' repeat this column list, so any change here must be made in all of them.
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' <param name="strOrderBy">Fields to order by, including optional ASC or DESC following each field name.</param>
     ''' <returns>Filled Register data table.</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.GetAvailableSort</remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
      ByVal strOrderBy As String) As clsDtRegister
         Try
             ' Dim rather than Const because the validated sort expression is appended at run time.
@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' <param name="aspParams">Parameters to select on. Parameter names must match field names.</param>
     ''' <returns>Filled Register data table.</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.WhereDynamic</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtRegister
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtRegister
         Try
             Dim lst As New List(Of String)
 
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' <param name="aspParams">Parameters to select on. Parameter names must match field names.</param>
     ''' <returns>Filled Register data table.</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.WhereDynamicSort</remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
      ByVal strOrderBy As String, _
      ByVal ParamArray aspParams() As SqlParameter) As clsDtRegister
         Try
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' <param name="aspParams">Parameters to select on. Parameter names must match field names.</param>
     ''' <returns>Filled Register data table.</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.WhereLikeDynamic</remarks>
-    Friend Overloads Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtRegister
+    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtRegister
         Try
             Dim lst As New List(Of String)
 
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' <param name="aspParams">Parameters to select on. Parameter names must match field names.</param>
     ''' <returns>Filled Register data table.</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.WhereLikeDynamicSort</remarks>
-    Friend Overloads Shared Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
      ByVal strOrderBy As String, _
      ByVal ParamArray aspParams() As SqlParameter) As clsDtRegister
         Try
@@ -387,7 +387,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' </summary>
     ''' <returns>Filled Register data table</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.GetByPK</remarks>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
      ByVal intID As Integer) As clsDtRegister
         Try
             ' Only the row whose ID equals intID is returned; an unknown ID gives an empty table.
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' <param name="strOrderBy">Fields to order by, including optional ASC or DESC following each field name.</param>
     ''' <returns>Filled Register data table</returns>
     ''' <remarks>Abstraction of RmsDataSet.Register.GetByPK</remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
      ByVal strOrderBy As String, _
      ByVal intID As Integer) As clsDtRegister
         Try

@@ -985,11 +985,13 @@ Partial Friend NotInheritable Class clsDbRegister
    ''' Only the sort text is checked here. Column names and directions inside it are passed to the
    ''' server as written.
    ''' </summary>
+#If False Then
    Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
       If strOrderBy IsNot Nothing AndAlso Text.RegularExpressions.Regex.IsMatch(strOrderBy, ";|--|/\*|'") Then
          Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
    End Sub
+#End If
 
 #End Region
 

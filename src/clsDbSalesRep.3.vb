@@ -12,6 +12,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 
     ''' <summary>Checks that an ORDER BY list holds only column names, brackets,
     ''' commas, dots and sort keywords.</summary>
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Only letters, digits, underscores, whitespace, square brackets, commas and dots pass.
         ' "[Name] DESC, [ID]" is accepted, while any quote, semicolon, dash or parenthesis raises
@@ -20,6 +21,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then _
               Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
     End Sub
+#End If
 
     ''' <summary>Returns a clsDtSalesRep containing the record with the specified ID.</summary>
     Friend Shared Function GetDataTable(ByVal intID As Integer) _

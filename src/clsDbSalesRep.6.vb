@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <remarks>
 	''' Fetches any data
 	''' </remarks>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrSalesRep
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrSalesRep
 		Dim drData As clsDrSalesRep = Nothing
 		Try
 			Dim aWheres As New List(Of String)
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <remarks>
 	''' Fetches any data
 	''' </remarks>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrSalesRep
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrSalesRep
 		Dim drData As clsDrSalesRep = Nothing
 		Try
 			Dim aWheres As New List(Of String)
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns a single row of data matching the primary key
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDrSalesRep
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDrSalesRep
 		Dim drData As clsDrSalesRep = Nothing
 		Try
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], [DBTimeStamp], [Telephone] FROM [SalesRep] WHERE [ID] = @ID"
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns entire contents of a table
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtSalesRep
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], [DBTimeStamp], [Telephone] FROM [SalesRep]"
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns entire contents of a table, sorted by the parameter 
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtSalesRep
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			' The sort text is placed directly into the SQL, so it may only contain letters,
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns the rows of a table matching the specified parameters
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			Dim aWheres As New List(Of String)
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns the rows of a table matching the specified parameters, sorted
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			Dim aWheres As New List(Of String)
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns the rows of a table matching the specified parameters, using LIKE for strings
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			Dim aWheres As New List(Of String)
@@ -333,7 +333,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns the rows of a table matching the specified parameters, using LIKE for strings, sorted
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			Dim aWheres As New List(Of String)
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns the rows of a table matching the primary key
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtSalesRep
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], [DBTimeStamp], [Telephone] FROM [SalesRep] WHERE [ID] = @ID"
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' <summary>
 	''' Returns the rows of a table matching the primary key, sorted
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtSalesRep
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtSalesRep
 		Dim dtData As clsDtSalesRep
 		Try
 			' The sort text is checked before the SQL string is built, using the same character
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 	''' Returns a dataset containing a single table containing the contents 
 	''' of a table
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsSalesRep
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsSalesRep
 		Dim dsData As clsDsSalesRep
 		Try
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], [DBTimeStamp], [Telephone] FROM [SalesRep]"

@@ -6,11 +6,13 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
   ''' Expressions, functions, quotes and semicolons fail the match. Nothing or an empty string also
   ''' fails, since at least one name is required.
   ''' </summary>
+#If False Then
   Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
     If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(\[?\w+\]?\.)?\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)?\[?\w+\]?(\s+(ASC|DESC))?)*\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
   End Sub
+#End If
 
   ''' <summary>
   ''' Returns all rows whose columns equal the given parameters. Each parameter name names a column.

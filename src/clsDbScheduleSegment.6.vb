@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
     ''' <param name="intID">Primary Key: ID</param>
 	''' <returns>clsDrScheduleSegment if successful, Nothing if no matching row was found.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDrScheduleSegment
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDrScheduleSegment
         Dim strSQL As String
 		Dim drScheduleSegment As clsDrScheduleSegment = Nothing
 
@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' Returns the entire database table in a DataTable object
 	''' </summary>
 	''' <returns>clsDtScheduleSegment</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtScheduleSegment
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtScheduleSegment
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>DataTable</returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtScheduleSegment
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtScheduleSegment
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' Returns the rows in the database table that match the specified parameters in a DataTable object.
 	''' </summary>
 	''' <returns>DataTable object</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
 		Dim lstclsLinqCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
@@ -184,7 +184,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>DataTable object</returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
 		Dim lstclsLinqCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' Returns the rows in the database table that meet the specified criteria.
 	''' </summary>
 	''' <returns>DataTable object</returns>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
 		Dim lstclsLinqCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>DataTable object</returns>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
 		Dim lstclsLinqCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="intID">Primary Key: ID</param>
 	''' <returns>clsDtScheduleSegment</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtScheduleSegment
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtScheduleSegment
         ' Unlike GetDataRow, this returns an empty table rather than Nothing when no row has the
         ' given ID.
         Dim strSQL As String
@@ -387,7 +387,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="intID">Primary Key: ID</param>
 	''' <returns>DataTable object</returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtScheduleSegment
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtScheduleSegment
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' Returns the entire database table in a clsDsScheduleSegment object.
 	''' </summary>
 	''' <returns>clsDsScheduleSegment</returns>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsScheduleSegment
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsScheduleSegment
         Dim strSQL As String
 		Dim dsScheduleSegment As clsDsScheduleSegment
 
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>clsDsScheduleSegment</returns>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsScheduleSegment
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsScheduleSegment
         Dim strSQL As String
 		Dim dsScheduleSegment As clsDsScheduleSegment
 
@@ -494,7 +494,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' Returns the rows in the database table that match the specified parameters in a clsDsScheduleSegment object.
 	''' </summary>
 	''' <returns>clsDsScheduleSegment</returns>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsScheduleSegment
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsScheduleSegment
 		Dim lstclsLinqCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dsScheduleSegment As clsDsScheduleSegment
@@ -545,7 +545,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>clsDsScheduleSegment</returns>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsScheduleSegment
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsScheduleSegment
 		Dim lstclsLinqCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dsScheduleSegment As clsDsScheduleSegment

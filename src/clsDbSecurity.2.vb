@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbSecurity
     ''' <param name="intID"></param>
     ''' <param name="aspParams"></param>
     ''' <remarks></remarks>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Overloads Sub Update(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
         '   Build a list of updates
         Dim lstUpdates As New List(Of String)
@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbSecurity
     ''' <param name="strColumnTitle"></param>
     ''' <param name="intStoreID"></param>
     ''' <remarks></remarks>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Shared Overloads Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
         ByVal intID As Integer, _
         ByVal strFormName As String, _
         ByVal strClassName As String, _
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbSecurity
     ''' <param name="intID"></param>
     ''' <param name="aspParams"></param>
     ''' <remarks></remarks>
-    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
+    Friend Shared Overloads Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
         '   Build the list of values to change
         Dim lstUpdates As New List(Of String)

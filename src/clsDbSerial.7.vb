@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="aspParams"/>
     ''' </returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
                         ParamArray ByVal aspParams() As SqlParameter) As clsDsSerial
         Try
             Dim aryWheres As New List(Of String)
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="aspParams"/>
     ''' </returns>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
                         ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) _
                         As clsDsSerial
         Try
@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="aspParams"/>
     ''' </returns>
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, _
                         ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) _
                         As clsDsSerial
         Try
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="aspParams"/>
     ''' </returns>
-    Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
                         ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) _
                         As clsDsSerial
         Try
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="intID"/>
     ''' </returns>
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
                         ByVal intID As Integer) As clsDsSerial
         Try
             ' Returns a data set whose Serial table is empty when no row has this ID; the result
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="intID"/>
     ''' </returns>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
                         ByVal intID As Integer) As clsDsSerial
         Try
             ' Same query and result as GetDataSet by ID; only the error text differs.
@@ -298,7 +298,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="aspParams"/>
     ''' </returns>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
                         ParamArray ByVal aspParams() As SqlParameter) As clsDsSerial
         Try
             Dim aryWheres As New List(Of String)
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' <returns>
     ''' Returns <see cref="clsDsSerial"/> based on <paramref name="aspParams"/>
     ''' </returns>
-    Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, _
                         ByVal stTransaction As SqlTransaction, ParamArray ByVal aspParams() As SqlParameter) _
                         As clsDsSerial
         Try

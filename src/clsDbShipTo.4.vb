@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' Loads the rows that match every given parameter, using pattern matching for strings and
     ''' equality for everything else.
     ''' </summary>
-    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsShipTo
+    Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsShipTo
         Try
             Dim strCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="intID">ID</param>
     ''' <returns>A populated instance of clsDsShipTo</returns>
     ''' <remarks>If no matching record is found, the returned dataset will contain no data</remarks>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, _
                                                ByVal intID As Int32 _
                                               ) As clsDsShipTo
 
@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="aspParams">Parameters to be used to retrieve data</param>
     ''' <returns>A populated instance of clsDsShipTo</returns>
     ''' <remarks>If no matching records are found, the returned dataset will contain no data</remarks>
-    Friend Overloads Shared Function GetRecord(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, _
                                                ByVal ParamArray aspParams() As SqlParameter _
                                               ) As clsDsShipTo
 
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="stTransaction">A valid, open instance of SqlTransaction</param>
     ''' <returns>A populated instance of clsDrShipTo</returns>
     ''' <remarks>If no matching record is found, Nothing is returned</remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction _
                                                ) As clsDbShipTo.clsDrShipTo
 
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="aspParams">Parameters to be used to retrieve data</param>
     ''' <returns>A populated instance of clsDrShipTo</returns>
     ''' <remarks>If no matching record is found, Nothing is returned</remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction, _
                                                 ByVal ParamArray aspParams() As SqlParameter _
                                                ) As clsDbShipTo.clsDrShipTo
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="aspParams">Parameters to be used to retrieve data</param>
     ''' <returns>A populated instance of clsDrShipTo</returns>
     ''' <remarks>If no matching record is found, Nothing is returned. String values are compared using "LIKE"</remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, _
                                                     ByVal stTransaction As SqlTransaction, _
                                                     ByVal ParamArray aspParams() As SqlParameter _
                                                    ) As clsDbShipTo.clsDrShipTo
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="intID">ID</param>
     ''' <returns>A populated instance of clsDrShipTo</returns>
     ''' <remarks>If no matching record is found, Nothing is returned</remarks>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, _
                                                 ByVal stTransaction As SqlTransaction, _
                                                 ByVal intID As Int32 _
                                                ) As clsDbShipTo.clsDrShipTo
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="stTransaction">A valid, open instance of SqlTransaction</param>
     ''' <returns>A populated instance of clsDtShipTo</returns>
     ''' <remarks>If no records are found, the returned datatable will contain no data</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                                   ByVal stTransaction As SqlTransaction _
                                                  ) As clsDbShipTo.clsDtShipTo
 
@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="stTransaction">A valid, open instance of SqlTransaction</param>
     ''' <returns>A populated instance of clsDtShipTo</returns>
     ''' <remarks>If no records are found, the returned datatable will contain no data</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlConnection, _
                                                       ByVal stTransaction As SqlTransaction _
                                                      ) As clsDbShipTo.clsDtShipTo
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="aspParams">Parameters to be used to retrieve data</param>
     ''' <returns>A populated instance of clsDtShipTo</returns>
     ''' <remarks>If no matching records are found, the returned datatable will contain no data</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                                                   ByVal stTransaction As SqlTransaction, _
                                                   ByVal ParamArray aspParams() As SqlParameter _
                                                  ) As clsDbShipTo.clsDtShipTo
@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="aspParams">Parameters to be used to retrieve data</param>
     ''' <returns>A populated instance of clsDtShipTo</returns>
     ''' <remarks>If no matching records are found, the returned datatable will contain no data</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, _
                                                       ByVal scConnection As SqlConnection, _
                                                       ByVal stTransaction As SqlTransaction, _
                                                       ByVal ParamArray aspParams() As SqlParameter _
@@ -596,7 +596,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' <param name="aspParams">Parameters to be used to retrieve data</param>
     ''' <returns>A populated instance of clsDtShipTo</returns>
     ''' <remarks>If no matching records are found, the returned datatable will contain no data. String values are compared using "LIKE"</remarks>
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, _
                                                       ByVal stTransaction As SqlTransaction, _
                                                       ByVal ParamArray aspParams() As SqlParameter _
                                                      ) As clsDbShipTo.clsDtShipTo

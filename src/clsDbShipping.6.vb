@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' <summary>
 	''' Returns every Shipping row, unfiltered, sorted by strOrderBy.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtShipping
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtShipping
 
 		Try
 			' The column list is the same in every query in this class, so all methods return rows
@@ -51,7 +51,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' Returns the rows where each parameter's column equals its value, or all rows when none are
 	''' given.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
 
 		Try
 			Dim lst As New List(Of String)
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' <summary>
 	''' Same filter as GetDataTable with parameters, followed by a sort.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
 
 		Try
 			Dim lst As New List(Of String)
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' Same as the parameter filter of GetDataTable, except that String values are matched with
 	''' LIKE.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
+	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
 
 		Try
 			Dim lst As New List(Of String)
@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' <summary>
 	''' LIKE filter as in GetDataTableLike, followed by a sort.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
+	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipping
 
 		Try
 			Dim lst As New List(Of String)
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' <summary>
 	''' Returns the rows whose [ID] equals intID.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtShipping
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtShipping
 
 		Try
 			Const strSql As String = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] WHERE [ID] = @ID"
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	End Function
 
 
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtShipping
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtShipping
 
 		Try
 			Dim strSql As String = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] WHERE [ID] = @ID" & " ORDER BY " & strOrderBy
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' <summary>
 	''' Returns every Shipping row inside the typed dataset.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsShipping
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsShipping
 
 		Try
 			Const strSql As String = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping]"
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	End Function
 
 
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsShipping
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsShipping
 
 		Try
 			Dim strSql As String = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] ORDER BY " & strOrderBy
@@ -366,7 +366,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	''' <summary>
 	''' Dataset form of the equality filter. With no parameters it returns every row.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsShipping
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsShipping
 
 		Try
 			Dim lst As New List(Of String)
@@ -407,7 +407,7 @@ Partial Friend NotInheritable Class clsDbShipping
 	End Function
 
 
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsShipping
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsShipping
 
 		Try
 			Dim lst As New List(Of String)

@@ -20,6 +20,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 	''' Accepts only ORDER BY clauses made of this table's columns with an optional direction.
 	''' </summary>
 	''' <param name="strOrderBy">SQL ORDER BY clause (do not include "ORDER BY").</param>
+#If False Then
 	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 		' Nothing is tested first because Regex.IsMatch throws on a null input. An empty or blank
 		' string fails the pattern, since it needs at least one item. IgnoreCase lets "name desc"
@@ -30,6 +31,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 	End Sub
+#End If
 
 #Region "Select Methods"
 

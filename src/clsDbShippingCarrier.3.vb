@@ -706,6 +706,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
     ' Only allow column names, brackets, commas, dots and sort keywords in
     ' an Order By clause.
     ' ------------------------------------------------------------------------
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' The pattern admits only word characters, square brackets, whitespace, commas and dots.
         ' Quotes, semicolons, parentheses and dashes are refused, so the text cannot close the
@@ -723,6 +724,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
         ' unknown column fails on the server rather than here.
         Return strOrderBy
     End Function
+#End If
 
 #End Region
 

@@ -25,7 +25,7 @@ Partial Friend Class clsDbSupplier
 	''' This method can be used to retrieve records from the table.
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
 	 ByVal intID As Integer) As clsDsSupplier
 		Dim dsData As clsDsSupplier = Nothing
 
@@ -424,7 +424,7 @@ Partial Friend Class clsDbSupplier
 	''' This method can be used to retrieve the first record from the table.
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlConnection) As clsDbSupplier.clsDrSupplier
 		' The caller owns scConnection and it is not disposed here. Fill opens it if it is closed
 		' and closes it again afterwards, so it is left in the state it was passed in.
@@ -494,7 +494,7 @@ Partial Friend Class clsDbSupplier
 	''' provided in <c>aspParams</c>.
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() _
 	  As SqlParameter) As clsDbSupplier.clsDrSupplier
 		' This works like GetDataRow(scConnection) but filters first. With no parameters it
@@ -600,7 +600,7 @@ Partial Friend Class clsDbSupplier
 	''' evaluated using "LIKE" instead of "=". The wildcard for "LIKE" is "%".
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataRowLike( _
+	Friend Shared Function GetDataRowLike( _
 	 ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() _
 	  As SqlParameter) As clsDbSupplier.clsDrSupplier
 		' String values use LIKE and all other values use "=", as in GetRecordLike. The caller's
@@ -705,7 +705,7 @@ Partial Friend Class clsDbSupplier
 	'''  </returns>
 	'''  <remarks></remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataRow( _
+	Friend Shared Function GetDataRow( _
 	 ByVal scConnection As SqlConnection, ByVal intID As Integer) _
 	 As clsDbSupplier.clsDrSupplier
 		' The ID is used as a parameter on the caller's connection. Fill opens and closes it only
@@ -779,7 +779,7 @@ Partial Friend Class clsDbSupplier
 	''' This method can be used to retrieve all records from the table.
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection) As clsDbSupplier.clsDtSupplier
 		' Returns every supplier row. The caller's connection is not disposed and keeps its open
 		' or closed state.
@@ -841,7 +841,7 @@ Partial Friend Class clsDbSupplier
 	''' values.
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 	 ByVal strOrderBy As String, ByVal scConnection As SqlConnection) _
 	 As clsDbSupplier.clsDtSupplier
 		' The sort expression is joined straight into the SQL text, so it is checked first; its
@@ -910,7 +910,7 @@ Partial Friend Class clsDbSupplier
 	''' provided in <c>aspParams</c>.
 	'''  </remarks>
 	' **********************************************************************************
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 	 ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) _
 	 As clsDbSupplier.clsDtSupplier
 		' Uses the same column-from-name rule and AND joining as GetRecord, but on the caller's

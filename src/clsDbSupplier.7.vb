@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 	''' Builds a filtered SELECT from the parameters, ANDing one condition per parameter. Each
 	''' parameter name must start with '@'.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsSupplier
+	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsSupplier
 
 		Try
 
@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 	''' <summary>
 	''' Same filtering as GetDataSetLike, followed by a caller-supplied ORDER BY clause.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsSupplier
+	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsSupplier
 
 		Try
 
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 	''' Reads the suppliers with the given ID. The data set holds no rows when the ID does not
 	''' exist.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDsSupplier
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDsSupplier
 
 		Try
 

@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 	''' <param name="stTransaction">The transaction to use.</param>
 	''' <returns>The data from the requested record.</returns>
 	''' <remarks></remarks>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
 	                                            ByVal stTransaction As SqlClient.SqlTransaction) As clsDrSupplierList
 
 		Const strPROCEDURE_NAME As String = "clsDbSupplierList.GetDataRow"
@@ -647,7 +647,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 	''' <param name="aspParams">The parameters to filter on.</param>
 	''' <returns>The data from the requested record.</returns>
 	''' <remarks></remarks>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, _
 	                                            ByVal stTransaction As SqlClient.SqlTransaction, _
 	                                            ParamArray ByVal aspParams() As SqlClient.SqlParameter) As clsDrSupplierList
 

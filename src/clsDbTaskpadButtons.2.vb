@@ -680,7 +680,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 
 #Region " GetDataRow Overloads "
   ' Returns a clsDrTaskpadButtons object
-  Friend Shared Function GetDataRow() As clsDrTaskpadButtons
+  Friend Shared Overloads Function GetDataRow() As clsDrTaskpadButtons
     Dim drRow As clsDrTaskpadButtons = Nothing
 
     Try

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' Returns Nothing when no row matches. Each parameter name must be "@" followed by a column
     ''' name.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTaskpadButtons
+    Friend Shared Overloads Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTaskpadButtons
 
         Dim drData As clsDrTaskpadButtons = Nothing
 
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' Works like the parameter form of GetDataRow, except that string values are matched with
     ''' LIKE. It still returns only the first match, or Nothing.
     ''' </summary>
-    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTaskpadButtons
+    Friend Shared Overloads Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTaskpadButtons
 
         Dim drData As clsDrTaskpadButtons = Nothing
 
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' <summary>
     ''' Looks up a single row by ID. Returns Nothing when no row has that ID.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrTaskpadButtons
+    Friend Shared Overloads Function GetDataRow(ByVal intID As Integer) As clsDrTaskpadButtons
 
         Dim drData As clsDrTaskpadButtons = Nothing
 
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' Reads every row of the table. On success the result is never Nothing, though it may have no
     ''' rows.
     ''' </summary>
-    Friend Shared Function GetDataTable() As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTable() As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' Returns the whole table sorted by strOrderBy. The sort text is placed into the SQL as
     ''' written, not passed as a parameter, so CheckOrderBy is its only filter.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' Returns every row that matches all pairs. When nothing matches, the result is an empty
     ''' table, not Nothing. With no parameters it returns the whole table.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -336,7 +336,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' <summary>
     ''' Equality filter plus sort. The same parameter rules as GetDataTable apply.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -393,7 +393,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' LIKE form of GetDataTable. String parameters are matched as patterns, and every match is
     ''' returned instead of only the first.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' LIKE filter followed by a sort. String values are patterns, other values use "=", and the
     ''' sort text goes through CheckOrderBy.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' Table form of the ID lookup. It returns an empty table rather than Nothing when no row has
     ''' that ID.
     ''' </summary>
-    Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTable(ByVal intID As Integer) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ''' <summary>
     ''' ID lookup with a sort clause. The clause is checked by CheckOrderBy before the SQL is sent.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtTaskpadButtons
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtTaskpadButtons
 
         Dim dtData As clsDtTaskpadButtons
 
@@ -598,6 +598,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     End Function
 
     ' Accepts only column names, brackets, commas, spaces and ASC/DESC in a sort clause
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
         ' Nothing is passed through, leaving "ORDER BY " with no columns, so the server rejects
@@ -619,6 +620,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         Return strOrderBy
 
     End Function
+#End If
 
 #End Region
 

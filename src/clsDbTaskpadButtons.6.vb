@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 	''' The command is enlisted in stTransaction. A command on a connection with an open local
 	''' transaction must carry that transaction, or it will not execute.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbTaskpadButtons.clsDrTaskpadButtons
+	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbTaskpadButtons.clsDrTaskpadButtons
 
 		Dim drToReturn As clsDbTaskpadButtons.clsDrTaskpadButtons = Nothing
 		Dim strSql As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], [ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"

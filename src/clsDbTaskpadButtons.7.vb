@@ -767,7 +767,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
   ''' <param name="scConnection">SQL Connection</param>
   ''' <param name="stTransaction">SQL Transaction</param>
   ''' <returns>Populated instance of <see cref="clsDsTaskpadButtons" />.</returns>
-  Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDsTaskpadButtons
+  Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDsTaskpadButtons
 
     '//---SELECT string
     Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color]," & _

@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class clsDbTax
     ''' <summary>
     ''' Gets all table rows sorted by given clause (default) and returns the results in a DataTable object
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTax
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTax
         Try
             ' strOrderBy is appended as SQL text, so it must be a valid ORDER BY list such as
             ' "[Code], [ID] DESC". An empty string leaves "ORDER BY " and the query fails, coming

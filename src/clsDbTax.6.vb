@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbTax
 	''' Returns a sorted, typed DataTable of class DtTax.
 	''' </summary>
 	''' <returns>DataTable</returns>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTax
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTax
 
 		Dim dt As clsDtTax
 
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbTax
 	''' Returns a sorted, typed DataTable of class DtTax.
 	''' </summary>
 	''' <returns>DataTable</returns>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDtTax
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDtTax
 
 		Dim dt As clsDtTax
 
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbTax
 	''' Returns a typed DataTable of class DtTax.
 	''' </summary>
 	''' <returns>DataTable</returns>
-	Friend Shared Function GetDataTableLike(ParamArray aspParams() As SqlParameter) As clsDtTax
+	Friend Shared Overloads Function GetDataTableLike(ParamArray aspParams() As SqlParameter) As clsDtTax
 
 		Dim dt As clsDtTax
 
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class clsDbTax
 	''' Returns a sorted, typed DataTable of class DtTax.
 	''' </summary>
 	''' <returns>DataTable</returns>
-	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDtTax
+	Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDtTax
 
 		Dim dt As clsDtTax
 

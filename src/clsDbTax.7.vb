@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbTax
     ''' Returns the Tax rows with the given ID as a typed table, sorted by strOrderBy. A missing ID
     ''' gives an empty table, not Nothing.
     ''' </summary>
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtTax
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtTax
 
         Try
             ' The same column list appears in every method of this region. A column added or

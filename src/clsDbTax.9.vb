@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbTax
     ''' <returns>Populated Tax DataTable.</returns>
     ''' <exception cref="System.ApplicationException"></exception>
     ''' <remarks>May 2011</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtTax
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtTax
 
         Try
 
@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbTax
     ''' <returns>
     ''' A clsDtTax (DataTable) or (conditionally) rows from Tax.
     ''' </returns>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
                         ByVal ParamArray aspParams() As SqlParameter) As clsDtTax
 
         Try
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbTax
     ''' A clsDtTax (DataTable) or (conditionally) rows from Tax.
     ''' </returns>
     ''' <exception cref="ApplicationException"></exception>
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtTax
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtTax
 
         ' Execute the query and fill the DataTable.
         Try

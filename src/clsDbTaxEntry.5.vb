@@ -14,6 +14,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     ''' throws ApplicationException; a passing clause is returned unchanged and goes into the SQL as
     ''' written.
     ''' </summary>
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' Pattern for one ORDER BY item; the full-clause pattern below repeats it after each
         ' comma.
@@ -23,6 +24,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
         End If
         Return strOrderBy
     End Function
+#End If
 
     ''' <summary>
     ''' Exact-match filter. Each parameter name, minus its '@', must be a column of TaxEntry, and

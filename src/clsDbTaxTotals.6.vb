@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 
 #Region "Data Retrieval Functions"
     ' Return all data, sorted
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTaxTotals
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTaxTotals
         Dim strSQL As String
 
         Try
@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters, sorted
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters, using LIKE for string values
-    Friend Overloads Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
+    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters, using LIKE for string values, sorted
-    Friend Overloads Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
+    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return a single record by ID
-    Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtTaxTotals
+    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtTaxTotals
         Dim strSQL As String
 
         Try
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return a single record by ID, sorted
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtTaxTotals
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtTaxTotals
         Dim strSQL As String
 
         Try
@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return all data as a data set
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTaxTotals
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTaxTotals
         Dim strSQL As String
 
         Try
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return all data as a data set, sorted
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTaxTotals
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTaxTotals
         Dim strSQL As String
 
         Try
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters as a data set
-    Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsTaxTotals
+    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String
@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters as a data set, sorted
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsTaxTotals
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
     End Function
 
     ' Return the data matching all of the given parameters as a data set, using LIKE for string values
-    Friend Overloads Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsTaxTotals
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsTaxTotals
         Dim lstWhere As List(Of String)
         Dim spParam As SqlParameter
         Dim strSQL As String

@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		A new DataTable containing the data from the table.
 	''' </returns>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 					ByVal strOrderBy As String, _
 					ByVal scConnection As SqlConnection) As clsDtTender
 
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		out of the passed-in parameters. The conditions are always ANDed together.
 	'''	</remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 					ByVal scConnection As SqlConnection, _
 					ByVal ParamArray aspParams As SqlParameter()) As clsDtTender
 
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		out of the passed-in parameters. The conditions are always ANDed together.
 	'''	</remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 					ByVal strOrderBy As String, _
 					ByVal scConnection As SqlConnection, _
 					ByVal ParamArray aspParams As SqlParameter()) As clsDtTender
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		out of the passed-in parameters. The conditions are always ANDed together.
 	''' </remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTableLike( _
+	Friend Shared Function GetDataTableLike( _
 					ByVal scConnection As SqlConnection, _
 					ByVal ParamArray aspParams As SqlParameter()) As clsDtTender
 
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		out of the passed-in parameters. The conditions are always ANDed together.
 	''' </remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTableLikeSort( _
+	Friend Shared Function GetDataTableLikeSort( _
 					ByVal strOrderBy As String, _
 					ByVal scConnection As SqlConnection, _
 					ByVal ParamArray aspParams As SqlParameter()) As clsDtTender
@@ -628,7 +628,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		disposed or closed here.
 	''' </remarks>
 	''' --------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTable( _
+	Friend Shared Function GetDataTable( _
 					ByVal scConnection As SqlConnection, _
 					ByVal intID As Integer) As clsDtTender
 
@@ -730,7 +730,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		disposed or closed here.
 	''' </remarks>
 	''' --------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataTableSort( _
+	Friend Shared Function GetDataTableSort( _
 					ByVal strOrderBy As String, _
 					ByVal scConnection As SqlConnection, _
 					ByVal intID As Integer) As clsDtTender
@@ -825,7 +825,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		A new DataSet with a DataTable containing the data from the table.
 	''' </returns>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 					ByVal scConnection As SqlConnection) As clsDsTender
 
 		Const METHOD_NAME As String = "GetDataSet"
@@ -922,7 +922,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		A new DataSet with a DataTable containing the data from the table.
 	''' </returns>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 					ByVal strOrderBy As String, _
 					ByVal scConnection As SqlConnection) As clsDsTender
 
@@ -1016,7 +1016,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		out of the passed-in parameters. The conditions are always ANDed together.
 	'''	</remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 					ByVal scConnection As SqlConnection, _
 					ByVal ParamArray aspParams As SqlParameter()) As clsDsTender
 
@@ -1134,7 +1134,7 @@ Partial Friend NotInheritable Class clsDbTender
 	'''		out of the passed-in parameters. The conditions are always ANDed together.
 	'''	</remarks>
 	''' -------------------------------------------------------------------------------------------
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 					ByVal strOrderBy As String, _
 					ByVal scConnection As SqlConnection, _
 					ByVal ParamArray aspParams As SqlParameter()) As clsDsTender

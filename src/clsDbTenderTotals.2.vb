@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <returns><c>clsDrTenderTotals</c> <em>or</em> <c>Nothing</c></returns>
     ''' <exception cref="System.ApplicationException">Thrown with an appropriate message if the query failed</exception>
     ''' <remarks>Assumes that all the supplied string parameters should be used in a <c>LIKE</c> comparison.</remarks>
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrTenderTotals
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrTenderTotals
 
         Dim rtnValue As clsDrTenderTotals = Nothing
 
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <summary>Select all <c>TenderTotals</c> rows in the original table sort order.</summary>
     ''' <returns><c>clsDtTenderTotals</c></returns>
     ''' <exception cref="System.ApplicationException">Thrown with an appropriate message if the query failed</exception>
-    Friend Overloads Shared Function GetDataTable() As clsDtTenderTotals
+    Friend Shared Function GetDataTable() As clsDtTenderTotals
 
         Dim rtnValue As clsDtTenderTotals
 
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <summary>Select all <c>TenderTotals</c> rows in the desired sort order.</summary>
     ''' <returns><c>clsDtTenderTotals</c></returns>
     ''' <exception cref="System.ApplicationException">Thrown with an appropriate message if the query failed</exception>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTenderTotals
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTenderTotals
 
         Dim rtnValue As clsDtTenderTotals
 
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <returns><c>clsDtTenderTotals</c></returns>
     ''' <exception cref="System.ApplicationException">Thrown with an appropriate message if the query failed</exception>
     ''' <remarks>Assumes that all the supplied parameters should be used in an  <c>=</c> comparison.</remarks>
-    Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtTenderTotals
+    Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtTenderTotals
 
         Dim rtnValue As clsDtTenderTotals
 
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <returns><c>clsDtTenderTotals</c></returns>
     ''' <exception cref="System.ApplicationException">Thrown with an appropriate message if the query failed</exception>
     ''' <remarks>Assumes that all the supplied parameters should be used in an  <c>=</c> comparison.</remarks>
-    Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtTenderTotals
+    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtTenderTotals
 
         Dim rtnValue As clsDtTenderTotals
 

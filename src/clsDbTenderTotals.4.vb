@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <remarks>Will retrieve the complete record set for this table,
     ''' filtered and ordered as specified</remarks>
     '''
-    Friend Overloads Shared Function _
+    Friend Shared Function _
         GetDataTableSort(strOrderBy As String, _
         scConnection As SqlConnection, _
         ParamArray aspParams As SqlParameter()) As clsDtTenderTotals
@@ -617,7 +617,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <remarks>Will retrieve the complete record set for this table,
     ''' filtered as specified</remarks>
     '''
-    Friend Overloads Shared Function GetDataSetLike( _
+    Friend Shared Function GetDataSetLike( _
         scConnection As SqlConnection, _
         ParamArray aspParams As SqlParameter()) As clsDsTenderTotals
 
@@ -711,7 +711,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <remarks>Will retrieve the complete record set for this table,
     ''' filtered and ordered as specified</remarks>
     '''
-    Friend Overloads Shared Function GetDataSetLikeSort( _
+    Friend Shared Function GetDataSetLikeSort( _
         strOrderBy As String, _
         scConnection As SqlConnection, _
         ParamArray aspParams As SqlParameter()) As clsDsTenderTotals
@@ -805,7 +805,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' so normally this would be used for GetRecord functionality
     ''' on a table with a single record.</remarks>
     '''
-    Friend Overloads Shared Function GetRecord( _
+    Friend Shared Function GetRecord( _
         scConnection As SqlConnection) As clsDsTenderTotals
 
         ' Runs the same query as GetDataSet(scConnection) and returns every row. It yields a
@@ -865,7 +865,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <remarks>Will retrieve one record, so all primary key fields must
     ''' be included in the list of parameters.</remarks>
     '''
-    Friend Overloads Shared Function GetRecord( _
+    Friend Shared Function GetRecord( _
         scConnection As SqlConnection, _
         ParamArray aspParams As SqlParameter()) As clsDsTenderTotals
 

@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <summary>
     ''' Uses the same filter rules as GetRecordLike, but returns a table rather than a set.
     ''' </summary>
-    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTenderTotals.clsDtTenderTotals
+    Friend Shared Overloads Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTenderTotals.clsDtTenderTotals
         Try
             Dim aWheres As List(Of String) = New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <summary>
     ''' LIKE filter as in GetRecordLike, sorted by the strOrderBy text.
     ''' </summary>
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTenderTotals.clsDtTenderTotals
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbTenderTotals.clsDtTenderTotals
         Try
             Dim aWheres As List(Of String) = New List(Of String)
             For Each spParam As SqlParameter In aspParams
@@ -406,7 +406,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <summary>
     ''' Loads the whole table into the TenderTotals table of a new typed set.
     ''' </summary>
-    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTenderTotals
+    Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTenderTotals
         Try
             Dim strSelect As String = _
              "SELECT " & _
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
     ''' <summary>
     ''' Loads the whole table into a typed set, sorted by strOrderBy as given.
     ''' </summary>
-    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTenderTotals
+    Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsTenderTotals
         Try
             Dim strSelect As String = _
              "SELECT " & _

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
   ''' Loads TenderTotals rows whose columns equal every parameter, joined with AND. With no
   ''' parameters all rows are loaded.
   ''' </summary>
-  Friend Shared Function GetDataSet(
+  Friend Shared Overloads Function GetDataSet(
    ByVal scConnection As SqlConnection,
    ByVal stTransaction As SqlTransaction,
    ByVal ParamArray aspParams() As SqlParameter) _
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
   ''' <summary>
   ''' Same filter as GetDataSet, followed by the caller's ORDER BY text.
   ''' </summary>
-  Friend Shared Function GetDataSetSort(
+  Friend Shared Overloads Function GetDataSetSort(
    ByVal strOrderBy As String,
    ByVal scConnection As SqlConnection,
    ByVal stTransaction As SqlTransaction,

@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
     ' Select the entire table.
     '     example: Dim dtTimeClock as clsDtTimeClock = GetDataTableSort("[TimeIn]")
     ' You will need to adjust this function yourself or hand-code with stored procedures.
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTimeClock
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String) As clsDtTimeClock
         Dim dtTimeClock As clsDtTimeClock
 
         Try
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
     ' pass parameter names with the "@".
     '     example: Dim dtTimeClock as clsDtTimeClock = GetDataTableSort("[TimeIn]", New SqlParameter("@key", "value"), New SqlParameter("@key2", "value2"))
     ' The name of the parameter must match the name of the field or property. Columns names are enclosed in brackets, like [column].
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
         Dim dtTimeClock As clsDtTimeClock
 
         Try
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
     '     example: Dim dtTimeClock as clsDtTimeClock = GetDataTableLike(New SqlParameter("@key", "val%"), New SqlParameter("@key2", 5))
     ' The name of the parameter must match the name of the field or property. Columns names are enclosed in brackets, like [column].
     ' If the value is a string, the comparison will be LIKE <value>. Otherwise, "=" will be used.
-    Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
+    Friend Shared Overloads Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
         Dim dtTimeClock As clsDtTimeClock
 
         Try
@@ -491,7 +491,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
     '     example: Dim dtTimeClock as clsDtTimeClock = GetDataTableLikeSort("[TimeIn]", New SqlParameter("@key", "val%"), New SqlParameter("@key2", 5))
     ' The name of the parameter must match the name of the field or property. Columns names are enclosed in brackets, like [column].
     ' If the value is a string, the comparison will be LIKE <value>. Otherwise, "=" will be used.
-    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
+    Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
         Dim dtTimeClock As clsDtTimeClock
 
         Try
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
     ' Select one record as a table, based on a primary key
     '     example: Dim dtTimeClock as clsDtTimeClock = GetDataTableSort("[TimeIn]", intID)
     ' You will need to adjust or hand-code with stored procedures.
-    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtTimeClock
+    Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDtTimeClock
         Dim dtTimeClock As clsDtTimeClock
 
         Try

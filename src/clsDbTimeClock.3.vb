@@ -643,6 +643,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
     ''' <returns>
     ''' Returns the Order-By clause unchanged.
     ''' </returns>
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
         ' Allows only word characters, square brackets, dots, whitespace and commas. "FldA ASC,
@@ -657,6 +658,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Return strOrderBy
 
     End Function
+#End If
 
 #End Region
 

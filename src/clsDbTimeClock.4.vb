@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <param name="aspParams"> Array of parameters containing column names and values to use in locating and retrieving a data row.</param>
 	''' <returns>A <see cref="clsDrTimeClock"/> object containing the retrieved row - OR - null if a matching row does not exist.</returns>
-	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrTimeClock
+	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrTimeClock
 		Try
 			Dim arrWhereParts As New List(Of String)
 
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <param name="intID">The value for column "ID" used to locate the row.</param>
 	''' <returns>A <see cref="clsDrTimeClock"/> object containing the retrieved row - OR - null if a row matching the primary key values does not exist.</returns>
-	Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDrTimeClock
+	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDrTimeClock
 		Try
 			Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock] WHERE [ID] = @ID"
 
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' </summary>
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <returns>A <see cref="clsDtTimeClock"/> object containing the retrieved table.</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtTimeClock
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection) As clsDtTimeClock
 		Try
 			Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
 
@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <param name="aspParams">Array of parameters containing meta-data on the search to perform.</param>
 	''' <returns>A <see cref="clsDtTimeClock"/> object containing the retrieved table.</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtTimeClock
 		Try
 			Dim arrWhereParts As New List(Of String)
 
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <param name="intID">The value for column "ID" used to locate the rows.</param>
 	''' <returns>A <see cref="clsDtTimeClock"/> object containing the retrieved table.</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtTimeClock
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtTimeClock
 		Try
 			' An empty table, not Nothing, is returned when no row has this ID.
 			Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock] WHERE [ID] = @ID"
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' </summary>
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <returns>A <see cref="clsDsTimeClock"/> object containing the retrieved table.</returns>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsTimeClock
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection) As clsDsTimeClock
 		Try
 			Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
 
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <param name="strOrderBy">String containing the column name(s) to sort by.</param>
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <returns>A <see cref="clsDsTimeClock"/> object containing the retrieved table.</returns>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsTimeClock
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsTimeClock
 		Try
 			Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock] ORDER BY " & CheckOrderBy(strOrderBy)
 
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <param name="scConnection">A connection object to be use by the data adapter when accessing the database.</param>
 	''' <param name="aspParams">Array of parameters containing meta-data on the search to perform.</param>
 	''' <returns>A <see cref="clsDsTimeClock"/> object containing the retrieved table.</returns>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsTimeClock
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsTimeClock
 		Try
 			Dim arrWhereParts As New List(Of String)
 
@@ -512,6 +512,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' <summary>
 	''' Accepts only column names, brackets, commas, dots and sort keywords in a sort expression.
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		' Only word characters, whitespace, square brackets, commas and dots pass, because this
 		' text is placed directly into ORDER BY instead of being sent as a parameter. "[TimeIn]
@@ -526,4 +527,5 @@ Partial Friend NotInheritable Class clsDbTimeClock
 		' rejects, so sorted lookups need at least one column name.
 		Return strOrderBy
 	End Function
+#End If
 End Class

@@ -511,6 +511,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
     ''' Throws ApplicationException when the sort text holds any character outside the allowed set.
     ''' The calling method then wraps it in its own ApplicationException.
     ''' </summary>
+#If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' The sort text is pasted into the SQL rather than passed as a parameter, so it may hold
         ' only letters, digits, underscores, square brackets, dots, whitespace and commas. For
@@ -521,6 +522,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub
+#End If
 
 #End Region
 

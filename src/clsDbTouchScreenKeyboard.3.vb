@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetDataSet();</example>
-	Friend Overloads Shared Function GetDataSet(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetDataSet(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
 
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetDataSetSort("TouchScreenKeyboardid");</example>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
 
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetDataSetLike();</example>
-	Friend Overloads Shared Function GetDataSetLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetDataSetLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
 
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetDataSetLikeSort("TouchScreenKeyboardid");</example>
-	Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
 
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
@@ -296,7 +296,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetDataSet(id);</example>
-	Friend Overloads Shared Function GetDataSet(ByVal intID As Integer) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsTouchScreenKeyboard
 
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetDataSetSort("TouchScreenKeyboardid", id);</example>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsTouchScreenKeyboard
 
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetRecord(id);</example>
-	Friend Overloads Shared Function GetRecord(ByVal intID As Integer) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetRecord(ByVal intID As Integer) As clsDsTouchScreenKeyboard
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
 
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetRecord(SqlParameters());</example>
-	Friend Overloads Shared Function GetRecord(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetRecord(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
 		Dim lstWhere As New List(Of String)
@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDsTouchScreenKeyboard object. Find the result in clsDsTouchScreenKeyboard.Tables("TouchScreenKeyboard")</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDsTouchScreenKeyboard resultSet = clsDbTouchScreenKeyboard.GetRecordLike(SqlParameters());</example>
-	Friend Overloads Shared Function GetRecordLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
+	Friend Shared Function GetRecordLike(ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboard
 		'Define the SQL SELECT statement
 		Dim strSQL As String		'The SQL to perform
 		Dim lstWhere As New List(Of String)
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDrTouchScreenKeyboard object.</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDrTouchScreenKeyboard row = clsDbTouchScreenKeyboard.GetDataRow(SqlConnection);</example>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection) As clsDbTouchScreenKeyboard.clsDrTouchScreenKeyboard
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection) As clsDbTouchScreenKeyboard.clsDrTouchScreenKeyboard
         'Define the SQL SELECT statement
         GetDataRow = Nothing
 		Dim strSQL As String		'The SQL to perform
@@ -615,7 +615,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 	''' <returns>clsDrTouchScreenKeyboard object.</returns>
 	''' <exception cref="ApplicationException">Thrown when an error occurs during access of the DataBase.</exception>
 	''' <example>clsDrTouchScreenKeyboard row = clsDbTouchScreenKeyboard.GetDataRow(SqlConnection, SqlParameters());</example>
-    Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ParamArray aspParams() As SqlClient.SqlParameter) As clsDbTouchScreenKeyboard.clsDrTouchScreenKeyboard
+    Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ParamArray aspParams() As SqlClient.SqlParameter) As clsDbTouchScreenKeyboard.clsDrTouchScreenKeyboard
 		'Define the SQL SELECT statement
 		GetDataRow = Nothing
 		Dim strSQL As String		'The SQL to perform

@@ -279,6 +279,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
     End Function
 
     ' Only allow the table's columns, each with an optional sort direction
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' Nothing and the empty string both fail, since the pattern needs at least one column
         ' name. With Nothing the message ends right after "Invalid sort order: ".
@@ -293,6 +294,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
         ' throws.
         Return strOrderBy
     End Function
+#End If
 
 #End Region
 

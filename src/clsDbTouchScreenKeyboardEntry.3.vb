@@ -5,6 +5,7 @@ Imports System.Threading
 Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
     ' Only allows column lists such as "[Caption] DESC, OrderPosition" in an ORDER BY clause
+#If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' Null becomes an empty string before matching, so the check does not fail on Nothing.
         ' Only letters, digits, underscores, whitespace, commas, dots and square brackets pass.
@@ -17,6 +18,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         ' "ORDER BY ".
         Return strOrderBy
     End Function
+#End If
 
     ''' <summary>
     ''' Builds one AND condition per parameter on the column named after it. String values use LIKE

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableLike( _
+    Friend Shared Function GetDataTableLike( _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
      ByVal ParamArray aspParams() As SqlParameter) _
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
@@ -298,7 +298,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the parameter intID = 363 will return the record in the TouchScreenKeyboardEntry
     '''  table where ID=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
      ByVal intID As Integer) _
@@ -352,7 +352,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the parameter intID = 363 will return the record in the TouchScreenKeyboardEntry
     '''  table where ID=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  The dataset returned by this routine contains all records from the TouchScreenKeyboardEntry
     '''  table.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction) _
       As clsDsTouchScreenKeyboardEntry
@@ -460,7 +460,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  The dataset returned by this routine contains all records from the TouchScreenKeyboardEntry
     '''  table.
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction) _
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSet( _
+    Friend Shared Function GetDataSet( _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
      ByVal ParamArray aspParams() As SqlParameter) _
@@ -594,7 +594,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
@@ -676,7 +676,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetLike( _
+    Friend Shared Function GetDataSetLike( _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _
      ByVal ParamArray aspParams() As SqlParameter) _
@@ -760,7 +760,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     '''  For example, the SqlParameter "@MyField", 363 will return all records in the TouchScreenKeyboardEntry
     '''  table where the value of MyField=363
     ''' </remarks>
-    Friend Overloads Shared Function GetDataSetLikeSort( _
+    Friend Shared Function GetDataSetLikeSort( _
      ByVal strOrderBy As String, _
      ByVal scConnection As SqlConnection, _
      ByVal stTransaction As SqlTransaction, _

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' and the rows are sorted by strOrderBy. String values are pattern-matched; other values must
 	''' be equal.
 	''' </summary>
-	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtTransactionEntry
+	Friend Shared Overloads Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDtTransactionEntry
 		Try
 			Dim alsParamList As New List(Of String)
 			For Each spNext As SqlParameter In aspParams
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' Returns the rows whose ID equals intID. The table is empty when none match.
 	''' </summary>
-	Friend Shared Function GetDataTable(ByVal intID As Int32) As clsDtTransactionEntry
+	Friend Shared Overloads Function GetDataTable(ByVal intID As Int32) As clsDtTransactionEntry
 		Try
 			Dim strSql As String = "SELECT [Commission], [Cost], [FullPrice], [StoreID], [ID], [TransactionNumber], [ItemID], [Price], [PriceSource], [Quantity], [SalesRepID], [Taxable], [DetailID], [Comment], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [SalesTax], [QuantityDiscountID], [ItemType], [ComputedQuantity], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionEntry] WHERE [ID] = @ID"
 			Dim cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' Same filter as GetDataTable(intID), sorted by strOrderBy.
 	''' </summary>
-	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDtTransactionEntry
+	Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDtTransactionEntry
 		Try
 			Dim strSql As String = "SELECT [Commission], [Cost], [FullPrice], [StoreID], [ID], [TransactionNumber], [ItemID], [Price], [PriceSource], [Quantity], [SalesRepID], [Taxable], [DetailID], [Comment], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [SalesTax], [QuantityDiscountID], [ItemType], [ComputedQuantity], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionEntry] WHERE [ID] = @ID ORDER BY " & strOrderBy
 			Dim cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' Reads the whole table with no filter.
 	''' </summary>
-	Friend Shared Function GetDataSet() As clsDsTransactionEntry
+	Friend Shared Overloads Function GetDataSet() As clsDsTransactionEntry
 		Try
 			Dim strSql As String = "SELECT [Commission], [Cost], [FullPrice], [StoreID], [ID], [TransactionNumber], [ItemID], [Price], [PriceSource], [Quantity], [SalesRepID], [Taxable], [DetailID], [Comment], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [SalesTax], [QuantityDiscountID], [ItemType], [ComputedQuantity], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionEntry]"
 			Dim cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Every parameter becomes an equality test, ANDed together. With no parameters, the whole
 	''' table is returned.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsTransactionEntry
+	Friend Shared Overloads Function GetDataSet(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsTransactionEntry
 		Try
 			Dim alsParamList As New List(Of String)
 			For Each spNext As SqlParameter In aspParams
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' String values are matched with LIKE and others with "=", all ANDed together.
 	''' </summary>
-	Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsTransactionEntry
+	Friend Shared Overloads Function GetDataSetLike(ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsTransactionEntry
 		Try
 			Dim alsParamList As New List(Of String)
 			For Each spNext As SqlParameter In aspParams
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' <summary>
 	''' LIKE/equality filter as in GetDataSetLike, then sorted by strOrderBy.
 	''' </summary>
-	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsTransactionEntry
+	Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsTransactionEntry
 		Try
 			Dim alsParamList As New List(Of String)
 			For Each spNext As SqlParameter In aspParams
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 	''' Returns a set holding the rows whose ID equals intID. The set's table is empty when none
 	''' match.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal intID As Int32) As clsDsTransactionEntry
+	Friend Shared Overloads Function GetDataSet(ByVal intID As Int32) As clsDsTransactionEntry
 		Try
 			Dim strSql As String = "SELECT [Commission], [Cost], [FullPrice], [StoreID], [ID], [TransactionNumber], [ItemID], [Price], [PriceSource], [Quantity], [SalesRepID], [Taxable], [DetailID], [Comment], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [SalesTax], [QuantityDiscountID], [ItemType], [ComputedQuantity], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionEntry] WHERE [ID] = @ID"
 			Dim cnDb As New SqlConnection(Settings.RmsConnectionString)

@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' <summary>
     ''' All rows, sorted; an invalid or empty sort string throws before the query runs.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, _
+    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
             ByVal scConnection As SqlConnection _
             ) As clsDsTransactionEntry
         Try
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Equality-only filter plus a checked ORDER BY; with no parameters it returns every row in the
     ''' requested order.
     ''' </summary>
-    Friend Overloads Shared Function GetDataSetSort( _
+    Friend Shared Function GetDataSetSort( _
             ByVal strOrderBy As String, _
             ByVal scConnection As SqlConnection, _
             ByVal ParamArray aspParams() As SqlParameter _

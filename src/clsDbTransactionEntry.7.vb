@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Loads the rows whose ID equals intID into a new dataset. If no row matches, the dataset
     ''' comes back with an empty table rather than Nothing.
     ''' </summary>
-    Friend Shared Function GetRecord( _
+    Friend Shared Overloads Function GetRecord( _
           ByVal scConnection As SqlConnection, _
           ByVal intID As Integer _
       ) As clsDsTransactionEntry
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
         End Try
     End Function
 
-    Friend Shared Function GetRecord( _
+    Friend Shared Overloads Function GetRecord( _
           ByVal scConnection As SqlConnection, _
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDsTransactionEntry
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' caller supplies any wildcards in the value, for example "refund%" for a Comment search.
     ''' A string without % or _ behaves like an equality test.
     ''' </summary>
-    Friend Shared Function GetRecordLike( _
+    Friend Shared Overloads Function GetRecordLike( _
           ByVal scConnection As SqlConnection, _
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDsTransactionEntry
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Returns the first row of the whole table, or Nothing when the table is empty. With no
     ''' WHERE or ORDER BY, which row comes first is left to the server.
     ''' </summary>
-    Friend Shared Function GetDataRow( _
+    Friend Shared Overloads Function GetDataRow( _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction _
       ) As clsDbTransactionEntry.clsDrTransactionEntry
@@ -356,7 +356,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
         Return drDataRow
     End Function
 
-    Friend Shared Function GetDataRow( _
+    Friend Shared Overloads Function GetDataRow( _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
           ByVal ParamArray aspParams() As SqlParameter _
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Returns the first row matching the filters, or Nothing. String values are compared with
     ''' LIKE and all other values with "=".
     ''' </summary>
-    Friend Shared Function GetDataRowLike( _
+    Friend Shared Overloads Function GetDataRowLike( _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
           ByVal ParamArray aspParams() As SqlParameter _
@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Returns the row whose ID equals intID inside the given transaction, or Nothing when none
     ''' exists.
     ''' </summary>
-    Friend Shared Function GetDataRow( _
+    Friend Shared Overloads Function GetDataRow( _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
           ByVal intID As Integer _
@@ -573,7 +573,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' <summary>
     ''' Reads the whole table in one call, with no filter and no row limit, in server order.
     ''' </summary>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction _
       ) As clsDbTransactionEntry.clsDtTransactionEntry
@@ -628,7 +628,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Returns every row, sorted by strOrderBy. The sort text is checked with the same pattern
     ''' as GetDataSetSort before being pasted into the SQL.
     ''' </summary>
-    Friend Shared Function GetDataTableSort( _
+    Friend Shared Overloads Function GetDataTableSort( _
           ByVal strOrderBy As String, _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction _
@@ -688,7 +688,7 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
     ''' Returns every row matching all parameters by equality. An empty parameter list returns
     ''' the full table.
     ''' </summary>
-    Friend Shared Function GetDataTable( _
+    Friend Shared Overloads Function GetDataTable( _
           ByVal scConnection As SqlConnection, _
           ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
           ByVal ParamArray aspParams() As SqlParameter _

@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
   ''' <param name="blnIsAddMoney"></param>
   ''' <param name="intVoucherID"></param>
   ''' <remarks>Exception will be thrown when error encountered.</remarks>
-  Friend Shared Sub Update(ByVal intID As Int32, _
+  Friend Shared Overloads Sub Update(ByVal intID As Int32, _
                            ByVal strEntryKey As String, _
                            ByVal intStoreID As Int32, _
                            ByVal intTransactionHoldID As Int32, _
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
   ''' <param name="intID">Key of the record to update</param>
   ''' <param name="aspParams">Dynamic Sql parameters.</param>
   ''' <remarks>Exception will be thrown when error encountered.</remarks>
-  Friend Shared Sub Update(ByVal intID As Int32, _
+  Friend Shared Overloads Sub Update(ByVal intID As Int32, _
                            ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
     ' This collects one "[Column] = @Column" clause per parameter, in the order the parameters

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
     ''' Returns the first row whose ID equals intID, or Nothing when no row matches. Any database or
     ''' mapping failure is rethrown as an ApplicationException that wraps the original exception.
     ''' </summary>
-    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrTransactionHoldEntry
+    Friend Shared Overloads Function GetDataRow(ByVal intID As Integer) As clsDrTransactionHoldEntry
 
         Dim drGet As clsDrTransactionHoldEntry = Nothing
         Dim strSQL As String

@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' <summary>
 	''' Same query as GetDataSet(intID). Only the method name in the error message differs.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal intID As Integer) As clsDsTransactionHoldEntry
+	Friend Shared Overloads Function GetRecord(ByVal intID As Integer) As clsDsTransactionHoldEntry
 		Try
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry] WHERE [ID] = @ID"
 			Using cnn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' Same equality filter as GetDataSet(ParamArray). Nothing limits the result to one row, so it
 	''' can return several rows or none. With no parameters it returns the whole table.
 	''' </summary>
-	Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionHoldEntry
+	Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTransactionHoldEntry
 		Try
 			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry]"

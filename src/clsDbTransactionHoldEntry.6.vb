@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 #Region " Table Functions "
 
-	Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsTransactionHoldEntry
+	Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsTransactionHoldEntry
 
 		Dim dsData As clsDsTransactionHoldEntry
 
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' Returns the first row of an unfiltered, unordered read of the table, or Nothing when the
 	''' table is empty.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection) As clsDrTransactionHoldEntry
+	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection) As clsDrTransactionHoldEntry
 
 		Dim drData As clsDrTransactionHoldEntry = Nothing
 
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' Returns the first entry whose columns equal every given parameter, or Nothing when none
 	''' match. String values use '=' here, not LIKE, so wildcards are taken literally.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrTransactionHoldEntry
+	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrTransactionHoldEntry
 
 		Dim drData As clsDrTransactionHoldEntry = Nothing
 
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' others, or Nothing when none match. The query has no ORDER BY, so when several rows match,
 	''' which one is returned is not defined.
 	''' </summary>
-	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrTransactionHoldEntry
+	Friend Shared Overloads Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDrTransactionHoldEntry
 
 		Dim drData As clsDrTransactionHoldEntry = Nothing
 
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' <summary>
 	''' Returns the entry with this ID, or Nothing when no row has it.
 	''' </summary>
-	Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDrTransactionHoldEntry
+	Friend Shared Overloads Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDrTransactionHoldEntry
 
 		Dim drData As clsDrTransactionHoldEntry = Nothing
 

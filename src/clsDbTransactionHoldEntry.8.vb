@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' <summary>
 	''' Returns a data set holding the row whose ID equals intID.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsTransactionHoldEntry
+	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsTransactionHoldEntry
 
 		' Every method in this class selects this same column list. A column added or removed here
 		' must change in all of them.
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' <summary>
 	''' Same as GetDataSet by ID, with the rows ordered by strOrderBy.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsTransactionHoldEntry
+	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsTransactionHoldEntry
 
 		Dim strSQL As String = "SELECT " & _
 		 "[ID], " & _
@@ -728,7 +728,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' </summary>
 	''' <param name="scConnection">Open SQL Client connection</param>
 	''' <returns>clsDtTransactionHoldEntry object (inherits from System.Data.DataTable)</returns>
-	Friend Overloads Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTransactionHoldEntry
+	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTransactionHoldEntry
 
 		' Reads every row of the table, with no filter or order.
 		Const strSQL As String = "SELECT " & _
@@ -795,7 +795,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' </summary>
 	''' <param name="scConnection">Open SQL Client connection</param>
 	''' <returns>clsDtTransactionHoldEntry object (inherits from System.Data.DataTable)</returns>
-	Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTransactionHoldEntry
+	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtTransactionHoldEntry
 
 		' The order text is only checked later, inside the Try, before the command is created.
 		Dim strSQL As String = "SELECT " & _

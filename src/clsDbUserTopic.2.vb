@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
     '''     Dim drUserTopic As UserTopicDataRow = _
     '''       clsDbUserTopic.GetDataRow(1001)
     '''   </pre></remarks>
-    Friend Overloads Shared Function GetDataRow( _
+    Friend Shared Function GetDataRow( _
       ByVal intID As Int32 _
     ) As clsDbUserTopic.clsDrUserTopic
 

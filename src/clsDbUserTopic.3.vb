@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
 	''' Returns UserTopic rows whose columns equal every given parameter, with one parameter per
 	''' column.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal ParamArray aspParams As SqlParameter()) As clsDsUserTopic
+	Friend Shared Overloads Function GetDataSet(ByVal ParamArray aspParams As SqlParameter()) As clsDsUserTopic
 		Try
 			' Create a list of strings to hold any WHERE criteria
 			Dim lstrCriteria As New List(Of String)
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
 	''' <summary>
 	''' Same exact-match filter as GetDataSet, with the rows sorted by strOrderBy.
 	''' </summary>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter()) As clsDsUserTopic
+	Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlParameter()) As clsDsUserTopic
 		Try
 			' Create a list of strings to hold any WHERE criteria
 			Dim lstrCriteria As New List(Of String)
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
 	''' Calling GetDataSet with an Integer picks this overload, not the ParamArray one. The result
 	''' holds at most the rows with that ID, and none if the ID is absent.
 	''' </summary>
-	Friend Shared Function GetDataSet(ByVal intID As Integer) As clsDsUserTopic
+	Friend Shared Overloads Function GetDataSet(ByVal intID As Integer) As clsDsUserTopic
 		Try
 			' Setup the SQL SELECT statement used to populate the DataSet
 			Dim strSQL As String = _
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
 	''' <summary>
 	''' strOrderBy goes into the SQL unchanged, so the same rules as the other sort methods apply.
 	''' </summary>
-	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsUserTopic
+	Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsUserTopic
 		Try
 			' Setup the SQL SELECT statement used to populate the DataSet
 			Dim strSQL As String = _

@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
   ''' <summary>
   ''' Retrieves the single database row matching the passed parameters
   ''' </summary>
-  Friend Overloads Shared Function GetDataRow( _
+  Friend Shared Function GetDataRow( _
    ByVal scConnection As SqlConnection, _
    ByVal intID As Int32) _
    As clsDbUserTopic.clsDrUserTopic

@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
   ''' Returns a data set holding the topic with the given ID, or no rows when that ID does not
   ''' exist.
   ''' </summary>
-  Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsUserTopic
+  Friend Shared Overloads Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsUserTopic
     Dim strSQL As String
 
     Try
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
   ''' <summary>
   ''' The sort only matters if more than one row has the same ID.
   ''' </summary>
-  Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsUserTopic
+  Friend Shared Overloads Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsUserTopic
     Dim strSQL As String
 
     Try
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
   ''' <summary>
   ''' A partial string match can hit many rows, but only the first is returned.
   ''' </summary>
-  Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrUserTopic
+  Friend Shared Overloads Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrUserTopic
     Dim lstWhere As List(Of String)
     Dim strSQL As String
 
@@ -504,7 +504,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
   ''' Loads the whole UserTopic table without a filter, inside the caller's transaction if one is
   ''' given.
   ''' </summary>
-  Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtUserTopic
+  Friend Shared Overloads Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtUserTopic
     Dim strSQL As String
 
     Try
@@ -534,7 +534,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
   ''' <summary>
   ''' The sort is applied by the server, so the table's rows keep that order.
   ''' </summary>
-  Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtUserTopic
+  Friend Shared Overloads Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtUserTopic
     Dim strSQL As String
 
     Try

@@ -533,6 +533,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 	''' <summary>
 	''' Make sure the sort list holds only field names with an optional direction
 	''' </summary>
+#If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		' A null or empty sort list is returned without any check.
 		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
@@ -548,6 +549,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 		Next
 		Return strOrderBy
 	End Function
+#End If
 
 #End Region
 

@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<summary>Fills a DataSet with records from the table [Voucher] that match the given parameters; use LIKE operator if parameter has type String</summary>
   '''<param name="aspParams">The parameters to apply to the SQL SELECT statement.</param>
   '''<remarks>NOTE: Each parameter's name must match a field name in the table.</remarks>
-  Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
+  Friend Shared Overloads Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
       Dim strWhere As New List(Of String)
 
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<param name="strOrderBy">The expression to sort by (cannot be blank)</param>
   '''<param name="aspParams">The parameters to apply to the SQL SELECT statement.</param>
   '''<remarks>NOTE: Each parameter's name must match a field name in the table.</remarks>
-  Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
+  Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
       Dim strWhere As New List(Of String)
 
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbVoucher
 
   '''<summary>Fills a DataSet with a single record from the table [Voucher] that matches the given ID</summary>
   '''<param name="intID">The ID of the record to get. The value must be an Int32.</param>
-  Friend Shared Function GetRecord(ByVal intID As Int32) As clsDsVoucher
+  Friend Shared Overloads Function GetRecord(ByVal intID As Int32) As clsDsVoucher
     Try
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher] WHERE [ID] = @ID"
 
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbVoucher
 
   '''<summary>Fills a DataSet with the records from the table [Voucher] that match the given parameters</summary>
   '''<param name="aspParams">The parameters to apply to the SQL SELECT statement.</param>
-  Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
+  Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
       Dim strWhere As New List(Of String)
 
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbVoucher
 
   '''<summary>Fills a DataSet with the records from the table [Voucher] that match the given parameters; use LIKE operator if parameter has type String</summary>
   '''<param name="aspParams">The parameters to apply to the SQL SELECT statement.</param>
-  Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
+  Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
       Dim strWhere As New List(Of String)
 

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   ''' <param name="scConnection"></param>
   ''' <param name="aspParams">Set of sql parameters to determine select criteria. Must have same name as column in table with leading '@' char.</param>
   ''' <remarks>For every SqlParameter, a criteria of '[parameterName] = @parameterValue joint with 'AND's is set as select conditions.</remarks>
-Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsVoucher
+Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsVoucher
   Try
     Dim listParams As New List(Of String)
     Dim strCommand As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
@@ -66,7 +66,7 @@ End Function
   ''' <param name="scConnection"></param>
   ''' <param name="aspParams">Set of sql parameters to determine select criteria. Must have same name as column in table with leading '@' char.</param>
   ''' <remarks>For every SqlParameter, a criteria of '[parameterName] = @parameterValue joint with 'AND's is set as select conditions.</remarks>
-Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsVoucher
+Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsVoucher
     Try
       Dim listParams As New List(Of String)
       Dim strCommand As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
@@ -190,7 +190,7 @@ End Function
   ''' </summary>
   ''' <param name="scConnection"></param>
   ''' <param name="intID">Value for clsID.</param>
-Friend Overloads Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
+Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, _
 ByVal intID As Integer) As clsDsVoucher
   Try
     Const CS_COMMAND As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher] WHERE [ID] = @ID"
@@ -215,7 +215,7 @@ End Function
   ''' </summary>
   ''' <param name="scConnection"></param>
   ''' <param name="intID">Value for clsID.</param>
-Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
+Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, _
 ByVal intID As Integer) As clsDsVoucher
   Try
     ' strOrderBy follows WHERE [ID] = @ID, so it orders only the rows with that ID and must be a
@@ -352,7 +352,7 @@ End Function
   ''' a criteria joint with 'AND's is set as select conditions. For every SqlParameter with a String Value, ' LIKE @parameterValue'
   ''' is set; otherwise ' = @parameterValue' is used for the parameter criteria. This is the most fexible of data retrieval methods.
   ''' </remarks>
-Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbVoucher.clsDrVoucher
+Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbVoucher.clsDrVoucher
   ' The result stays Nothing when no row matches or aspParams is empty and the table has no rows,
   ' so callers must test for Nothing before use.
   GetDataRowLike = Nothing
@@ -404,7 +404,7 @@ End Function
   ''' </summary>
   ''' <returns>Instance of clsDrVoucher.</returns>
   ''' <remarks>For every SqlParameter, a criteria joint with 'AND's is set as select conditions. In sql params: insert normal values of a row in column name/value pairs.</remarks>
-Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbVoucher.clsDrVoucher
+Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbVoucher.clsDrVoucher
   ' The result stays Nothing when no row matches, so callers must test for Nothing.
   GetDataRow = Nothing
   Try
@@ -447,7 +447,7 @@ End Function
   ''' </summary>
   ''' <returns>Instance of clsDrVoucher.</returns>
   ''' <remarks>Method does NOT return first record inserted into table, for that you need a 'DateInserted' field!</remarks>
-Friend Overloads Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbVoucher.clsDrVoucher
+Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDbVoucher.clsDrVoucher
   ' With no criteria the whole table is read to return one row, and the result is Nothing when the
   ' table is empty.
   GetDataRow = Nothing

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 #Region " Data Access Methods "
 
     'This method returns a single row from a database table
-    Friend Overloads Shared Function GetDataRow() As clsDrVoucherEntry
+    Friend Shared Function GetDataRow() As clsDrVoucherEntry
 
         ' Returns the first row of the whole table with no filter, or Nothing when the table is
         ' empty. SQL Server does not define which row comes first without ORDER BY.
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
 
     'This method returns a single row of data from a database by Parameters
-    Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrVoucherEntry
+    Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrVoucherEntry
 
         ' Returns the first row where every parameter matches its column exactly, or Nothing when
         ' no row matches.
@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
 
     'This method returns a single row of data from a database by Parameters
-    Friend Overloads Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrVoucherEntry
+    Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrVoucherEntry
 
         ' Same as the filtered GetDataRow, except that string values are pattern-matched. Returns
         ' the first match or Nothing.
@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
     'This next method selects a single row from the database. The field used
     'to define the row(s) to be returned is defined as a parameter.
-    Friend Overloads Shared Function GetDataRow(ByVal intID As Integer) As clsDrVoucherEntry
+    Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrVoucherEntry
         ' Looks up one row by ID and returns Nothing when no row has that ID.
         Dim dr As clsDrVoucherEntry = Nothing
         'Note that the comparison field can be adjusted in the WHERE 
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
 
     'This next method fills a data table with all rows of the table
-    Friend Overloads Shared Function GetDataTable() As clsDtVoucherEntry
+    Friend Shared Function GetDataTable() As clsDtVoucherEntry
 
         ' Returns every row. The result is an empty table, not Nothing, when there are none. dt is
         ' assigned only inside Try and every failure path throws, so Return is reached only after
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
 
     'This next method fills a data table with all rows of the table (sorted)
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
             ByVal strOrderBy As String) As clsDtVoucherEntry
 
         ' Returns every row, sorted by strOrderBy.
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
     'This next method fills a data table with specific rows of the table.
     'The records are defined by parameters.
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
             ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
 
         ' Returns all rows where every parameter matches its column exactly. The result is an
@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
     'This next method fills a data table with specific rows of the table.
     'The records are defined by parameters.
-    Friend Overloads Shared Function GetDataTableSort( _
+    Friend Shared Function GetDataTableSort( _
             ByVal strOrderBy As String, _
             ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
 
@@ -555,7 +555,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
     'This next method fills a data table with specific rows of the table.
     'The records are defined by parameters.
-    Friend Overloads Shared Function GetDataTableLike( _
+    Friend Shared Function GetDataTableLike( _
              ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
 
         ' String parameters use LIKE and all others use "=". The filters are joined with AND, and
@@ -639,7 +639,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
     'This next method fills a data table with specific rows of the table.
     'The records are defined by parameters.
-    Friend Overloads Shared Function GetDataTableLikeSort( _
+    Friend Shared Function GetDataTableLikeSort( _
             ByVal strOrderBy As String, _
             ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
 
@@ -728,7 +728,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 
     'This next method selects a single row from the database. The field used
     'to define the row(s) to be returned is defined as a parameter.
-    Friend Overloads Shared Function GetDataTable( _
+    Friend Shared Function GetDataTable( _
             ByVal intID As Integer) As clsDtVoucherEntry
 
         ' The same ID lookup as GetDataRow(intID), but it returns a table, which is empty when the

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' Reads VoucherEntry rows whose columns equal every given parameter, joined with AND, in the
 	''' order strOrderBy names.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetSort( _
+	Friend Shared Function GetDataSetSort( _
 			ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' <summary>
 	''' Like GetDataSetSort but unsorted, and string values are pattern matched.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLike( _
+	Friend Shared Function GetDataSetLike( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal ParamArray aspParams() As SqlParameter _
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' Pattern matching as in GetDataSetLike, with the ORDER BY check and clause as in
 	''' GetDataSetSort.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSetLikeSort( _
+	Friend Shared Function GetDataSetLikeSort( _
 			ByVal strOrderBy As String, _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' Reads rows whose ID equals intID. No match gives an empty VoucherEntry table rather than an
 	''' error.
 	''' </summary>
-	Friend Overloads Shared Function GetDataSet( _
+	Friend Shared Function GetDataSet( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal intID As Integer _
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' <summary>
 	''' Same query as GetDataSet by ID; only the error message names GetRecord.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal intID As Integer _
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' Exact-match filter on any columns, with the same parameter rules and no-parameter behaviour
 	''' as GetDataSetSort, unsorted.
 	''' </summary>
-	Friend Overloads Shared Function GetRecord( _
+	Friend Shared Function GetRecord( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal ParamArray aspParams() As SqlParameter _
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
 	''' Same query building as GetDataSetLike; differs only in the method name used in error
 	''' messages.
 	''' </summary>
-	Friend Overloads Shared Function GetRecordLike( _
+	Friend Shared Function GetRecordLike( _
 			ByVal scConnection As SqlConnection, _
 			ByVal stTransaction As SqlTransaction, _
 			ByVal ParamArray aspParams() As SqlParameter _
