@@ -84,7 +84,7 @@ Public Module modSyncLog
         ''' Left as Nothing when no total is passed, so it is not the same as a zero total.
         ''' </summary>
         Public Property Total As Decimal?
-        Public Sub New(strAction As String, strInvoiceNumber As String, strCompanyName As String, strPONumber As String, Optional decTotal As Decimal? = Nothing)
+        Public Sub New(strAction As String, strInvoiceNumber As String, strCompanyName As String, Optional strPONumber As String = "", Optional decTotal As Decimal? = Nothing)
             Action = strAction
             InvoiceNumber = strInvoiceNumber
             CompanyName = strCompanyName

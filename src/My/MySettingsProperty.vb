@@ -1,0 +1,20 @@
+Namespace My
+
+    ''' <summary>
+    ''' My.Settings, which MySettings' auto-save handler calls.
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.ValtaVio.My.MySettings
+            Get
+                Return Global.ValtaVio.My.MySettings.Default
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
