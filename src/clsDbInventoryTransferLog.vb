@@ -12,9 +12,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Function Insert(ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?) As Integer
 
         Dim strQuery As String
-        Dim scConnection As SqlConnection
-        Dim scCommand As SqlCommand
-        Dim scIdentityCommand As SqlCommand
         Try
             strQuery = "INSERT INTO [InventoryTransferLog] ([ItemID], [DetailID], [Quantity], [DateTransferred], [StoreID], [ReferenceID], [ReasonCodeID], [CashierID], [Type], [ReferenceEntryID], [Cost], [BatchNumber], [ComputedQuantity]) VALUES (@ItemID, @DetailID, @Quantity, @DateTransferred, @StoreID, @ReferenceID, @ReasonCodeID, @CashierID, @Type, @ReferenceEntryID, @Cost, @BatchNumber, @ComputedQuantity)"
             Using scConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -83,8 +80,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Sub Insert(ByVal intID As Integer, ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?)
 
         Dim strQuery As String
-        Dim scConnection As SqlConnection
-        Dim scCommand As SqlCommand
         Try
             strQuery = "INSERT INTO [InventoryTransferLog] ([ID], [ItemID], [DetailID], [Quantity], [DateTransferred], [StoreID], [ReferenceID], [ReasonCodeID], [CashierID], [Type], [ReferenceEntryID], [Cost], [BatchNumber], [ComputedQuantity]) VALUES (@ID, @ItemID, @DetailID, @Quantity, @DateTransferred, @StoreID, @ReferenceID, @ReasonCodeID, @CashierID, @Type, @ReferenceEntryID, @Cost, @BatchNumber, @ComputedQuantity)"
             Using scConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -131,8 +126,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Function Insert(ByVal scConnection As SqlConnection, ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?) As Integer
 
         Dim strQuery As String
-        Dim scCommand As SqlCommand
-        Dim scIdentityCommand As SqlCommand
         Try
             strQuery = "INSERT INTO [InventoryTransferLog] ([ItemID], [DetailID], [Quantity], [DateTransferred], [StoreID], [ReferenceID], [ReasonCodeID], [CashierID], [Type], [ReferenceEntryID], [Cost], [BatchNumber], [ComputedQuantity]) VALUES (@ItemID, @DetailID, @Quantity, @DateTransferred, @StoreID, @ReferenceID, @ReasonCodeID, @CashierID, @Type, @ReferenceEntryID, @Cost, @BatchNumber, @ComputedQuantity)"
             Using scCommand = New SqlCommand(strQuery, scConnection)
@@ -179,7 +172,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?)
 
         Dim strQuery As String
-        Dim scCommand As SqlCommand
         Try
             strQuery = "INSERT INTO [InventoryTransferLog] ([ID], [ItemID], [DetailID], [Quantity], [DateTransferred], [StoreID], [ReferenceID], [ReasonCodeID], [CashierID], [Type], [ReferenceEntryID], [Cost], [BatchNumber], [ComputedQuantity]) VALUES (@ID, @ItemID, @DetailID, @Quantity, @DateTransferred, @StoreID, @ReferenceID, @ReasonCodeID, @CashierID, @Type, @ReferenceEntryID, @Cost, @BatchNumber, @ComputedQuantity)"
             Using scCommand = New SqlCommand(strQuery, scConnection)
@@ -219,8 +211,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Function Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?) As Integer
 
         Dim strQuery As String
-        Dim scCommand As SqlCommand
-        Dim scIdentityCommand As SqlCommand
         Try
             strQuery = "INSERT INTO [InventoryTransferLog] ([ItemID], [DetailID], [Quantity], [DateTransferred], [StoreID], [ReferenceID], [ReasonCodeID], [CashierID], [Type], [ReferenceEntryID], [Cost], [BatchNumber], [ComputedQuantity]) VALUES (@ItemID, @DetailID, @Quantity, @DateTransferred, @StoreID, @ReferenceID, @ReasonCodeID, @CashierID, @Type, @ReferenceEntryID, @Cost, @BatchNumber, @ComputedQuantity)"
             Using scCommand = New SqlCommand(strQuery, scConnection, stTransaction)
@@ -269,7 +259,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer, ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?)
 
         Dim strQuery As String
-        Dim scCommand As SqlCommand
         Try
             strQuery = "INSERT INTO [InventoryTransferLog] ([ID], [ItemID], [DetailID], [Quantity], [DateTransferred], [StoreID], [ReferenceID], [ReasonCodeID], [CashierID], [Type], [ReferenceEntryID], [Cost], [BatchNumber], [ComputedQuantity]) VALUES (@ID, @ItemID, @DetailID, @Quantity, @DateTransferred, @StoreID, @ReferenceID, @ReasonCodeID, @CashierID, @Type, @ReferenceEntryID, @Cost, @BatchNumber, @ComputedQuantity)"
             Using scCommand = New SqlCommand(strQuery, scConnection, stTransaction)
@@ -314,8 +303,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Sub Update(ByVal intID As Integer, ByVal intItemID As Integer, ByVal intDetailID As Integer, ByVal dblQuantity As Double, ByVal dtDateTransferred As DateTime, ByVal intStoreID As Integer, ByVal intReferenceID As Integer, ByVal intReasonCodeID As Integer, ByVal intCashierID As Integer, ByVal intType As Integer, ByVal intReferenceEntryID As Integer, ByVal decCost As Decimal, ByVal intBatchNumber As Integer, ByVal dblComputedQuantity As Double?)
 
         Dim strQuery As String
-        Dim scConnection As SqlConnection
-        Dim scCommand As SqlCommand
         Try
             strQuery = "UPDATE [InventoryTransferLog] SET [ItemID] = @ItemID, [DetailID] = @DetailID, [Quantity] = @Quantity, [DateTransferred] = @DateTransferred, [StoreID] = @StoreID, [ReferenceID] = @ReferenceID, [ReasonCodeID] = @ReasonCodeID, [CashierID] = @CashierID, [Type] = @Type, [ReferenceEntryID] = @ReferenceEntryID, [Cost] = @Cost, [BatchNumber] = @BatchNumber, [ComputedQuantity] = @ComputedQuantity WHERE [ID] = @ID"
             Using scConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -360,8 +347,6 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
 
         Dim strSetClauses As New List(Of String)
         Dim strQuery As String
-        Dim scConnection As SqlConnection
-        Dim scCommand As SqlCommand
         Try
             ' Build a list of SET statements from the names of parameters passed in
             For Each spParameter As SqlParameter In aspParams

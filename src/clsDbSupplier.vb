@@ -67,6 +67,153 @@ Partial Friend NotInheritable Class clsDbSupplier
   End Sub
 
   ''' <summary>
+  ''' Update a record in the database, outside any transaction.
+  ''' </summary>
+  ''' <param name="scConnection">The SqlConnection object, already open.</param>
+  ''' <param name="intID">Unique row identifier.</param>
+  ''' <param name="aspParams">Array of parameters to be updated, in form @ColumnName.</param>
+  Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams As SqlParameter())
+    Update(scConnection, Nothing, intID, aspParams)
+  End Sub
+
+  ''' <summary>
+  ''' Inserts a new record into the table "Supplier" on the caller's open connection.
+  ''' </summary>
+  ''' <returns>The ID of the newly inserted record</returns>
+  Friend Shared Function Insert( _
+   ByVal scConnection As SqlConnection, _
+   ByVal strCountry As String, _
+   ByVal intHQID As Integer, _
+   ByVal dtLastUpdated As Date, _
+   ByVal strState As String, _
+   ByVal strSupplierName As String, _
+   ByVal strContactName As String, _
+   ByVal strAddress1 As String, _
+   ByVal strAddress2 As String, _
+   ByVal strCity As String, _
+   ByVal strZip As String, _
+   ByVal strEmailAddress As String, _
+   ByVal strWebPageAddress As String, _
+   ByVal strCode As String, _
+   ByVal strAccountNumber As String, _
+   ByVal strTaxNumber As String, _
+   ByVal intCurrencyID As Integer, _
+   ByVal strPhoneNumber As String, _
+   ByVal strFaxNumber As String, _
+   ByVal strCustomText1 As String, _
+   ByVal strCustomText2 As String, _
+   ByVal strCustomText3 As String, _
+   ByVal strCustomText4 As String, _
+   ByVal strCustomText5 As String, _
+   ByVal dblCustomNumber1 As Double, _
+   ByVal dblCustomNumber2 As Double, _
+   ByVal dblCustomNumber3 As Double, _
+   ByVal dblCustomNumber4 As Double, _
+   ByVal dblCustomNumber5 As Double, _
+   ByVal dtCustomDate1 As Nullable(Of Date), _
+   ByVal dtCustomDate2 As Nullable(Of Date), _
+   ByVal dtCustomDate3 As Nullable(Of Date), _
+   ByVal dtCustomDate4 As Nullable(Of Date), _
+   ByVal dtCustomDate5 As Nullable(Of Date), _
+   ByVal strNotes As String, _
+   ByVal strTerms As String, _
+   ByVal intValnevikRecordID As Nullable(Of Integer) _
+   ) As Integer
+
+    ' Inserts the specified record to this table, using only
+    ' those fields with matching arguments.
+
+    Const strSql As String = "INSERT INTO [Supplier] ([Country], [HQID], [LastUpdated], [State], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [ValnevikRecordID]) VALUES (@Country, @HQID, @LastUpdated, @State, @SupplierName, @ContactName, @Address1, @Address2, @City, @Zip, @EmailAddress, @WebPageAddress, @Code, @AccountNumber, @TaxNumber, @CurrencyID, @PhoneNumber, @FaxNumber, @CustomText1, @CustomText2, @CustomText3, @CustomText4, @CustomText5, @CustomNumber1, @CustomNumber2, @CustomNumber3, @CustomNumber4, @CustomNumber5, @CustomDate1, @CustomDate2, @CustomDate3, @CustomDate4, @CustomDate5, @Notes, @Terms, @ValnevikRecordID)"
+
+    Try
+
+      ' The column list and the VALUES list are paired by position; the parameters are bound by
+      ' name. The connection belongs to the caller and must already be open.
+      Using sqlInsertCommand As New SqlCommand(strSql, scConnection)
+
+        With sqlInsertCommand
+          .CommandTimeout = 15
+          .Parameters.Add("@Country", SqlDbType.NVarChar).Value = strCountry
+          .Parameters.Add("@HQID", SqlDbType.Int).Value = intHQID
+          .Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = dtLastUpdated
+          .Parameters.Add("@State", SqlDbType.NVarChar).Value = strState
+          .Parameters.Add("@SupplierName", SqlDbType.NVarChar).Value = strSupplierName
+          .Parameters.Add("@ContactName", SqlDbType.NVarChar).Value = strContactName
+          .Parameters.Add("@Address1", SqlDbType.NVarChar).Value = strAddress1
+          .Parameters.Add("@Address2", SqlDbType.NVarChar).Value = strAddress2
+          .Parameters.Add("@City", SqlDbType.NVarChar).Value = strCity
+          .Parameters.Add("@Zip", SqlDbType.NVarChar).Value = strZip
+          .Parameters.Add("@EmailAddress", SqlDbType.NVarChar).Value = strEmailAddress
+          .Parameters.Add("@WebPageAddress", SqlDbType.NVarChar).Value = strWebPageAddress
+          .Parameters.Add("@Code", SqlDbType.NVarChar).Value = strCode
+          .Parameters.Add("@AccountNumber", SqlDbType.NVarChar).Value = strAccountNumber
+          .Parameters.Add("@TaxNumber", SqlDbType.NVarChar).Value = strTaxNumber
+          .Parameters.Add("@CurrencyID", SqlDbType.Int).Value = intCurrencyID
+          .Parameters.Add("@PhoneNumber", SqlDbType.NVarChar).Value = strPhoneNumber
+          .Parameters.Add("@FaxNumber", SqlDbType.NVarChar).Value = strFaxNumber
+          .Parameters.Add("@CustomText1", SqlDbType.NVarChar).Value = strCustomText1
+          .Parameters.Add("@CustomText2", SqlDbType.NVarChar).Value = strCustomText2
+          .Parameters.Add("@CustomText3", SqlDbType.NVarChar).Value = strCustomText3
+          .Parameters.Add("@CustomText4", SqlDbType.NVarChar).Value = strCustomText4
+          .Parameters.Add("@CustomText5", SqlDbType.NVarChar).Value = strCustomText5
+          .Parameters.Add("@CustomNumber1", SqlDbType.Float).Value = dblCustomNumber1
+          .Parameters.Add("@CustomNumber2", SqlDbType.Float).Value = dblCustomNumber2
+          .Parameters.Add("@CustomNumber3", SqlDbType.Float).Value = dblCustomNumber3
+          .Parameters.Add("@CustomNumber4", SqlDbType.Float).Value = dblCustomNumber4
+          .Parameters.Add("@CustomNumber5", SqlDbType.Float).Value = dblCustomNumber5
+          If dtCustomDate1.HasValue = False Then
+            .Parameters.Add("@CustomDate1", SqlDbType.DateTime).Value = DBNull.Value
+          Else
+            .Parameters.Add("@CustomDate1", SqlDbType.DateTime).Value = dtCustomDate1
+          End If
+          If dtCustomDate2.HasValue = False Then
+            .Parameters.Add("@CustomDate2", SqlDbType.DateTime).Value = DBNull.Value
+          Else
+            .Parameters.Add("@CustomDate2", SqlDbType.DateTime).Value = dtCustomDate2
+          End If
+          If dtCustomDate3.HasValue = False Then
+            .Parameters.Add("@CustomDate3", SqlDbType.DateTime).Value = DBNull.Value
+          Else
+            .Parameters.Add("@CustomDate3", SqlDbType.DateTime).Value = dtCustomDate3
+          End If
+          If dtCustomDate4.HasValue = False Then
+            .Parameters.Add("@CustomDate4", SqlDbType.DateTime).Value = DBNull.Value
+          Else
+            .Parameters.Add("@CustomDate4", SqlDbType.DateTime).Value = dtCustomDate4
+          End If
+          If dtCustomDate5.HasValue = False Then
+            .Parameters.Add("@CustomDate5", SqlDbType.DateTime).Value = DBNull.Value
+          Else
+            .Parameters.Add("@CustomDate5", SqlDbType.DateTime).Value = dtCustomDate5
+          End If
+          .Parameters.Add("@Notes", SqlDbType.NVarChar).Value = strNotes
+          .Parameters.Add("@Terms", SqlDbType.NVarChar).Value = strTerms
+          If intValnevikRecordID.HasValue = False Then
+            .Parameters.Add("@ValnevikRecordID", SqlDbType.Int).Value = DBNull.Value
+          Else
+            .Parameters.Add("@ValnevikRecordID", SqlDbType.Int).Value = intValnevikRecordID
+          End If
+          .ExecuteNonQuery()
+        End With
+
+      End Using
+
+      ' @@Identity is scoped to the session, so it is read on the same open connection right
+      ' after the insert.
+      Using sqlGetIdentityCmd As New SqlCommand("SELECT @@Identity", scConnection)
+        sqlGetIdentityCmd.CommandTimeout = 15
+        Return CInt(sqlGetIdentityCmd.ExecuteScalar)
+      End Using
+
+    Catch ex As System.Threading.ThreadAbortException
+      Throw
+    Catch ex As Exception
+      Throw New ApplicationException("clsDbSupplier.Insert: Error inserting record to table ""Supplier"": " & ex.Message, ex)
+    End Try
+
+  End Function
+
+  ''' <summary>
   ''' Return a clsDrSupplier object.
   ''' </summary>
   ''' <returns>A clsDrSupplier object, or Nothing if no match.</returns>

@@ -165,6 +165,7 @@ Public Class frmConfig
         cmbPurchasesSync.Text = PopulateSyncType(Settings.SyncPurchases)
         cmbSalesSync.Text = PopulateSyncType(Settings.SyncSales)
         cmbItemsSync.Text = PopulateSyncType(Settings.SyncItems)
+        txtItemIncomeAcc.Text = Settings.ValnevikItemIncomeAccount
 
     End Sub
 
@@ -175,6 +176,7 @@ Public Class frmConfig
         Settings.SyncPurchases = ParseSyncType(cmbPurchasesSync.Text)
         Settings.SyncSales = ParseSyncType(cmbSalesSync.Text)
         Settings.SyncItems = ParseSyncType(cmbItemsSync.Text)
+        Settings.ValnevikItemIncomeAccount = txtItemIncomeAcc.Text
 
     End Sub
 

@@ -928,11 +928,20 @@ Module modOperations
 
     End Function
 
+    ''' <summary>
+    ''' Sends the RMS items that VALNEVIK does not hold yet, matched on the item number (the RMS
+    ''' ItemLookupCode), to VALNEVIK as items with their description and the income account
+    ''' ValnevikItemIncomeAccount. Items VALNEVIK already holds are counted as skipped. A failing item
+    ''' is logged under its item number and the loop goes on.
+    ''' </summary>
     Public Function SyncItemsToValnevik(ByVal objSync As frmSync) As SyncLogOperation
 
         Dim dtItem As clsDbItem.clsDtItem
+        Dim drItem As clsDbItem.clsDrItem
         Dim intItemCount As Integer
         Dim intCurrItem As Integer
+        Dim ValnevikItems As List(Of clsValnevik.ValnevikItem)
+        Dim ValnevikItem As clsValnevik.ValnevikItem
 
         Dim Operation As New SyncLogOperation(g_constItemsToValnevik)
         Try
@@ -942,11 +951,42 @@ Module modOperations
                     cnValnevik.Open()
 
                     dtItem = clsDbItem.GetDataTable(cn)
+                    ValnevikItems = clsValnevik.ReadItems(cnValnevik)
+                    intItemCount = dtItem.Rows.Count
+                    For Each drItem In dtItem.Rows
+                        Try
+                            If clsValnevik.ValnevikItem.GetItemFromListByNumber(ValnevikItems, drItem.ItemLookupCode) Is Nothing Then
+                                ValnevikItem = New clsValnevik.ValnevikItem
+                                ValnevikItem.ItemNumber = drItem.ItemLookupCode
+                                ValnevikItem.ItemDescription = drItem.Description
+                                ValnevikItem.IncomeAccount = Settings.ValnevikItemIncomeAccount
+                                clsValnevik.WriteItem(cnValnevik, ValnevikItem)
+                                ' The new item joins the list, so a second RMS item with the same
+                                ' number is skipped.
+                                ValnevikItems.Add(ValnevikItem)
+
+                                Operation.Items.Add(New SyncLogItem("Added", drItem.ItemLookupCode, drItem.Description, ""))
+                                Operation.RecordsInserted += 1
+                            Else
+                                Operation.RecordsSkipped += 1
+                            End If
+
+                        Catch ex As Exception
+                            Operation.Errors.Add(New SyncLogError(drItem.ItemLookupCode, "Error: " & ex.Message))
+                        End Try
+
+                        intCurrItem += 1
+                        objSync.UpdateProgress(intCurrItem, intItemCount)
+                    Next
+                    cnValnevik.Close()
                 End Using
+                cn.Close()
             End Using
         Catch ex As Exception
             Operation.Errors.Add(New SyncLogError("", "Error: " & ex.Message))
         End Try
+        Return Operation
+
     End Function
 
 

@@ -1,0 +1,60 @@
+Partial Friend NotInheritable Class clsDbCategory
+
+    Partial Friend Class clsDtCategory
+        Inherits TypedTableBase(Of clsDrCategory)
+
+        ''' <summary>
+        ''' The table starts without columns; Fill adds them from the SELECT, and
+        ''' NewRowFromBuilder makes each filled row a clsDrCategory.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New()
+            Me.TableName = "Category"
+        End Sub
+
+        ''' <summary>
+        ''' Copies only table-level settings, never columns or rows; those come later from Merge.
+        ''' </summary>
+        Friend Sub New(ByVal table As DataTable)
+            MyBase.New()
+            Me.TableName = table.TableName
+            If (table.CaseSensitive <> table.DataSet.CaseSensitive) Then
+                Me.CaseSensitive = table.CaseSensitive
+            End If
+            If (table.Locale.ToString <> table.DataSet.Locale.ToString) Then
+                Me.Locale = table.Locale
+            End If
+            If (table.Namespace <> table.DataSet.Namespace) Then
+                Me.Namespace = table.Namespace
+            End If
+            Me.Prefix = table.Prefix
+            Me.MinimumCapacity = table.MinimumCapacity
+        End Sub
+
+        ''' <summary>
+        ''' The data set calls this after Merge or ReadXml. This table keeps no column fields
+        ''' (its columns come from Fill), so there is nothing to rebind.
+        ''' </summary>
+        Friend Sub InitVars()
+        End Sub
+
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As System.Data.DataRowBuilder) As DataRow
+            Return New clsDrCategory(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(clsDrCategory)
+        End Function
+
+    End Class
+
+    Partial Friend Class clsDrCategory
+        Inherits DataRow
+
+        Friend Sub New(ByVal rb As System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+    End Class
+
+End Class

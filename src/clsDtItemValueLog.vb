@@ -1,0 +1,87 @@
+Partial Friend NotInheritable Class clsDbItemValueLog
+
+    Partial Friend Class clsDtItemValueLog
+        Inherits TypedTableBase(Of clsDrItemValueLog)
+
+        ''' <summary>
+        ''' The table starts without columns; Fill adds them from the SELECT, and
+        ''' NewRowFromBuilder makes each filled row a clsDrItemValueLog.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New()
+            Me.TableName = "ItemValueLog"
+        End Sub
+
+        ''' <summary>
+        ''' Copies only table-level settings, never columns or rows; those come later from Merge.
+        ''' </summary>
+        Friend Sub New(ByVal table As DataTable)
+            MyBase.New()
+            Me.TableName = table.TableName
+            If (table.CaseSensitive <> table.DataSet.CaseSensitive) Then
+                Me.CaseSensitive = table.CaseSensitive
+            End If
+            If (table.Locale.ToString <> table.DataSet.Locale.ToString) Then
+                Me.Locale = table.Locale
+            End If
+            If (table.Namespace <> table.DataSet.Namespace) Then
+                Me.Namespace = table.Namespace
+            End If
+            Me.Prefix = table.Prefix
+            Me.MinimumCapacity = table.MinimumCapacity
+        End Sub
+
+        ''' <summary>
+        ''' The data set calls this after Merge or ReadXml. This table keeps no column fields
+        ''' (its columns come from Fill), so there is nothing to rebind.
+        ''' </summary>
+        Friend Sub InitVars()
+        End Sub
+
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As System.Data.DataRowBuilder) As DataRow
+            Return New clsDrItemValueLog(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(clsDrItemValueLog)
+        End Function
+
+    End Class
+
+    Partial Friend Class clsDrItemValueLog
+        Inherits DataRow
+
+        Friend Sub New(ByVal rb As System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+    End Class
+
+    Friend Class clsDtItemValueLogRowChangeEventArgs
+        Inherits EventArgs
+
+        Private eventRow As clsDrItemValueLog
+
+        Private eventAction As DataRowAction
+
+        Public Sub New(ByVal row As clsDrItemValueLog, ByVal action As DataRowAction)
+            MyBase.New()
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+
+        Public ReadOnly Property Row() As clsDrItemValueLog
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+
+        Public ReadOnly Property Action() As DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+
+    End Class
+
+End Class
