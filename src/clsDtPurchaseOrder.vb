@@ -431,7 +431,8 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
         ''' <summary>
         ''' The columns in the order of the SELECT lists, so that Fill matches them by name and adds
-        ''' none of its own. Only LastUpdated, RequiredDate, DBTimeStamp and DatePlaced accept DBNull.
+        ''' none of its own. Only LastUpdated, DateCreated, RequiredDate, DBTimeStamp and DatePlaced
+        ''' accept DBNull.
         ''' </summary>
         Private Sub InitClass()
             Me.m_dcLastUpdated = New DataColumn("LastUpdated", GetType(System.DateTime), Nothing, System.Data.MappingType.Element)
@@ -459,7 +460,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
             Me.m_dcStatus.AllowDBNull = False
             MyBase.Columns.Add(Me.m_dcStatus)
             Me.m_dcDateCreated = New DataColumn("DateCreated", GetType(System.DateTime), Nothing, System.Data.MappingType.Element)
-            Me.m_dcDateCreated.AllowDBNull = False
+            Me.m_dcDateCreated.AllowDBNull = True
             MyBase.Columns.Add(Me.m_dcDateCreated)
             Me.m_dcTo = New DataColumn("To", GetType(System.String), Nothing, System.Data.MappingType.Element)
             Me.m_dcTo.AllowDBNull = False
@@ -702,12 +703,24 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
         Public Property DateCreated() As Date
             Get
-                Return CType(Me(Me.m_dtPurchaseOrder.DateCreatedColumn), Date)
+                Try
+                    Return CType(Me(Me.m_dtPurchaseOrder.DateCreatedColumn), Date)
+                Catch e As InvalidCastException
+                    Throw New StrongTypingException("The value for column 'DateCreated' in table 'PurchaseOrder' is DBNull.", e)
+                End Try
             End Get
             Set(ByVal Value As Date)
                 Me(Me.m_dtPurchaseOrder.DateCreatedColumn) = Value
             End Set
         End Property
+
+        Public Function IsDateCreatedNull() As Boolean
+            Return Me.IsNull(Me.m_dtPurchaseOrder.DateCreatedColumn)
+        End Function
+
+        Public Sub SetDateCreatedNull()
+            Me(Me.m_dtPurchaseOrder.DateCreatedColumn) = System.Convert.DBNull
+        End Sub
 
         Public Property [To]() As String
             Get

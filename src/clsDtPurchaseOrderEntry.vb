@@ -247,7 +247,8 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
 
         ''' <summary>
         ''' The columns in the order of the SELECT lists, so that Fill matches them by name and adds
-        ''' none of its own. Only LastUpdated, OrderNumber, DBTimeStamp and LastReceivedDate accept DBNull.
+        ''' none of its own. Only LastUpdated, OrderNumber, DBTimeStamp and LastReceivedDate accept
+        ''' DBNull.
         ''' </summary>
         Private Sub InitClass()
             Me.m_dcItemDescription = New DataColumn("ItemDescription", GetType(System.String), Nothing, System.Data.MappingType.Element)
