@@ -404,6 +404,7 @@ Friend Class clsSqlRunner
         Dim lstStatements As New List(Of String)
         Dim sbCurrent As New StringBuilder
         Dim intPos As Integer = 0
+        Dim intDepth As Integer = 0
         While intPos < strBatch.Length
             Dim chrCurrent As Char = strBatch(intPos)
             If chrCurrent = "'"c OrElse chrCurrent = """"c OrElse chrCurrent = "["c Then
@@ -429,10 +430,20 @@ Friend Class clsSqlRunner
                 Dim intEnd As Integer = strBatch.IndexOf("*/", intPos + 2, StringComparison.Ordinal)
                 intPos = If(intEnd < 0, strBatch.Length, intEnd + 2)
                 sbCurrent.Append(" "c)
-            ElseIf chrCurrent = ";"c Then
+            ElseIf chrCurrent = ";"c AndAlso intDepth = 0 Then
                 If sbCurrent.ToString().Trim() <> "" Then lstStatements.Add(sbCurrent.ToString().Trim())
                 sbCurrent.Clear()
                 intPos += 1
+            ElseIf Char.IsLetter(chrCurrent) AndAlso (intPos = 0 OrElse Not (Char.IsLetterOrDigit(strBatch(intPos - 1)) OrElse strBatch(intPos - 1) = "_"c OrElse strBatch(intPos - 1) = "@"c)) Then
+                ' BEGIN ... END blocks (not BEGIN TRAN) and CASE ... END keep their semicolons.
+                Dim m As Match = Regex.Match(strBatch.Substring(intPos), "^(\w+)(\s+TRAN)?", RegexOptions.IgnoreCase)
+                Select Case m.Groups(1).Value.ToUpperInvariant()
+                    Case "BEGIN" : If Not m.Groups(2).Success Then intDepth += 1
+                    Case "CASE" : intDepth += 1
+                    Case "END" : intDepth = Math.Max(intDepth - 1, 0)
+                End Select
+                sbCurrent.Append(m.Groups(1).Value)
+                intPos += m.Groups(1).Length
             Else
                 sbCurrent.Append(chrCurrent)
                 intPos += 1
@@ -482,12 +493,71 @@ Friend Class clsSqlRunner
     Private Const constTablesView As String = "(SELECT 'RMS' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name COLLATE NOCASE AS TABLE_NAME, 'BASE TABLE' AS TABLE_TYPE FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite!_%' ESCAPE '!' AND name NOT LIKE '!_!_%' ESCAPE '!')"
     Private Const constColumnsView As String = "(SELECT 'RMS' AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, m.name COLLATE NOCASE AS TABLE_NAME, p.name COLLATE NOCASE AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, p.dflt_value AS COLUMN_DEFAULT, CASE WHEN p.""notnull"" THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, p.type AS DATA_TYPE FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type = 'table')"
 
+    Private Const constSysTables As String = "(SELECT name COLLATE NOCASE AS name, rowid AS object_id, 'U' AS type FROM sqlite_master WHERE type = 'table')"
+    Private Const constSysColumns As String = "(SELECT p.name COLLATE NOCASE AS name, m.rowid AS object_id, p.cid + 1 AS column_id FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type = 'table')"
+    Private Const constSysObjects As String = "(SELECT name COLLATE NOCASE AS name, rowid AS id, rowid AS object_id, CASE type WHEN 'table' THEN 'U' WHEN 'view' THEN 'V' ELSE 'X' END AS xtype, CASE type WHEN 'table' THEN 'U' WHEN 'view' THEN 'V' ELSE 'X' END AS type FROM sqlite_master)"
+
+    ''' <summary>
+    ''' OBJECT_ID('name') and COL_LENGTH('table', 'column'): NULL when the object or column is
+    ''' missing. These take string literals, so they are rewritten before the literals are split off.
+    ''' </summary>
+    Private Shared Function RewriteCatalogFunctions(ByVal strSql As String) As String
+        Dim opt As RegexOptions = RegexOptions.IgnoreCase
+        strSql = Regex.Replace(strSql, "\bOBJECT_ID\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\]]+)\]?'\s*(?:,\s*N?'[^']*'\s*)?\)", _
+            "(SELECT MIN(rowid) FROM sqlite_master WHERE name = '$1' COLLATE NOCASE)", opt)
+        strSql = Regex.Replace(strSql, "\bCOL_LENGTH\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\]]+)\]?'\s*,\s*N?'\[?([^'\]]+)\]?'\s*\)", _
+            "(SELECT MIN(1) FROM pragma_table_info('$1') WHERE name = '$2' COLLATE NOCASE)", opt)
+        Return strSql
+    End Function
+
+    ''' <summary>
+    ''' IF [NOT] EXISTS (...) / IF OBJECT_ID(...) IS NULL and the like, followed by one statement
+    ''' or a BEGIN ... END block: the condition is evaluated here, the body rewritten when it holds.
+    ''' </summary>
+    Private Function RewriteIf(ByVal strStatement As String) As List(Of String)
+        Dim lstSql As New List(Of String)
+        Dim strText As String = Regex.Replace(strStatement, "^\s*IF\s*", "", RegexOptions.IgnoreCase)
+        Dim intDepth As Integer = 0
+        Dim blnQuote As Boolean = False
+        Dim intBody As Integer = -1
+        For intPos As Integer = 0 To strText.Length - 1
+            Dim chrCurrent As Char = strText(intPos)
+            If chrCurrent = "'"c Then blnQuote = Not blnQuote
+            If blnQuote Then Continue For
+            If chrCurrent = "("c Then intDepth += 1
+            If chrCurrent = ")"c Then intDepth -= 1
+            If intDepth = 0 AndAlso intPos > 0 AndAlso Not Char.IsLetterOrDigit(strText(intPos - 1)) AndAlso strText(intPos - 1) <> "_"c AndAlso _
+                Regex.IsMatch(strText.Substring(intPos), "^(BEGIN|CREATE|ALTER|INSERT|UPDATE|DELETE|DROP|SELECT|PRINT)\b", RegexOptions.IgnoreCase) Then
+                intBody = intPos
+                Exit For
+            End If
+        Next
+        If intBody < 0 Then Throw New ApplicationException("Incorrect syntax near 'IF'.")
+        Dim strCondition As String = RewriteOutsideStrings(RewriteCatalogFunctions(strText.Substring(0, intBody)), AddressOf RewriteCode)
+        Dim blnHolds As Boolean
+        Using cmd As SqliteCommand = m_cnDb.CreateCommand()
+            cmd.CommandText = "SELECT CASE WHEN " & strCondition & " THEN 1 ELSE 0 END"
+            blnHolds = Convert.ToInt64(cmd.ExecuteScalar()) = 1
+        End Using
+        If Not blnHolds Then Return lstSql
+        Dim strBody As String = strText.Substring(intBody).Trim()
+        Dim m As Match = Regex.Match(strBody, "^BEGIN\b(.*)\bEND$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        If m.Success Then strBody = m.Groups(1).Value
+        For Each strInner As String In SplitStatements(strBody)
+            lstSql.AddRange(Rewrite(strInner))
+        Next
+        Return lstSql
+    End Function
+
     ''' <summary>The expression-level rewrites, applied to code outside string literals.</summary>
     Private Shared Function RewriteCode(ByVal strCode As String) As String
         Dim opt As RegexOptions = RegexOptions.IgnoreCase
         strCode = Regex.Replace(strCode, "\[?\bmaster\]?\s*\.\s*(\[?dbo\]?)?\s*\.\s*\[?sysdatabases\]?|\bsys\s*\.\s*databases\b", "__sysdatabases", opt)
         strCode = Regex.Replace(strCode, "\bINFORMATION_SCHEMA\s*\.\s*\[?TABLES\]?", constTablesView, opt)
         strCode = Regex.Replace(strCode, "\bINFORMATION_SCHEMA\s*\.\s*\[?COLUMNS\]?", constColumnsView, opt)
+        strCode = Regex.Replace(strCode, "\bsys\s*\.\s*tables\b", constSysTables, opt)
+        strCode = Regex.Replace(strCode, "\bsys\s*\.\s*columns\b", constSysColumns, opt)
+        strCode = Regex.Replace(strCode, "\bsys\s*\.\s*objects\b|\bsysobjects\b", constSysObjects, opt)
         strCode = Regex.Replace(strCode, "\[dbo\]\s*\.|\bdbo\s*\.", "", opt)
         strCode = Regex.Replace(strCode, "@@IDENTITY\b|\bSCOPE_IDENTITY\s*\(\s*\)", "NULLIF(last_insert_rowid(), 0)", opt)
         strCode = Regex.Replace(strCode, "\bGETDATE\s*\(\s*\)|\bCURRENT_TIMESTAMP\b", constNow, opt)
@@ -501,7 +571,8 @@ Friend Class clsSqlRunner
     ''' </summary>
     Private Function Rewrite(ByVal strStatement As String) As List(Of String)
         Dim opt As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
-        Dim strSql As String = RewriteOutsideStrings(strStatement, AddressOf RewriteCode).Trim()
+        If Regex.IsMatch(strStatement, "^\s*IF\b", opt) Then Return RewriteIf(strStatement)
+        Dim strSql As String = RewriteOutsideStrings(RewriteCatalogFunctions(strStatement), AddressOf RewriteCode).Trim()
         Dim lstSql As New List(Of String)
         Dim m As Match
 
@@ -540,6 +611,9 @@ Friend Class clsSqlRunner
             Return lstSql
         End If
         If Regex.IsMatch(strSql, "^ALTER\s+TABLE\s+\S+\s+ADD\s+CONSTRAINT\b", opt) Then Return lstSql
+        If Regex.IsMatch(strSql, "^CREATE\s+(UNIQUE\s+)?((NON)?CLUSTERED\s+)?INDEX\b", opt) Then
+            strSql = Regex.Replace(strSql, "\b(NON)?CLUSTERED\b|\bWITH\s*\([^)]*\)|\bON\s+\[?PRIMARY\]?\s*$", "", opt)
+        End If
 
         lstSql.Add(strSql)
         Return lstSql

@@ -3,7 +3,9 @@
 ' The tool reaches it only through its RMS connection string, e.g.
 '   Data Source=127.0.0.1,14330;Initial Catalog=RMS;User ID=sa;Password=secret
 '
-' Command line (run with mono):
+' Build: dotnet build stubs/rms-sql/RmsSql.vbproj (gives bin/Debug/net48/RmsSql.exe, with
+' Mono.Data.Sqlite.dll and rms-schema.sql beside it). Run with mono; libsqlite3 must be installed.
+' Command line:
 '   mono RmsSql.exe --port 14330 --data DIR --user sa --password PW
 '       Serves DIR/NAME.db as database NAME on 127.0.0.1:14330 until killed. Without
 '       Initial Catalog a login gets "master", which lists the databases

@@ -197,10 +197,9 @@ CREATE TABLE Item (
 );
 
 CREATE TABLE [Transaction] (
-    ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     ShipToID int NOT NULL DEFAULT 0,
     StoreID int NOT NULL DEFAULT 0,
-    TransactionNumber int NOT NULL DEFAULT 0,
+    TransactionNumber int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     BatchNumber int NOT NULL DEFAULT 0,
     [Time] datetime NULL DEFAULT GETDATE(),
     CustomerID int NOT NULL DEFAULT 0,

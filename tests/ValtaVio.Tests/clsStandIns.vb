@@ -22,10 +22,7 @@ Public Class clsStandIns
     Private m_intDatabaseCount As Integer = 0
 
     Public Sub New()
-        RootDir = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(RootDir, "src", "ValtaVio.vbproj"))
-            RootDir = Path.GetDirectoryName(RootDir.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
+        RootDir = Path.GetFullPath(GetType(clsStandIns).Assembly.GetCustomAttributes(GetType(Reflection.AssemblyMetadataAttribute), False).Cast(Of Reflection.AssemblyMetadataAttribute).First(Function(amaRoot) amaRoot.Key = "RootDir").Value)
         WorkDir = Path.Combine(Path.GetTempPath(), "valtavio-tests-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Path.Combine(WorkDir, "rms"))
 
@@ -53,7 +50,7 @@ Public Class clsStandIns
 
     Private ReadOnly Property RmsExe As String
         Get
-            Return Directory.GetFiles(Path.Combine(RootDir, "stubs", "rms-sql", "bin"), "RmsSql.exe", SearchOption.AllDirectories).First
+            Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "RmsSql.exe")
         End Get
     End Property
 
@@ -63,7 +60,7 @@ Public Class clsStandIns
     Public Function NewRmsDatabase() As String
         m_intDatabaseCount += 1
         Dim strName As String = "RMS" & m_intDatabaseCount
-        Run("mono", String.Format("""{0}"" --create ""{1}""", RmsExe, Path.Combine(WorkDir, "rms", strName & ".db")))
+        Run("mono", String.Format("""{0}"" --create ""{1}"" --schema ""{2}""", RmsExe, Path.Combine(WorkDir, "rms", strName & ".db"), Path.Combine(RootDir, "stubs", "rms-sql", "rms-schema.sql")))
         Return ConnectionString(strName, constPassword)
     End Function
 
