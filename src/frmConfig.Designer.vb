@@ -583,7 +583,7 @@ Partial Class frmConfig
         'butRmsTestConnection
         '
         Me.butRmsTestConnection.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.butRmsTestConnection.Location = New System.Drawing.Point(568, 139)
+        Me.butRmsTestConnection.Location = New System.Drawing.Point(339, 139)
         Me.butRmsTestConnection.Name = "butRmsTestConnection"
         Me.butRmsTestConnection.Size = New System.Drawing.Size(113, 23)
         Me.butRmsTestConnection.TabIndex = 21

@@ -47,10 +47,20 @@ Public Class frmConfig
         'VALNEVIK connection
         LoadValnevikSettings()
 
+        ' The account types, tenders and deposit accounts come from RMS and VALNEVIK, which
+        ' may not be reachable yet. The form still opens, so the connections can be set.
         'Customer settings
-        LoadCustomersSyncSettings()
+        Try
+            LoadCustomersSyncSettings()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Configuration")
+        End Try
 
-        LoadSalesSyncSettings()
+        Try
+            LoadSalesSyncSettings()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Configuration")
+        End Try
 
     End Sub
 
@@ -245,7 +255,7 @@ Public Class frmConfig
 
     Private Sub cmbRmsServer_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbRmsServer.TextChanged
 
-        m_blnRmsDatastoresValid = True
+        m_blnRmsDatastoresValid = False
 
         'Blank credentials
         txtRmsUsername.Text = ""
@@ -268,14 +278,14 @@ Public Class frmConfig
 
     Private Sub txtRmsUsername_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRmsUsername.TextChanged
 
-        m_blnRmsDatastoresValid = True
+        m_blnRmsDatastoresValid = False
         txtRmsPassword.Text = ""
 
     End Sub
 
     Private Sub txtRmsPassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRmsPassword.TextChanged
 
-        m_blnRmsDatastoresValid = True
+        m_blnRmsDatastoresValid = False
 
     End Sub
 
@@ -592,8 +602,8 @@ Public Class frmConfig
         cmbRMSTender.DisplayMember = "Description"
         cmbRMSTender.ValueMember = "ID"
 
-        ' The accounting connection is opened while the form loads, and nothing here catches a
-        ' failure to open it.
+        ' The accounting connection is opened while the form loads. A failure to open it ends
+        ' this load, and LoadSettings reports it.
         Using cn As OdbcConnection = clsValnevikInterface.GetOdbcConnection(True)
 
             'Open connection

@@ -1,21 +1,49 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Runs forms as the program does, on an STA thread under the display (Xvfb), and answers the
+''' Runs forms as the program does, on one STA thread under the display (Xvfb), and answers the
 ''' windows that open on it: each open window that the test names is handed to its answer, and
 ''' every message box is closed and its text kept.
 ''' </summary>
 Public Module modUi
 
+    Private m_ctlUi As Control
+    Private ReadOnly m_objUiLock As New Object
+
     ''' <summary>
-    ''' Runs the action on a new STA thread; while it runs, a timer on that thread passes every
-    ''' other open form of a type named in dicAnswers to its answer, once. Message boxes are closed
-    ''' and their texts added to lstMessages. Rethrows what the action threw.
+    ''' The one UI thread of the tests (STA, with a message loop), as the program has one: Mono's
+    ''' WindowsFormsSynchronizationContext keeps posting to the first UI thread of the process.
+    ''' </summary>
+    Private Function UiControl() As Control
+        SyncLock m_objUiLock
+            If m_ctlUi Is Nothing Then
+                Dim mreReady As New Threading.ManualResetEvent(False)
+                Dim thrUi As New Threading.Thread(
+                    Sub()
+                        m_ctlUi = New Control
+                        m_ctlUi.CreateControl()
+                        mreReady.Set()
+                        Application.Run()
+                    End Sub)
+                thrUi.SetApartmentState(Threading.ApartmentState.STA)
+                thrUi.IsBackground = True
+                thrUi.Start()
+                mreReady.WaitOne()
+            End If
+            Return m_ctlUi
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Runs the action on the UI thread; while it runs, a timer there passes every other open form
+    ''' of a type named in dicAnswers to its answer, once. Message boxes are closed and their texts
+    ''' added to lstMessages. Rethrows what the action threw.
     ''' </summary>
     Public Sub RunSta(ByVal actAction As Action, ByVal dicAnswers As Dictionary(Of String, Action(Of Form)), Optional ByVal lstMessages As List(Of String) = Nothing)
         Dim exFailure As Exception = Nothing
+        Dim mreDone As New Threading.ManualResetEvent(False)
 
-        Dim thrUi As New Threading.Thread(
+        UiControl().BeginInvoke(CType(
             Sub()
                 Dim hsAnswered As New HashSet(Of Form)
                 Using tmrAnswer As New Timer With {.Interval = 200}
@@ -40,13 +68,10 @@ Public Module modUi
                         exFailure = ex
                     End Try
                 End Using
-            End Sub)
-        thrUi.SetApartmentState(Threading.ApartmentState.STA)
-        thrUi.Start()
-        If Not thrUi.Join(TimeSpan.FromMinutes(3)) Then
-            thrUi.Abort()
-            Throw New TimeoutException("The form did not close.")
-        End If
+                mreDone.Set()
+            End Sub, MethodInvoker))
+
+        If Not mreDone.WaitOne(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The form did not close.")
         If exFailure IsNot Nothing Then Throw New ApplicationException("On the UI thread: " & exFailure.ToString, exFailure)
     End Sub
 
