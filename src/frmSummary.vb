@@ -49,8 +49,8 @@ Public Class frmSummary
                 lviOperation.SubItems.Add(sloOperation.MachineName)
                 lviOperation.SubItems.Add(sloOperation.Operation)
 
-                ' Customer and supplier runs carry no money, so their Total cell stays blank.
-                If sloOperation.Operation <> "CustomersToRms" And sloOperation.Operation <> "SuppliersToRms" Then
+                ' Customer, supplier and item runs carry no money, so their Total cell stays blank.
+                If sloOperation.Operation <> "CustomersToRms" And sloOperation.Operation <> "SuppliersToRms" And sloOperation.Operation <> "ItemsToValnevik" Then
                     Dim decTotal As Decimal = 0
 
                     For Each sliItem As SyncLogItem In sloOperation.Items
@@ -84,8 +84,8 @@ Public Class frmSummary
             lviAction.SubItems.Add(sliAction.PONumber)
 
             ' The Total sub-item is skipped for these runs, leaving that column empty.
-            If sloOperation.Operation <> "CustomersToRms" And sloOperation.Operation <> "SuppliersToRms" Then
-                lviAction.SubItems.Add(sliAction.Total.ToString("C"))
+            If sloOperation.Operation <> "CustomersToRms" And sloOperation.Operation <> "SuppliersToRms" And sloOperation.Operation <> "ItemsToValnevik" Then
+                lviAction.SubItems.Add(sliAction.Total.Value.ToString("C"))
             End If
 
             lvItems.Items.Add(lviAction)

@@ -52,10 +52,12 @@ Public Class frmSync
     End Sub
 
     Private Sub m_bwWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_bwWorker.RunWorkerCompleted
-        Dim slLog As modSyncLog.SyncLog = e.Result
+        Dim slLog As modSyncLog.SyncLog
         Dim blnExceptions As Boolean = False
 
         If e.Error Is Nothing Then
+            ' Result may be read only when the worker did not fail.
+            slLog = e.Result
             If e.Cancelled Then
                 lblStatus.Text = "Cancelled!"
                 lblOperation.Text = "Done"
@@ -71,10 +73,6 @@ Public Class frmSync
                     Exit For
                 End If
             Next
-
-            ' Old logs are pruned before this run's log is saved.
-            Call modSyncLog.SyncLogDeleteOld()
-            Call modSyncLog.SyncLocSave(slLog)
 
             If blnExceptions Then
                 Using frmSummary As New frmSummary
@@ -185,6 +183,10 @@ Public Class frmSync
             slLog.Entries.Add(SyncPurchasesToValnevik(Me))
         End If
 
+        ' Old logs are pruned before this run's log is saved. Both run here on the worker, so a
+        ' database that fails them ends the run on the "Error!" path.
+        Call modSyncLog.SyncLogDeleteOld()
+        Call modSyncLog.SyncLocSave(slLog)
 
         ' Setting the step to the total makes the final report fill the bar.
         m_intCurrentStep = m_intTotalSteps
