@@ -498,7 +498,7 @@ Module modOperations
                                                     Dim strTenderAcNo As String = strTenderChunk(1).Replace("-", "").Trim
                                                     If strTenderName.ToLower = strTenderDesc.Trim.ToLower Then
 
-                                                        clsValnevik.WriteSale(cnValnevik, ValnevikSale)
+                                                        If blnIsCashSaleOnly Then clsValnevik.WriteSale(cnValnevik, ValnevikSale)
                                                         ValnevikPayment.DepositAccountNo = Integer.Parse(strTenderAcNo)
                                                         blnIsCashSaleOnly = False
                                                         ValnevikSale.Payment = ValnevikPayment
