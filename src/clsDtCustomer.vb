@@ -869,10 +869,10 @@ Partial Friend NotInheritable Class clsDbCustomer
             Me.m_dcTotalSales.AllowDBNull = False
             MyBase.Columns.Add(Me.m_dcTotalSales)
             Me.m_dcAccountOpened = New DataColumn("AccountOpened", GetType(System.DateTime), Nothing, System.Data.MappingType.Element)
-            Me.m_dcAccountOpened.AllowDBNull = False
+            Me.m_dcAccountOpened.AllowDBNull = True
             MyBase.Columns.Add(Me.m_dcAccountOpened)
             Me.m_dcLastVisit = New DataColumn("LastVisit", GetType(System.DateTime), Nothing, System.Data.MappingType.Element)
-            Me.m_dcLastVisit.AllowDBNull = False
+            Me.m_dcLastVisit.AllowDBNull = True
             MyBase.Columns.Add(Me.m_dcLastVisit)
             Me.m_dcTotalVisits = New DataColumn("TotalVisits", GetType(System.Int32), Nothing, System.Data.MappingType.Element)
             Me.m_dcTotalVisits.AllowDBNull = False
