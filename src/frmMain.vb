@@ -79,7 +79,11 @@ Public Class frmMain
             sfdExport.FileName = "SyncRuns.csv"
 
             If sfdExport.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ExportRuns(sfdExport.FileName)
+                Try
+                    ExportRuns(sfdExport.FileName)
+                Catch ex As Exception
+                    MsgBox("The runs could not be exported: " & ex.Message, MsgBoxStyle.Exclamation, "Export")
+                End Try
             End If
         End Using
     End Sub
