@@ -35,8 +35,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
             Dim rowclsDrNORLELIA_ProjectConfiguration As clsDrNORLELIA_ProjectConfiguration
             rowclsDrNORLELIA_ProjectConfiguration = CType(Me.NewRow, clsDrNORLELIA_ProjectConfiguration)
             ' Values are assigned by position, so they must stay in the order of ID,
-            ' ProviderID, Options as added in InitClass.
-            Dim columnValuesArray() As Object = New Object() {ID, ProviderID, Options}
+            ' ProviderID, Options, DBTimeStamp as added in InitClass.
+            Dim columnValuesArray() As Object = New Object() {ID, ProviderID, Options, New Byte() {}}
             rowclsDrNORLELIA_ProjectConfiguration.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrNORLELIA_ProjectConfiguration)
             Return rowclsDrNORLELIA_ProjectConfiguration
