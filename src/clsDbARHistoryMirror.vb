@@ -174,7 +174,8 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                 "[RemoteARID] = @RemoteARID, " & _
                 "[RemotePaymentID] = @RemotePaymentID, " & _
                 "[Payment] = @Payment, " & _
-                "[IsProcessed] = @IsProcessed"
+                "[IsProcessed] = @IsProcessed " & _
+                "WHERE [ID] = @ID"
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
                 Using scupdate As New SqlCommand(strSQL, scConnection)
@@ -277,7 +278,8 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                 "[RemoteARID] = @RemoteARID, " & _
                 "[RemotePaymentID] = @RemotePaymentID, " & _
                 "[Payment] = @Payment, " & _
-                "[IsProcessed] = @IsProcessed"
+                "[IsProcessed] = @IsProcessed " & _
+                "WHERE [ID] = @ID"
             Using scupdate As New SqlCommand(strSQL, scConnection)
                 scupdate.CommandTimeout = 15
                 scupdate.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -371,7 +373,8 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                 "[RemoteARID] = @RemoteARID, " & _
                 "[RemotePaymentID] = @RemotePaymentID, " & _
                 "[Payment] = @Payment, " & _
-                "[IsProcessed] = @IsProcessed"
+                "[IsProcessed] = @IsProcessed " & _
+                "WHERE [ID] = @ID"
             Using scupdate As New SqlCommand(strSQL, scConnection, stTransaction)
                 scupdate.CommandTimeout = 15
                 scupdate.Parameters.Add("@ID", SqlDbType.Int).Value = intID
