@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                     ' The invariant culture keeps the date text independent of the machine's
                     ' regional settings.
                     lstrFilter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant formatting keeps the decimal separator a period whatever the
                     ' machine's regional settings, e.g. 12.5 rather than 12,5.
@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                     lstrFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf (spParam.Value) Is Date Then
                     lstrFilter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     lstrFilter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                      spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
 
             Dim larField() As Object = { _
                 ID, StoreID, CustomerID, [Date], DueDate, OriginalAmount, _
-                TransactionNumber, Type, Balance, ValneVikInvoiceNumber}
+                TransactionNumber, Type, Balance, Nothing, ValneVikInvoiceNumber}
 
             drAccountReceivable.ItemArray = larField
             Me.Rows.Add(drAccountReceivable)
