@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 					' A Boolean is written as quoted True or False.
 					strWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					strWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
+					strWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' The invariant culture keeps '.' as the decimal point on every machine: 12.5
 					' gives "Amount = 12.5", never "Amount = 12,5".
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					strWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					strWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
+					strWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					strWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
 				Else
