@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
             Dim rowClsDrAccountReceivableHistory As clsDrAccountReceivableHistory = CType(Me.NewRow, clsDrAccountReceivableHistory)
             ' ItemArray assigns values by column position, not by name. The order of this array is
             ' therefore tied to the column order the table holds.
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, AccountReceivableID, BatchNumber, Amount, PaymentID, Comment, CashierID, [Date], HistoryType, TransferArID, ReasonCodeID, RemoteStoreID, RemotePaymentID, MRSUploaded}
+            Dim columnValuesArray() As Object = New Object() {ID, StoreID, AccountReceivableID, BatchNumber, Amount, PaymentID, Comment, CashierID, [Date], Nothing, HistoryType, TransferArID, ReasonCodeID, RemoteStoreID, RemotePaymentID, MRSUploaded}
             rowClsDrAccountReceivableHistory.ItemArray = columnValuesArray
             ' Adding the row raises RowChanging and then RowChanged with the action Add. A handler
             ' that throws during RowChanging stops the add.
