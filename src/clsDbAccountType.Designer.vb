@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 				ElseIf TypeOf lspParam.Value Is Boolean Then
 					liParams.Add(lspParam.ParameterName.Substring(1) & " = '" & CType(lspParam.Value, Boolean) & "'")
 				ElseIf TypeOf lspParam.Value Is DateTime Then
-					liParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, lspParam.ParameterName.Substring(1) & " = {0}", lspParam.Value))
+					liParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, lspParam.ParameterName.Substring(1) & " = #{0}#", lspParam.Value))
 				ElseIf IsNumeric(lspParam.Value) Then
 					liParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, lspParam.ParameterName.Substring(1) & " = {0}", lspParam.Value))
 				Else
@@ -153,7 +153,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 				ElseIf TypeOf lspParam.Value Is Boolean Then
 					liParams.Add(lspParam.ParameterName.Substring(1) & " = '" & CType(lspParam.Value, Boolean) & "'")
 				ElseIf TypeOf lspParam.Value Is DateTime Then
-					liParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, lspParam.ParameterName.Substring(1) & " = {0}", lspParam.Value))
+					liParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, lspParam.ParameterName.Substring(1) & " = #{0}#", lspParam.Value))
 				ElseIf IsNumeric(lspParam.Value) Then
 					liParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, lspParam.ParameterName.Substring(1) & " = {0}", lspParam.Value))
 				Else
