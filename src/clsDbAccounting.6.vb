@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 					' Booleans are compared as the quoted text 'True' or 'False'.
 					lsFilterList.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					lsFilterList.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lsFilterList.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf (IsNumeric(spParam.Value)) Then
 					' The invariant culture keeps '.' as the decimal separator, whatever the
 					' machine's regional settings.
@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class clsDbAccounting
 
 		Public Overloads Function AddAccountingRow(ByVal ID As Integer, ByVal TableName As String, ByVal FieldName As String, ByVal DetailID As Integer, ByVal Description As String, ByVal DebitAccount As String, ByVal CreditAccount As String, ByVal StoreID As Integer, ByVal DisplayPosition As Integer) As clsDbAccounting.clsDrAccounting
 			Dim drAccounting As clsDbAccounting.clsDrAccounting = CType(Me.NewRow, clsDbAccounting.clsDrAccounting)
-			Dim aoValues() As Object = New Object() {ID, TableName, FieldName, DetailID, Description, DebitAccount, CreditAccount, StoreID, DisplayPosition}
+			Dim aoValues() As Object = New Object() {ID, TableName, FieldName, DetailID, Description, DebitAccount, CreditAccount, Nothing, StoreID, DisplayPosition}
 			drAccounting.ItemArray = aoValues
 			Me.Rows.Add(drAccounting)
 			Return drAccounting
