@@ -8,16 +8,21 @@ Partial Friend NotInheritable Class clsDbAlias
 
     ''' <summary>
     ''' Screens a caller-supplied ORDER BY text before it is pasted into SQL. It cannot be sent as a
-    ''' parameter.
+    ''' parameter. Returns " ORDER BY " and the text, or an empty string when there is no text.
     ''' </summary>
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Allows only word characters, whitespace, square brackets, commas and periods. "[Alias]
-        ' DESC, [ID]" passes; anything holding a quote, semicolon, dash or parenthesis is
-        ' rejected. Nothing is returned unchanged.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+        ' Allows only a comma-separated list of column names, plain or bracketed and optionally
+        ' dotted, each followed by at most ASC or DESC. "[Alias] DESC, [ID]" passes; anything
+        ' else, including a quote, semicolon, dash or parenthesis, is rejected. Nothing or blank
+        ' text leaves the ORDER BY out.
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, _
+         "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?" & _
+         "(\s*,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", _
+         RegexOptions.IgnoreCase) Then
             Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
         End If
-        Return strOrderBy
+        If String.IsNullOrWhiteSpace(strOrderBy) Then Return ""
+        Return " ORDER BY " & strOrderBy
     End Function
 
 #End Region
@@ -117,7 +122,7 @@ Partial Friend NotInheritable Class clsDbAlias
             ' CheckOrderBy runs inside the Try, so its ArgumentException reaches the caller
             ' wrapped in ApplicationException, the same as a database error.
             strSQL = "SELECT [ID], [ItemID], [Alias], [DBTimeStamp] " & _
-             "FROM [Alias] ORDER BY " & CheckOrderBy(strOrderBy)
+             "FROM [Alias]" & CheckOrderBy(strOrderBy)
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -222,7 +227,7 @@ Partial Friend NotInheritable Class clsDbAlias
                 strSQL &= " WHERE " & Join(lstTerms.ToArray, " AND ")
             End If
             ' Appended last, after any WHERE clause. The text must pass CheckOrderBy.
-            strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL &= CheckOrderBy(strOrderBy)
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -325,7 +330,7 @@ Partial Friend NotInheritable Class clsDbAlias
             If lstTerms.Count > 0 Then
                 strSQL &= " WHERE " & Join(lstTerms.ToArray, " AND ")
             End If
-            strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL &= CheckOrderBy(strOrderBy)
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -395,7 +400,7 @@ Partial Friend NotInheritable Class clsDbAlias
         Dim strSQL As String
         Try
             strSQL = "SELECT [ID], [ItemID], [Alias], [DBTimeStamp] " & _
-             "FROM [Alias] WHERE [ID] = @ID ORDER BY " & CheckOrderBy(strOrderBy)
+             "FROM [Alias] WHERE [ID] = @ID" & CheckOrderBy(strOrderBy)
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -467,7 +472,7 @@ Partial Friend NotInheritable Class clsDbAlias
         Dim strSQL As String
         Try
             strSQL = "SELECT [ID], [ItemID], [Alias], [DBTimeStamp] " & _
-             "FROM [Alias] ORDER BY " & CheckOrderBy(strOrderBy)
+             "FROM [Alias]" & CheckOrderBy(strOrderBy)
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
@@ -559,7 +564,7 @@ Partial Friend NotInheritable Class clsDbAlias
             If lstTerms.Count > 0 Then
                 strSQL &= " WHERE " & Join(lstTerms.ToArray, " AND ")
             End If
-            strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL &= CheckOrderBy(strOrderBy)
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlCommand(strSQL, cn)
