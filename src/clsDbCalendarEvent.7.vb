@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class clsDbCalendarEvent
           ' The Boolean is written as the text 'True' or 'False' inside quotes.
           asWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'") ' Booleans
         ElseIf TypeOf (spParam.Value) Is Date Then
-          asWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+          asWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
         ElseIf IsNumeric(spParam.Value) Then
           ' The invariant culture keeps '.' as the decimal separator, so 12.5 is written "12.5"
           ' and never "12,5", whatever the machine culture.
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class clsDbCalendarEvent
         ElseIf TypeOf (spParam.Value) Is Boolean Then
           asWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'") ' Booleans
         ElseIf TypeOf (spParam.Value) Is Date Then
-          asWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+          asWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
         ElseIf IsNumeric(spParam.Value) Then
           asWhere.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
         Else
