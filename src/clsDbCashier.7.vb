@@ -334,13 +334,13 @@ Partial Friend NotInheritable Class clsDbCashier
         Dim strQuery As String
 
         ' The order-by text is pasted into the SQL because SQL Server cannot take column names as
-        ' parameters. Only word characters, brackets, spaces, commas and dots pass the check
-        ' below. "[Name] DESC, [Number]" is accepted, while quotes, semicolons, dashes and
-        ' parentheses are refused. An empty string also fails, and Nothing makes Regex.IsMatch
-        ' throw, which arrives wrapped below.
+        ' parameters. Only a comma-separated list of plain, bracketed or dotted column names, each
+        ' optionally followed by ASC or DESC, passes the check below. "[Name] DESC, [Number]" is
+        ' accepted, while anything else is refused. An empty string also fails, and Nothing makes
+        ' Regex.IsMatch throw, which arrives wrapped below.
         Try
             ' Only column lists may be used for sorting.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then _
+            If Not Regex.IsMatch(strOrderBy, "^\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then _
              Throw New ApplicationException( _
               "Invalid sort order: " & strOrderBy)
 
@@ -454,7 +454,7 @@ Partial Friend NotInheritable Class clsDbCashier
              strQuery &= " WHERE " & Join(aWhereClauses.ToArray, " AND ")
 
             ' Only column lists may be used for sorting.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then _
+            If Not Regex.IsMatch(strOrderBy, "^\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then _
              Throw New ApplicationException( _
               "Invalid sort order: " & strOrderBy)
 
