@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class clsDbCheck
     Friend Shared Sub Insert(ByVal intID As Integer, ByVal strLookupCode As String, ByVal strAccountName As String, ByVal shtStatusCode As Int16, ByVal intStoreID As Integer)
 
         Try
-            Dim strSql As String = "INSERT INTO [Check] ([ID], [LookupCode], [AccountName], [StatusCode], [StoreID]) VALUES (@ID, @LookupCode, @AccountName, @StatusCode, @StoreID)"
+            Dim strSql As String = "SET IDENTITY_INSERT [Check] ON; INSERT INTO [Check] ([ID], [LookupCode], [AccountName], [StatusCode], [StoreID]) VALUES (@ID, @LookupCode, @AccountName, @StatusCode, @StoreID); SET IDENTITY_INSERT [Check] OFF"
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlCommand(strSql, scConnection)
