@@ -141,14 +141,15 @@ Partial Friend NotInheritable Class clsDbConfiguration
 				If (aslstParameters.Count > 0) Then
 					strSQL &= " WHERE " & Join(aslstParameters.ToArray(), " AND ")
 				End If
-				' The pattern allows only word characters, square brackets, whitespace, commas and
-				' dots, as in "[StoreName] DESC, [ID]". Anything else throws before the connection
-				' opens. Nothing skips the check, and an empty string matches the pattern.
+				' The pattern allows only a comma-separated list of column names, each optionally
+				' followed by ASC or DESC, as in "[StoreName] DESC, [ID]". Anything else throws before
+				' the connection opens. Nothing skips the check, and an empty string matches the
+				' pattern; either leaves the ORDER BY out.
 				If strOrderBy IsNot Nothing AndAlso _
-				 Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+				 Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 					Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 				End If
-				strSQL &= " ORDER BY " & strOrderBy
+				If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 				Using cnSql As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 					cnSql.Open()
@@ -227,7 +228,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 				' This is the same pattern check as in GetDataSetLikeSort, and any character
 				' outside it raises "Invalid sort expression".
 				If strOrderBy IsNot Nothing AndAlso _
-				 Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+				 Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 					Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 				End If
 				Dim strSQL As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], " & _
@@ -248,7 +249,8 @@ Partial Friend NotInheritable Class clsDbConfiguration
 				 "[PasswordLength], [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], " & _
 				 "[DefaultDistributionMethod], [UseLandedCost], [BackorderDeposit], [NumberFormat], " & _
 				 "[NextNumber], [useAutonumberConfig] " & _
-				 "FROM [Configuration] WHERE [ID] = @ID ORDER BY " & strOrderBy
+				 "FROM [Configuration] WHERE [ID] = @ID"
+				If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
 				Using cnSql As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 					cnSql.Open()
