@@ -21,11 +21,11 @@ Partial Friend NotInheritable Class clsDbConfiguration
         Dim dsData As clsDsConfiguration
 
         Try
-            ' The sort text is spliced into the SQL, so it is limited to word characters,
-            ' brackets, dots, commas and whitespace. "[StoreName] DESC, [ID]" passes, but
-            ' anything with quotes, semicolons, parentheses or hyphens is rejected before a
-            ' command is created. An empty or Nothing value skips the check.
-            If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            ' The sort text is spliced into the SQL, so it is limited to a comma-separated list
+            ' of plain, bracketed or dotted column names, each optionally followed by ASC or
+            ' DESC. "[StoreName] DESC, [ID]" passes, but anything else is rejected before a
+            ' command is created. An empty or Nothing value skips the check and the ORDER BY.
+            If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
             ' This column list is repeated word for word in every method of this class. A
             ' column added or removed must be changed in all of them to keep the returned
@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
                 ", [AccountLockedCheck], [LockOutAttempts], [LockOutPeriod], [ComplexityRequired], [PasswordLength]" &
                 ", [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], [DefaultDistributionMethod], [UseLandedCost]" &
                 ", [BackorderDeposit], [NumberFormat], [NextNumber], [useAutonumberConfig] FROM [Configuration]" &
-                " ORDER BY " & strOrderBy
+                If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             ' stTransaction may be Nothing only when scConnection has no open local
             ' transaction. SqlCommand will not run on such a connection unless it carries that
@@ -225,8 +225,8 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
             ' This is the same sort check as the unfiltered overload. It runs after the WHERE
             ' clause is appended because ORDER BY has to come last in the statement.
-            If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdSq As New SqlCommand(strSQL, scConnection, stTransaction)
 
@@ -393,8 +393,8 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
             ' As in GetDataSetSort, the sort text is checked only once the WHERE clause is in
             ' place, then appended last.
-            If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cmdSq As New SqlCommand(strSQL, scConnection, stTransaction)
 
