@@ -131,7 +131,9 @@ Partial Friend NotInheritable Class clsDbCurrency
             End If
             ' strOrderBy must be only the column list. The " ORDER BY " keyword is already added
             ' here.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+                strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             'Creating a new SqlCommand Object
             'passing in the SQL Statement and the Connection
@@ -232,7 +234,10 @@ Partial Friend NotInheritable Class clsDbCurrency
             If Not IsSafeOrderByClause(strOrderBy) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
-            strSQL = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] WHERE [ID] = @ID"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+                strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             scCommand = New SqlClient.SqlCommand(strSQL, scConnection)
             'using
@@ -803,7 +808,10 @@ Partial Friend NotInheritable Class clsDbCurrency
             If Not IsSafeOrderByClause(strOrderBy) Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
-            strSQL = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+                strSQL &= " ORDER BY " & strOrderBy
+            End If
             scCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
             'using
             Using scCommand
@@ -835,8 +843,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 
     'Allows column names, brackets, commas, dots and ASC/DESC only
     Private Shared Function IsSafeOrderByClause(ByVal strOrderBy As String) As Boolean
-        ' Nothing is accepted here, and the callers then append " ORDER BY " with no column list
-        ' after it.
+        ' Nothing is accepted here, and the callers then leave out the ORDER BY clause.
         If strOrderBy Is Nothing Then
             Return True
         End If
