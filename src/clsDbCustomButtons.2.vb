@@ -307,7 +307,8 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
     ' Get the data.
     Dim strSql As String = _
-     "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons] ORDER BY " & strOrderBy
+     "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
+    If Not String.IsNullOrEmpty(Trim(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
     Try
       ' Accept only column names, brackets, commas and sort directions in the ORDER BY clause.
@@ -413,7 +414,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' The ORDER BY clause is appended after WHERE, as SQL requires. It uses the text validated
       ' on the line above.
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrEmpty(Trim(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
       ' Create the database command for retrieving the records.
       Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -521,7 +522,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
       ' Accept only column names, brackets, commas and sort directions in the ORDER BY clause.
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' ORDER BY must follow the WHERE clause built above.
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrEmpty(Trim(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
       ' Create the database command for retrieving the records.
       Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
