@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
             ' SQL is built.
             If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
-            strSelect &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim.Length > 0 Then strSelect &= " ORDER BY " & strOrderBy
 
             'Get data
             Using sqlSelectCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
             If alsWhere.Count > 0 Then strSelect &= " WHERE " & Join(alsWhere.ToArray, " AND ")
             If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-            strSelect &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim.Length > 0 Then strSelect &= " ORDER BY " & strOrderBy
 
             'Get data
             Using sqlSelectCommand As New SqlClient.SqlCommand(strSelect, scConnection, stTransaction)
@@ -532,7 +532,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
                     ' Boolean values are compared as the quoted text 'True' or 'False'.
                     asFilter.Add(sqlParam.ParameterName.Substring(1) & " = '" & CStr(CBool(sqlParam.Value)) & "'")
                 ElseIf TypeOf sqlParam.Value Is Date Then
-                    asFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sqlParam.ParameterName.Substring(1) & " = {0}", sqlParam.Value))
+                    asFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sqlParam.ParameterName.Substring(1) & " = #{0}#", sqlParam.Value))
                 ElseIf IsNumeric(sqlParam.Value) Then
                     ' Invariant culture keeps the decimal point as '.', so 1.5 is written as "1.5"
                     ' whatever the machine's regional settings.
