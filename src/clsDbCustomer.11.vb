@@ -375,16 +375,18 @@ Partial Friend NotInheritable Class clsDbCustomer
 
   ''' <summary>
   ''' Checks a caller-supplied sort text before it is spliced into ORDER BY, because a sort
-  ''' expression cannot be sent as a SqlParameter. Only letters, digits, underscore, square
-  ''' brackets, whitespace, commas and dots pass, so "[LastName] DESC, [FirstName]" is accepted
-  ''' while quotes, semicolons, dashes and parentheses are refused.
+  ''' expression cannot be sent as a SqlParameter. Only a comma-separated list of plain,
+  ''' bracketed or dotted column names, each optionally followed by ASC or DESC, passes, so
+  ''' "[LastName] DESC, [FirstName]" is accepted while anything else is refused.
   ''' </summary>
   Private Shared Function ValidatedCustomerOrderBy(ByVal strOrderBy As String) As String
 
     ' Nothing is rejected here, but an empty or all-blank string matches the pattern and yields
     ' "ORDER BY " with no column, which SQL Server rejects. The exception thrown here is caught
     ' and wrapped again by the calling method's catch block.
-    If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+    Dim strName As String = "(?:\[[\w\s\.]*\]|\w+)"
+    Dim strItem As String = strName & "(?:\." & strName & ")*(?:\s+(?:ASC|DESC))?"
+    If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
     Return strOrderBy
 
   End Function
