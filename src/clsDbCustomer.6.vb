@@ -248,11 +248,12 @@ Partial Friend NotInheritable Class clsDbCustomer
         Try
 
             ' ORDER BY cannot take a SQL parameter, so the sort text is pasted into the statement
-            ' and this pattern is the only check on it. It admits letters, digits, underscore,
-            ' square brackets, whitespace, commas and dots. "[LastName] DESC, FirstName" or
+            ' and this pattern is the only check on it. It admits a comma-separated list of plain,
+            ' bracketed or dotted column names, each optionally followed by COLLATE and ASC or
+            ' DESC. "[LastName] DESC, FirstName" or
             ' "Customer.City" pass; anything with a quote, semicolon, hyphen or parenthesis is
             ' rejected.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^(?:\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*)*|\s*)$", RegexOptions.IgnoreCase) Then
                 ' This is thrown inside the Try, so the general Catch below wraps it again. The
                 ' caller receives an ApplicationException whose message starts with the method
                 ' prefix and then this text.
@@ -579,7 +580,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
             ' The sort text is checked after the WHERE text is built but still before the
             ' connection opens, so a rejected sort never reaches the database.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^(?:\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*)*|\s*)$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -839,7 +840,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
             ' The check sits after the LIKE conditions and before Open, so a rejected sort costs
             ' no round trip to the server.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^(?:\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*)*|\s*)$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -995,7 +996,7 @@ Partial Friend NotInheritable Class clsDbCustomer
 
             ' The sort text is checked before the statement is built. With the single ID filter,
             ' the ordering only decides the order of rows that share that ID.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "^(?:\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+COLLATE\s+\w+)?(?:\s+(?:ASC|DESC))?\s*)*|\s*)$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
