@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
 				ElseIf TypeOf spParam.Value Is DateTime Then
 					' Invariant culture keeps the date text independent of the user's regional
 					' settings.
-					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' Invariant culture writes the decimal point as ".", e.g. 1.5 rather than
 					' "1,5", which is the form the filter syntax reads.
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 				Else
