@@ -440,9 +440,9 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 '''</summary>
 	 '''<param name="strOrderBy">Sort expression to check</param>
 	 Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		  ' Null or blank input is returned as is, without the pattern check.
+		  ' Null or blank input falls back to sorting by [ID], without the pattern check.
 		  If String.IsNullOrWhiteSpace(strOrderBy) Then
-				Return strOrderBy
+				Return "[ID]"
 		  End If
 		  For Each strItem As String In strOrderBy.Split(","c)
 				' Each comma-separated item must be a single column name, bare or in brackets,
