@@ -19,11 +19,14 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 #If False Then
 	Private Shared Function CheckOrderBy(strOrderBy As String) As String
 
-		' The pattern admits only letters, digits, underscores, whitespace, square brackets,
-		' commas and dots. So "[Code] DESC, Sequence" passes, and any clause with a quote,
+		' The pattern admits only a comma-separated list of column names, plain or in square
+		' brackets and optionally dotted, each optionally followed by ASC or DESC. So
+		' "[Code] DESC, Sequence" passes, and any clause with a quote,
 		' semicolon, hyphen or parenthesis is rejected. An empty string also passes and leaves a
 		' bare "ORDER BY", which fails only when the query runs.
-		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		Dim strItem As String = "\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*"
+		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, _
+				"^(" & strItem & "(," & strItem & ")*|\s*)$", RegexOptions.IgnoreCase) Then
 			Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 		' The clause is returned unchanged and appended to the SQL text as is. Column names in it
