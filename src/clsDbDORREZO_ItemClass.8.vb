@@ -46,7 +46,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
                 ElseIf TypeOf sprParam.Value Is Date Then
                     strFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     sprParam.ParameterName.Substring(1) + " = {0}", sprParam.Value))
+                     sprParam.ParameterName.Substring(1) + " = #{0}#", sprParam.Value))
                 ElseIf IsNumeric(sprParam.Value) Then
                     ' The invariant culture keeps a '.' as the decimal point whatever the
                     ' machine locale is. For example, Short 2 becomes Dimensions = 2. Strings
@@ -132,7 +132,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
                 ElseIf TypeOf sprParam.Value Is Date Then
                     strFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     sprParam.ParameterName.Substring(1) + " = {0}", sprParam.Value))
+                     sprParam.ParameterName.Substring(1) + " = #{0}#", sprParam.Value))
                 ElseIf IsNumeric(sprParam.Value) Then
                     strFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
