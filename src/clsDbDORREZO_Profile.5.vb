@@ -11,7 +11,8 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 
 	' Accepts only a comma separated list of table columns, each optionally followed by ASC or DESC
 	Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+		' An empty sort string means no particular order, which still needs an expression after ORDER BY.
+		If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
 		For Each strTerm As String In strOrderBy.Split(","c)
 			Dim astrWords As String() = strTerm.Trim().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
 			' A term passes only with one or two words: a listed column, optionally in brackets,
