@@ -186,8 +186,9 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
      ByVal dblSupplierTaxRate As Double)
 
         ' ID is listed here, unlike the auto-numbered overloads, so the row keeps the number
-        ' passed in intID.
-        Const strSQL As String = "INSERT INTO [DORREZO_Profile] ([ID], [Code], [Description], [SeqNoInMatrix], [UseAttributes], " & _
+        ' passed in intID. IDENTITY_INSERT is switched on for the insert and off again after it.
+        Const strSQL As String = "SET IDENTITY_INSERT [DORREZO_Profile] ON; " & _
+         "INSERT INTO [DORREZO_Profile] ([ID], [Code], [Description], [SeqNoInMatrix], [UseAttributes], " & _
          "[UserFields], [CreateMode], [CreateQty], [MatrixTitleID1], [MatrixTitleID2], [MatrixTitleID3], " & _
          "[ItemLookupCodeMask], [DescriptionMask], [ExtendedDescriptionMask], [BinLocationMask], " & _
          "[SubDescription1Mask], [SubDescription2Mask], [SubDescription3Mask], [LinkedLookupCodeMask], [LinkedDescriptionMask], [FormulaOrder], " & _
@@ -198,7 +199,8 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
          "@ItemLookupCodeMask, @DescriptionMask, @ExtendedDescriptionMask, @BinLocationMask, " & _
          "@SubDescription1Mask, @SubDescription2Mask, @SubDescription3Mask, @LinkedLookupCodeMask, @LinkedDescriptionMask, @FormulaOrder, " & _
          "@CostFormula, @ReplacementCostFormula, @PriceFormula, @PriceAFormula, @PriceBFormula, @PriceCFormula, " & _
-         "@ItemTaxID, @ItemBarcodeFormat, @SupplierTaxRate)"
+         "@ItemTaxID, @ItemBarcodeFormat, @SupplierTaxRate); " & _
+         "SET IDENTITY_INSERT [DORREZO_Profile] OFF;"
 
         Try
 
