@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			' quote, semicolon, hyphen or parenthesis throws. The check runs before any connection
 			' is opened.
 			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			' The sort text is checked before the SQL is built and before any connection is
 			' opened.
 			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-			Dim strSql As String = "SELECT [Id]" & ", [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [Id]" & ", [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id" & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbDimension
 		Try
 			' The sort text is checked before the SQL is built.
 			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-			Dim strSql As String = "SELECT [Id]" & ", [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [Id]" & ", [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]" & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection)
 				scCommand.CommandTimeout = 15
