@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			
 			' Add the ORDER BY clause
-			strSQL &= " ORDER BY " & strOrderBy
+			If (strOrderBy & "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy
 			
 			Using cmdToExecute As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				
