@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
   ''' <param name="strOrderBy"></param>
   ''' <returns></returns>
   Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-    If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+    If String.IsNullOrEmpty(strOrderBy) Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 
     ' Names are upper-case because each term is compared after ToUpperInvariant. This list must
     ' match the columns in the SELECT statements. A column added to those queries cannot be sorted
