@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 
         Public Overloads Function AddDropPayoutRow(ByVal ID As Integer, ByVal StoreID As Integer, ByVal BatchNumber As Integer, ByVal Time As Date, ByVal CashierID As Integer, ByVal Amount As Decimal, ByVal Comment As String, ByVal Recipient As String, ByVal ReasonCodeID As Integer) As clsDrDropPayout
             Dim rowclsDrDropPayout As clsDrDropPayout = CType(Me.NewRow, clsDrDropPayout)
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, BatchNumber, Time, CashierID, Amount, Comment, Recipient, ReasonCodeID}
+            Dim columnValuesArray() As Object = New Object() {ID, StoreID, BatchNumber, Time, CashierID, Amount, Comment, Recipient, Nothing, ReasonCodeID}
             rowclsDrDropPayout.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrDropPayout)
             Return rowclsDrDropPayout
