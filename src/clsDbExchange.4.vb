@@ -624,9 +624,9 @@ Partial Friend NotInheritable Class clsDbExchange
 
   'Allows only a list of the table's columns, each optionally followed by ASC or DESC
   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-    ' A null or blank value is handed back unchanged with no checks, so exactly that value follows
-    ' the words ORDER BY.
-    If String.IsNullOrWhiteSpace(strOrderBy) Then Return strOrderBy
+    ' A null or blank value means no sort order; a constant expression is returned so the words
+    ' ORDER BY still form valid SQL without ordering the rows.
+    If String.IsNullOrWhiteSpace(strOrderBy) Then Return "(SELECT NULL)"
     ' These names mirror the SELECT column list. A column added there must also be added here
     ' before it can be sorted on.
     Dim astrColumns() As String = {"ID", "DBTimeStamp", "DateCreated", "LastUpdated", "ProcessorCode", "Data", "Status", "Comment"}
