@@ -123,9 +123,11 @@ Partial Friend NotInheritable Class clsDbExchange
         Try
             ' Prepare query.
             strSql = _
+                "SET IDENTITY_INSERT [Exchange] ON; " & _
                 "INSERT INTO [Exchange] " & _
                 "([ID], [DateCreated], [LastUpdated], [ProcessorCode], [Data], [Status], [Comment]) " & _
-                "VALUES (@ID, @DateCreated, @LastUpdated, @ProcessorCode, @Data, @Status, @Comment)"
+                "VALUES (@ID, @DateCreated, @LastUpdated, @ProcessorCode, @Data, @Status, @Comment); " & _
+                "SET IDENTITY_INSERT [Exchange] OFF"
 
             cnSql = New SqlConnection(Settings.RmsConnectionString)
 
