@@ -11,13 +11,15 @@ Imports Microsoft.VisualBasic
 Partial Friend NotInheritable Class clsDbHQMessage
 
 	''' <summary>
-	''' Rejects sort clauses that contain anything other than column names, brackets, commas, periods and whitespace.
+	''' Rejects sort clauses that are anything other than a comma-separated list of column names, each optionally followed by ASC or DESC.
 	''' </summary>
 	Private Shared Sub CheckOrderByClause(ByVal strOrderBy As String)
-		' \w also admits keywords such as ASC and DESC, so "[DateSent] DESC, [ID]" passes. Quotes,
-		' semicolons, hyphens, parentheses and operators make it fail. A Nothing clause is not
+		' Each item is a plain or bracketed column name, optionally dotted, followed by an optional
+		' ASC or DESC, so "[DateSent] DESC, [ID]" passes. Any other word, quotes, semicolons,
+		' hyphens, parentheses and operators make it fail. A Nothing clause is not
 		' tested at all.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		Dim strItem As String = "(?:\[[\w\s]*\]|\w+)(?:\.(?:\[[\w\s]*\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
 			' Every caller runs this inside its Try block. The caller therefore receives this
 			' exception wrapped in a second ApplicationException, with this one as InnerException.
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
