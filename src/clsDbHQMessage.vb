@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     Friend Overloads Shared Sub Update(ByVal intID As Integer, ByVal shtStatus As Short, ByVal strTitle As String, ByVal strMessage As String, ByVal shtStyle As Short, ByVal intFromStoreID As Integer, ByVal intToStoreID As Integer, ByVal intAttachmentID As Integer, ByVal dtDateSent As Date?, ByVal dtDateReceived As Date?)
         ' Every column except DBTimeStamp is set from the arguments, ID included, so all ten
         ' values must be supplied even when only one changes.
-        Const strSqlUpdate As String = "UPDATE [HQMessage] SET [ID] = @ID, [Status] = @Status, [Title] = @Title, [Message] = @Message, [Style] = @Style, [FromStoreID] = @FromStoreID, [ToStoreID] = @ToStoreID, [AttachmentID] = @AttachmentID, [DateSent] = @DateSent, [DateReceived] = @DateReceived"
+        Const strSqlUpdate As String = "UPDATE [HQMessage] SET [ID] = @ID, [Status] = @Status, [Title] = @Title, [Message] = @Message, [Style] = @Style, [FromStoreID] = @FromStoreID, [ToStoreID] = @ToStoreID, [AttachmentID] = @AttachmentID, [DateSent] = @DateSent, [DateReceived] = @DateReceived WHERE [ID] = @ID"
 
         Try
             ' Open connection to database.
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     ''' <param name="dtDateSent">The DateSent.</param>
     ''' <param name="dtDateReceived">The DateReceived.</param>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal shtStatus As Short, ByVal strTitle As String, ByVal strMessage As String, ByVal shtStyle As Short, ByVal intFromStoreID As Integer, ByVal intToStoreID As Integer, ByVal intAttachmentID As Integer, ByVal dtDateSent As Date?, ByVal dtDateReceived As Date?)
-        Const strSqlUpdate As String = "UPDATE [HQMessage] SET [ID] = @ID, [Status] = @Status, [Title] = @Title, [Message] = @Message, [Style] = @Style, [FromStoreID] = @FromStoreID, [ToStoreID] = @ToStoreID, [AttachmentID] = @AttachmentID, [DateSent] = @DateSent, [DateReceived] = @DateReceived"
+        Const strSqlUpdate As String = "UPDATE [HQMessage] SET [ID] = @ID, [Status] = @Status, [Title] = @Title, [Message] = @Message, [Style] = @Style, [FromStoreID] = @FromStoreID, [ToStoreID] = @ToStoreID, [AttachmentID] = @AttachmentID, [DateSent] = @DateSent, [DateReceived] = @DateReceived WHERE [ID] = @ID"
 
         ' The caller owns scConnection: it must be open, and it stays open afterwards. If a local
         ' transaction is pending on it, use the overload that takes stTransaction.
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     ''' <param name="dtDateSent">The DateSent.</param>
     ''' <param name="dtDateReceived">The DateReceived.</param>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer, ByVal shtStatus As Short, ByVal strTitle As String, ByVal strMessage As String, ByVal shtStyle As Short, ByVal intFromStoreID As Integer, ByVal intToStoreID As Integer, ByVal intAttachmentID As Integer, ByVal dtDateSent As Date?, ByVal dtDateReceived As Date?)
-        Const strSqlUpdate As String = "UPDATE [HQMessage] SET [ID] = @ID, [Status] = @Status, [Title] = @Title, [Message] = @Message, [Style] = @Style, [FromStoreID] = @FromStoreID, [ToStoreID] = @ToStoreID, [AttachmentID] = @AttachmentID, [DateSent] = @DateSent, [DateReceived] = @DateReceived"
+        Const strSqlUpdate As String = "UPDATE [HQMessage] SET [ID] = @ID, [Status] = @Status, [Title] = @Title, [Message] = @Message, [Style] = @Style, [FromStoreID] = @FromStoreID, [ToStoreID] = @ToStoreID, [AttachmentID] = @AttachmentID, [DateSent] = @DateSent, [DateReceived] = @DateReceived WHERE [ID] = @ID"
 
         Try
             ' Define UPDATE command.
