@@ -32,7 +32,7 @@ Partial Friend Class clsDbImport
                 ElseIf TypeOf spSource.Value Is DateTime Then
                     ' The date is formatted with the invariant culture so the filter text does not
                     ' change with the machine's regional settings.
-                    alstrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spSource.ParameterName.Substring(1) & " = {0}", spSource.Value))
+                    alstrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spSource.ParameterName.Substring(1) & " = #{0}#", spSource.Value))
                 ElseIf IsNumeric(spSource.Value) Then
                     ' The invariant culture keeps the decimal separator as "." on every machine,
                     ' so 1.5 is written as 1.5 and never as 1,5.
@@ -88,7 +88,7 @@ Partial Friend Class clsDbImport
                 ElseIf TypeOf spSource.Value Is Boolean Then
                     alstrWhere.Add(spSource.ParameterName.Substring(1) & " = '" & CBool(spSource.Value) & "'")
                 ElseIf TypeOf spSource.Value Is DateTime Then
-                    alstrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spSource.ParameterName.Substring(1) & " = {0}", spSource.Value))
+                    alstrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spSource.ParameterName.Substring(1) & " = #{0}#", spSource.Value))
                 ElseIf IsNumeric(spSource.Value) Then
                     alstrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spSource.ParameterName.Substring(1) & " = {0}", spSource.Value))
                 Else
