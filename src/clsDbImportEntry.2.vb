@@ -58,6 +58,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 							If DT.Rows.Count > 0 Then drReturn = DT.Rows(0)
 						End Using
 					End Using
+					sqlCmd.Parameters.Clear()
 				End Using
 
 				sqlConn.Close()
@@ -616,13 +617,13 @@ Partial Friend NotInheritable Class clsDbImportEntry
 	End Function
 
 	''' <summary>
-	''' Throws if the sort text holds characters outside the allowed set.
+	''' Throws if the sort text is not a list of column names with optional ASC or DESC.
 	''' </summary>
 	Private Shared Sub CheckOrderByClause(ByVal strOrderBy As String)
-		' Only letters, digits, underscores, brackets, whitespace, commas and dots pass, e.g.
-		' "[ItemID] DESC, [ID]" is accepted, while any text with ";", quotes, "-" or parentheses
-		' is refused; Nothing and "" are not checked.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+		' Only a comma-separated list of column names, plain or bracketed and optionally dotted,
+		' each with an optional ASC or DESC, passes, e.g. "[ItemID] DESC, [ID]" is accepted, while
+		' any other word, ";", quotes, "-" or parentheses is refused; Nothing and "" are not checked.
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 	End Sub
 
 #End Region
