@@ -547,7 +547,7 @@ Partial Friend NotInheritable Class clsDbInventoryOffline
 					' regional settings.
 					lstWhere.Add( _
 					  String.Format(CultureInfo.InvariantCulture.DateTimeFormat, _
-						prmF.ParameterName.Substring(1) & " = #{0}#", prmF.Value))
+						prmF.ParameterName.Substring(1) & " = #{0:yyyy-MM-dd HH:mm:ss.fffffff}#", prmF.Value))
 				ElseIf IsNumeric(prmF.Value) Then
 					' Invariant formatting keeps '.' as the decimal separator, so a Quantity
 					' of 2.5 gives "Quantity = 2.5", never "2,5", on any locale.
@@ -610,7 +610,7 @@ Partial Friend NotInheritable Class clsDbInventoryOffline
 				ElseIf TypeOf prmF.Value Is DateTime Then
 					lstWhere.Add( _
 					  String.Format(CultureInfo.InvariantCulture.DateTimeFormat, _
-						prmF.ParameterName.Substring(1) & " = #{0}#", prmF.Value))
+						prmF.ParameterName.Substring(1) & " = #{0:yyyy-MM-dd HH:mm:ss.fffffff}#", prmF.Value))
 				ElseIf IsNumeric(prmF.Value) Then
 					lstWhere.Add( _
 					  String.Format(CultureInfo.InvariantCulture.NumberFormat, _
