@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
             End If
 
             ' Only column names, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
             End If
 
             ' Only column names, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDtInventoryTransferLog
         Try
             ' Only column names, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection) As clsDsInventoryTransferLog
         Try
             ' Only column names, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
             End If
 
             ' Only column names, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
