@@ -147,14 +147,18 @@ Partial Friend NotInheritable Class clsDbItem
                     ' below.
                     cmdSelect.Parameters.AddRange(aspParams)
 
-                    Using daData As New SqlDataAdapter(cmdSelect)
-                        Using dtData As New clsDtItem
-                            daData.Fill(dtData)
-                            ' Zero matches leave drData as Nothing. With several matches, every
-                            ' row after the first is read and then discarded.
-                            If dtData.Rows.Count > 0 Then drData = DirectCast(dtData.Rows(0), clsDrItem)
-                        End Using 'dtData as clsDtItem
-                    End Using 'daData As SqlDataAdapter
+                    Try
+                        Using daData As New SqlDataAdapter(cmdSelect)
+                            Using dtData As New clsDtItem
+                                daData.Fill(dtData)
+                                ' Zero matches leave drData as Nothing. With several matches, every
+                                ' row after the first is read and then discarded.
+                                If dtData.Rows.Count > 0 Then drData = DirectCast(dtData.Rows(0), clsDrItem)
+                            End Using 'dtData as clsDtItem
+                        End Using 'daData As SqlDataAdapter
+                    Finally
+                        cmdSelect.Parameters.Clear()
+                    End Try
                 End Using 'cmdSelect As SqlCommand
 
                 cnSQL.Close()
