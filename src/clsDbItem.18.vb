@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbItem
 					' quoted text with the boolean column.
 					strWhereParts.Add("" & spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is Date Then
-					strWhereParts.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, "" & spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					strWhereParts.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, "" & spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' The invariant culture always writes a decimal point, so 12.5 becomes "Price
 					' = 12.5" whatever the machine's regional settings are.
