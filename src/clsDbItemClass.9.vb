@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         ElseIf (TypeOf (sp.Value) Is Date) Then
           ' Invariant formatting keeps the rendered date independent of the machine's regional
           ' settings.
-          lsFilterExp.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
+          lsFilterExp.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
         ElseIf (IsNumeric(sp.Value)) Then
           ' The invariant number format always uses '.' as the decimal separator, which the
           ' filter parser expects. So 9.5 stays "9.5" and never becomes "9,5" under a
@@ -342,6 +342,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         Title2, _
         Title3, _
         ClassType, _
+        Nothing, _
         UseComponentPrice, _
         HQID, _
         ItemLookupCode, _
