@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                                    " = '" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     aastrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                                                  spParam.ParameterName.Substring(1) & " = {0}", _
+                                                  spParam.ParameterName.Substring(1) & " = #{0:yyyy-MM-ddTHH:mm:ss.fffffff}#", _
                                                   spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant culture keeps "." as the decimal separator, so 1.5 is written as
@@ -510,7 +510,7 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                                    " = '" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     aastrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                                                  spParam.ParameterName.Substring(1) & " = {0}", _
+                                                  spParam.ParameterName.Substring(1) & " = #{0:yyyy-MM-ddTHH:mm:ss.fffffff}#", _
                                                   spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     aastrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
