@@ -368,8 +368,10 @@ Partial Friend NotInheritable Class clsDbItemMessage
         If Not String.IsNullOrEmpty(strOrderBy) AndAlso _
             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") _
             Then Throw New ApplicationException("Invalid sort string: " & strOrderBy)
-        ' The string is returned as given; the check only accepts or rejects and never quotes or
-        ' rewrites it.
+        ' A non-empty string is returned as given; the check only accepts or rejects and never
+        ' quotes or rewrites it. A null or empty string becomes a constant sort key, so the
+        ' ORDER BY stays valid and rows come back unsorted.
+        If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
         Return strOrderBy
     End Function
 
