@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
                   "[DBTimeStamp] " & _
                "FROM" & _
                   " [ItemMessage]" & _
-                  " ORDER BY " & strOrderBy
+                  If(strOrderBy Is Nothing, "", " ORDER BY " & strOrderBy)
 
             ' Load retrieved data into a clsDtItemMessage object
       Using cmCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' ORDER BY has to follow the WHERE clause, so it is appended last.
-      strSql &= " ORDER BY " & strOrderBy
+      If strOrderBy IsNot Nothing Then strSql &= " ORDER BY " & strOrderBy
 
       ' Load retrieved data into a clsDtItemMessage object
       Using cmCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -571,7 +571,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' ORDER BY has to follow the WHERE clause, so it is appended last.
-      strSql &= " ORDER BY " & strOrderBy
+      If strOrderBy IsNot Nothing Then strSql &= " ORDER BY " & strOrderBy
 
       ' Load retrieved data into a clsDtItemMessage object
       Using cmCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -693,7 +693,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
                   " [ItemMessage]" & _
                 " WHERE" & _
                   " [ID] = @ID" & _
-                " ORDER BY " & strOrderBy
+                If(strOrderBy Is Nothing, "", " ORDER BY " & strOrderBy)
 
       ' Load retrieved data into a clsDtItemMessage object
       Using cmCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -807,7 +807,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
                   "[DBTimeStamp] " & _
                "FROM" & _
                   " [ItemMessage]" & _
-                  " ORDER BY " & strOrderBy
+                  If(strOrderBy Is Nothing, "", " ORDER BY " & strOrderBy)
 
             ' Load retrieved data into a clsDsItemMessage object
       Using cmCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -916,8 +916,8 @@ Partial Friend NotInheritable Class clsDbItemMessage
 
   ' Accept only column lists such as "[Title] ASC, [ID]" as sort order
   Private Shared Function IsSafeItemMessageOrderBy(ByVal strOrderBy As String) As Boolean
-    ' A Nothing sort order passes this check. An empty or blank string does not match the pattern
-    ' below, so it is rejected.
+    ' A Nothing sort order passes this check, and callers then leave the ORDER BY out. An empty
+    ' or blank string does not match the pattern below, so it is rejected.
     If strOrderBy Is Nothing Then
       Return True
     End If
