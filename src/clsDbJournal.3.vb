@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
 			' complete.
-			strSQL &= " " & "ORDER BY" & " " & strOrderBy
+			If (strOrderBy & "").Trim() <> "" Then strSQL &= " " & "ORDER BY" & " " & strOrderBy
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
 				cn.Open()
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			 & ", [ReceiptCompressed]" _
 			 & " FROM [Journal]" _
 			 & " WHERE [ID] = @ID" _
-			 & " ORDER BY " & strOrderBy _
+			 & If((strOrderBy & "").Trim() <> "", " ORDER BY " & strOrderBy, "") _
 			 & ""
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
@@ -392,7 +392,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			 & ", [Compressed]" _
 			 & ", [ReceiptCompressed]" _
 			 & " FROM [Journal]" _
-			 & " ORDER BY " & strOrderBy _
+			 & If((strOrderBy & "").Trim() <> "", " ORDER BY " & strOrderBy, "") _
 			 & ""
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
@@ -543,7 +543,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
-			strSQL &= " " & "ORDER BY" & " " & strOrderBy
+			If (strOrderBy & "").Trim() <> "" Then strSQL &= " " & "ORDER BY" & " " & strOrderBy
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
 				cn.Open()
@@ -702,7 +702,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
-			strSQL &= " " & "ORDER BY" & " " & strOrderBy
+			If (strOrderBy & "").Trim() <> "" Then strSQL &= " " & "ORDER BY" & " " & strOrderBy
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
 				cn.Open()
@@ -818,7 +818,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			 & ", [ReceiptCompressed]" _
 			 & " FROM [Journal]" _
 			 & " WHERE [ID] = @ID" _
-			 & " ORDER BY " & strOrderBy _
+			 & If((strOrderBy & "").Trim() <> "", " ORDER BY " & strOrderBy, "") _
 			 & ""
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
