@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class clsDbJournal
                 ElseIf TypeOf (sp.Value) Is Boolean Then
                     lSelectParams.Add(sp.ParameterName.Substring(1) & " = '" & CBool(sp.Value) & "'")
                 ElseIf TypeOf (sp.Value) Is DateTime Then
-                    lSelectParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
+                    lSelectParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
                 ElseIf IsNumeric(sp.Value) Then
                     lSelectParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
                 Else
@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class clsDbJournal
                 ElseIf TypeOf (sp.Value) Is Boolean Then
                     lSelectParams.Add(sp.ParameterName.Substring(1) & " = '" & CBool(sp.Value) & "'")
                 ElseIf TypeOf (sp.Value) Is DateTime Then
-                    lSelectParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
+                    lSelectParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
                 ElseIf IsNumeric(sp.Value) Then
                     lSelectParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
                 Else
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbJournal
                     ByVal Compressed As Boolean, _
                     ByVal ReceiptCompressed As Byte()) As clsDrJournal
             Dim row As clsDrJournal = CType(Me.NewRow,clsDrJournal)
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, Time, TransactionType, ReferenceID, CashierID, CustomerID, OrderHistoryID, BatchNumber, ReceiptText, Compressed, ReceiptCompressed}
+            Dim columnValuesArray() As Object = New Object() {ID, StoreID, Time, TransactionType, ReferenceID, CashierID, CustomerID, OrderHistoryID, BatchNumber, ReceiptText, Nothing, Compressed, ReceiptCompressed}
             row.ItemArray = columnValuesArray
             Me.Rows.Add(row)
             Return row
