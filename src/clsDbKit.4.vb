@@ -109,7 +109,9 @@ Partial Friend NotInheritable Class clsDbKit
 
             ' The validated sort text is appended after the WHERE clause, because ORDER BY must
             ' come last.
-            sSQL &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then
+                sSQL &= " ORDER BY " & strOrderBy
+            End If
 
             ' Run database query
             Using scmdCommand As New SqlCommand(sSQL, scConnection)
@@ -209,7 +211,7 @@ Partial Friend NotInheritable Class clsDbKit
                 sSQL &= " WHERE " & Join(arsFilter.ToArray, " AND ")
             End If
 
-            sSQL &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then sSQL &= " ORDER BY " & strOrderBy
 
             ' Run database query
             Using scmdCommand As New SqlCommand(sSQL, scConnection)
@@ -270,7 +272,7 @@ Partial Friend NotInheritable Class clsDbKit
             End If
 
             ' Build SQL Statement, including parameters for filtering data
-            Dim sSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            Dim sSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit] WHERE [ID] = @ID" & If(strOrderBy IsNot Nothing, " ORDER BY " & strOrderBy, "")
 
             ' Run database query
             Using scmdCommand As New SqlCommand(sSQL, scConnection)
@@ -331,7 +333,7 @@ Partial Friend NotInheritable Class clsDbKit
             End If
 
             ' Build SQL Statement
-            Dim sSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit] ORDER BY " & strOrderBy
+            Dim sSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]" & If(strOrderBy IsNot Nothing, " ORDER BY " & strOrderBy, "")
 
             ' Run database query
             Using scmdCommand As New SqlCommand(sSQL, scConnection)
@@ -417,7 +419,7 @@ Partial Friend NotInheritable Class clsDbKit
                 sSQL &= " WHERE " & Join(arsFilter.ToArray, " AND ")
             End If
 
-            sSQL &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then sSQL &= " ORDER BY " & strOrderBy
 
             ' Run database query
             Using scmdCommand As New SqlCommand(sSQL, scConnection)
@@ -512,7 +514,7 @@ Partial Friend NotInheritable Class clsDbKit
                 sSQL &= " WHERE " & Join(arsFilter.ToArray, " AND ")
             End If
 
-            sSQL &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing Then sSQL &= " ORDER BY " & strOrderBy
 
             ' Run database query
             Using scmdCommand As New SqlCommand(sSQL, scConnection)
