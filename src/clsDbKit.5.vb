@@ -13,12 +13,13 @@ Partial Friend NotInheritable Class clsDbKit
 
 		Try
 
-			' The sort text is pasted into the SQL, so it may hold only word characters, brackets,
-			' whitespace, commas and dots. "[KitItemID] DESC, [Kit].[Quantity]" passes, while any
+			' The sort text is pasted into the SQL, so it may hold only a comma-separated list of
+			' column names, optionally bracketed and dotted, each with an optional ASC or DESC.
+			' "[KitItemID] DESC, [Kit].[Quantity]" passes, while any
 			' quote, semicolon, dash or parenthesis is rejected. An empty string fails because the
 			' pattern needs at least one character. Nothing makes Regex throw, and that error is
 			' wrapped below like any other.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
 			Dim strSql As String = _
 			 "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp]" & _
@@ -399,7 +400,7 @@ Partial Friend NotInheritable Class clsDbKit
 
 		Try
 
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
 			Dim strSql As String = _
 			 "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp]" & _
@@ -480,7 +481,7 @@ Partial Friend NotInheritable Class clsDbKit
 			End If
 			' The sort text is checked after the WHERE clause is built but before anything runs. A
 			' rejected sort therefore never executes the query.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			strSql &= " ORDER BY " & strOrderBy
 
 			Using cmdToExecute As New SqlCommand(strSql, scConnection, stTransaction)
