@@ -9,12 +9,16 @@ Partial Friend NotInheritable Class clsDbLimitEntry
 
     ''' <summary>Accept only column lists (names, brackets, commas, dots, spaces) as sort clause</summary>
     Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
-        ' A Nothing sort clause skips the check. The pattern allows only word characters, square
-        ' brackets, whitespace, commas and dots, so "[ItemID] DESC, [ID]" passes. A clause
-        ' containing a quote, semicolon, dash or parenthesis throws before it reaches any SQL
-        ' text.
+        ' A Nothing sort clause skips the check. The pattern allows only a comma-separated list of
+        ' (optionally dotted or bracketed) column names, each optionally followed by ASC or DESC,
+        ' so "[ItemID] DESC, [ID]" passes. A clause containing a quote, semicolon, dash or
+        ' parenthesis throws before it reaches any SQL text.
+        Dim strName As String = "(?:\[[\w\s]+\]|\w+)"
+        Dim strItem As String = strName & "(?:\." & strName & ")*(?:\s+(?:ASC|DESC))?"
         If strOrderBy IsNot Nothing AndAlso _
-          Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then _
+          Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, _
+            "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", _
+            System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then _
         Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
         ' Returned unchanged; callers append it verbatim after ORDER BY.
         Return strOrderBy
