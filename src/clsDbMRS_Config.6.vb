@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         ElseIf TypeOf (spParam.Value) Is Date Then
           ' The date is formatted with the invariant culture, so the filter text does not change
           ' with the user's regional settings.
-          strWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+          strWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0:MM/dd/yyyy HH:mm:ss.fffffff}#", spParam.Value))
         ElseIf IsNumeric(spParam.Value) Then
           ' Numbers use the invariant culture so the decimal separator is always a dot. For
           ' example, 1.5 gives Qty = 1.5, never Qty = 1,5.
