@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
                 ElseIf TypeOf clsParam.Value Is System.DateTime Then
                     ' Invariant culture keeps the date text the same whatever the machine's
                     ' regional settings.
-                    astrWheres.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, clsParam.ParameterName.Substring(1) & " = {0}", clsParam.Value))
+                    astrWheres.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, clsParam.ParameterName.Substring(1) & " = #{0}#", clsParam.Value))
                 ElseIf IsNumeric(clsParam.Value) Then
                     ' Invariant culture keeps the decimal point as ".", e.g. 2.5 stays "2.5" on a
                     ' machine whose culture writes "2,5".
