@@ -140,13 +140,13 @@ Partial Friend NotInheritable Class clsDbMRS_Config
             ' reaches the caller as the wrapped ApplicationException.
             Dim strSQL As String = "UPDATE [MRS_Config] SET " _
              & String.Join(", ", lstParameters.ToArray) _
-             & " WHERE [Property] = @Property"
+             & " WHERE [Property] = @CurrentProperty"
 
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cmd As New SqlClient.SqlCommand(strSQL, cn)
                     cmd.CommandTimeout = 15
-                    cmd.Parameters.Add("@Property", SqlDbType.VarChar).Value = strProperty
+                    cmd.Parameters.Add("@CurrentProperty", SqlDbType.VarChar).Value = strProperty
                     ' AddRange attaches the caller's SqlParameter objects themselves. A parameter
                     ' can belong to only one collection at a time, so each call needs new
                     ' instances.
@@ -205,11 +205,11 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 
             Dim strSQL As String = "UPDATE [MRS_Config] SET " _
              & String.Join(", ", lstParameters.ToArray) _
-             & " WHERE [Property] = @Property"
+             & " WHERE [Property] = @CurrentProperty"
 
             Using cmd As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmd.CommandTimeout = 15
-                cmd.Parameters.Add("@Property", SqlDbType.VarChar).Value = strProperty
+                cmd.Parameters.Add("@CurrentProperty", SqlDbType.VarChar).Value = strProperty
                 cmd.Parameters.AddRange(aspParams)
                 cmd.ExecuteNonQuery()
             End Using
@@ -260,11 +260,11 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 
             Dim strSQL As String = "UPDATE [MRS_Config] SET " _
              & String.Join(", ", lstParameters.ToArray) _
-             & " WHERE [Property] = @Property"
+             & " WHERE [Property] = @CurrentProperty"
 
             Using cmd As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmd.CommandTimeout = 15
-                cmd.Parameters.Add("@Property", SqlDbType.VarChar).Value = strProperty
+                cmd.Parameters.Add("@CurrentProperty", SqlDbType.VarChar).Value = strProperty
                 cmd.Parameters.AddRange(aspParams)
                 cmd.ExecuteNonQuery()
             End Using
