@@ -558,9 +558,9 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 		' the SQL as written rather than sent as a parameter. Matching ignores case.
 		Dim astrColumns() As String = {"SyncID", "MachineName", "Timestamp", "Operation"}
 
-		' Nothing is not checked and comes back as Nothing.
+		' Nothing is not checked and comes back as the key column, so the ORDER BY stays valid.
 		If strOrderBy Is Nothing Then
-			Return strOrderBy
+			Return "[SyncID]"
 		End If
 		' Each comma-separated item must be one column with an optional ASC or DESC. For example,
 		' "[Timestamp] desc, SyncID" passes. "Timestamp DESC, " fails because its empty last item
