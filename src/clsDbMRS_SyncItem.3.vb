@@ -8,13 +8,14 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
 
     ''' <summary>
     ''' Sort text is concatenated into the SQL because ORDER BY cannot take a parameter, so it is
-    ''' limited to letters, digits, underscores, square brackets, whitespace, commas and dots.
+    ''' limited to a comma-separated list of column names, each optionally followed by ASC or DESC.
     ''' </summary>
 #If False Then
     Private Shared Sub CheckOrderBy(strOrderBy As String)
-        ' For example "[InvoiceNumber] DESC, Total" passes, because ASC and DESC are plain words,
+        ' For example "[InvoiceNumber] DESC, Total" passes, because ASC or DESC may follow a column,
         ' while text with a quote, semicolon or hyphen throws. Nothing skips the check.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+        Dim strItem As String = "(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
     End Sub
