@@ -50,10 +50,10 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
             ' The WHERE clause is added only when parameters were given. An empty list returns
             ' every row in the table.
             If asWhere.Count > 0 Then strSQL &= " WHERE " & Join(asWhere.ToArray, " AND ")
-            ' strOrderBy goes into the SQL text as given, and ORDER BY is always appended. The
-            ' caller must therefore pass a complete sort expression such as "[InvoiceNumber]
-            ' DESC".
-            strSQL &= " ORDER BY " & strOrderBy
+            ' strOrderBy goes into the SQL text as given, and ORDER BY is appended only when it
+            ' is not empty. The caller must therefore pass a complete sort expression such as
+            ' "[InvoiceNumber] DESC".
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using sqCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 ' Fifteen seconds, half the SqlCommand default of 30. A slower query fails
@@ -185,9 +185,9 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
                 "SELECT [SyncItemID], [SyncID], [Action], [InvoiceNumber], [CompanyName], [PONumber], [Total] " & _
                 "FROM [MRS_SyncItem]"
             If asWhere.Count > 0 Then strSQL &= " WHERE " & Join(asWhere.ToArray, " AND ")
-            ' As in GetDataSetSort, strOrderBy is inserted verbatim and ORDER BY is always
-            ' appended.
-            strSQL &= " ORDER BY " & strOrderBy
+            ' As in GetDataSetSort, strOrderBy is inserted verbatim and ORDER BY is appended
+            ' only when it is not empty.
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using sqCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 sqCommand.CommandTimeout = 15
