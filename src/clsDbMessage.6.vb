@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class clsDbMessage
         ''' </summary>
         Public Overloads Function AddMessageRow(ByVal ID As Integer, ByVal FromCashierID As Integer, ByVal ToCashierID As Integer, ByVal Title As String, ByVal Text As String, ByVal DateSent As Date, ByVal DateRead As Date, ByVal Deleted As Boolean, ByVal StoreID As Integer) As clsDrMessage
             Dim rowclsDrMessage As clsDrMessage = CType(Me.NewRow, clsDrMessage)
-            Dim columnValuesArray() As Object = New Object() {ID, FromCashierID, ToCashierID, Title, Text, DateSent, DateRead, Deleted, StoreID}
+            Dim columnValuesArray() As Object = New Object() {ID, FromCashierID, ToCashierID, Title, Text, DateSent, DateRead, Deleted, Nothing, StoreID}
             rowclsDrMessage.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrMessage)
             Return rowclsDrMessage
