@@ -20,10 +20,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 		' Returns every row ordered by strOrderBy. The list is checked and then placed straight
 		' into the SQL text, because ORDER BY column names cannot be passed as parameters.
 		Try
-			' Only letters, digits, underscores, square brackets, whitespace, commas and dots
-			' pass. So "[Time] DESC, ID" is accepted, while quotes, semicolons, dashes or
-			' parentheses are refused before any SQL is built. A list of Nothing skips the check.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			' Only a comma-separated list of column names, each optionally followed by ASC or
+			' DESC, passes. So "[Time] DESC, ID" is accepted, while quotes, semicolons, dashes,
+			' parentheses or extra words are refused before any SQL is built. A list of Nothing
+			' skips the check, and an empty list leaves the ORDER BY out.
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY list: " & strOrderBy)
 			End If
 
@@ -61,7 +62,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 			 & ", [LastUpdated]" _
 			 & ", [DBTimeStamp]" _
 			 & " FROM [NORLELIA_AccountHistory]" _
-			 & " ORDER BY " & strOrderBy
+			 & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 
 			' Each call opens its own connection from Settings.RmsConnectionString. End Using
 			' closes it even when Fill throws.
@@ -253,11 +254,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 
 			' This check runs after the WHERE text is built but before the connection opens, so a
 			' bad list fails without a database round trip.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY list: " & strOrderBy)
 			End If
 			' ORDER BY must follow WHERE, so it is appended last.
-			strSql &= " ORDER BY " & strOrderBy
+			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
@@ -440,12 +441,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 				strSql &= " WHERE " & Join(alCriteria.ToArray, " AND ")
 			End If
 
-			' Same character check as GetDataSetSort, applied after the WHERE text and before the
+			' Same check as GetDataSetSort, applied after the WHERE text and before the
 			' connection opens.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY list: " & strOrderBy)
 			End If
-			strSql &= " ORDER BY " & strOrderBy
+			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
