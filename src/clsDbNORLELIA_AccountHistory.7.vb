@@ -117,11 +117,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     Dim dtReturn As clsDtNORLELIA_AccountHistory
 
     Try
-      ' Only letters, digits, underscore, whitespace, square brackets, commas and periods are
-      ' allowed. For example, "[Time] DESC, ID" passes, but "Amount-1" and "ABS(Amount)" are
-      ' rejected. Nothing else in the expression is checked, so unknown column names fail only
-      ' when SQL Server runs the query.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      ' Only a comma-separated list of column names is allowed, each plain or in square brackets,
+      ' optionally qualified with periods and followed by ASC or DESC. For example, "[Time] DESC, ID"
+      ' passes, but "Amount-1" and "ABS(Amount)" are rejected. Column names are not checked
+      ' against the table, so unknown column names fail only when SQL Server runs the query.
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
 
@@ -129,7 +129,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
              "[AccountNumber], [ExpiryDate], [Amount], [Gratuity], [CashBack], [Street], [Zip], [ResultCode], " & _
              "[AVSResultCode], [CVVResultCode], [CustomText1], [CustomText2], [CustomText3], [CustomText4], " & _
              "[CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], " & _
-             "[CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory] ORDER BY " & strOrderBy
+             "[CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory]"
+      If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
         scmCommand.CommandTimeout = 15
@@ -218,10 +219,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
       If (stlFields.Count > 0) Then strSql &= " WHERE " & Join(stlFields.ToArray(), " AND ")
       ' The same character check as in GetDataTableSort. It must stay ahead of the concatenation,
       ' because strOrderBy cannot be passed as a parameter.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
-      strSql &= " ORDER BY " & strOrderBy
+      If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
         scmCommand.CommandTimeout = 15
@@ -315,11 +316,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
         End If
       Next
       If (stlFields.Count > 0) Then strSql &= " WHERE " & Join(stlFields.ToArray(), " AND ")
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
       ' ORDER BY must come after WHERE in SQL, so this append stays after the filter is added.
-      strSql &= " ORDER BY " & strOrderBy
+      If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
         scmCommand.CommandTimeout = 15
@@ -383,7 +384,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     Dim dsReturn As clsDsNORLELIA_AccountHistory
 
     Try
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^(\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
 
@@ -391,7 +392,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
              "[AccountNumber], [ExpiryDate], [Amount], [Gratuity], [CashBack], [Street], [Zip], [ResultCode], " & _
              "[AVSResultCode], [CVVResultCode], [CustomText1], [CustomText2], [CustomText3], [CustomText4], " & _
              "[CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], " & _
-             "[CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory] ORDER BY " & strOrderBy
+             "[CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory]"
+      If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
         scmCommand.CommandTimeout = 15
