@@ -486,7 +486,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                 ElseIf TypeOf (spParam.Value) Is Boolean Then
                     aryWhereFields.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf (spParam.Value) Is Date Then
-                    aryWhereFields.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    aryWhereFields.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant formatting keeps "." as the decimal separator whatever the
                     ' machine's locale, so 12.5 is written as 12.5 and not 12,5, which the
