@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                     ' Invariant culture keeps the date text the same whatever the machine's
                     ' regional settings are.
                     asWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     sqlParam.ParameterName.Substring(1) & " = {0}", sqlParam.Value))
+                     sqlParam.ParameterName.Substring(1) & " = #{0}#", sqlParam.Value))
                 ElseIf IsNumeric(sqlParam.Value) Then
                     ' Invariant culture keeps '.' as the decimal separator, e.g. 1.5 and never
                     ' 1,5, so the expression parses on any locale.
