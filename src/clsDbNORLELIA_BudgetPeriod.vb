@@ -163,14 +163,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
         Try
 
-            ' Every column, ID included, is overwritten. A Nothing argument writes NULL rather
+            ' Every column of the row with the given ID is overwritten. A Nothing argument writes NULL rather
             ' than keeping the stored value.
             Dim strSql As String = "UPDATE [NORLELIA_BudgetPeriod] " & _
                                    "SET [ID] = @ID, " & _
                                    "[EFTType] = @EFTType, " & _
                                    "[BGID] = @BGID, " & _
                                    "[BudgetPeriod] = @BudgetPeriod, " & _
-                                   "[LastUpdated] = @LastUpdated"
+                                   "[LastUpdated] = @LastUpdated " & _
+                                   "WHERE [ID] = @ID"
 
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scConnection.Open()
@@ -220,7 +221,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             ' error reaches the caller wrapped in an ApplicationException.
             Dim strSql As String = "UPDATE [NORLELIA_BudgetPeriod] " & _
                                    "SET " & String.Join(", ", lstr.ToArray()) & _
-                                   ""
+                                   If(Array.Exists(aspParams, Function(spParam As SqlClient.SqlParameter) String.Equals(spParam.ParameterName, "@ID", StringComparison.OrdinalIgnoreCase)), " WHERE [ID] = @ID", "")
 
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scConnection.Open()
@@ -260,14 +261,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
         Try
 
-            ' Every column, ID included, is overwritten on the caller's open connection, which is
+            ' Every column of the row with the given ID is overwritten on the caller's open connection, which is
             ' left open afterwards.
             Dim strSql As String = "UPDATE [NORLELIA_BudgetPeriod] " & _
                                    "SET [ID] = @ID, " & _
                                    "[EFTType] = @EFTType, " & _
                                    "[BGID] = @BGID, " & _
                                    "[BudgetPeriod] = @BudgetPeriod, " & _
-                                   "[LastUpdated] = @LastUpdated"
+                                   "[LastUpdated] = @LastUpdated " & _
+                                   "WHERE [ID] = @ID"
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -310,7 +312,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Next
             Dim strSql As String = "UPDATE [NORLELIA_BudgetPeriod] " & _
                                    "SET " & String.Join(", ", lstr.ToArray()) & _
-                                   ""
+                                   If(Array.Exists(aspParams, Function(spParam As SqlClient.SqlParameter) String.Equals(spParam.ParameterName, "@ID", StringComparison.OrdinalIgnoreCase)), " WHERE [ID] = @ID", "")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -353,7 +355,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                                    "[EFTType] = @EFTType, " & _
                                    "[BGID] = @BGID, " & _
                                    "[BudgetPeriod] = @BudgetPeriod, " & _
-                                   "[LastUpdated] = @LastUpdated"
+                                   "[LastUpdated] = @LastUpdated " & _
+                                   "WHERE [ID] = @ID"
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
@@ -397,7 +400,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Next
             Dim strSql As String = "UPDATE [NORLELIA_BudgetPeriod] " & _
                                    "SET " & String.Join(", ", lstr.ToArray()) & _
-                                   ""
+                                   If(Array.Exists(aspParams, Function(spParam As SqlClient.SqlParameter) String.Equals(spParam.ParameterName, "@ID", StringComparison.OrdinalIgnoreCase)), " WHERE [ID] = @ID", "")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
