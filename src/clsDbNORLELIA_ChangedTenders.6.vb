@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
       ' passes while anything containing a quote, semicolon, parenthesis or operator throws.
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException( _
           "Invalid ORDER BY clause: " & strOrderBy)
-      strSql &= " ORDER BY " & strOrderBy
+      If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmdCmd As New SqlCommand(strSql, scConnection, stTransaction)
         scmdCmd.CommandTimeout = 15
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
       If alsWhere.Count > 0 Then strSql &= " WHERE " & Join(alsWhere.ToArray, " AND ")
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException( _
           "Invalid ORDER BY clause: " & strOrderBy)
-      strSql &= " ORDER BY " & strOrderBy
+      If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmdCmd As New SqlCommand(strSql, scConnection, stTransaction)
         scmdCmd.CommandTimeout = 15
