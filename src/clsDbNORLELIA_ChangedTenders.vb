@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
 		)
 
 		Try ' update record
-			Const strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET [ID] = @ID, [BatchNumber] = @BatchNumber, [TransactionNo] = @TransactionNo, [TenderId] = @TenderId, [Description] = @Description, [Amount] = @Amount, [Updated] = @Updated"
+			Const strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET [ID] = @ID, [BatchNumber] = @BatchNumber, [TransactionNo] = @TransactionNo, [TenderId] = @TenderId, [Description] = @Description, [Amount] = @Amount, [Updated] = @Updated WHERE [ID] = @ID"
 			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
 				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
 		)
 
 		Try ' update record
-			Const strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET [ID] = @ID, [BatchNumber] = @BatchNumber, [TransactionNo] = @TransactionNo, [TenderId] = @TenderId, [Description] = @Description, [Amount] = @Amount, [Updated] = @Updated"
+			Const strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET [ID] = @ID, [BatchNumber] = @BatchNumber, [TransactionNo] = @TransactionNo, [TenderId] = @TenderId, [Description] = @Description, [Amount] = @Amount, [Updated] = @Updated WHERE [ID] = @ID"
 			' The connection must be open and belongs to the caller; it is left open afterwards.
 			Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
 				scCommand.CommandTimeout = 15 ' in seconds
@@ -456,7 +456,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
 		)
 
 		Try ' update record
-			Const strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET [ID] = @ID, [BatchNumber] = @BatchNumber, [TransactionNo] = @TransactionNo, [TenderId] = @TenderId, [Description] = @Description, [Amount] = @Amount, [Updated] = @Updated"
+			Const strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET [ID] = @ID, [BatchNumber] = @BatchNumber, [TransactionNo] = @TransactionNo, [TenderId] = @TenderId, [Description] = @Description, [Amount] = @Amount, [Updated] = @Updated WHERE [ID] = @ID"
 			' The transaction must be the one pending on this connection, or SqlClient refuses to
 			' execute the command.
 			Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
