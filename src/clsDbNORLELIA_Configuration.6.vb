@@ -538,7 +538,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 ElseIf TypeOf spParam.Value Is DateTime Then
                     ' Invariant culture keeps the date text the same on every machine,
                     ' whatever the regional settings.
-                    alstrSelect.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    alstrSelect.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant number format writes a dot as the decimal separator, so
                     ' 2.5 stays "2.5" rather than "2,5". Strings never reach this branch
