@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 			' to the SQL. Only column names with an optional ASC or DESC get through.
 			If Not IsSafeOrderBy(strOrderBy) Then _
 				Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using conDB As New SqlConnection(Settings.RmsConnectionString)
 				conDB.Open()
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 			' anything reaches the database.
 			If Not IsSafeOrderBy(strOrderBy) Then _
 				Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using conDB As New SqlConnection(Settings.RmsConnectionString)
 				conDB.Open()
@@ -236,7 +236,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 			If Not IsSafeOrderBy(strOrderBy) Then _
 				Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
 			' Create the command text -
-			Dim strSql As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration] WHERE [ID] = @ID ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration] WHERE [ID] = @ID"
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using conDB As New SqlConnection(Settings.RmsConnectionString)
 				conDB.Open()
