@@ -59,10 +59,11 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
     ''' Rejects an ORDER BY clause that holds anything other than column names, sort directions and commas.
     ''' </summary>
     Private Shared Sub CheckOrderByClause(ByVal strOrderBy As String)
-        ' Nothing skips the check. The empty string passes, and so do letters, digits,
-        ' underscores, whitespace, square brackets, commas and dots. "[Name] DESC, [ID]"
-        ' passes, while any semicolon, quote, dash or parenthesis fails.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        ' Nothing skips the check. The empty string passes (the callers then leave the ORDER BY
+        ' out), and so does a comma-separated list of column names, each optionally followed by
+        ' ASC or DESC. "[Name] DESC, [ID]" passes, while any semicolon, quote, dash, parenthesis
+        ' or extra word fails.
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
             ' Inside the callers' Try blocks this is rethrown as an ApplicationException, with
             ' this ArgumentException as InnerException.
             Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
@@ -105,7 +106,8 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             Dim strSQL As String ' The SQL used to get the rows.
             ' The sort text is concatenated rather than parameterised, which is why
             ' CheckOrderByClause runs first.
-            strSQL = "SELECT [ID], [Name], [ShowCurrentItem], [LastUpdated], [DBTimeStamp] FROM [NetDisplayChannel] ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [Name], [ShowCurrentItem], [LastUpdated], [DBTimeStamp] FROM [NetDisplayChannel]"
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
             Using myCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 myCommand.CommandTimeout = 15
                 Using daNetDisplayChannel As New SqlDataAdapter(myCommand)
@@ -188,7 +190,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             CheckOrderByClause(strOrderBy)
             ' Column names cannot be passed as SQL parameters, so the sort text is
             ' concatenated here and relies on the check above.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Trim(strOrderBy) <> "" Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using myCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 myCommand.CommandTimeout = 15
                 myCommand.Parameters.AddRange(aspParams)
@@ -276,7 +278,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             CheckOrderByClause(strOrderBy)
             ' The validated sort text is appended after the WHERE clause, as ORDER BY must
             ' come last.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Trim(strOrderBy) <> "" Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using myCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 myCommand.CommandTimeout = 15
                 myCommand.Parameters.AddRange(aspParams)
@@ -329,7 +331,8 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             CheckOrderByClause(strOrderBy)
             Dim strSQL As String ' The SQL used to get the rows.
             ' The ORDER BY only affects rows sharing this ID.
-            strSQL = "SELECT [ID], [Name], [ShowCurrentItem], [LastUpdated], [DBTimeStamp] FROM [NetDisplayChannel] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [Name], [ShowCurrentItem], [LastUpdated], [DBTimeStamp] FROM [NetDisplayChannel] WHERE [ID] = @ID"
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
             Using myCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 myCommand.CommandTimeout = 15
                 ' Add the parameters.
@@ -386,7 +389,8 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             ' The sort text is validated before concatenation, as in the table methods.
             CheckOrderByClause(strOrderBy)
             Dim strSQL As String ' The SQL used to get the rows.
-            strSQL = "SELECT [ID], [Name], [ShowCurrentItem], [LastUpdated], [DBTimeStamp] FROM [NetDisplayChannel] ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [Name], [ShowCurrentItem], [LastUpdated], [DBTimeStamp] FROM [NetDisplayChannel]"
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
             Using myCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 myCommand.CommandTimeout = 15
                 Using daNetDisplayChannel As New SqlDataAdapter(myCommand)
@@ -459,7 +463,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             ' The sort check comes after the WHERE clause is built but before anything runs. A
             ' rejected clause surfaces as an ApplicationException.
             CheckOrderByClause(strOrderBy)
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Trim(strOrderBy) <> "" Then strSQL = strSQL & " ORDER BY " & strOrderBy
             Using myCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 myCommand.CommandTimeout = 15
                 myCommand.Parameters.AddRange(aspParams)
