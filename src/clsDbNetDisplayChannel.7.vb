@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
             ' Booleans are written as the quoted text True or False.
             aryWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
           ElseIf TypeOf spParam.Value Is Date Then
-            aryWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+            aryWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
           ElseIf IsNumeric(spParam.Value) Then
             ' The invariant culture keeps '.' as the decimal separator. Under a comma culture 1.5
             ' would otherwise be written 1,5 and break the expression.
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
           ElseIf TypeOf spParam.Value Is Boolean Then
             aryWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
           ElseIf TypeOf spParam.Value Is Date Then
-            aryWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+            aryWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
           ElseIf IsNumeric(spParam.Value) Then
             aryWhere.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
           Else
