@@ -86,13 +86,13 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 
         If aryWhere.Count > 0 Then strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
 
-        ' strOrderBy goes into the SQL text as is, so it may hold only letters, digits,
-        ' underscores, brackets, whitespace, commas and periods. "[Name] DESC, [ID]" passes;
-        ' anything with quotes, semicolons or dashes throws.
-        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        ' strOrderBy goes into the SQL text as is, so it may hold only a comma-separated list of
+        ' column names, each optionally followed by ASC or DESC. "[Name] DESC, [ID]" passes;
+        ' anything with quotes, semicolons, dashes or extra words throws.
+        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
         ' ORDER BY must follow the WHERE clause, so it is appended last.
-        strSQL &= " ORDER BY " & strOrderBy
+        If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
         Using cmCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
           cmCommand.CommandTimeout = 15
