@@ -70,8 +70,10 @@ Partial Friend NotInheritable Class clsDbNetDisplayChannel
 	)
 
 		Const strSQL As String = _
+			"SET IDENTITY_INSERT [NetDisplayChannel] ON; " & _
 			"INSERT INTO [NetDisplayChannel] ([ID], [Name], [ShowCurrentItem], [LastUpdated]) " & _
-			"VALUES (@ID, @Name, @ShowCurrentItem, @LastUpdated)"
+			"VALUES (@ID, @Name, @ShowCurrentItem, @LastUpdated); " & _
+			"SET IDENTITY_INSERT [NetDisplayChannel] OFF"
 		
 		Try
 			Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
