@@ -711,10 +711,12 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 	''' </summary>
 #If False Then
 	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-		' Allows only word characters, whitespace, square brackets, commas and dots. So "[Time]
-		' DESC, [ID]" passes, but quotes, semicolons, dashes and parentheses are rejected. An
-		' empty string passes, and Nothing is not checked at all.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		' Allows only a comma separated list of column names, each optionally bracketed or dotted
+		' and optionally followed by ASC or DESC. So "[Time] DESC, [ID]" passes, but quotes,
+		' semicolons, dashes, parentheses and extra words are rejected. An empty string passes,
+		' and Nothing is not checked at all.
+		Dim strItem As String = "(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?"
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(" & strItem & "(\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
 			' The message includes the rejected text, and callers wrap it again in their own
 			' ApplicationException.
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
