@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
             ByVal BatchNumber As Integer, ByVal Time As Date, ByVal CashierID As Integer, _
             ByVal Comment As String, ByVal ReasonCodeID As Integer) As clsDrNonTenderTransaction
             Dim rowclsDrNonTenderTransaction As clsDrNonTenderTransaction = CType(Me.NewRow, clsDrNonTenderTransaction)
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, TransactionType, BatchNumber, Time, CashierID, Comment, ReasonCodeID}
+            Dim columnValuesArray() As Object = New Object() {ID, StoreID, TransactionType, BatchNumber, Time, CashierID, Comment, Nothing, ReasonCodeID}
             rowclsDrNonTenderTransaction.ItemArray = columnValuesArray
             MyBase.Rows.Add(rowclsDrNonTenderTransaction)
             Return rowclsDrNonTenderTransaction
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
                     " = '" & CStr(CBool(spCurrent.Value)) & "'")
                 ElseIf TypeOf (spCurrent.Value) Is Date Then
                     alsFilterParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                    spCurrent.ParameterName.Substring(1) & " = {0}", spCurrent.Value))
+                    spCurrent.ParameterName.Substring(1) & " = #{0}#", spCurrent.Value))
                 ElseIf IsNumeric(spCurrent.Value) Then
                     alsFilterParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                     spCurrent.ParameterName.Substring(1) & " = {0}", spCurrent.Value))
