@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbOldJournal
 
@@ -17,8 +18,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
          Dim strSql As String = _
              "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] " & _
-             "FROM [OldJournal] " & _
-             "ORDER BY " & CheckOrderBy(strOrderBy)
+             "FROM [OldJournal]"
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
          Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
             scConnection.Open()
@@ -138,7 +139,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
          Next
          If lstWhereClause.Count > 0 Then strSql &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
          ' ORDER BY has to come after the WHERE clause, so it is appended last.
-         strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
          Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
             scConnection.Open()
@@ -253,7 +254,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
          If lstWhereClause.Count > 0 Then strSql &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
          ' Appended after the WHERE clause so the statement stays valid whether or not filters
          ' were given.
-         strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
          Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
             scConnection.Open()
@@ -341,8 +342,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
          Dim strSQL As String = _
              "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] " & _
              "FROM [OldJournal] " & _
-             "WHERE [ID] = @ID " & _
-             "ORDER BY " & CheckOrderBy(strOrderBy)
+             "WHERE [ID] = @ID"
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSQL &= " ORDER BY " & strOrderBy
 
          Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
             scConnection.Open()
@@ -636,9 +637,14 @@ Partial Friend NotInheritable Class clsDbOldJournal
    ''' <summary>Rejects an ORDER BY clause that could end or extend the statement.</summary>
    Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
       ' A Nothing clause is passed back as is. Any other clause without the four rejected markers
+      ' that is a comma separated list of column names, each optionally followed by ASC or DESC,
       ' is returned unchanged, such as "[ClosingTime] DESC, [ID]".
       If strOrderBy IsNot Nothing Then
          If strOrderBy.Contains(";") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*") OrElse strOrderBy.Contains("'") Then
+            Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+         End If
+         Const strItem As String = "(\[[^\]]+\]|\w+)(\s*\.\s*(\[[^\]]+\]|\w+))*(\s+(ASC|DESC))?"
+         If Not Regex.IsMatch(strOrderBy, "^\s*(" & strItem & "\s*(,\s*" & strItem & "\s*)*)?$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
          End If
       End If
