@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 				' parameters no WHERE is added and every row is returned.
 				strSql = strSql & " WHERE " & Join(aList.ToArray, " AND ")
 			End If
-			strSql = strSql & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 			Using scCmd As New SqlCommand(strSql, scConnection)
 				' Each query is bounded at fifteen seconds, half the SqlCommand default of thirty.
@@ -154,7 +154,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 			If aList.Count > 0 Then
 				strSql = strSql & " WHERE " & Join(aList.ToArray, " AND ")
 			End If
-			strSql = strSql & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 			Using scCmd As New SqlCommand(strSql, scConnection)
 				scCmd.CommandTimeout = 15
@@ -226,7 +226,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
 			If Not IsSafeOldJournalOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
 			' The sort text is validated above before being appended after the ID filter.
-			Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal] WHERE [ID] = @ID ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal] WHERE [ID] = @ID"
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCmd As New SqlCommand(strSql, scConnection)
 				scCmd.CommandTimeout = 15
@@ -259,11 +260,12 @@ Partial Friend NotInheritable Class clsDbOldJournal
 		' Nothing is answered here without reaching the pattern, because Regex.IsMatch throws on a
 		' null input.
 		If strOrderBy Is Nothing Then Return True
-		' The pattern accepts only letters, digits, underscores, whitespace, square brackets,
-		' commas and full stops. A sort such as "[BatchNumber] DESC, [ID]" passes, while quotes,
-		' semicolons, dashes and parentheses fail. Because of the star quantifier, an empty string
-		' also matches.
-		Return Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$")
+		' The pattern accepts only a comma separated list of column names, each plain, bracketed or
+		' dotted and optionally followed by ASC or DESC. A sort such as "[BatchNumber] DESC, [ID]"
+		' passes, while quotes, semicolons, dashes, parentheses and extra words fail. An empty or
+		' blank string also matches.
+		Const strItem As String = "(\[[^\]]+\]|\w+)(\s*\.\s*(\[[^\]]+\]|\w+))*(\s+(ASC|DESC))?"
+		Return Regex.IsMatch(strOrderBy, "^\s*(" & strItem & "\s*(,\s*" & strItem & "\s*)*)?$", RegexOptions.IgnoreCase)
 
 	End Function
 
