@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class clsDbOrder
                 ElseIf TypeOf spParm.Value Is DateTime Then
                     ' The invariant format keeps the date text independent of the current
                     ' culture's date settings.
-                    aryFilterTerms.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParm.ParameterName.Substring(1) & " = {0}", spParm.Value))
+                    aryFilterTerms.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParm.ParameterName.Substring(1) & " = #{0}#", spParm.Value))
                 ElseIf IsNumeric(spParm.Value) Then
                     ' The invariant number format keeps "." as the decimal separator whatever the
                     ' regional settings, so 12.5 is written as Total = 12.5 and never Total =
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbOrder
                 ElseIf TypeOf spParm.Value Is Boolean Then
                     aryFilterTerms.Add(spParm.ParameterName.Substring(1) & " = '" & CStr(CBool(spParm.Value)) & "'")
                 ElseIf TypeOf spParm.Value Is DateTime Then
-                    aryFilterTerms.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParm.ParameterName.Substring(1) & " = {0}", spParm.Value))
+                    aryFilterTerms.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParm.ParameterName.Substring(1) & " = #{0}#", spParm.Value))
                 ElseIf IsNumeric(spParm.Value) Then
                     aryFilterTerms.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParm.ParameterName.Substring(1) & " = {0}", spParm.Value))
                 Else
@@ -480,6 +480,7 @@ Partial Friend NotInheritable Class clsDbOrder
                                                             ShippingServiceID, _
                                                             ShippingTrackingNumber, _
                                                             ShippingNotes, _
+                                                            Nothing, _
                                                             ReasonCodeID, _
                                                             ExchangeID, _
                                                             ChannelType, _
