@@ -2,6 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 
 Partial Friend NotInheritable Class clsDbOrder
 
@@ -373,8 +374,7 @@ Partial Friend NotInheritable Class clsDbOrder
 
 	' Allows only column names, brackets, commas, periods and sort keywords in a sort expression
 	Private Shared Function IsSafeOrderBy(ByVal strOrderBy As String) As Boolean
-		' Nothing is accepted here, as is any string made only of allowed characters, including an
-		' empty one.
+		' Nothing is accepted here, as is an empty or blank string.
 		If strOrderBy Is Nothing Then
 			Return True
 		End If
@@ -387,7 +387,11 @@ Partial Friend NotInheritable Class clsDbOrder
 				Return False
 			End If
 		Next
-		Return True
+		' Each comma-separated item must be one column name, optionally followed by ASC or DESC.
+		Dim strName As String = "(\[[^\]]*\]|\w+)(\.(\[[^\]]*\]|\w+))*"
+		Dim strItem As String = "\s*" & strName & "(\s+(ASC|DESC))?\s*"
+		Return strOrderBy.Trim().Length = 0 OrElse _
+			Regex.IsMatch(strOrderBy, "^" & strItem & "(," & strItem & ")*$", RegexOptions.IgnoreCase)
 	End Function
 
 	#End Region
