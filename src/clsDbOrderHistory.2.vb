@@ -254,7 +254,8 @@ Partial Friend NotInheritable Class clsDbOrderHistory
          ' CheckOrderBy runs while the SQL text is built, before the connection opens. Its
          ' ApplicationException is caught and wrapped by the handler below like any other failure,
          ' so the message carries both prefixes.
-         Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp] FROM [OrderHistory] ORDER BY " & CheckOrderBy(strOrderBy)
+         Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp] FROM [OrderHistory]"
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
          Using cnn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cnn.Open()
@@ -353,7 +354,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
          End If
 
          ' Format ORDER BY clause
-         strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
          Using cnn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cnn.Open()
@@ -461,7 +462,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
          End If
 
          ' Format ORDER BY clause
-         strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+         If Not String.IsNullOrWhiteSpace(CheckOrderBy(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 
          Using cnn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cnn.Open()
@@ -519,15 +520,17 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
    ' CheckOrderBy - Makes sure the ORDER BY clause holds only names, commas and sort words
    Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-      ' Only word characters, square brackets, whitespace, commas and dots are accepted. For
-      ' example, "[Date] DESC, ID" passes, while text containing a quote, semicolon, parenthesis
-      ' or hyphen is rejected. A null is tested as "", which passes.
-      If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,.]*$") Then
+      ' Only a comma-separated list of column names (plain or bracketed, optionally dotted), each
+      ' optionally followed by ASC or DESC, is accepted. For example, "[Date] DESC, ID" passes,
+      ' while text containing a quote, semicolon, parenthesis, hyphen or any other word is
+      ' rejected. A null is tested as "", which passes.
+      Const cstrItem As String = "(\w+|\[[\w\s]+\])(\.(\w+|\[[\w\s]+\]))*(\s+(ASC|DESC))?"
+      If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), _
+            "^\s*(" & cstrItem & "(\s*,\s*" & cstrItem & ")*)?\s*$", _
+            System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
          Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
-      ' Nothing, "" or all-blank text passes the check and leaves "ORDER BY " with no column. SQL
-      ' Server rejects that with a syntax error when the query runs, and the caller's handler
-      ' wraps it.
+      ' Nothing, "" or all-blank text passes the check, and the callers then leave ORDER BY out.
       Return strOrderBy
    End Function
 #End Region
