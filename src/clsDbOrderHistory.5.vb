@@ -7,12 +7,13 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 #Region "Methods - filling typed datasets"
 
 	''' <summary>
-	''' Accepts only letters, digits, underscores, whitespace, square brackets, commas and dots, so
-	''' "[Date] DESC, [ID]" passes. Quotes, semicolons, parentheses and dashes throw. The anchored
-	''' pattern with * also lets null and empty text through.
+	''' Accepts only a comma-separated list of column names, plain, bracketed or dotted, each
+	''' optionally followed by ASC or DESC, so "[Date] DESC, [ID]" passes. Quotes, semicolons,
+	''' parentheses, dashes and other words throw. Null, empty and blank text also pass.
 	''' </summary>
 	Private Shared Sub CheckOrderByClause(ByVal strOrderBy As String)
-		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		Const cstrItem As String = "(\w+|\[[\w\s]+\])(\.(\w+|\[[\w\s]+\]))*(\s+(ASC|DESC))?"
+		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(" & cstrItem & "(\s*,\s*" & cstrItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 	End Sub
@@ -24,7 +25,8 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
 		Try
 			CheckOrderByClause(strOrderBy)
-			Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp] FROM [OrderHistory] ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp] FROM [OrderHistory]"
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using cmdTemp As New SqlCommand(strSql, scConnection)
 				' Fifteen seconds, half the SqlCommand default of thirty.
@@ -113,7 +115,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
 			' Appended after the WHERE clause because SQL requires ORDER BY to come last.
 			CheckOrderByClause(strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using cmdTemp As New SqlCommand(strSql, scConnection)
 				cmdTemp.CommandTimeout = 15
@@ -201,7 +203,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 			End If
 
 			CheckOrderByClause(strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using cmdTemp As New SqlCommand(strSql, scConnection)
 				cmdTemp.CommandTimeout = 15
@@ -253,7 +255,8 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 
 		Try
 			CheckOrderByClause(strOrderBy)
-			Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp] FROM [OrderHistory] WHERE [ID] = @ID ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp] FROM [OrderHistory] WHERE [ID] = @ID"
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using cmdTemp As New SqlCommand(strSql, scConnection)
 				cmdTemp.CommandTimeout = 15
