@@ -460,7 +460,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
                     ' Booleans are compared as the text 'True' or 'False'.
                     lstWhere.Add(prmParam.ParameterName.Substring(1) & " = '" & CStr(CBool(prmParam.Value)) & "'")
                 ElseIf TypeOf prmParam.Value Is System.DateTime Then
-                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prmParam.ParameterName.Substring(1) & " = {0}", prmParam.Value))
+                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prmParam.ParameterName.Substring(1) & " = #{0}#", prmParam.Value))
                 ElseIf IsNumeric(prmParam.Value) Then
                     ' The invariant culture keeps the decimal point a dot, so 12.5 is written as
                     ' 12.5 and never as 12,5 under a comma culture.
@@ -514,7 +514,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
                 ElseIf TypeOf prmParam.Value Is System.Boolean Then
                     lstWhere.Add(prmParam.ParameterName.Substring(1) & " = '" & CStr(CBool(prmParam.Value)) & "'")
                 ElseIf TypeOf prmParam.Value Is System.DateTime Then
-                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prmParam.ParameterName.Substring(1) & " = {0}", prmParam.Value))
+                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prmParam.ParameterName.Substring(1) & " = #{0}#", prmParam.Value))
                 ElseIf IsNumeric(prmParam.Value) Then
                     lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, prmParam.ParameterName.Substring(1) & " = {0}", prmParam.Value))
                 Else
