@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class clsDbPIC_Order
       ' semicolons or hyphens is rejected before the query is built. Accepted text is appended
       ' exactly as written, so every column it names must exist in PIC_Order, or the server
       ' rejects the query.
-      strSelect &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       '-------------------------------------------------------------------------------------------
       ' Fill dataset.
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbPIC_Order
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' This is the same character check as in GetDataSetSort. A rejected clause throws before the
       ' command is created, and the outer Catch wraps that exception like any other failure.
-      strSelect &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       '-------------------------------------------------------------------------------------------
       ' Fill dataset.
@@ -430,8 +430,8 @@ Partial Friend NotInheritable Class clsDbPIC_Order
       ' The ORDER BY text is checked before it is joined to the query, so a rejected clause never
       ' reaches the server.
       Dim strSelect As String = _
-          "SELECT [ID], [OrderID], [ItemID], [QuantityOnOrder], [QuantityRTD], [QuantityReceived], [Completed], [Status] FROM [PIC_Order] WHERE [ID] = @ID" _
-          & " ORDER BY " & strOrderBy
+          "SELECT [ID], [OrderID], [ItemID], [QuantityOnOrder], [QuantityRTD], [QuantityReceived], [Completed], [Status] FROM [PIC_Order] WHERE [ID] = @ID"
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelect &= " ORDER BY " & strOrderBy
 
       '-------------------------------------------------------------------------------------------
       ' Fill dataset.
