@@ -398,11 +398,12 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' </summary>
 #If False Then
 	Private Shared Function CheckOrderBy(strOrderBy As String) As String
-		' Only letters, digits, underscores, whitespace, square brackets, commas and dots pass. So
-		' "[DateOut] DESC, [ID]" is accepted, while any text with a quote, semicolon, dash or
-		' parenthesis throws before SQL is built. The checked text is spliced into the query as
-		' is, because an ORDER BY list cannot be passed as a parameter.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		' Only a comma-separated list of column names passes, each plain or bracketed, optionally
+		' dotted, and optionally followed by ASC or DESC. So "[DateOut] DESC, [ID]" is accepted,
+		' while any other words or symbols throw before SQL is built. The checked text is spliced
+		' into the query as is, because an ORDER BY list cannot be passed as a parameter.
+		Const strItem As String = "(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 		Return strOrderBy
