@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 			' into an empty string before the test.
 			If Not RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
 
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
 			If Not RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCmd As New SqlCommand(strSql, scConnection, stTransaction)
 
