@@ -8,7 +8,8 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
 
     ' Only column names of the table, each optionally followed by ASC or DESC, are accepted as a sort string.
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Nothing skips the pattern check and is returned as it is.
+        ' Nothing skips the pattern check and is returned as it is; the callers then leave ORDER BY
+        ' out.
         If strOrderBy Is Nothing Then Return strOrderBy
         ' The sort string is joined into the SQL text rather than sent as a parameter, so only a
         ' comma list of the five column names is let through. Each name may be in square brackets
@@ -45,7 +46,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
                 strSql &= " WHERE " & Join(ltParams.ToArray, " AND ")
             End If
             ' ORDER BY has to follow the WHERE clause, so it is appended last.
-            strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If CheckOrderBy(strOrderBy) IsNot Nothing Then strSql &= " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSql, scConnection)
                 ' The timeout is fifteen seconds, half the SqlClient default of 30, so a blocked
@@ -145,7 +146,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
             If ltParams.Count > 0 Then
                 strSql &= " WHERE " & Join(ltParams.ToArray, " AND ")
             End If
-            strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If CheckOrderBy(strOrderBy) IsNot Nothing Then strSql &= " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSql, scConnection)
                 scmCommand.CommandTimeout = 15
@@ -195,8 +196,8 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsPOH_ReqBatch
         Try
             Dim strSql As String = "" _
-             & "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch] WHERE [ID] = @ID" _
-             & " ORDER BY " & CheckOrderBy(strOrderBy)
+             & "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch] WHERE [ID] = @ID"
+            If CheckOrderBy(strOrderBy) IsNot Nothing Then strSql &= " ORDER BY " & strOrderBy
 
             Using scmCommand As New SqlCommand(strSql, scConnection)
                 scmCommand.CommandTimeout = 15
