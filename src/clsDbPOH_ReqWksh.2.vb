@@ -710,11 +710,13 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     ''' <returns>The field list unchanged.</returns>
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
-        ' The pattern admits only letters, digits, underscore, whitespace, square brackets, commas
-        ' and dots. So "[BatchID], ItemID DESC" passes, while "ID-1" or anything with a quote,
-        ' semicolon or parenthesis is rejected. Field names are not checked against the table; an
-        ' unknown name fails at the server.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+        ' The pattern admits only a comma-separated list of field names, each plain or bracketed,
+        ' optionally dotted, and optionally followed by ASC or DESC. So "[BatchID], ItemID DESC"
+        ' passes, while "ID-1", "ID DELETE" or anything with a quote, semicolon or parenthesis is
+        ' rejected. Field names are not checked against the table; an unknown name fails at the
+        ' server.
+        Dim strName As String = "(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:" & strName & "(?:\s*,\s*" & strName & ")*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New System.ApplicationException("Invalid sort field list: " & strOrderBy)
         End If
 
