@@ -723,11 +723,11 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
   ' ------------------------------------------------------------------------- '
 #If False Then
   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-    ' Only letters, digits, underscore, whitespace, brackets, commas and dots pass, so
-    ' "[BatchID] DESC, ItemID" is accepted while anything with quotes, semicolons, dashes or
-    ' parentheses is rejected. Nothing is rejected here rather than left to the string
-    ' concatenation.
-    If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+    ' Each comma-separated item must be a column name, plain, bracketed or dotted, optionally
+    ' followed by ASC or DESC, so "[BatchID] DESC, ItemID" is accepted while further words,
+    ' quotes, semicolons, dashes or parentheses are rejected. Nothing is rejected here rather
+    ' than left to the string concatenation.
+    If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
     End If
     ' Returned unchanged, with spacing and case kept, so the caller's text is what goes into the
