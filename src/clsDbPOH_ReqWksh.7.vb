@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 ElseIf TypeOf spParam.Value Is Date Then
                     ' Formats the date with the invariant culture so the result does not depend on
                     ' regional settings.
-                    strFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    strFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps '.' as the decimal point whatever the machine's
                     ' regional settings are. For example, 12.5 becomes "Quantity = 12.5", never
