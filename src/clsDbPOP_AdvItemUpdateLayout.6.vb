@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
 					astrConditions.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is Date Then
 					' Format the date time value
-					astrConditions.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					astrConditions.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' Format the numeric value
 					astrConditions.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
 					astrConditions.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is Date Then
 					' Format the date time value
-					astrConditions.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					astrConditions.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' Format the numeric value
 					astrConditions.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
