@@ -127,7 +127,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
     End Sub
 
     Private Sub InitClass()
-      ' Every column disallows DBNull, so adding a row with any of them unset is rejected.
+      ' Every column except DBTimeStamp disallows DBNull, so adding a row with any of the others unset is rejected.
       Me.m_dcID = New DataColumn("ID", GetType(System.Int32), Nothing, System.Data.MappingType.Element)
       Me.m_dcID.AllowDBNull = False
       Me.Columns.Add(Me.m_dcID)
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       Me.Columns.Add(Me.m_dcLastUpdated)
       ' Holds the saved layout's change marker as raw bytes, used to detect concurrent edits.
       Me.m_dcDBTimeStamp = New DataColumn("DBTimeStamp", GetType(System.Byte()), Nothing, System.Data.MappingType.Element)
-      Me.m_dcDBTimeStamp.AllowDBNull = False
+      Me.m_dcDBTimeStamp.AllowDBNull = True
       Me.Columns.Add(Me.m_dcDBTimeStamp)
     End Sub
 
