@@ -579,7 +579,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                     ' Invariant culture keeps the text independent of the machine's regional
                     ' settings.
                     lstElementsToSelect.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0:yyyy-MM-dd HH:mm:ss.fffffff}#", spParam.Value))
                     Continue For
                 End If
 
@@ -653,7 +653,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
                 If (TypeOf (spParam.Value) Is Date) Then
                     lstElementsToSelect.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0:yyyy-MM-dd HH:mm:ss.fffffff}#", spParam.Value))
                     Continue For
                 End If
 
