@@ -156,8 +156,8 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         ''' <summary>
         ''' The order of the columns added here defines the ItemArray positions that
-        ''' AddPOP_FilterDetailsRow depends on. ID, FilterType, SelectedFilter, LastUpdated and
-        ''' DBTimeStamp reject DBNull; only FilterName and SelectedAdvFilter allow it.
+        ''' AddPOP_FilterDetailsRow depends on. ID, FilterType, SelectedFilter and LastUpdated
+        ''' reject DBNull; FilterName, SelectedAdvFilter and DBTimeStamp allow it.
         ''' </summary>
         Private Sub InitClass()
             Me.m_dcID = New Global.System.Data.DataColumn("ID", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
             Me.m_dcLastUpdated.AllowDBNull = False
             MyBase.Columns.Add(Me.m_dcLastUpdated)
             Me.m_dcDBTimeStamp = New Global.System.Data.DataColumn("DBTimeStamp", GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
-            Me.m_dcDBTimeStamp.AllowDBNull = False
+            Me.m_dcDBTimeStamp.AllowDBNull = True
             MyBase.Columns.Add(Me.m_dcDBTimeStamp)
         End Sub
 
