@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
           ' The invariant culture keeps the filter text the same whatever the regional settings
           ' of the machine.
           alSelects.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                        spThis.ParameterName.Substring(1) & " = {0}", _
+                        spThis.ParameterName.Substring(1) & " = #{0}#", _
                         spThis.Value))
         ElseIf IsNumeric(spThis.Value) Then
             ' With the invariant culture 1.5 is written "1.5", never "1,5", which the expression
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ElseIf TypeOf spThis.Value Is Date Then
           alSelects.Add(String.Format( _
                         System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                        spThis.ParameterName.Substring(1) & " = {0}", _
+                        spThis.ParameterName.Substring(1) & " = #{0}#", _
                         spThis.Value))
         ElseIf IsNumeric(spThis.Value) Then
             alSelects.Add(String.Format( _
