@@ -429,7 +429,7 @@ Partial Class clsDbPhysicalInventoryEntry
     ' </remarks>
         Try
             ' Only column names, brackets, commas, dots and sort keywords are allowed in the order by clause
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$")) Then
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then
                 Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
             End If
 
@@ -555,7 +555,7 @@ Partial Class clsDbPhysicalInventoryEntry
             End If
 
             ' Only column names, brackets, commas, dots and sort keywords are allowed in the order by clause
-            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$")) Then
+            If (strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase)) Then
                 Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
             End If
             ' This text is appended last, so nothing may be added to the statement after it.
