@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
          ' The clause is validated before the connection opens, so a bad clause fails without a
          ' round trip to the server.
          CheckOrderByClause(strOrderBy)
-         strSQL &= " ORDER BY " & strOrderBy
+         If If(strOrderBy, "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
          ' Get table data using built-in ExecuteReader
          Using conData As New SqlConnection(Settings.RmsConnectionString)
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
          Next
          If lstWhereClause.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
          CheckOrderByClause(strOrderBy)
-         strSQL &= " ORDER BY " & strOrderBy
+         If If(strOrderBy, "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
          ' Get table data using built-in ExecuteReader
          Using conData As New SqlConnection(Settings.RmsConnectionString)
@@ -234,7 +234,8 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
          ' Construct SQL Select statement
          CheckOrderByClause(strOrderBy)
          Dim strSQL As String = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1], [DateAndTimeLine1], [ScrollChangeSizeLine1], [MessageLine2], [EffectLine2], [UpdateRateLine2], [DateAndTimeLine2], [ScrollChangeSizeLine2], [DBTimeStamp], [StoreID]" & _
-          " FROM [PoleDisplayMessage] WHERE [ID] = @ID ORDER BY " & strOrderBy
+          " FROM [PoleDisplayMessage] WHERE [ID] = @ID"
+         If If(strOrderBy, "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
          ' Get table data using built-in ExecuteReader
          Using conData As New SqlConnection(Settings.RmsConnectionString)
@@ -299,7 +300,8 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
          ' Construct SQL Select statement
          CheckOrderByClause(strOrderBy)
          Dim strSQL As String = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1], [DateAndTimeLine1], [ScrollChangeSizeLine1], [MessageLine2], [EffectLine2], [UpdateRateLine2], [DateAndTimeLine2], [ScrollChangeSizeLine2], [DBTimeStamp], [StoreID]" & _
-          " FROM [PoleDisplayMessage] ORDER BY " & strOrderBy
+          " FROM [PoleDisplayMessage]"
+         If If(strOrderBy, "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
          ' Get table data using built-in ExecuteReader
          Using conData As New SqlConnection(Settings.RmsConnectionString)
@@ -374,7 +376,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
          Next
          If lstWhereClause.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
          CheckOrderByClause(strOrderBy)
-         strSQL &= " ORDER BY " & strOrderBy
+         If If(strOrderBy, "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
          ' Get dataset using built-in ExecuteReader
          Using conData As New SqlConnection(Settings.RmsConnectionString)
@@ -401,8 +403,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
    ' Only column names, brackets, commas, dots and sort keywords may appear in an ORDER BY clause
    Private Shared Sub CheckOrderByClause(ByVal strOrderBy As String)
-      ' Nothing passes unchecked, yet every caller still appends ORDER BY, so callers must pass a
-      ' non-empty clause.
+      ' Nothing passes unchecked; the callers leave ORDER BY out when the clause is empty.
       If strOrderBy Is Nothing Then Return
       For Each chrValue As Char In strOrderBy
          ' Only letters, digits, whitespace and "[],._" pass. "[StoreID] DESC, [ID]" is accepted,
@@ -411,6 +412,10 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
             Throw New ApplicationException("Invalid character in ORDER BY clause: " & strOrderBy)
          End If
       Next
+      ' Each comma-separated item is one plain, bracketed or dotted column name, optionally followed by ASC or DESC.
+      If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      End If
    End Sub
 
 End Class
