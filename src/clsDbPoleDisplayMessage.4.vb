@@ -103,14 +103,16 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
             End If
 
             ' Only allow column names, brackets, commas and sort keywords in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
             ' The sort text is pasted into the SQL, so it must pass the pattern check first.
             ' "[Description] DESC, [ID]" passes. Quotes, parentheses, semicolons or "--" make it
             ' throw before any connection is made.
-            strSelect &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+                strSelect &= " ORDER BY " & strOrderBy
+            End If
 
             ' Load data
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -180,12 +182,15 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Dim ds As clsDsPoleDisplayMessage = Nothing
         Try
             ' Only allow column names, brackets, commas and sort keywords in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
             ' Build select query with parameters
-            Dim strSelect As String = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1], [DateAndTimeLine1], [ScrollChangeSizeLine1], [MessageLine2], [EffectLine2], [UpdateRateLine2], [DateAndTimeLine2], [ScrollChangeSizeLine2], [DBTimeStamp], [StoreID] FROM [PoleDisplayMessage] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            Dim strSelect As String = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1], [DateAndTimeLine1], [ScrollChangeSizeLine1], [MessageLine2], [EffectLine2], [UpdateRateLine2], [DateAndTimeLine2], [ScrollChangeSizeLine2], [DBTimeStamp], [StoreID] FROM [PoleDisplayMessage] WHERE [ID] = @ID"
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+                strSelect &= " ORDER BY " & strOrderBy
+            End If
 
             ' Load data
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
