@@ -824,7 +824,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ''' <param name="strOrderBy">Field name(s) and optional ASC or DESC keyword, separated by commas.</param>
     Private Shared Sub ValidateOrderByClause(ByVal strOrderBy As String)
         If (strOrderBy Is Nothing) OrElse _
-         (System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],]+$") = False) Then
+         (System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\w+|\[[\w\s]+\])(\s+(ASC|DESC))?\s*(,\s*(\w+|\[[\w\s]+\])(\s+(ASC|DESC))?\s*)*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) = False) Then
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         End If
     End Sub
