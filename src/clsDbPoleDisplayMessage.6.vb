@@ -62,12 +62,13 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
 
       ' Add the ORDER BY clause.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then _
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
        Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-      ' The pattern above allows only word characters, spaces, brackets, commas and dots, and
-      ' tests Nothing as an empty string. "[StoreID] DESC, [ID]" passes. Text with quotes,
-      ' semicolons, dashes or parentheses is rejected before any SQL runs.
-      mstrCmd &= " ORDER BY " & strOrderBy
+      ' The pattern above allows only a comma list of plain, bracketed or dotted column names,
+      ' each with an optional ASC or DESC, and tests Nothing as an empty string. "[StoreID]
+      ' DESC, [ID]" passes. Other words, quotes, semicolons, dashes or parentheses are rejected
+      ' before any SQL runs.
+      If If(strOrderBy, "").Trim() <> "" Then mstrCmd &= " ORDER BY " & strOrderBy
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
@@ -244,11 +245,11 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
 
       ' Add the ORDER BY clause.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then _
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
        Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' Appended after the WHERE clause because SQL requires WHERE before ORDER BY, so these two
       ' steps cannot be swapped.
-      mstrCmd &= " ORDER BY " & strOrderBy
+      If If(strOrderBy, "").Trim() <> "" Then mstrCmd &= " ORDER BY " & strOrderBy
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
@@ -341,7 +342,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
       ' The sort text is checked before the command string is built, so a rejected value never
       ' reaches SQL. The filter is on a single ID, so the sort only matters if several rows share
       ' that ID.
-      If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then _
+      If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
        Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       ' Build SELECT command.
@@ -360,8 +361,8 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        "[ScrollChangeSizeLine2], " & _
        "[DBTimeStamp], " & _
        "[StoreID] " & _
-       "FROM [PoleDisplayMessage] WHERE [ID] = @ID" & _
-       " ORDER BY " & strOrderBy
+       "FROM [PoleDisplayMessage] WHERE [ID] = @ID"
+      If If(strOrderBy, "").Trim() <> "" Then mstrCmd &= " ORDER BY " & strOrderBy
 
       ' Retrieve all rows for the requested primary key value
       Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
