@@ -71,13 +71,16 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
       If lstrWhere.Count > 0 Then
         strSqlQuery &= " WHERE " & Join(lstrWhere.ToArray, " AND ")
       End If
-      ' The sort text is pasted into the SQL rather than passed as a parameter. Only letters,
-      ' digits, underscores, spaces, brackets, commas and dots get through. "[Description] DESC,
-      ' [ID]" passes; a quote, semicolon or hyphen raises ApplicationException.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      ' The sort text is pasted into the SQL rather than passed as a parameter. Only a comma list
+      ' of plain, bracketed or dotted column names, each with an optional ASC or DESC, gets
+      ' through. "[Description] DESC, [ID]" passes; another word, a quote, semicolon or hyphen
+      ' raises ApplicationException.
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
-      strSqlQuery &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+        strSqlQuery &= " ORDER BY " & strOrderBy
+      End If
 
       Using scCommand As New SqlCommand(strSqlQuery, scConnection, stTransaction)
 
@@ -271,10 +274,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
       End If
       ' Same rule as in GetDataSetSort: the sort text must match this pattern before it is pasted
       ' after ORDER BY.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
-      strSqlQuery &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then
+        strSqlQuery &= " ORDER BY " & strOrderBy
+      End If
 
       Using scCommand As New SqlCommand(strSqlQuery, scConnection, stTransaction)
 
