@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                 ElseIf TypeOf param.Value Is DateTime Then
                     ' The invariant culture fixes the date layout no matter what regional settings
                     ' the till machine uses.
-                    sbFilterString.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = {0}", param.Value))
+                    sbFilterString.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = #{0}#", param.Value))
                 ElseIf IsNumeric(param.Value) Then
                     ' The invariant number format always writes "." as the decimal separator, so
                     ' 1.5 appears as "1.5" and not "1,5".
