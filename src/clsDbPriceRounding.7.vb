@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                     ' converts back when compared with a Boolean column.
                     alWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
-                    alWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    alWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant formatting keeps '.' as the decimal separator on any machine
                     ' locale, so 2.5 is written as 2.5, never 2,5.
@@ -418,7 +418,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                 ElseIf TypeOf spParam.Value Is Boolean Then
                     alWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
-                    alWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    alWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     alWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
                 Else
