@@ -125,13 +125,13 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 				strCommand &= " WHERE " & Join(aslCriteria.ToArray, " AND ")
 			End If
 			' sort expression may only name columns
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				' This is thrown inside the Try, so the caller receives it wrapped by the
 				' Catch below rather than as it is thrown here.
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
-			' The check above accepts letters, digits, underscore, whitespace, brackets,
-			' commas and dots. That is enough for "[PONumber] DESC, [ID]", but it rejects
+			' The check above accepts only comma-separated column names, optionally bracketed
+			' or dotted and followed by ASC or DESC. That is enough for "[PONumber] DESC, [ID]", but it rejects
 			' quotes, semicolons and parentheses. An empty or Nothing sort passes the check
 			' and leaves ORDER BY with nothing after it, which the server rejects, so that
 			' case also reaches the caller as the wrapped error.
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 		' share that ID.
 		Try
 			' sort expression may only name columns
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				' The sort is checked before any SQL is built or a connection is opened, so a
 				' rejected sort never reaches the server.
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
@@ -321,7 +321,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 		' The sort check runs before the connection is opened.
 		Try
 			' sort expression may only name columns
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			Dim strCommand As String = "SELECT" & _
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 				strCommand &= " WHERE " & Join(aslCriteria.ToArray, " AND ")
 			End If
 			' sort expression may only name columns
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			strCommand &= " ORDER BY " & strOrderBy
