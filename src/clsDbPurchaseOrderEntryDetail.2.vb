@@ -347,9 +347,10 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     End Function
 
     ''' <summary>
-    ''' The sort text allows only word characters, brackets, whitespace, commas and dots. "[Date]
-    ''' DESC, [ID]" passes, while quotes, semicolons, dashes and parentheses are rejected. An empty
-    ''' string also fails, since the pattern needs at least one character.
+    ''' The sort text allows only comma-separated column names, plain or bracketed and optionally
+    ''' dotted, each followed by an optional ASC or DESC. "[Date] DESC, [ID]" passes, while quotes,
+    ''' semicolons, dashes, parentheses and other words are rejected. An empty string also fails,
+    ''' since the pattern needs at least one column name.
     ''' </summary>
     Friend Overloads Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtPurchaseOrderEntryDetail
 
@@ -357,7 +358,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
         Try
             ' Only column names, brackets, commas and sort keywords are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             Dim strSql As String
             strSql = "SELECT [ID], [StoreID], [PurchaseOrderEntryID], [Date], [Status], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [DBTimeStamp], [InventoryOfflineID] FROM [PurchaseOrderEntryDetail] ORDER BY " & strOrderBy
@@ -463,7 +464,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
                 strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             End If
             ' Only column names, brackets, commas and sort keywords are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
             ' The sort text is checked before this connection opens, so a rejected order never
