@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
             End If
             ' The sort goes into the SQL text directly because SQL Server does not accept
             ' parameters as ORDER BY column names. IsSafeOrderBy is the only check on its content.
-            strSQLWithWhere &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLWithWhere &= " ORDER BY " & strOrderBy
 
             Using cnMain As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnMain.Open()
@@ -202,7 +202,8 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
             If Not IsSafeOrderBy(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            Dim strSQL As String = "SELECT [ID], [StoreID], [PurchaseOrderEntryID], [Date], [Status], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [DBTimeStamp], [InventoryOfflineID] FROM [PurchaseOrderEntryDetail] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ID], [StoreID], [PurchaseOrderEntryID], [Date], [Status], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [DBTimeStamp], [InventoryOfflineID] FROM [PurchaseOrderEntryDetail] WHERE [ID] = @ID"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cnMain As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnMain.Open()
@@ -278,7 +279,8 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' As in the other sorted reads, the validated expression is pasted into the SQL text.
-            Dim strSQL As String = "SELECT [ID], [StoreID], [PurchaseOrderEntryID], [Date], [Status], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [DBTimeStamp], [InventoryOfflineID] FROM [PurchaseOrderEntryDetail] ORDER BY " & strOrderBy
+            Dim strSQL As String = "SELECT [ID], [StoreID], [PurchaseOrderEntryID], [Date], [Status], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [DBTimeStamp], [InventoryOfflineID] FROM [PurchaseOrderEntryDetail]"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
 
             Using cnMain As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnMain.Open()
@@ -383,7 +385,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
             If Not IsSafeOrderBy(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSQLWithWhere &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLWithWhere &= " ORDER BY " & strOrderBy
 
             Using cnMain As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnMain.Open()
@@ -495,7 +497,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
             If Not IsSafeOrderBy(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSQLWithWhere &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQLWithWhere &= " ORDER BY " & strOrderBy
 
             Using cnMain As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnMain.Open()
@@ -564,10 +566,12 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
     ''' Checks that a sort expression holds only column names, brackets, commas, periods and spaces.
     ''' </summary>
     Private Shared Function IsSafeOrderBy(ByVal strOrderBy As String) As Boolean
-        ' An empty or missing expression returns True without any character check. Otherwise only
-        ' letters and digits (any script Char.IsLetterOrDigit accepts), underscore, square
-        ' brackets, comma, period and space pass. So "[Date] DESC, [ID]" is accepted, while
-        ' quotes, semicolons, dashes, parentheses and "@" are rejected.
+        ' An empty or missing expression returns True, and the callers then leave ORDER BY out.
+        ' Otherwise only letters and digits (any script Char.IsLetterOrDigit accepts), underscore,
+        ' square brackets, comma, period and space pass, and only as a comma list of plain,
+        ' bracketed or dotted column names, each with an optional ASC or DESC. So "[Date] DESC,
+        ' [ID]" is accepted, while other words, quotes, semicolons, dashes, parentheses and "@" are
+        ' rejected.
         If String.IsNullOrEmpty(strOrderBy) Then
             Return True
         End If
@@ -578,7 +582,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
                 Return False
             End If
         Next
-        Return True
+        Return System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
     End Function
 
 End Class
