@@ -377,9 +377,10 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 	''' Allows only column names, brackets, commas, dots and ASC/DESC in an ORDER BY clause.
 	''' </summary>
 	Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-		' Null or empty input skips the pattern check and is returned as given.
+		' Null or empty input skips the pattern check and yields a constant sort key, so the
+		' rows come back unsorted.
 		If String.IsNullOrEmpty(strOrderBy) Then
-			Return strOrderBy
+			Return "(SELECT NULL)"
 		End If
 		' The pattern admits letters, digits, underscores, whitespace, square brackets, commas and
 		' dots. "[Quantity1] DESC, [ID]" passes, but a semicolon, quote, dash or parenthesis fails
