@@ -55,8 +55,10 @@ Partial Friend Class clsDbRRTouch_LastSynchronized
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] " & _
-				"FROM [RRTouch_LastSynchronized] " & _
-				"ORDER BY " & strOrderBy
+				"FROM [RRTouch_LastSynchronized]"
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+				strSql &= " ORDER BY " & strOrderBy
+			End If
 			Using scCmd As New SqlClient.SqlCommand(strSql, scConnection)
 				scCmd.CommandTimeout = 15
 				Using sdaAdapt As New SqlClient.SqlDataAdapter(scCmd)
@@ -155,7 +157,9 @@ Partial Friend Class clsDbRRTouch_LastSynchronized
 			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
-			strSql &= " ORDER BY " & strOrderBy
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+				strSql &= " ORDER BY " & strOrderBy
+			End If
 			Using scCmd As New SqlClient.SqlCommand(strSql, scConnection)
 				scCmd.CommandTimeout = 15
 				scCmd.Parameters.AddRange(aspParams)
@@ -254,7 +258,9 @@ Partial Friend Class clsDbRRTouch_LastSynchronized
 			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
-			strSql &= " ORDER BY " & strOrderBy
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+				strSql &= " ORDER BY " & strOrderBy
+			End If
 			Using scCmd As New SqlClient.SqlCommand(strSql, scConnection)
 				scCmd.CommandTimeout = 15
 				scCmd.Parameters.AddRange(aspParams)
