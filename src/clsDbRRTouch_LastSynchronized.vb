@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 
             ' The same column list and parameter types as Insert are used, so any change to one
             ' overload's SQL or types must be repeated in all six Update and Insert bodies.
-            Const strSql As String = "UPDATE [RRTouch_LastSynchronized] SET [ID] = @ID, [TableName] = @TableName, [LastUpdated] = @LastUpdated"
+            Const strSql As String = "UPDATE [RRTouch_LastSynchronized] SET [ID] = @ID, [TableName] = @TableName, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
         Try
 
 
-            Const strSql As String = "UPDATE [RRTouch_LastSynchronized] SET [ID] = @ID, [TableName] = @TableName, [LastUpdated] = @LastUpdated"
+            Const strSql As String = "UPDATE [RRTouch_LastSynchronized] SET [ID] = @ID, [TableName] = @TableName, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
             ' The caller keeps ownership of scConnection, so it is not closed here and stays
             ' usable after an error.
@@ -423,7 +423,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
         Try
 
 
-            Const strSql As String = "UPDATE [RRTouch_LastSynchronized] SET [ID] = @ID, [TableName] = @TableName, [LastUpdated] = @LastUpdated"
+            Const strSql As String = "UPDATE [RRTouch_LastSynchronized] SET [ID] = @ID, [TableName] = @TableName, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
             ' The update commits or rolls back with stTransaction; this method never commits.
             Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
