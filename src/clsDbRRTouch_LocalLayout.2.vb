@@ -8,10 +8,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' sort is never sent as a parameter, so this pattern is the only check applied to it.
     ''' </summary>
     Private Shared Function SafeOrderBy(ByVal strOrderBy As String) As String
-        ' Only letters, digits, underscore, square brackets, whitespace, commas and dots are
-        ' accepted. "LastUpdated DESC, [Id]" passes. Anything containing a quote, semicolon,
+        ' Only a comma-separated list of column names, each plain or bracketed, optionally
+        ' dotted and optionally followed by ASC or DESC, is accepted. "LastUpdated DESC, [Id]"
+        ' passes. Anything containing a quote, semicolon,
         ' hyphen or parenthesis throws before a connection is opened.
-        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+        Dim strItem As String = "(?:\[[\w\s,\.]+\]|\w+)(?:\.(?:\[[\w\s,\.]+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         ' The value is returned unchanged. Nothing and an empty string both pass the check, so
