@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                     ' converts to the column's Boolean type.
                     alQueder.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CType(spParam.Value, Boolean)) & "'")
                 ElseIf TypeOf (spParam.Value) Is Date Then
-                    alQueder.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    alQueder.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant formatting keeps the decimal point as '.', so 2.5 stays "2.5" even
                     ' where the machine culture writes "2,5".
