@@ -11,10 +11,11 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
   ' 	       	names, brackets, commas, dots and sort directions.
   ' 
   Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-    ' Only letters, digits, underscore, whitespace, square brackets, commas and dots are accepted.
+    ' Each comma-separated entry must be a column name (plain or in square brackets, optionally
+    ' dotted) followed by an optional ASC or DESC.
     ' "[Date] DESC, [ID]" passes, but "Version-1" or anything holding a quote, semicolon or
     ' parenthesis throws before any SQL is sent.
-    If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then
+    If Not Regex.IsMatch(If(strOrderBy, ""), "^(?:\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?\s*$", RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
     ' The string comes back exactly as passed in, not trimmed, and is pasted straight into the SQL
