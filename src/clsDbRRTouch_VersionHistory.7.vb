@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 					' A Boolean is written as 'True' or 'False'.
 					lstQueryParams.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
 				ElseIf TypeOf spParam.Value Is Date Then
-					lstQueryParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstQueryParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' The invariant culture keeps "." as the decimal separator whatever the
 					' machine locale is. For example, 1.5 is written as "1.5", not "1,5".
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					lstQueryParams.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
 				ElseIf TypeOf spParam.Value Is Date Then
-					lstQueryParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstQueryParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					lstQueryParams.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 				Else
