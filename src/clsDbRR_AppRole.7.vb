@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
                     ' the column's Boolean type.
                     sbClause.Add(pParam.ParameterName.Substring(1) & " = '" & CStr(CBool(pParam.Value)) & "'")
                 ElseIf TypeOf pParam.Value Is Date Then
-                    sbClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, pParam.ParameterName.Substring(1) & " = {0}", pParam.Value))
+                    sbClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, pParam.ParameterName.Substring(1) & " = #{0}#", pParam.Value))
                 ElseIf IsNumeric(pParam.Value) Then
                     ' Invariant culture keeps the decimal point a '.', so 1.5 is written as 1.5
                     ' and not as 1,5 under cultures that use a comma.
