@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
                     ' compared against the Boolean column.
                     strSqlWhereClause.Add(prm.ParameterName.Substring(1) & " = '" & CBool(prm.Value) & "'")
                 ElseIf TypeOf (prm.Value) Is Date Then
-                    strSqlWhereClause.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prm.ParameterName.Substring(1) & " = {0}", prm.Value))
+                    strSqlWhereClause.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prm.ParameterName.Substring(1) & " = #{0}#", prm.Value))
 
                 ElseIf IsNumeric(prm.Value) Then
                     ' The invariant culture keeps a dot as the decimal separator whatever the
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 
     Public Overloads Function AddRR_AppRoleRow(ByVal ID As Int32, ByVal AppID As Int32, ByVal Code As String, ByVal Name As String, ByVal Inactive As Boolean, ByVal Options As Integer, ByVal Privileges As String, ByVal Rules As String, ByVal DefaultTo As Integer) As clsDrRR_AppRole
         Dim rowRR_AppRoleRow As clsDrRR_AppRole = CType(Me.NewRow, clsDrRR_AppRole)
-        Dim columnValuesArray() As Object = New Object() {ID, AppID, Code, Name, Inactive, Options, Privileges, Rules, DefaultTo}
+        Dim columnValuesArray() As Object = New Object() {ID, Nothing, AppID, Code, Name, Inactive, Options, Privileges, Rules, DefaultTo}
         rowRR_AppRoleRow.ItemArray = columnValuesArray
         Me.Rows.Add(rowRR_AppRoleRow)
         Return rowRR_AppRoleRow
