@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
                     ' The invariant culture keeps the date text independent of the machine's
                     ' regional settings.
                     lstrFilter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant formatting keeps the decimal separator a period whatever the
                     ' machine's regional settings, e.g. 12.5 rather than 12,5.

@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
                     lstrFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf (spParam.Value) Is Date Then
                     lstrFilter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     lstrFilter.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                      spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))

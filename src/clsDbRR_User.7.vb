@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 					' Booleans are compared as the text 'True' or 'False'.
 					lstWhere.Add(spP.ParameterName.Substring(1) & " = '" & CStr(CBool(spP.Value)) & "'")
 				ElseIf TypeOf (spP.Value) Is DateTime Then
-					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spP.ParameterName.Substring(1) & " = {0}", spP.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spP.ParameterName.Substring(1) & " = #{0}#", spP.Value))
 				ElseIf IsNumeric(spP.Value) Then
 					' Invariant culture keeps a '.' decimal separator, so 1.5 is written as
 					' 1.5 under every regional setting.

@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbReport
                     ' A Boolean is written as the quoted text 'True' or 'False'.
                     lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf spParam.Value Is DateTime Then
-                    lstWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    lstWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps "." as the decimal separator whatever the thread
                     ' culture is, so 2.5 is written as "2.5" and never as "2,5".
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbReport
                 ElseIf TypeOf spParam.Value Is Boolean Then
                     lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
                 ElseIf TypeOf spParam.Value Is DateTime Then
-                    lstWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    lstWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     lstWhere.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
                 Else

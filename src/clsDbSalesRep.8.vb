@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
                 ElseIf TypeOf spParam.Value Is Date Then
                     ' The invariant culture makes the date text the same on every machine,
                     ' whatever its regional settings.
-                    arrStrings.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, String.Concat(spParam.ParameterName.Substring(1), " = {0}"), spParam.Value))
+                    arrStrings.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, String.Concat(spParam.ParameterName.Substring(1), " = #{0}#"), spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps the decimal point a '.', so 12.5 is written
                     ' as 12.5 and never as "12,5", whatever the machine's regional settings

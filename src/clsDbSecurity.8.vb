@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbSecurity
                           CStr(CBool(spCurrent.Value)) & "'")
         ElseIf (TypeOf (spCurrent.Value) Is Date) Then
           altrFilters.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, _
-                                        spCurrent.ParameterName.Substring(1) & " = {0}", _
+                                        spCurrent.ParameterName.Substring(1) & " = #{0}#", _
                                         spCurrent.Value))
         ElseIf (IsNumeric(spCurrent.Value)) Then
           ' The invariant culture keeps the decimal point fixed whatever the machine culture is,
@@ -701,7 +701,7 @@ Partial Friend NotInheritable Class clsDbSecurity
                           CStr(CBool(spCurrent.Value)) & "'")
         ElseIf (TypeOf (spCurrent.Value) Is Date) Then
           altrFilters.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, _
-                                        spCurrent.ParameterName.Substring(1) & " = {0}", _
+                                        spCurrent.ParameterName.Substring(1) & " = #{0}#", _
                                         spCurrent.Value))
         ElseIf (IsNumeric(spCurrent.Value)) Then
           altrFilters.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, _

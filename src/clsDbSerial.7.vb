@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class clsDbSerial
 
                 ElseIf TypeOf spParam.Value Is Date Then
                     aryLstCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                                          spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                                          spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps '.' as the decimal separator, giving 12.5 rather

@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class clsDbSerial
                 ElseIf TypeOf spParameter.Value Is Date Then
                     ' Invariant culture keeps the text the same on every machine, whatever the
                     ' regional settings.
-                    alsClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParameter.ParameterName.Substring(1) & " = {0}", spParameter.Value))
+                    alsClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParameter.ParameterName.Substring(1) & " = #{0}#", spParameter.Value))
                 ElseIf IsNumeric(spParameter.Value) Then
                     ' Invariant culture keeps the decimal point a '.', whatever the machine's
                     ' culture. "@ItemID" with 42 gives "ItemID = 42".

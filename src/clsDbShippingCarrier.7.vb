@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				ElseIf (TypeOf spThisParam.Value Is Boolean) Then
 					strWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spThisParam.Value)) & "'")
 				ElseIf (TypeOf spThisParam.Value Is DateTime) Then
-					strWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
+					strWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = #{0}#", spThisParam.Value))
 				ElseIf IsNumeric(spThisParam.Value) Then
 					' Invariant culture keeps the decimal point as '.', so 1.5 is written as "1.5"
 					' and not "1,5" on comma-decimal systems.
@@ -539,7 +539,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				ElseIf (TypeOf spThisParam.Value Is Boolean) Then
 					strWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spThisParam.Value)) & "'")
 				ElseIf (TypeOf spThisParam.Value Is DateTime) Then
-					strWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
+					strWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = #{0}#", spThisParam.Value))
 				ElseIf IsNumeric(spThisParam.Value) Then
 					strWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
 				Else

@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 						' Assumes the DateTime is in local format, but safer
 						' to use ISO 8601 (ISO 8601 = YYYY-MM-DDTHH:mm:ss.ddd)
 						alstWhereClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-							spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+							spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 
 					ElseIf IsNumeric(spParam.Value) Then
 						' Invariant number formatting keeps the decimal point as "." on every
@@ -710,7 +710,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 						' Assumes the DateTime is in local format, but safer
 						' to use ISO 8601 (ISO 8601 = YYYY-MM-DDTHH:mm:ss.ddd)
 						alstWhereClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-							spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+							spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 
 					ElseIf IsNumeric(spParam.Value) Then
 						alstWhereClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _

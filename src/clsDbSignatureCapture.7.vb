@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					lstFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					lstFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' The invariant culture keeps '.' as the decimal separator; for example 1234.5
 					' stays "1234.5" and is not written as "1234,5" under a comma-decimal culture.
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					lstFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					lstFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					lstFilter.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 				Else

@@ -643,7 +643,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 					Case TypeOf spThis.Value Is DateTime
 						' The invariant culture keeps the filter text the same whatever the
 						' machine's regional settings are.
-						strSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))
+						strSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = #{0}#", spThis.Value))
 					Case IsNumeric(spThis.Value)
 						' Formatting uses the invariant culture so the decimal separator is always
 						' a point. For example, 12.5 is written as 12.5, not 12,5, which would
@@ -717,7 +717,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 						strSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CBool(spThis.Value) & "'")
 
 					Case TypeOf spThis.Value Is DateTime
-						strSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))
+						strSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = #{0}#", spThis.Value))
 
 					Case IsNumeric(spThis.Value)
 						strSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))

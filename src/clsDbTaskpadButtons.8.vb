@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
           ' that literal when it compares it against the column.
           strWhereClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
         ElseIf TypeOf spParam.Value Is Date Then
-          strWhereClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+          strWhereClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
         ElseIf IsNumeric(spParam.Value) Then
           ' The invariant culture keeps the decimal separator a period, so 1.5 is written as 1.5
           ' and not 1,5 under cultures that use a comma. Strings never reach this branch even when

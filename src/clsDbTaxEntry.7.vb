@@ -548,7 +548,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                xlstrCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(CBool(pr.Value)) & "'")
             ElseIf TypeOf pr.Value Is DateTime Then
                xlstrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                                               Mid(pr.ParameterName, 2) & " = {0}", pr.Value))
+                                               Mid(pr.ParameterName, 2) & " = #{0}#", pr.Value))
             ElseIf IsNumeric(pr.Value) Then
                ' InvariantCulture keeps '.' as the decimal separator whatever the machine's
                ' culture. For example, 12.5 is written as "12.5", never "12,5", which the filter
@@ -618,7 +618,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                xlstrCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(CBool(pr.Value)) & "'")
             ElseIf TypeOf pr.Value Is DateTime Then
                xlstrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                                               Mid(pr.ParameterName, 2) & " = {0}", pr.Value))
+                                               Mid(pr.ParameterName, 2) & " = #{0}#", pr.Value))
             ElseIf IsNumeric(pr.Value) Then
                xlstrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                                                Mid(pr.ParameterName, 2) & " = {0}", pr.Value))

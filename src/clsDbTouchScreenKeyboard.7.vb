@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
                 ElseIf TypeOf spParam.Value Is Date Then
                     ' Date criterion
                     lstConstraints.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps '.' as the decimal separator, so 1.5 is
                     ' written as 1.5 even where the local culture uses a comma.
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
                 ElseIf TypeOf spParam.Value Is Date Then
                     ' Date criterion
                     lstConstraints.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
-                     spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                     spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     lstConstraints.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                      spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))

@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
         ElseIf TypeOf (spParameter.Value) Is Date Then
           ' The invariant culture keeps the text of the date the same whatever the workstation's
           ' regional settings are.
-          lsSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, "" & spParameter.ParameterName.Substring(1) & " = {0}", spParameter.Value))
+          lsSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, "" & spParameter.ParameterName.Substring(1) & " = #{0}#", spParameter.Value))
         ElseIf IsNumeric(spParameter.Value) Then
           ' The invariant culture keeps "." as the decimal separator, e.g. 12.5 gives
           ' "RequestTransactionAmount = 12.5" and not "12,5" on a comma-decimal machine. Numbers
