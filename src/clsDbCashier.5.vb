@@ -269,11 +269,11 @@ Partial Friend NotInheritable Class clsDbCashier
 		Dim dtCashier As clsDbCashier.clsDtCashier
 
 		Try
-			' The pattern allows only word characters, whitespace, square brackets, commas and
-			' periods, so "[Name] DESC, [ID]" passes and anything with quotes, parentheses or
-			' semicolons throws. An empty string also passes and leaves a bare ORDER BY, which the
+			' The pattern allows only a comma-separated list of plain, bracketed or dotted column
+			' names, each optionally followed by ASC or DESC, so "[Name] DESC, [ID]" passes and
+			' anything else throws. An empty string also passes and leaves a bare ORDER BY, which the
 			' server rejects.
-			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				' Thrown inside the Try, so callers receive it as the InnerException of an
 				' ApplicationException.
 				Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class clsDbCashier
 			End If
 			' The order clause is checked after the WHERE is built but before any command exists,
 			' so a rejected clause never reaches the server.
-			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			strSQL &= " ORDER BY " & strOrderBy
@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbCashier
 			If lstClauseParts.Count > 0 Then
 				strSQL &= " WHERE " & Join(lstClauseParts.ToArray(), " AND ")
 			End If
-			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\w+|\[[\w\s]+\])(?:\.(?:\w+|\[[\w\s]+\]))*(?:\s+(?:ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			strSQL &= " ORDER BY " & strOrderBy
