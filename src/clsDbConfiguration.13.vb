@@ -284,11 +284,11 @@ Partial Friend NotInheritable Class clsDbConfiguration
 		Dim dtData As clsDtConfiguration
 
 		Try
-			' Only letters, digits, underscores, whitespace, square brackets, commas and dots are
-			' accepted. For example, "[StoreName] DESC, [ID]" passes, while Nothing or an empty
-			' string fails. The exception thrown here is caught by the general Catch below and
-			' wrapped a second time.
-			If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]+$") Then
+			' Only a comma-separated list of plain, bracketed or dotted column names, each
+			' optionally followed by ASC or DESC, is accepted. For example, "[StoreName] DESC, [ID]"
+			' passes, while Nothing or an empty string fails. The exception thrown here is caught by
+			' the general Catch below and wrapped a second time.
+			If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
