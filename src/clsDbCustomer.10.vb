@@ -66,11 +66,12 @@ Partial Friend NotInheritable Class clsDbCustomer
                 End If
             Next
             If astrWheres.Count > 0 Then strSQL &= " WHERE " & Join(astrWheres.ToArray, " AND ")
-            ' strOrderBy is joined into the SQL as text, so only word characters, whitespace,
-            ' square brackets, commas and periods are accepted. For example, "[LastName] DESC,
-            ' [FirstName]" passes, while "LastName)" or "Name;" throws. Appending "" turns Nothing
-            ' into an empty string so that IsMatch gets a value.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            ' strOrderBy is joined into the SQL as text, so only a comma-separated list of plain,
+            ' bracketed or dotted column names, each optionally followed by ASC or DESC, is
+            ' accepted. For example, "[LastName] DESC, [FirstName]" passes, while "LastName)" or
+            ' "Name;" throws. Appending "" turns Nothing into an empty string so that IsMatch gets
+            ' a value.
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' The check must stay before this line, so that no unchecked text is ever put into the
             ' query.
             strSQL &= " ORDER BY " & strOrderBy
@@ -122,9 +123,9 @@ Partial Friend NotInheritable Class clsDbCustomer
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, scConnection As SqlConnection, _
             ByVal intID As Integer) As clsDsCustomer
         Try
-            ' Same character check as GetDataSetLikeSort. It runs before the SQL is built, so a
+            ' Same sort check as GetDataSetLikeSort. It runs before the SQL is built, so a
             ' rejected sort order never reaches the server.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             Dim strSQL As String = "SELECT [AccountNumber], [AccountTypeID], [Address2], [AssessFinanceCharges], [Company], [Country], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [GlobalCustomer], [HQID], [LastStartingDate], [LastClosingDate], [LastUpdated], [LimitPurchase], [LastClosingBalance], [PrimaryShipToID], [State], [StoreID], [ID], [LayawayCustomer], [Employee], [FirstName], [LastName], [Address], [City], [Zip], [AccountBalance], [CreditLimit], [TotalSales], [AccountOpened], [LastVisit], [TotalVisits], [TotalSavings], [CurrentDiscount], [PriceLevel], [TaxExempt], [Notes], [Title], [EmailAddress], [DBTimeStamp], [TaxNumber], [PictureName], [DefaultShippingServiceID], [PhoneNumber], [FaxNumber], [CashierID], [SalesRepID], [Vouchers], [ValneVikRecordID] FROM [Customer] WHERE [ID] = @ID ORDER BY " & strOrderBy
             Using cmdQuery As New SqlCommand(strSQL, scConnection)
                 cmdQuery.CommandTimeout = 15
