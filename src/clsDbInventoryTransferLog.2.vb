@@ -399,11 +399,11 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
         Dim dtReturn As clsDtInventoryTransferLog
 
         Try
-            ' Only letters, digits, underscores, brackets, dots, commas and whitespace pass.
-            ' "[DateTransferred] DESC, [ID]" is accepted, while anything with quotes, semicolons,
-            ' dashes or parentheses is refused before the query is built. Nothing skips this
-            ' check.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[A-Za-z0-9_\[\]\.,\s]*$") Then
+            ' Only a comma list of plain, bracketed or dotted column names, each with an optional
+            ' ASC or DESC, passes. "[DateTransferred] DESC, [ID]" is accepted, while extra words,
+            ' quotes, semicolons, dashes or parentheses are refused before the query is built.
+            ' Nothing skips this check.
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             ' strOrderBy is appended as SQL text, not as a parameter. Every column it names must
