@@ -5,15 +5,15 @@ Imports System.Text.RegularExpressions
 Partial Friend NotInheritable Class clsDbNetDisplayChannel
 
 	''' <summary>
-	''' Rejects sort expressions that contain anything but column names, brackets, commas, periods and spaces
+	''' Rejects sort expressions that are anything but a comma-separated list of column names, each optionally followed by ASC or DESC
 	''' </summary>
 	''' <param name="strOrderBy">Sort expression for the ORDER BY clause</param>
 	Private Shared Sub ValidateSortExpression(ByVal strOrderBy As String)
 		' Nothing and the empty string both fail, because the pattern needs at least one
-		' character. Word characters let direction keywords through, so "Name DESC, ID" passes.
-		' Quotes, semicolons, hyphens and parentheses are rejected, which rules out function calls
-		' and comment markers.
-		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+		' column. Each column may be followed by ASC or DESC, so "Name DESC, ID" passes. Quotes,
+		' semicolons, hyphens, parentheses and extra words are rejected, which rules out function
+		' calls, comment markers and further statements.
+		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 	End Sub
 
 #Region "GetByCriteria"
