@@ -643,13 +643,13 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
     ''' </summary>
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 
-        ' The pattern admits only word characters, whitespace, square brackets, commas and
-        ' dots. So "[CountTime] DESC, [ID]" passes, while any expression containing a
-        ' semicolon, quote, dash or parenthesis is rejected before it reaches the SQL text.
+        ' The pattern admits only a comma list of plain, bracketed or dotted column names,
+        ' each with an optional ASC or DESC. So "[CountTime] DESC, [ID]" passes, while any
+        ' other word, semicolon, quote, dash or parenthesis is rejected before it reaches the SQL text.
         ' Nothing skips the check and the empty string matches it, so both get through; the
         ' statement then ends in a bare ORDER BY, which the server rejects, and the caller
         ' sees the wrapped ApplicationException.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
     End Sub

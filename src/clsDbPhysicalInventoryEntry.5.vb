@@ -385,11 +385,11 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 		Dim strSql As String
 
 		Try
-			' strOrderBy is pasted into the SQL instead of being sent as a parameter, so only
-			' letters, digits, underscore, whitespace, brackets, commas and dots may pass. For
-			' example, "[CountTime] DESC, [ID]" passes, while anything with quotes, parentheses,
-			' semicolons or dashes is refused.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			' strOrderBy is pasted into the SQL instead of being sent as a parameter, so only a
+			' comma list of plain, bracketed or dotted column names, each with an optional ASC or
+			' DESC, may pass. For example, "[CountTime] DESC, [ID]" passes, while anything with
+			' other words, quotes, parentheses, semicolons or dashes is refused.
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				Throw (New ApplicationException("Invalid ORDER BY clause: " & strOrderBy))
 			End If
 
@@ -512,7 +512,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
 			End If
 
 			' The order check runs after the WHERE is built but before any SQL reaches the server.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				Throw (New ApplicationException("Invalid ORDER BY clause: " & strOrderBy))
 			End If
 
