@@ -490,12 +490,12 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' Accepts only a list of column names, each optionally followed by ASC or DESC
 	''' </summary>
 	Private Shared Function SafeOrderBy(strOrderBy As String) As String
-		' A sort string passes only if it is one or more comma-separated names made of word
-		' characters, dots or square brackets, each optionally followed by ASC or DESC in any
-		' case. For example "PONumber DESC, [ID]" passes, while anything with a semicolon, quote,
+		' A sort string passes only if it is one or more comma-separated plain, bracketed or
+		' dotted names, each optionally followed by ASC or DESC in any case. For example
+		' "PONumber DESC, [ID]" passes, while another word or anything with a semicolon, quote,
 		' parenthesis or comment marker fails. Nothing and the empty string also fail, so every
 		' Sort method needs a real sort string.
-		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^\s*[\w\[\]\.]+(\s+(ASC|DESC))?(\s*,\s*[\w\[\]\.]+(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
+		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 			' This ArgumentException reaches callers wrapped in the ApplicationException thrown by
 			' the Sort method's catch block.
 			Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)

@@ -595,10 +595,10 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
   ''' <summary>
   ''' Returns every purchase order sorted by strOrderBy. The text is placed directly into the SQL,
-  ''' so only names, brackets, dots, commas and whitespace get through. "[PONumber] DESC, ID"
-  ''' passes, but anything with a ';' or quote fails. Nothing skips the check, and so does an empty
-  ''' string, because '*' allows zero characters. Either one leaves a bare "ORDER BY" that the
-  ''' server rejects.
+  ''' so only a comma list of plain, bracketed or dotted names, each with an optional ASC or DESC,
+  ''' gets through. "[PONumber] DESC, ID" passes, but another word, a ';' or quote fails. Nothing
+  ''' skips the check, and so does an empty string, because the whole list is optional. Either one
+  ''' leaves a bare "ORDER BY" that the server rejects.
   ''' </summary>
   Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtPurchaseOrder
 
@@ -608,7 +608,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     Try
       ' Allow only column names, commas and sort keywords in the sort order
       If strOrderBy IsNot Nothing AndAlso _
-       Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then
+       Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         ' This throw is inside the Try, so the general handler below catches it and wraps it
         ' again. Callers see the "Invalid sort order" text after the method prefix.
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
@@ -880,7 +880,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
       ' Allow only column names, commas and sort keywords in the sort order
       If strOrderBy IsNot Nothing AndAlso _
-       Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then
+       Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' ORDER BY must come after the WHERE clause, so this append has to stay last.

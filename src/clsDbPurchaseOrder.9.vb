@@ -230,14 +230,14 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	''' <returns>A typed DataTable containing the requested data.</returns>
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction) As clsDtPurchaseOrder
 		Dim dtData As clsDtPurchaseOrder
-		' The sort pattern allows only letters, digits, underscore, whitespace, square brackets,
-		' commas and dots. "[PONumber] DESC, DateCreated" passes, while "LEN(PONumber)" is
+		' The sort pattern allows only a comma list of plain, bracketed or dotted names, each with
+		' an optional ASC or DESC. "[PONumber] DESC, DateCreated" passes, while "LEN(PONumber)" is
 		' rejected for its parentheses. strOrderBy must name at least one column, because Nothing
 		' or an empty string leaves a bare ORDER BY that fails.
 		Try
 
 			' Only field names, brackets, commas and sort directions are allowed in the sort expression.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
 			' Compose the Select statement.
 			Dim strSelect As String = "SELECT [LastUpdated], [POTitle], [POType], [StoreID], [WorksheetID], [ID], [PONumber], [Status], [DateCreated], [To], [ShipTo], [Requisitioner], [ShipVia], [FOBPoint], [Terms], [TaxRate], [Shipping], [Freight], [RequiredDate], [ConfirmingTo], [Remarks], [SupplierID], [DBTimeStamp], [OtherStoreID], [CurrencyID], [ExchangeRate], [OtherPOID], [InventoryLocation], [IsPlaced], [DatePlaced], [BatchNumber], [EstShipping], [CurrentShipping], [EstOtherFees], [CurrentOtherFees], [OtherFees], [CostDistributionMethod], [ParentPOId], [RootPOId], [OriginPOId], [MasterPO], [DiscrepancyStatus] FROM [PurchaseOrder] ORDER BY " & strOrderBy
@@ -333,7 +333,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 			Dim strSelect As String = "SELECT [LastUpdated], [POTitle], [POType], [StoreID], [WorksheetID], [ID], [PONumber], [Status], [DateCreated], [To], [ShipTo], [Requisitioner], [ShipVia], [FOBPoint], [Terms], [TaxRate], [Shipping], [Freight], [RequiredDate], [ConfirmingTo], [Remarks], [SupplierID], [DBTimeStamp], [OtherStoreID], [CurrencyID], [ExchangeRate], [OtherPOID], [InventoryLocation], [IsPlaced], [DatePlaced], [BatchNumber], [EstShipping], [CurrentShipping], [EstOtherFees], [CurrentOtherFees], [OtherFees], [CostDistributionMethod], [ParentPOId], [RootPOId], [OriginPOId], [MasterPO], [DiscrepancyStatus] FROM [PurchaseOrder]"
 			If alParameters.Count > 0 Then strSelect &= " WHERE " & Join(alParameters.ToArray, " AND ")
 			' Only field names, brackets, commas and sort directions are allowed in the sort expression.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' strOrderBy must name at least one column. Nothing skips the pattern check and an
 			' empty string passes it, but either one leaves a bare ORDER BY that SQL Server
 			' rejects, and the error surfaces as ApplicationException.
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 			Dim strSelect As String = "SELECT [LastUpdated], [POTitle], [POType], [StoreID], [WorksheetID], [ID], [PONumber], [Status], [DateCreated], [To], [ShipTo], [Requisitioner], [ShipVia], [FOBPoint], [Terms], [TaxRate], [Shipping], [Freight], [RequiredDate], [ConfirmingTo], [Remarks], [SupplierID], [DBTimeStamp], [OtherStoreID], [CurrencyID], [ExchangeRate], [OtherPOID], [InventoryLocation], [IsPlaced], [DatePlaced], [BatchNumber], [EstShipping], [CurrentShipping], [EstOtherFees], [CurrentOtherFees], [OtherFees], [CostDistributionMethod], [ParentPOId], [RootPOId], [OriginPOId], [MasterPO], [DiscrepancyStatus] FROM [PurchaseOrder]"
 			If alParameters.Count > 0 Then strSelect &= " WHERE " & Join(alParameters.ToArray, " AND ")
 			' Only field names, brackets, commas and sort directions are allowed in the sort expression.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w ]+\]|\w+)(\.(\[[\w ]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' A Nothing or empty strOrderBy leaves a bare ORDER BY, which SQL Server rejects.
 			strSelect &= " ORDER BY " & strOrderBy
 
