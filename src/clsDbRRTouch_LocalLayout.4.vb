@@ -48,12 +48,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             If aWhere.Count > 0 Then strSQL &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
             '   and the ORDER BY list
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException( _
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException( _
               "Invalid ORDER BY list: " & strOrderBy)
-            ' The list passes only if it holds nothing but letters, digits, underscores,
-            ' whitespace, square brackets, commas and periods. So "Id DESC, [Name]" is accepted,
-            ' while text containing quotes, semicolons, parentheses or dashes throws before the
-            ' command is built. ORDER BY must follow WHERE in SQL, so it is appended after the
+            ' The list passes only if it is a comma-separated list of column names (plain or
+            ' bracketed, optionally dotted), each optionally followed by ASC or DESC. So "Id DESC,
+            ' [Name]" is accepted, while any other word, quote, semicolon, parenthesis or dash
+            ' throws before the command is built. ORDER BY must follow WHERE in SQL, so it is appended after the
             ' conditions.
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             If aWhere.Count > 0 Then strSQL &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
             '   and the ORDER BY list
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException( _
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException( _
               "Invalid ORDER BY list: " & strOrderBy)
             ' This is appended only after the WHERE text, because SQL Server rejects a WHERE
             ' clause placed after ORDER BY.
@@ -304,10 +304,10 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
 
         Try
 
-            ' The ORDER BY text is checked before the SQL is assembled, using the same character
+            ' The ORDER BY text is checked before the SQL is assembled, using the same column-list
             ' rule as the other sort methods. A rejected list throws before any command is
             ' created.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException( _
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException( _
               "Invalid ORDER BY list: " & strOrderBy)
             ' With no WHERE clause here, ORDER BY follows FROM directly.
             Dim strSQL As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp]" & _
@@ -437,7 +437,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             If aWhere.Count > 0 Then strSQL &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
             '   and the ORDER BY list
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException( _
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException( _
               "Invalid ORDER BY list: " & strOrderBy)
             ' The WHERE text, when present, is already in place, so ORDER BY ends up last as SQL
             ' requires.
@@ -571,9 +571,9 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             If aWhere.Count > 0 Then strSQL &= " WHERE " & Join(aWhere.ToArray, " AND ")
 
             '   and the ORDER BY list
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException( _
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException( _
               "Invalid ORDER BY list: " & strOrderBy)
-            ' This is appended after the WHERE text; the list has passed the character check on
+            ' This is appended after the WHERE text; the list has passed the column-list check on
             ' the previous line.
             strSQL &= " ORDER BY " & strOrderBy
 
