@@ -98,12 +98,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
             If asWhere.Count > 0 Then strSelect &= " WHERE " & Join(asWhere.ToArray, " AND ")
 
             'Order By
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-            ' The check above allows only word characters, brackets, spaces, commas and periods,
-            ' so "[Date] DESC, [ID]" passes while anything with quotes, semicolons or parentheses
-            ' is rejected. An empty string also passes but leaves a bare ORDER BY that the server
-            ' rejects, and Nothing makes IsMatch throw; either way the caller gets the wrapped
-            ' ApplicationException.
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            ' The check above allows only a comma-separated list of column names, each optionally
+            ' followed by ASC or DESC, so "[Date] DESC, [ID]" passes while any other word, quote,
+            ' semicolon or parenthesis is rejected. An empty string also passes but leaves a bare
+            ' ORDER BY that the server rejects, and Nothing makes IsMatch throw; either way the
+            ' caller gets the wrapped ApplicationException.
             strSelect &= " ORDER BY " & strOrderBy
 
             'Create the Connection object.
@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
             If asWhere.Count > 0 Then strSelect &= " WHERE " & Join(asWhere.ToArray, " AND ")
 
             'Order By
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSelect &= " ORDER BY " & strOrderBy
 
             'Create the Connection object.
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Int32) As clsDsRRTouch_VersionHistory
         Try
             'Define the select statement
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' The order clause is checked by the same pattern as in the parameter overloads before
             ' it is appended.
             Dim strSelect As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory] WHERE [ID] = @ID ORDER BY " & strOrderBy

@@ -41,12 +41,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
       ' Filters are joined with AND: "@Version" and "@ID" give "WHERE [Version] = @Version AND
       ' [ID] = @ID". With no parameters, no WHERE clause is added and the whole table is read.
       If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray(), " AND ")
-      ' The pattern admits only letters, digits, underscores, square brackets, whitespace,
-      ' commas and dots. "[Date] DESC, [ID]" passes, while a quote, semicolon, dash or
-      ' parenthesis is rejected. An empty string fails because at least one character is
-      ' required. The text is then concatenated into the SQL as is, so this check has to stay
-      ' ahead of the next line.
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+      ' The pattern admits only a comma-separated list of column names (plain or bracketed,
+      ' optionally dotted), each optionally followed by ASC or DESC. "[Date] DESC, [ID]" passes,
+      ' while any other word, quote, semicolon, dash or parenthesis is rejected. An empty string
+      ' fails because at least one column is required. The text is then concatenated into the
+      ' SQL as is, so this check has to stay ahead of the next line.
+      If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       strSQL = strSQL & " ORDER BY " & strOrderBy
       Using scCommand As New SqlCommand(strSQL, scConnection)
         ' The timeout is in seconds. A query running longer than 15 seconds raises a
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
         End If
       Next
       If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray(), " AND ")
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+      If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       strSQL = strSQL & " ORDER BY " & strOrderBy
       Using scCommand As New SqlCommand(strSQL, scConnection)
         scCommand.CommandTimeout = 15
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
     Try
       ' The sort order is validated before the SQL is built, so an invalid order fails without a
       ' round trip to the server.
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+      If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s,.]+\]|\w+)(?:\.(?:\[[\w\s,.]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory] WHERE [ID] = @ID ORDER BY " & strOrderBy
       Using scCommand As New SqlCommand(strSQL, scConnection)
         scCommand.CommandTimeout = 15
