@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 			If (strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$")) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
-			Dim strSql As String = "SELECT [ID], [Code], [Description], [SeqNoInMatrix], [UseAttributes], [UserFields], [CreateMode], [CreateQty], [MatrixTitleID1], [MatrixTitleID2], [MatrixTitleID3], [ItemLookupCodeMask], [DescriptionMask], [ExtendedDescriptionMask], [BinLocationMask], [SubDescription1Mask], [SubDescription2Mask], [SubDescription3Mask], [LinkedLookupCodeMask], [LinkedDescriptionMask], [FormulaOrder], [CostFormula], [ReplacementCostFormula], [PriceFormula], [PriceAFormula], [PriceBFormula], [PriceCFormula], [ItemTaxID], [ItemBarcodeFormat], [SupplierTaxRate] FROM [DORREZO_Profile] ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [Code], [Description], [SeqNoInMatrix], [UseAttributes], [UserFields], [CreateMode], [CreateQty], [MatrixTitleID1], [MatrixTitleID2], [MatrixTitleID3], [ItemLookupCodeMask], [DescriptionMask], [ExtendedDescriptionMask], [BinLocationMask], [SubDescription1Mask], [SubDescription2Mask], [SubDescription3Mask], [LinkedLookupCodeMask], [LinkedDescriptionMask], [FormulaOrder], [CostFormula], [ReplacementCostFormula], [PriceFormula], [PriceAFormula], [PriceBFormula], [PriceCFormula], [ItemTaxID], [ItemBarcodeFormat], [SupplierTaxRate] FROM [DORREZO_Profile]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 			Using cnDatabase As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnDatabase.Open()
 				Using cmdSelect As New SqlClient.SqlCommand(strSql, cnDatabase)
