@@ -90,13 +90,13 @@ Partial Friend NotInheritable Class clsDbDimension
 		Dim tblItem As clsDtDimension
 
 		Try
-			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] ORDER BY "
+			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
 			' The pattern admits only word characters, whitespace, square brackets, commas and
 			' dots, so an expression such as "[DimensionName] DESC, Id" passes and quotes,
-			' semicolons and dashes are rejected. An empty string also passes and leaves a bare
-			' ORDER BY, which the server rejects.
+			' semicolons and dashes are rejected. An empty string also passes and leaves the
+			' ORDER BY out.
 			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-			Dim strSql As String = strBaseSql & strOrderBy
+			Dim strSql As String = strBaseSql & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			' The sort expression is checked before any connection is opened, so a rejected
 			' expression never reaches the server.
 			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Dim strSql As String = strBaseSql
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray, " AND ")
 			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
@@ -336,9 +336,9 @@ Partial Friend NotInheritable Class clsDbDimension
 		Try
 			' The WHERE clause comes before the appended ORDER BY, so the Id filter stays in
 			' effect.
-			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id ORDER BY "
+			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id"
 			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-			Dim strSql As String = strBaseSql & strOrderBy
+			Dim strSql As String = strBaseSql & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
@@ -398,9 +398,9 @@ Partial Friend NotInheritable Class clsDbDimension
 		Dim objItem As clsDsDimension
 
 		Try
-			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] ORDER BY "
+			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
 			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-			Dim strSql As String = strBaseSql & strOrderBy
+			Dim strSql As String = strBaseSql & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Dim strSql As String = strBaseSql
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray, " AND ")
 			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
-			strSql &= " ORDER BY " & strOrderBy
+			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
