@@ -79,12 +79,12 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			If astrConds.Count > 0 Then strSql &= " WHERE " & Join(astrConds.ToArray(), " AND ")
 			' Only word characters, brackets, whitespace, commas and dots may appear.
 			' "[DisplayOrder] DESC, [Code]" passes and "Code;" is refused. An empty string passes
-			' but leaves a bare "ORDER BY", which the server rejects. A null sort string makes
-			' IsMatch throw. Both errors surface as the wrapped ApplicationException below.
+			' and leaves the ORDER BY out. A null sort string makes IsMatch throw, which surfaces
+			' as the wrapped ApplicationException below.
 			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' Appended after the WHERE clause, as SQL requires. The sort expression is placed in
 			' the text as given, not passed as a parameter.
-			strSql &= " ORDER BY " & strOrderBy
+			If strOrderBy.Trim() <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSql, scConnection)
 				cmdToExecute.CommandTimeout = 15
 				cmdToExecute.Parameters.AddRange(aspParams)
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			If astrConds.Count > 0 Then strSql &= " WHERE " & Join(astrConds.ToArray(), " AND ")
 			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow the WHERE clause built above.
-			strSql &= " ORDER BY " & strOrderBy
+			If strOrderBy.Trim() <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSql, scConnection)
 				cmdToExecute.CommandTimeout = 15
 				cmdToExecute.Parameters.AddRange(aspParams)
@@ -211,8 +211,8 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			Dim strSql As String = _
 				"SELECT [Id], [Attribute], [Code], [DisplayOrder], [DimensionId], [DBTimeStamp] " & _
 				"FROM [DimensionAttribute] " & _
-				"WHERE [Id] = @Id " & _
-				"ORDER BY " & strOrderBy
+				"WHERE [Id] = @Id" & _
+				If(strOrderBy.Trim() = "", "", " ORDER BY " & strOrderBy)
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSql, scConnection)
 				cmdToExecute.CommandTimeout = 15
 				cmdToExecute.Parameters.AddWithValue("@Id", intId)
