@@ -245,8 +245,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
                 "SELECT " & _
                 "[ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] " & _
                 "FROM [PIC_OrderHistory]" & _
-                " ORDER BY " & strOrderBy & _
                 ""
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdSelect.CommandTimeout = 15
                 Using adpSelect As New SqlClient.SqlDataAdapter(cmdSelect)
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
             ' The ORDER BY text is checked and appended after the WHERE clause, because SQL
             ' requires ORDER BY last.
             CheckOrderBy(strOrderBy)
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdSelect.CommandTimeout = 15
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
             If lstrBuilder.Count > 0 Then strSql &= " WHERE " & Join(lstrBuilder.ToArray, " AND ")
             CheckOrderBy(strOrderBy)
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdSelect.CommandTimeout = 15
@@ -515,8 +515,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
                 "[ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] " & _
                 "FROM [PIC_OrderHistory] " & _
                 "WHERE [ID] = @ID" & _
-                " ORDER BY " & strOrderBy & _
                 ""
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using cmdSelect As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdSelect.CommandTimeout = 15
                 cmdSelect.Parameters.AddWithValue("@ID", intID)
@@ -572,7 +572,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Only letters, digits, underscores, brackets, whitespace, commas and dots may appear,
         ' e.g. "[DateOut] DESC, [ID]"; parentheses, quotes and operators are refused. Nothing and
-        ' an empty string pass this check.
+        ' an empty string pass this check, and the callers then leave ORDER BY out.
         If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
             Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
         End If
