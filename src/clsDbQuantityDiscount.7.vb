@@ -324,8 +324,8 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
              " [PercentOffPrice1C], [PercentOffPrice2], [PercentOffPrice2A], [PercentOffPrice2B], [PercentOffPrice2C], [PercentOffPrice3]," & _
              " [PercentOffPrice3A], [PercentOffPrice3B], [PercentOffPrice3C], [PercentOffPrice4], [PercentOffPrice4A], [PercentOffPrice4B]," & _
              " [PercentOffPrice4C]" & _
-             " FROM [QuantityDiscount]" & _
-             " ORDER BY " & strOrderBy
+             " FROM [QuantityDiscount]"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             Using cmdToExecute As New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
@@ -437,7 +437,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 
             ' ORDER BY is appended after the WHERE clause because SQL accepts the clauses only in
             ' that order.
-            strQuery &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strQuery &= " ORDER BY " & strOrderBy
 
             Using cmdToExecute As New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
