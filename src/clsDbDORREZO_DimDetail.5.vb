@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
       End If
       ' The sort text is concatenated into the SQL rather than bound as a parameter, so it goes
       ' through ValidateOrderBy first. A throw from there is wrapped again by the catch below.
-      strSelectSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
       ' Open command
       Using cmdToExecute As SqlCommand = _
              New SqlCommand(strSelectSQL, scConnection)
@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
       End If
       ' Same rule as the exact-match sort: the ORDER BY text is checked here, and the WHERE values
       ' stay bound parameters.
-      strSelectSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSelectSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
       ' Open command
       Using cmdToExecute As SqlCommand = _
              New SqlCommand(strSelectSQL, scConnection)
@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
       As clsDsDORREZO_DimDetail
     Try
       ' Open command
-      Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail] WHERE [ID] = @ID ORDER BY " & ValidateOrderBy(strOrderBy)
+      Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail] WHERE [ID] = @ID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & ValidateOrderBy(strOrderBy))
       ' Only the sort text is concatenated here; the ID stays a bound parameter.
       Using cmdToExecute As SqlCommand = _
              New SqlCommand(strSelectSQL, scConnection)
@@ -335,16 +335,17 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
   End Function
 
   ''' <summary>
-  ''' Check that an ORDER BY list holds only column names, brackets, commas, dots and spaces.
+  ''' Check that an ORDER BY list holds only column names, each with an optional ASC or DESC.
   ''' </summary>
   ''' <param name="strOrderBy">Column names to be used to sort the dataset</param>
   ''' <returns>The unchanged ORDER BY list.</returns>
   ''' <remarks>Throws applicationexception on an invalid list.</remarks>
   Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-    ' Allows letters, digits, underscore, brackets, whitespace, commas and dots. "[Code] DESC,
-    ' Sequence" passes, while a list holding a quote, semicolon or dash is refused. Nothing and ""
-    ' pass unchanged, which leaves a bare ORDER BY that the server rejects.
-    If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+    ' Allows a comma-separated list of column names, plain or bracketed and optionally dotted, each
+    ' with an optional ASC or DESC. "[Code] DESC, Sequence" passes, while any other word or a list
+    ' holding a quote, semicolon or dash is refused. Nothing and "" pass unchanged; callers then
+    ' leave the ORDER BY out.
+    If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
     Return strOrderBy
