@@ -329,12 +329,12 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
 	
 		Try 
 
-			' Only word characters, whitespace, square brackets, commas and dots pass. "[Total]
-			' DESC, [InvoiceNumber]" is accepted, while a value containing a quote, semicolon or
-			' hyphen throws. An empty string fails because the pattern needs at least one
+			' Only a comma-separated list of column names, each optionally followed by ASC or DESC,
+			' passes. "[Total] DESC, [InvoiceNumber]" is accepted, while a value containing a quote,
+			' semicolon, hyphen or extra word throws. An empty string fails because the pattern needs at least one
 			' character. A null value makes Regex.IsMatch throw, and that exception is wrapped
 			' below.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
 
 			' This check runs after the parameter names are checked, so a bad parameter name is
 			' reported before a bad sort expression.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -613,7 +613,7 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
 				strSQL &= " WHERE " & Join(liParams.ToArray(), " AND ")
 			End If
 
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 

@@ -298,11 +298,12 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
         Try
 
             ' Validate sort clause.
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
 
             ' Build SQL statement.
             Dim strSQL As String
-            strSQL = "SELECT [SyncItemID], [SyncID], [Action], [InvoiceNumber], [CompanyName], [PONumber], [Total] FROM [MRS_SyncItem] ORDER BY " & strOrderBy
+            strSQL = "SELECT [SyncItemID], [SyncID], [Action], [InvoiceNumber], [CompanyName], [PONumber], [Total] FROM [MRS_SyncItem]"
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create SQL command.
             Dim scmSQL As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -420,10 +421,10 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
             ' Validate sort clause.
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
 
             ' Add order by.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create SQL command.
             Dim scmSQL As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -554,10 +555,10 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
             ' Validate sort clause.
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
 
             ' Add order by.
-            strSQL &= " ORDER BY " & strOrderBy
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create SQL command.
             Dim scmSQL As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -658,11 +659,12 @@ Partial Friend NotInheritable Class clsDbMRS_SyncItem
         Try
 
             ' Validate sort clause.
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
 
             ' Build SQL statement.
             Dim strSQL As String
-            strSQL = "SELECT [SyncItemID], [SyncID], [Action], [InvoiceNumber], [CompanyName], [PONumber], [Total] FROM [MRS_SyncItem] WHERE [SyncItemID] = @SyncItemID ORDER BY " & strOrderBy
+            strSQL = "SELECT [SyncItemID], [SyncID], [Action], [InvoiceNumber], [CompanyName], [PONumber], [Total] FROM [MRS_SyncItem] WHERE [SyncItemID] = @SyncItemID"
+            If Trim(strOrderBy) <> "" Then strSQL &= " ORDER BY " & strOrderBy
 
             ' Create SQL command.
             Dim scmSQL As New SqlClient.SqlCommand(strSQL, scConnection)
