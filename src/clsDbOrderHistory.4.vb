@@ -220,9 +220,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
     '''<summary>Rejects an ORDER BY clause that holds anything other than
     '''  column names, brackets, commas, periods and sort keywords.</summary>
     Private Shared Sub CheckOrderHistoryOrderBy(ByVal strOrderBy As String)
-        ' Nothing, or an empty string, passes this check. The caller still appends " ORDER BY
-        ' " with no column, so the server rejects the query and the caller reports it as a
-        ' retrieval error.
+        ' Nothing, or an empty string, passes this check, and the caller then leaves ORDER BY out.
         If (strOrderBy Is Nothing) Then Return
         For Each chrValue As Char In strOrderBy
             ' Allowed characters are letters, digits, white space and _ , . [ ]. For example,
@@ -232,6 +230,12 @@ Partial Friend NotInheritable Class clsDbOrderHistory
                 Throw New ApplicationException("Invalid character in ORDER BY clause: " & strOrderBy)
             End If
         Next 'chrValue
+        ' Each comma-separated item must be one column name, optionally followed by ASC or DESC.
+        Const cstrItem As String = "(\w+|\[[\w\s]+\])(\.(\w+|\[[\w\s]+\]))*(\s+(ASC|DESC))?"
+        If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(" & cstrItem & "(\s*,\s*" & cstrItem & ")*)?\s*$", _
+               System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        End If
     End Sub
 
     '''<summary>Populates a strongly typed <b>clsDtOrderHistory</b> object 
@@ -277,8 +281,8 @@ Partial Friend NotInheritable Class clsDbOrderHistory
             CheckOrderHistoryOrderBy(strOrderBy)
             Dim strSql As String = _
              "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp]" & _
-             " FROM [OrderHistory]" _
-             & " ORDER BY " & strOrderBy
+             " FROM [OrderHistory]"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 15
                 Using sdaAdapter As New SqlDataAdapter(sqlCmd)
@@ -374,7 +378,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
             ' This check must stay before ORDER BY is appended. ORDER BY goes after the WHERE
             ' clause built above, as SQL requires.
             CheckOrderHistoryOrderBy(strOrderBy)
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 15
@@ -482,7 +486,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
             ' Validated after the LIKE criteria are built and before ORDER BY is added; a
             ' rejected clause is wrapped again by the Catch below.
             CheckOrderHistoryOrderBy(strOrderBy)
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 15
@@ -549,8 +553,8 @@ Partial Friend NotInheritable Class clsDbOrderHistory
             CheckOrderHistoryOrderBy(strOrderBy)
             Dim strSql As String = _
              "SELECT [ID], [StoreID], [BatchNumber], [Date], [OrderID], [CashierID], [DeltaDeposit], [TransactionNumber], [Comment], [DBTimeStamp]" & _
-             " FROM [OrderHistory] WHERE [ID] = @ID" _
-             & " ORDER BY " & strOrderBy
+             " FROM [OrderHistory] WHERE [ID] = @ID"
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
             Using sqlCmd As New SqlCommand(strSql, scConnection)
                 sqlCmd.CommandTimeout = 15
                 sqlCmd.Parameters.AddWithValue("@ID", intID)
