@@ -828,6 +828,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
                         End If
                     End Using
                 End Using
+                cmd.Parameters.Clear()
             End Using
 
         Catch ex As Threading.ThreadAbortException

@@ -479,6 +479,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
                         End If
                     End Using
                 End Using
+                spCommand.Parameters.Clear()
             End Using
 
         Catch ex As Threading.ThreadAbortException
