@@ -77,6 +77,18 @@ Public Class SyncCustomersTests
     End Sub
 
     <Fact>
+    Public Sub TheCustomerLookupFindsARowByADate()
+        m_siStandIns.NewSettings()
+        Dim dtVisit As New Date(2026, 3, 4, 10, 20, 30)
+        clsStandIns.RmsScalar("INSERT INTO [Customer] ([Company], [AccountTypeID], [CreditLimit], [AccountOpened], [LastVisit]) VALUES ('Dated', 0, 0, @LastVisit, @LastVisit)",
+                              New SqlClient.SqlParameter("@LastVisit", dtVisit))
+
+        ' A date in a DataTable filter needs its # delimiters; without them the lookup threw.
+        Dim drFound = ValtaVio.clsDbCustomer.LookupDataRowFromTable(ValtaVio.clsDbCustomer.GetDataTable(), New SqlClient.SqlParameter("@LastVisit", dtVisit))
+        Assert.Equal("Dated", drFound("Company"))
+    End Sub
+
+    <Fact>
     Public Sub CustomersAreCutToTheirWidthsInsertedUpdatedAndSkipped()
         Dim stSettings = m_siStandIns.NewSettings()
         stSettings.SyncCustomers = ValtaVio.clsSettings.SyncType.ToRMS
