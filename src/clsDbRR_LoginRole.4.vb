@@ -527,10 +527,12 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
 
 	''' <summary>Allows only column names, brackets, commas, dots and sort keywords in sort criteria</summary>
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		' Only word characters, whitespace, square brackets, commas and dots pass, so "[AppID]
-		' DESC, LoginID" is accepted and anything containing ';', quotes or parentheses throws.
+		' Only a comma separated list of column names, each optionally bracketed or dotted and
+		' followed by ASC or DESC, passes, so "[AppID] DESC, LoginID" is accepted and anything
+		' else, including extra words or ';', quotes or parentheses, throws.
 		' Nothing is returned unchanged without being checked.
-		If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		Dim strItem As String = "(?:\[\w+\]|\w+)(?:\.(?:\[\w+\]|\w+))*(?:\s+(?:ASC|DESC))?"
+		If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:" & strItem & "(?:\s*,\s*" & strItem & ")*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid sort criteria: " & strOrderBy)
 		End If
 		Return strOrderBy
