@@ -775,12 +775,16 @@ Partial Friend NotInheritable Class clsDbRR_Role
     ''' </summary>
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 
-        ' The sort text goes into the SQL unquoted, so only letters, digits, underscores,
-        ' spaces, square brackets, commas and dots pass. For example, "[RoleName] DESC, [ID]"
+        ' The sort text goes into the SQL unquoted, so each comma-separated item must be a
+        ' column name, plain or in square brackets and optionally dotted, followed by an
+        ' optional ASC or DESC. For example, "[RoleName] DESC, [ID]"
         ' passes, while any text with a quote, semicolon, dash or parenthesis throws. Nothing
-        ' becomes an empty string, which fails the "+" and also throws. Column names are not
+        ' becomes an empty string, which fails the pattern and also throws. Column names are not
         ' checked here, so a misspelt column fails when the command runs.
-        If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]+$") Then _
+        Dim strName As String = "(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*"
+        Dim strItem As String = strName & "(?:\s+(?:ASC|DESC))?"
+        If Not Regex.IsMatch(If(strOrderBy, String.Empty), _
+            "^\s*" & strItem & "(?:\s*,\s*" & strItem & ")*\s*$", RegexOptions.IgnoreCase) Then _
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
     End Sub 'CheckOrderBy
