@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 			' is limited to word characters, brackets, dots, commas and whitespace. "[Name] DESC,
 			' [ID]" passes, while anything with quotes, semicolons, dashes or parentheses throws.
 			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
-			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 			' The sort text is checked after the WHERE clause is built, but before anything runs.
 			' A bad sort expression throws without touching the database.
 			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 			Next
 			If aList.Count > 0 Then strSql &= " WHERE " & Join(aList.ToArray, " AND ")
 			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
-			strSql &= " ORDER BY " & strOrderBy
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtRR_User
 		Try
 			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
-			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] WHERE [ID] = @ID ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] WHERE [ID] = @ID" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsRR_User
 		Try
 			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
-			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] ORDER BY " & strOrderBy
+			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
