@@ -530,10 +530,10 @@ Partial Friend NotInheritable Class clsDbReasonCode
    ' Only column names, brackets, commas, dots and ASC/DESC may form a sort clause.
 #If False Then
    Private Shared Sub CheckOrderBy(strOrderBy As String)
-      ' \w covers letters, digits and underscore, and \s covers whitespace. With brackets, commas
-      ' and dots, this allows "[Code] DESC, ReasonCode.ID". A Nothing value is checked as an empty
-      ' string.
-      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then
+      ' Each comma-separated item is a column name, plain or in brackets and optionally dotted,
+      ' followed by an optional ASC or DESC. This allows "[Code] DESC, ReasonCode.ID". A Nothing
+      ' value is checked as an empty string.
+      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
          Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
    End Sub
