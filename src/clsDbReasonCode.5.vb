@@ -540,8 +540,8 @@ Partial Friend NotInheritable Class clsDbReasonCode
   ''' Allow only known column names, each optionally followed by ASC or DESC, in a sort string
   ''' </summary>
   Private Shared Function ValidateOrderBy(ByVal strOrderBy As String) As String
-    ' A null or empty sort string is handed back unchanged, with no checks.
-    If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+    ' A null or empty sort string becomes a constant sort expression, so rows come back unsorted.
+    If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
     ' Each comma-separated part is checked on its own. For example, "Code DESC, [StartDate]"
     ' passes, while "Code DESC NULLS" (three words) and "Price" (not a listed column) throw.
     For Each strPart As String In strOrderBy.Split(","c)
