@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbRecordDeletedLog
         Try
 
             ' Compile the query string
-            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET [TableName] = @TableName, [IDFieldName] = @IDFieldName, [RecordID] = @RecordID, [WhenDeleted] = @WhenDeleted, [StoreID] = @StoreID, [ID] = @ID"
+            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET [TableName] = @TableName, [IDFieldName] = @IDFieldName, [RecordID] = @RecordID, [WhenDeleted] = @WhenDeleted, [StoreID] = @StoreID, [ID] = @ID WHERE [ID] = @ID"
 
             ' Execute query
             Using scConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbRecordDeletedLog
         Try
 
             ' Compile the query string
-            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET [TableName] = @TableName, [IDFieldName] = @IDFieldName, [RecordID] = @RecordID, [WhenDeleted] = @WhenDeleted, [StoreID] = @StoreID, [ID] = @ID"
+            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET [TableName] = @TableName, [IDFieldName] = @IDFieldName, [RecordID] = @RecordID, [WhenDeleted] = @WhenDeleted, [StoreID] = @StoreID, [ID] = @ID WHERE [ID] = @ID"
 
             ' Execute query
             Using scComm As New SqlClient.SqlCommand(strSQLUpdate, scConnection)
@@ -321,7 +321,7 @@ Partial Friend NotInheritable Class clsDbRecordDeletedLog
         Try
 
             ' Compile the query string
-            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET [TableName] = @TableName, [IDFieldName] = @IDFieldName, [RecordID] = @RecordID, [WhenDeleted] = @WhenDeleted, [StoreID] = @StoreID, [ID] = @ID"
+            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET [TableName] = @TableName, [IDFieldName] = @IDFieldName, [RecordID] = @RecordID, [WhenDeleted] = @WhenDeleted, [StoreID] = @StoreID, [ID] = @ID WHERE [ID] = @ID"
 
             ' Execute query
             Using scComm As New SqlClient.SqlCommand(strSQLUpdate, scConnection, stTransaction)
