@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class clsDbRegister
 				Throw New ApplicationException("Invalid ORDER BY clause.")
 			End If
 			Dim strSql As String = "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register]" & _
-			 " ORDER BY " & strOrderBy
+			 If(If(strOrderBy, "").Trim().Length = 0, "", " ORDER BY " & strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 15
@@ -253,8 +253,8 @@ Partial Friend NotInheritable Class clsDbRegister
 				Throw New ApplicationException("Invalid ORDER BY clause.")
 			End If
 			' ORDER BY has to follow the WHERE clause, so the order text is appended only after
-			' the filter is complete.
-			strSql &= (" ORDER BY " & strOrderBy)
+			' the filter is complete. An empty clause adds no ORDER BY.
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= (" ORDER BY " & strOrderBy)
 
 			Using scmCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scmCommand.CommandTimeout = 15
