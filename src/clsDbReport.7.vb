@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbReport
                     ByVal Settings As String, _
                     ByVal StoreID As Integer) As clsDrReport
             Dim rowclsDrReport As clsDrReport = DirectCast(Me.NewRow, clsDrReport)
-            Dim columnValuesArray() As Object = New Object() {ID, ReportFilename, Description, Settings, StoreID}
+            Dim columnValuesArray() As Object = New Object() {ID, ReportFilename, Description, Settings, Nothing, StoreID}
             rowclsDrReport.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrReport)
             Return rowclsDrReport
