@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 			' strOrderBy is spliced into the SQL text rather than sent as a parameter, which is
 			' why it goes through CheckOrderBy first. For example, "[Name]" gives "... WHERE [ID]
 			' = @ID ORDER BY [Name]".
-			strSQL = strSQLBase & " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL = strSQLBase & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection)
 				' Fifteen seconds per command, half of the SqlCommand default of 30.
@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 
 			Dim strSQL As String
 
-			strSQL = strSQLBase & " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL = strSQLBase & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection)
 				cmSelect.CommandTimeout = 15
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 					strSQL &= " WHERE " & Join(lsCriteria.ToArray, " AND ")
 
 			' ORDER BY is appended after the optional WHERE, the order SQL Server requires.
-			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 			Using cmSelect As New SqlCommand(strSQL, scConnection)
 				cmSelect.CommandTimeout = 15
 				cmSelect.Parameters.AddRange(aspParams)
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 			If lsCriteria.Count > 0 Then _
 					strSQL &= " WHERE " & Join(lsCriteria.ToArray, " AND ")
 
-			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+			If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 			Using cmSelect As New SqlCommand(strSQL, scConnection)
 				cmSelect.CommandTimeout = 15
 				cmSelect.Parameters.AddRange(aspParams)
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 
 			Dim strSQL As String
 
-			strSQL = strSQLBase & " ORDER BY " & CheckOrderBy(strOrderBy)
+			strSQL = strSQLBase & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & CheckOrderBy(strOrderBy))
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection)
 				cmSelect.CommandTimeout = 15
