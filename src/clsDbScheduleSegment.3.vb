@@ -543,13 +543,12 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 
 	Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
 
-		' Reject statement separators, quotes and comments in the sort expression
+		' Accept only a comma-separated list of column names, each optionally bracketed and
+		' qualified, and optionally followed by ASC or DESC (the pattern of IsSafeOrderBy)
 		If strOrderBy Is Nothing Then Exit Sub
-		For Each sToken As String In New String() {";", "'", "--", "/*"}
-			If strOrderBy.Contains(sToken) Then
-				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-			End If
-		Next
+		If Not IsSafeOrderBy(strOrderBy) Then
+			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+		End If
 
 	End Sub
 
