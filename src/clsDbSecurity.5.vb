@@ -9,12 +9,15 @@ Partial Friend NotInheritable Class clsDbSecurity
     ''' -----------------------------------------------------------------------------
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Nothing skips the check and an empty string matches the pattern, so both get through.
-        ' The pattern allows only letters, digits, underscores, whitespace, square brackets,
-        ' commas and dots. "[FormName] DESC, ControlIndex" passes. Anything with a quote,
-        ' semicolon, hyphen or parenthesis fails, so the expression can hold no literal, function
-        ' call or second statement.
+        ' The pattern allows only a comma-separated list of column names, each plain, bracketed
+        ' or dotted, optionally followed by ASC or DESC. "[FormName] DESC, ControlIndex" passes.
+        ' Any other word, quote, semicolon, hyphen or parenthesis fails, so the expression can
+        ' hold no literal, function call or second statement.
         If strOrderBy IsNot Nothing AndAlso _
-           Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+           Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, _
+               "^\s*(?:(?:\w+|\[\w+\])(?:\.(?:\w+|\[\w+\]))*(?:\s+(?:ASC|DESC))?" & _
+               "(?:\s*,\s*(?:\w+|\[\w+\])(?:\.(?:\w+|\[\w+\]))*(?:\s+(?:ASC|DESC))?)*)?\s*$", _
+               Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             ' Callers run this inside their Try, so this exception reaches them wrapped in a
             ' second ApplicationException whose message ends with this one.
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
