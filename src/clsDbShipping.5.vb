@@ -69,17 +69,20 @@ Partial Friend NotInheritable Class clsDbShipping
 			End If
 
 			'Only column names, brackets, commas and sort keywords are allowed in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
-				' The sort text is joined into the SQL rather than sent as a parameter, so only
-				' word characters, brackets, whitespace, commas and periods pass. "[City] DESC,
-				' [ID]" passes, while a quote, semicolon, hyphen or parenthesis is refused. This
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+				' The sort text is joined into the SQL rather than sent as a parameter, so only a
+				' comma-separated list of column names, each optionally bracketed or dotted and
+				' followed by ASC or DESC, passes. "[City] DESC, [ID]" passes, while any other
+				' word, a quote, semicolon, hyphen or parenthesis is refused. This
 				' is thrown inside the Try, so the caller receives it wrapped in the outer
 				' ApplicationException, with this one as InnerException.
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 
 			'Add Order By Clause
-			strCommandText &= " ORDER BY " & strOrderBy
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+				strCommandText &= " ORDER BY " & strOrderBy
+			End If
 
 			' Each call opens its own connection, and Using disposes it even when the fill throws.
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -218,7 +221,7 @@ Partial Friend NotInheritable Class clsDbShipping
 			Dim strCommandText As String
 
 			'Only column names, brackets, commas and sort keywords are allowed in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
 				' As with the LIKE search, this is wrapped by the Catch below, so the caller sees
 				' it as InnerException.
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
@@ -234,8 +237,11 @@ Partial Friend NotInheritable Class clsDbShipping
 				"[TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], " & _
 				"[PhoneNumber], [FaxNumber] " & _
 				"FROM [Shipping] " & _
-				"WHERE [ID] = @ID " & _
-				"ORDER BY " & strOrderBy
+				"WHERE [ID] = @ID"
+
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+				strCommandText &= " ORDER BY " & strOrderBy
+			End If
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
