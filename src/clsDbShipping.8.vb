@@ -2,6 +2,7 @@ Option Explicit On
 Option Strict On
 
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 Imports System.Threading
 
 Partial Friend NotInheritable Class clsDbShipping
@@ -87,7 +88,7 @@ Partial Friend NotInheritable Class clsDbShipping
             ' strOrderBy is concatenated straight into the SQL text rather than bound as a
             ' parameter, so it is checked before the text is built.
             ValidateOrderByClause(strOrderBy)
-            strSQL = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping]" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
             scmData = New SqlCommand(strSQL, scConnection, stTransaction)
             Try
                 scmData.CommandTimeout = 15
@@ -226,7 +227,7 @@ Partial Friend NotInheritable Class clsDbShipping
             ' The sort is checked after the filters are built, so a parameter missing its '@'
             ' is reported before an invalid sort.
             ValidateOrderByClause(strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             scmData = New SqlCommand(strSQL, scConnection, stTransaction)
             Try
                 scmData.CommandTimeout = 15
@@ -360,7 +361,7 @@ Partial Friend NotInheritable Class clsDbShipping
             End If
 
             ValidateOrderByClause(strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             scmData = New SqlCommand(strSQL, scConnection, stTransaction)
             Try
                 scmData.CommandTimeout = 15
@@ -450,7 +451,7 @@ Partial Friend NotInheritable Class clsDbShipping
         Try
 
             ValidateOrderByClause(strOrderBy)
-            strSQL = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] WHERE [ID] = @ID" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
             scmData = New SqlCommand(strSQL, scConnection, stTransaction)
             Try
                 scmData.CommandTimeout = 15
@@ -543,7 +544,7 @@ Partial Friend NotInheritable Class clsDbShipping
 
         Try
             ValidateOrderByClause(strOrderBy)
-            strSQL = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping] ORDER BY " & strOrderBy
+            strSQL = "SELECT [ID], [StoreID], [ServiceID], [TransactionNumber], [OrderHistoryID], [Charge], [TrackingNumber], [Notes], [DBTimeStamp], [Name], [Company], [Address], [Address2], [City], [State], [Zip], [Country], [EmailAddress], [Status], [CODReturnTrackingNumber], [PackagingDate], [NetShipCost], [CarrierName], [ServiceName], [TotalWeight], [DeclaredValue], [DateCreated], [DateProcessed], [PhoneNumber], [FaxNumber] FROM [Shipping]" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
             scmData = New SqlCommand(strSQL, scConnection, stTransaction)
             Try
                 scmData.CommandTimeout = 15
@@ -664,7 +665,7 @@ Partial Friend NotInheritable Class clsDbShipping
             End If
 
             ValidateOrderByClause(strOrderBy)
-            strSQL &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSQL &= " ORDER BY " & strOrderBy
             scmData = New SqlCommand(strSQL, scConnection, stTransaction)
             Try
                 scmData.CommandTimeout = 15
@@ -699,9 +700,11 @@ Partial Friend NotInheritable Class clsDbShipping
 #End Region
 
     ''' <summary>
-    ''' Only letters, digits, whitespace and the characters [ ] , _ . are accepted. A sort such
+    ''' Only letters, digits, whitespace and the characters [ ] , _ . are accepted, forming a
+    ''' comma-separated list of column names, each optionally followed by ASC or DESC. A sort such
     ''' as "[City], Zip DESC" passes, but anything containing a quote, parenthesis, semicolon or
-    ''' dash throws before any SQL runs. Nothing and an empty string both pass without error.
+    ''' dash, or any other word, throws before any SQL runs. Nothing and an empty string both
+    ''' pass without error, and the callers then leave out ORDER BY.
     ''' </summary>
     Private Shared Sub ValidateOrderByClause(ByVal strOrderBy As String)
         If strOrderBy Is Nothing Then Exit Sub
@@ -713,6 +716,12 @@ Partial Friend NotInheritable Class clsDbShipping
                 Throw New ApplicationException("Invalid character in ORDER BY clause: " & strOrderBy)
             End If
         Next
+
+        ' Each comma-separated term must be one column name, optionally dot-qualified,
+        ' followed by nothing or ASC/DESC.
+        If Not Regex.IsMatch(strOrderBy, "^(\s*(\[[^\]]+\]|\w+)(\.(\[[^\]]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[^\]]+\]|\w+)(\.(\[[^\]]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
+            Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        End If
     End Sub
 
 #End Region
