@@ -708,13 +708,17 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
     ' ------------------------------------------------------------------------
 #If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' The pattern admits only word characters, square brackets, whitespace, commas and dots.
-        ' Quotes, semicolons, parentheses and dashes are refused, so the text cannot close the
-        ' statement or start a comment. Sort words such as ASC and DESC pass because they are
-        ' plain words. Nothing is refused outright. An empty string matches the pattern and is
+        ' The pattern admits only a comma-separated list of column names, each plain or in square
+        ' brackets and optionally dotted, each followed by an optional ASC or DESC. Quotes,
+        ' semicolons, parentheses, dashes and any further words are refused, so the text cannot
+        ' close the statement, start a comment or add another statement. Nothing is refused
+        ' outright. An empty string matches the pattern and is
         ' returned, which leaves a bare ORDER BY that the server rejects when the command runs.
+        Dim strItem As String = "(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?"
         If strOrderBy Is Nothing OrElse _
-                Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+                Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, _
+                    "^\s*(" & strItem & "(\s*,\s*" & strItem & ")*)?\s*$", _
+                    System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             ' Every caller runs this check inside its own Try block. This exception therefore
             ' reaches the outside caller wrapped again in the "Error retrieving data"
             ' ApplicationException, with this one kept as InnerException.
