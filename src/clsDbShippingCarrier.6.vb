@@ -980,12 +980,12 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 	''' Ensures that an ORDER BY list holds only column names, each optionally followed by ASC or DESC.
 	''' </summary>
 	''' <param name="strOrderBy">The column(s) to sort by including direction (e.g. ID ASC).</param>
-	''' <returns>The unchanged ORDER BY list.</returns>
+	''' <returns>The unchanged ORDER BY list, or [ID] when it is empty.</returns>
 	''' -----------------------------------------------------------------------------
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
-		' Null or empty input is returned as given, without the pattern test.
-		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+		' Null or empty input sorts by the primary key column, without the pattern test.
+		If String.IsNullOrEmpty(strOrderBy) Then Return "[ID]"
 
 		' One ORDER BY item is a name of word characters, optionally bracketed, with optional
 		' dotted parts such as a table prefix, then an optional ASC or DESC after at least one
