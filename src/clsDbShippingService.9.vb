@@ -11,11 +11,12 @@ Partial Friend NotInheritable Class clsDbShippingService
 	Private Shared Function CheckOrderByClause(ByVal strOrderBy As String) As String
 		' Only column names, separators and sort directions are allowed in the ORDER BY clause
 		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
-		' Only letters, digits, underscore, whitespace, square brackets, commas and dots may
-		' appear, so "[Name] DESC, [ID]" passes while anything with a quote, semicolon, hyphen or
-		' parenthesis is refused. The clause is pasted into the SQL text, so this pattern is all
-		' that stands between the caller's text and the statement.
-		If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+		' Each comma-separated item must be a column name, optionally bracketed or dotted, with
+		' an optional ASC or DESC, so "[Name] DESC, [ID]" passes while anything with a quote,
+		' semicolon, hyphen, parenthesis or further word is refused. The clause is pasted into
+		' the SQL text, so this pattern is all that stands between the caller's text and the
+		' statement.
+		If Not Regex.IsMatch(strOrderBy, "^\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*$", RegexOptions.IgnoreCase) Then
 			Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 		Return strOrderBy
