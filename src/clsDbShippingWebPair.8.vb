@@ -119,7 +119,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
         End Sub
         Public Overloads Function AddShippingWebPairRow(ByVal ID As Integer, ByVal CarrierID As Integer, ByVal Variable As String, ByVal Value As String, ByVal LastUpdated As Date, ByVal URL As String, ByVal Direction As Integer) As clsDrShippingWebPair
             Dim rowclsDrShippingWebPair As clsDrShippingWebPair = CType(Me.NewRow, clsDrShippingWebPair)
-            Dim columnValuesArray() As Object = New Object() {ID, CarrierID, Variable, Value, LastUpdated, URL, Direction}
+            Dim columnValuesArray() As Object = New Object() {ID, CarrierID, Variable, Value, LastUpdated, Nothing, URL, Direction}
             rowclsDrShippingWebPair.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrShippingWebPair)
             Return rowclsDrShippingWebPair
