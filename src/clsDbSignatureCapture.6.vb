@@ -209,15 +209,18 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
                 ' that exceeds it fails with a wrapped SqlException.
                 scCommand.CommandTimeout = 15
                 ' AddRange binds each supplied parameter to the placeholder of the same name built
-                ' above. The parameter objects join this command's collection, so the same
-                ' SqlParameter objects cannot be added to another command's collection while they
-                ' remain in this one.
+                ' above. The parameter objects join this command's collection; it is cleared
+                ' afterwards, so the same SqlParameter objects can be passed to a later call.
                 scCommand.Parameters.AddRange(aspParams)
-                Using daAdapter As New System.Data.SqlClient.SqlDataAdapter(scCommand)
-                    Dim dtSignatureCapture As New clsDtSignatureCapture()
-                    daAdapter.Fill(dtSignatureCapture)
-                    Return dtSignatureCapture
-                End Using ' daAdapter
+                Try
+                    Using daAdapter As New System.Data.SqlClient.SqlDataAdapter(scCommand)
+                        Dim dtSignatureCapture As New clsDtSignatureCapture()
+                        daAdapter.Fill(dtSignatureCapture)
+                        Return dtSignatureCapture
+                    End Using ' daAdapter
+                Finally
+                    scCommand.Parameters.Clear()
+                End Try
             End Using ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
