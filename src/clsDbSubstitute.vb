@@ -60,7 +60,8 @@ Partial Friend NotInheritable Class clsDbSubstitute
 
         Try
 
-            Dim strSQL As String = "INSERT INTO [Substitute] ([ID], [ItemID], [SubstituteItemID]) VALUES (@ID, @ItemID, @SubstituteItemID)"
+            ' IDENTITY_INSERT is per session, so it is switched on and off in the same batch as the INSERT.
+            Dim strSQL As String = "SET IDENTITY_INSERT [Substitute] ON; INSERT INTO [Substitute] ([ID], [ItemID], [SubstituteItemID]) VALUES (@ID, @ItemID, @SubstituteItemID); SET IDENTITY_INSERT [Substitute] OFF"
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
