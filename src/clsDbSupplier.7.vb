@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 			' The check above accepts expressions such as "[SupplierName] DESC, [ID]". It
 			' rejects quotes, semicolons, parentheses and operators before they reach the SQL
 			' text.
-			strSQL &= " ORDER BY " & strOrderBy
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using scmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scmdCommand.CommandTimeout = 15
