@@ -507,7 +507,9 @@ Partial Friend NotInheritable Class clsDbSupplier
       End If
 
       Dim strSelect As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [ValnevikRecordID]" & _
-       " FROM [Supplier] ORDER BY " & strOrderBy
+       " FROM [Supplier]"
+
+      If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSelect += " ORDER BY " & strOrderBy
 
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -633,7 +635,7 @@ Partial Friend NotInheritable Class clsDbSupplier
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
 
-      strSelect += " ORDER BY " & strOrderBy
+      If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSelect += " ORDER BY " & strOrderBy
 
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
