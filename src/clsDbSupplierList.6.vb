@@ -219,10 +219,10 @@ Partial Friend NotInheritable Class clsDbSupplierList
         Try
 
             ' Reject Sort Expressions That Are Not Plain Column Lists
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
-                ' Only letters, digits, underscore, whitespace, square brackets, commas and dots
-                ' pass. "[Cost] DESC, ItemID" is accepted; quotes, semicolons, parentheses and
-                ' dashes throw here before any SQL is built.
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
+                ' Only comma-separated column names, bracketed or dotted, each with an optional
+                ' ASC or DESC, pass. "[Cost] DESC, ItemID" is accepted; quotes, semicolons,
+                ' parentheses, dashes and further keywords throw here before any SQL is built.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
     End Function
 
     ''' <summary>
-    ''' Exact-match filter plus sort. strOrderBy is checked with the same character rule before any
+    ''' Exact-match filter plus sort. strOrderBy is checked with the same column-list rule before any
     ''' SQL is built.
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtSupplierList
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
         Try
 
             ' Reject Sort Expressions That Are Not Plain Column Lists
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -476,7 +476,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
         Try
 
             ' Reject Sort Expressions That Are Not Plain Column Lists
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -582,7 +582,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
     End Function
 
     ''' <summary>
-    ''' Same ID filter as above, with strOrderBy checked by the same character rule.
+    ''' Same ID filter as above, with strOrderBy checked by the same column-list rule.
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtSupplierList
 
@@ -594,7 +594,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
         Try
 
             ' Reject Sort Expressions That Are Not Plain Column Lists
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -680,7 +680,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
     End Function
 
     ''' <summary>
-    ''' Whole table in the data set, sorted. strOrderBy is limited to the same characters as the
+    ''' Whole table in the data set, sorted. strOrderBy is limited to the same column lists as the
     ''' table variants.
     ''' </summary>
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsSupplierList
@@ -693,7 +693,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
         Try
 
             ' Reject Sort Expressions That Are Not Plain Column Lists
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
