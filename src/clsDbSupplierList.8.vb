@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
         
         Public Overloads Function AddSupplierListRow(ByVal MinimumOrder As Double, ByVal ID As Integer, ByVal ItemID As Integer, ByVal SupplierID As Integer, ByVal Cost As Decimal, ByVal ReorderNumber As String, ByVal MasterPackQuantity As Integer, ByVal TaxRate As Double) As clsDrSupplierList
             Dim rowclsDrSupplierList As clsDrSupplierList = CType(Me.NewRow,clsDrSupplierList)
-            Dim columnValuesArray() As Object = New Object() {MinimumOrder, ID, ItemID, SupplierID, Cost, ReorderNumber, MasterPackQuantity, TaxRate}
+            Dim columnValuesArray() As Object = New Object() {MinimumOrder, ID, ItemID, SupplierID, Cost, ReorderNumber, MasterPackQuantity, Nothing, TaxRate}
             rowclsDrSupplierList.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrSupplierList)
             Return rowclsDrSupplierList
