@@ -18,6 +18,7 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			' "Main%" produce "... FROM [Taskpad] WHERE [HQID] = @HQID AND [TaskpadName] LIKE
 			' @TaskpadName".
 			Dim strCommand As String = "SELECT [ID], [TaskpadName], [Layout], [HQID], [DBTimeStamp] FROM [Taskpad]"
+			If aspParams Is Nothing Then aspParams = New SqlParameter() {}
 			' -- Add the WHERE conditions
 			For Each spCurParam As SqlParameter In aspParams
 				' The name must start with '@' because the same name is used as the SQL variable
