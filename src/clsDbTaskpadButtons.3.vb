@@ -602,18 +602,25 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 
         ' Nothing is passed through, leaving "ORDER BY " with no columns, so the server rejects
-        ' the statement and the caller gets the wrapped SQL error. An empty string has the same
-        ' result.
+        ' the statement and the caller gets the wrapped SQL error. An empty string is rejected by
+        ' the item check below.
         If strOrderBy Is Nothing Then Return strOrderBy
 
         For Each chrAux As Char In strOrderBy
-            ' The check is per character, not per word. Letters and digits (any Unicode letter),
-            ' underscore, brackets, comma, period and space are allowed. For example,
-            ' "[ButtonIndex] DESC, ID" passes, while "ID-1" is rejected at '-'. ASC and DESC pass
-            ' only because they are made of letters. Column names are not checked against the
+            ' The check is first per character, then per comma-separated item. Letters and digits
+            ' (any Unicode letter), underscore, brackets, comma, period and space are allowed. For
+            ' example, "[ButtonIndex] DESC, ID" passes, while "ID-1" is rejected at '-'. ASC and
+            ' DESC are accepted only after a column name. Column names are not checked against the
             ' table, so an unknown column fails on the server instead.
             If Not (Char.IsLetterOrDigit(chrAux) OrElse chrAux = "_"c OrElse chrAux = "["c OrElse chrAux = "]"c OrElse chrAux = ","c OrElse chrAux = "."c OrElse chrAux = " "c) Then
                 Throw New ApplicationException("Invalid character in sort expression: " & strOrderBy)
+            End If
+        Next
+
+        ' Each item must be a single column name, optionally qualified, and optionally ASC or DESC.
+        For Each strItem As String In strOrderBy.Split(","c)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strItem, "^ *(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*( +(ASC|DESC))? *$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
         Next
 
