@@ -36,6 +36,7 @@ Partial Friend NotInheritable Class clsDbTax
             Dim strCommandText As String
 
             Dim aslConditions As New System.Collections.Generic.List(Of String)
+            If aspParams Is Nothing Then aspParams = New SqlParameter() {}
             ' Each parameter name doubles as the column name: "@Code" becomes "[Code] = @Code". A
             ' name that matches no column of [Tax] reaches the server and fails there with
             ' "Invalid column name", which arrives wrapped in the ApplicationException below.
@@ -148,6 +149,7 @@ Partial Friend NotInheritable Class clsDbTax
             Dim strCommandText As String
 
             Dim aslConditions As New System.Collections.Generic.List(Of String)
+            If aspParams Is Nothing Then aspParams = New SqlParameter() {}
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
@@ -243,6 +245,7 @@ Partial Friend NotInheritable Class clsDbTax
             Dim strCommandText As String
 
             Dim aslConditions As New System.Collections.Generic.List(Of String)
+            If aspParams Is Nothing Then aspParams = New SqlParameter() {}
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
@@ -605,6 +608,7 @@ Partial Friend NotInheritable Class clsDbTax
             Dim strCommandText As String
 
             Dim aslConditions As New System.Collections.Generic.List(Of String)
+            If aspParams Is Nothing Then aspParams = New SqlParameter() {}
             ' Equality only: string values here are compared with "=", unlike the LIKE variants.
             ' Each name must start with '@' and match a column of [Tax].
             For Each spParam As SqlParameter In aspParams
