@@ -30,7 +30,9 @@ Partial Friend NotInheritable Class clsDbTax
             If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSql &= " ORDER BY " & strOrderBy
+            If If(strOrderBy, "").Trim().Length > 0 Then
+                strSql &= " ORDER BY " & strOrderBy
+            End If
             Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
                 ' The timeout is in seconds and applies to each query.
                 scCommand.CommandTimeout = 15
@@ -126,7 +128,9 @@ Partial Friend NotInheritable Class clsDbTax
             If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
-            strSql &= " ORDER BY " & strOrderBy
+            If If(strOrderBy, "").Trim().Length > 0 Then
+                strSql &= " ORDER BY " & strOrderBy
+            End If
             Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
                 scCommand.Parameters.AddRange(aspParams)
