@@ -141,13 +141,18 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                     ' names are the placeholders written into the WHERE clause above, so they
                     ' must stay unchanged between the two steps.
                     scCommand.Parameters.AddRange(aspParams)
-                    ' create a data adapter
-                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                        ' create dataset instance
-                        GetDataSet = New clsDsTaxEntry
-                        ' fill dataset using data adapter
-                        sdaAdapter.Fill(GetDataSet, "TaxEntry")
-                    End Using
+                    Try
+                        ' create a data adapter
+                        Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
+                            ' create dataset instance
+                            GetDataSet = New clsDsTaxEntry
+                            ' fill dataset using data adapter
+                            sdaAdapter.Fill(GetDataSet, "TaxEntry")
+                        End Using
+                    Finally
+                        ' detach the caller's parameters so they can be reused
+                        scCommand.Parameters.Clear()
+                    End Try
                 End Using
                 ' The Using block also closes the connection on the error path, where this
                 ' line is skipped.
