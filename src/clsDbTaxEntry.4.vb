@@ -247,11 +247,15 @@ Partial Friend NotInheritable Class clsDbTaxEntry
         Try
 
             ' The sort text is pasted into the SQL as it stands, so it has to pass this pattern
-            ' before any command is built. Only letters, digits, underscores, brackets,
-            ' whitespace, commas and dots pass, as in "[TaxID] DESC, [ID]". Nothing and an empty
+            ' before any command is built. Only a comma-separated list of column names, plain or
+            ' bracketed and optionally dotted, each optionally followed by ASC or DESC, passes,
+            ' as in "[TaxID] DESC, [ID]". Nothing and an empty
             ' string both fail. The ArgumentException is thrown inside the Try, so callers receive
             ' it wrapped in the ApplicationException below.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), _
+             "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?" & _
+             "(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", _
+             RegexOptions.IgnoreCase) Then _
              Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
 
             Using scmdSelect As New SqlCommand(strSQL, scConnection)
@@ -367,7 +371,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 
             ' Same sort-text pattern as the other Sort methods. A failure here is wrapped by the
             ' Catch below.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then _
              Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
 
             strSQL &= " ORDER BY " & strOrderBy
@@ -500,7 +504,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 
             ' Same sort-text pattern as the other Sort methods. A failure here is wrapped by the
             ' Catch below.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then _
              Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
 
             strSQL &= " ORDER BY " & strOrderBy
@@ -585,7 +589,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 
         Try
 
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then _
              Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
 
             Using scmdSelect As New SqlCommand(strSQL, scConnection)
@@ -665,7 +669,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 
         Try
 
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\[\]\s,.]+$") Then _
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then _
              Throw New ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
 
             Using scmdSelect As New SqlCommand(strSQL, scConnection)
