@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 
         Public Overloads Function AddTaxEntryRow(ByVal StoreID As Integer, ByVal ID As Integer, ByVal TaxID As Integer, ByVal TransactionNumber As Integer, ByVal Tax As Decimal, ByVal TaxableAmount As Decimal, ByVal TransactionEntryID As Integer) As clsDrTaxEntry
             Dim rowclsDrTaxEntry As clsDrTaxEntry = CType(Me.NewRow, clsDrTaxEntry)
-            Dim columnValuesArray() As Object = New Object() {StoreID, ID, TaxID, TransactionNumber, Tax, TaxableAmount, TransactionEntryID}
+            Dim columnValuesArray() As Object = New Object() {StoreID, ID, TaxID, TransactionNumber, Tax, TaxableAmount, Nothing, TransactionEntryID}
             rowclsDrTaxEntry.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrTaxEntry)
             Return rowclsDrTaxEntry
