@@ -64,12 +64,14 @@ Partial Friend NotInheritable Class clsDbTender
             ' The sort text goes into the SQL unparameterised, so it is limited to word
             ' characters, whitespace, square brackets, commas and periods. "[DisplayOrder],
             ' Description DESC" passes, while text containing a quote, semicolon, dash or
-            ' parenthesis is refused. An empty string also passes.
+            ' parenthesis is refused. An empty string also passes and leaves the ORDER BY out.
             If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
-            K_strSQL &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+                K_strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             ' This overload opens its own connection from Settings.RmsConnectionString. The Using
             ' blocks dispose the connection, command and adapter even though Return leaves from
@@ -191,7 +193,10 @@ Partial Friend NotInheritable Class clsDbTender
             End If
 
             ' The ordering only affects the result if more than one row has this ID.
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+                K_strSQL &= " ORDER BY " & strOrderBy
+            End If
 
             Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
