@@ -69,9 +69,9 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
         Try
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
-                ' Reached when the clause holds anything other than word characters, whitespace,
-                ' square brackets, commas and dots. "[TenderID], [Value] DESC" passes; a quote,
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+                ' Reached unless the clause is a comma separated list of column names, each
+                ' optionally followed by ASC or DESC. "[TenderID], [Value] DESC" passes; a quote,
                 ' semicolon, parenthesis or hyphen fails. A Nothing clause skips the check.
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 
@@ -425,9 +425,9 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
         Try
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
-                ' A Nothing clause skips this check. A clause is accepted only when it consists of
-                ' word characters, whitespace, brackets, commas and dots.
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+                ' A Nothing clause skips this check. A clause is accepted only when it is a comma
+                ' separated list of column names, each optionally followed by ASC or DESC.
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
         Try
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 ' A clause such as "[Value] DESC, [ID]" passes; one containing quotes, semicolons
                 ' or parentheses is rejected here.
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 
