@@ -374,6 +374,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                         PaymentID, Description, _
                         CreditCardNumber, CreditCardApprovalCode, _
                         Amount, AccountHolder, _
+                        Nothing, _
                         RoundingError, AmountForeign, _
                         BankNumber, SerialNumber, _
                         State, License, _
