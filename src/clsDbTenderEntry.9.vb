@@ -438,15 +438,14 @@ Partial Friend NotInheritable Class clsDbTenderEntry
     Friend Shared Function GetAccountReceivablePayment(ByVal scConnection As SqlConnection) As DataTable
 
         Try
-            ' The join on PaymentID can give one row per tender entry of a payment. DISTINCT
-            ' removes only rows that are identical in every column, so a payment whose tenders
-            ' have different descriptions still appears once for each description.
+            ' The tender entries are grouped by PaymentID before the join, so a payment with
+            ' several tenders still appears once, showing the lowest tender description.
             Const strSql As String = "SELECT Distinct arh.[ID],arh.[Date] as [PaymentDate] ," & _
             "te.[Description] as [RMSTenderType]," & _
             "arh.[Amount] as 'Amount' ," & _
              "ar.[TransactionNumber],ar.[ValneVikInvoiceNumber],ar.[CustomerID]" & _
              " FROM [AccountReceivableHistory] as arh " & _
-              " INNER JOIN [TenderEntry] as te ON arh.[PaymentID] = te.[PaymentID]" & _
+              " INNER JOIN (SELECT [PaymentID], MIN([Description]) as [Description] FROM [TenderEntry] GROUP BY [PaymentID]) as te ON arh.[PaymentID] = te.[PaymentID]" & _
               " INNER JOIN [AccountReceivable] as ar ON arh.[AccountReceivableID] = ar.[ID]" & _
                " WHERE" & _
                " arh.[MRSUploaded] = 0" & _
