@@ -132,13 +132,13 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			' Allow only column names, brackets, commas and sort keywords
 			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
 				' The pattern admits word characters, whitespace, brackets, commas and dots. An
-				' empty string also passes.
+				' empty string also passes, and the ORDER BY is then left out.
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
 			' complete. Example: "[BatchNumber] DESC, [TenderID]" passes the check and is appended
 			' as written.
-			strSQL &= " ORDER BY " & strOrderBy
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
@@ -576,7 +576,8 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			End If
 			Dim strSQL As String = "SELECT [StoreID], [BatchNumber], [TenderID], [Open], [Shift]" _
 									& ", [Close], [Count], [DBTimeStamp], [OpenForeign], [CloseForeign]" _
-									& ", [ShiftForeign], [ShiftRoundingError], [ID] FROM [TenderTotals] ORDER BY " & strOrderBy
+									& ", [ShiftForeign], [ShiftRoundingError], [ID] FROM [TenderTotals]"
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL &= " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(strSQL, scConnection)
 
