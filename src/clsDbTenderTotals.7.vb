@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			Dim NewRow As clsDrTenderTotals = CType(Me.NewRow, clsDrTenderTotals)
 			' ItemArray assigns values by position, in the order InitClass adds the columns. Any
 			' change to that order, or to this list, shifts each value into a different column.
-			Dim ColumnValuesArray() As Object = New Object() {StoreID, BatchNumber, TenderID, Open, Shift, Close, Count, OpenForeign, CloseForeign, ShiftForeign, ShiftRoundingError, ID}
+			Dim ColumnValuesArray() As Object = New Object() {StoreID, BatchNumber, TenderID, Open, Shift, Close, Count, Nothing, OpenForeign, CloseForeign, ShiftForeign, ShiftRoundingError, ID}
 			NewRow.ItemArray = ColumnValuesArray
 			Me.Rows.Add(NewRow)
 			Return NewRow
