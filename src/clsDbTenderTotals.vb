@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			Dim strSql As String = "UPDATE [TenderTotals] SET [StoreID] = @StoreID, [BatchNumber] = @BatchNumber, " & _
 			 "[TenderID] = @TenderID, [Open] = @Open, [Shift] = @Shift, [Close] = @Close, [Count] = @Count, " & _
 			 "[OpenForeign] = @OpenForeign, [CloseForeign] = @CloseForeign, [ShiftForeign] = @ShiftForeign, " & _
-			 "[ShiftRoundingError] = @ShiftRoundingError, [ID] = @ID"
+			 "[ShiftRoundingError] = @ShiftRoundingError, [ID] = @ID WHERE [ID] = @ID"
 
 			' Own connection per call, opened and disposed here, as in the first Insert overload.
 			Using scDbConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -356,6 +356,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			' With no parameters the statement ends at "SET " and the server rejects it, which
 			' surfaces as a wrapped exception.
 			Dim strSql As String = "UPDATE [TenderTotals] SET " & String.Join(", ", listParams.ToArray) & ""
+			If listParams.Contains("[ID] = @ID") Then strSql &= " WHERE [ID] = @ID"
 
 			Using scDbConnection As New SqlConnection(Settings.RmsConnectionString)
 				scDbConnection.Open()
@@ -425,7 +426,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			Dim strSql As String = "UPDATE [TenderTotals] SET [StoreID] = @StoreID, [BatchNumber] = @BatchNumber, " & _
 			 "[TenderID] = @TenderID, [Open] = @Open, [Shift] = @Shift, [Close] = @Close, [Count] = @Count, " & _
 			 "[OpenForeign] = @OpenForeign, [CloseForeign] = @CloseForeign, [ShiftForeign] = @ShiftForeign, " & _
-			 "[ShiftRoundingError] = @ShiftRoundingError, [ID] = @ID"
+			 "[ShiftRoundingError] = @ShiftRoundingError, [ID] = @ID WHERE [ID] = @ID"
 
 			' scConnection is neither opened nor closed here; the caller owns its lifetime.
 			Using scDbCommand As New SqlCommand(strSql, scConnection)
@@ -483,6 +484,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			' An empty parameter array leaves "SET " with nothing after it, which fails at the
 			' server.
 			Dim strSql As String = "UPDATE [TenderTotals] SET " & String.Join(", ", listParams.ToArray) & ""
+			If listParams.Contains("[ID] = @ID") Then strSql &= " WHERE [ID] = @ID"
 
 			' The caller's connection must already be open.
 			Using scDbCommand As New SqlCommand(strSql, scConnection)
@@ -547,7 +549,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			Dim strSql As String = "UPDATE [TenderTotals] SET [StoreID] = @StoreID, [BatchNumber] = @BatchNumber, " & _
 			 "[TenderID] = @TenderID, [Open] = @Open, [Shift] = @Shift, [Close] = @Close, [Count] = @Count, " & _
 			 "[OpenForeign] = @OpenForeign, [CloseForeign] = @CloseForeign, [ShiftForeign] = @ShiftForeign, " & _
-			 "[ShiftRoundingError] = @ShiftRoundingError, [ID] = @ID"
+			 "[ShiftRoundingError] = @ShiftRoundingError, [ID] = @ID WHERE [ID] = @ID"
 
 			' stTransaction must belong to scConnection. Commit or rollback is the caller's job.
 			Using scDbCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -608,6 +610,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			Next
 			' At least one parameter is needed for valid SQL.
 			Dim strSql As String = "UPDATE [TenderTotals] SET " & String.Join(", ", listParams.ToArray) & ""
+			If listParams.Contains("[ID] = @ID") Then strSql &= " WHERE [ID] = @ID"
 
 			' The command is enlisted in stTransaction so it joins the caller's pending work.
 			Using scDbCommand As New SqlCommand(strSql, scConnection, stTransaction)
