@@ -106,11 +106,11 @@ Partial Friend NotInheritable Class clsDbTimeCard
 
     ''' <summary>
     ''' This overload sets every listed column from the arguments, including StoreID and ID, on its
-    ''' own connection.
+    ''' own connection. Only the row with that StoreID and ID is changed.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal intStoreID As Integer, ByVal intID As Integer, ByVal intCashierID As Integer, ByVal intRegisterID As Integer, ByVal dtTimeIn As Date, ByVal dtTimeOut As Date, ByVal sngHours As Single, ByVal strCashierProfile As String)
         Try
-            Dim strSQL As String = "UPDATE [TimeCard] SET [StoreID] = @StoreID, [ID] = @ID, [CashierID] = @CashierID, [RegisterID] = @RegisterID, [TimeIn] = @TimeIn, [TimeOut] = @TimeOut, [Hours] = @Hours, [CashierProfile] = @CashierProfile"
+            Dim strSQL As String = "UPDATE [TimeCard] SET [StoreID] = @StoreID, [ID] = @ID, [CashierID] = @CashierID, [RegisterID] = @RegisterID, [TimeIn] = @TimeIn, [TimeOut] = @TimeOut, [Hours] = @Hours, [CashierProfile] = @CashierProfile WHERE [StoreID] = @StoreID AND [ID] = @ID"
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnDb.Open()
                 Using cmDb As New SqlClient.SqlCommand(strSQL, cnDb)
@@ -135,10 +135,12 @@ Partial Friend NotInheritable Class clsDbTimeCard
     End Sub
 
     ''' <summary>
-    ''' Only the columns named by the parameters are set. The connection is opened and closed here.
+    ''' Only the columns named by the parameters are set. "@StoreID" and "@ID", when given, also
+    ''' pick the row to change. The connection is opened and closed here.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         Dim strFields As New List(Of String)
+        Dim strKeys As New List(Of String)
         Try
             For Each spParam In aspParams
                 ' The leading "@" is required because the same name is used both as the SQL
@@ -148,10 +150,12 @@ Partial Friend NotInheritable Class clsDbTimeCard
                 ' becomes "[Hours] = @Hours". Names must therefore be real TimeCard columns, since
                 ' they go into the SQL text and are not sent as values.
                 strFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then strKeys.Add(strFields(strFields.Count - 1))
             Next
             ' With no parameters the statement ends at "SET " and the server rejects it. The error
             ' surfaces as the ApplicationException below.
             Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", strFields.ToArray)
+            If strKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", strKeys.ToArray)
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnDb.Open()
                 Using cmDb As New SqlClient.SqlCommand(strSQL, cnDb)
@@ -173,7 +177,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
 
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intStoreID As Integer, ByVal intID As Integer, ByVal intCashierID As Integer, ByVal intRegisterID As Integer, ByVal dtTimeIn As Date, ByVal dtTimeOut As Date, ByVal sngHours As Single, ByVal strCashierProfile As String)
         Try
-            Dim strSQL As String = "UPDATE [TimeCard] SET [StoreID] = @StoreID, [ID] = @ID, [CashierID] = @CashierID, [RegisterID] = @RegisterID, [TimeIn] = @TimeIn, [TimeOut] = @TimeOut, [Hours] = @Hours, [CashierProfile] = @CashierProfile"
+            Dim strSQL As String = "UPDATE [TimeCard] SET [StoreID] = @StoreID, [ID] = @ID, [CashierID] = @CashierID, [RegisterID] = @RegisterID, [TimeIn] = @TimeIn, [TimeOut] = @TimeOut, [Hours] = @Hours, [CashierProfile] = @CashierProfile WHERE [StoreID] = @StoreID AND [ID] = @ID"
             Using cmDb As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmDb.CommandTimeout = 15
                 cmDb.Parameters.Add("@StoreID", SqlDbType.Int).Value = intStoreID
@@ -199,12 +203,15 @@ Partial Friend NotInheritable Class clsDbTimeCard
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         Dim strFields As New List(Of String)
+        Dim strKeys As New List(Of String)
         Try
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 strFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then strKeys.Add(strFields(strFields.Count - 1))
             Next
             Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", strFields.ToArray)
+            If strKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", strKeys.ToArray)
             Using cmDb As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmDb.CommandTimeout = 15
                 cmDb.Parameters.AddRange(aspParams)
@@ -219,7 +226,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
 
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intStoreID As Integer, ByVal intID As Integer, ByVal intCashierID As Integer, ByVal intRegisterID As Integer, ByVal dtTimeIn As Date, ByVal dtTimeOut As Date, ByVal sngHours As Single, ByVal strCashierProfile As String)
         Try
-            Dim strSQL As String = "UPDATE [TimeCard] SET [StoreID] = @StoreID, [ID] = @ID, [CashierID] = @CashierID, [RegisterID] = @RegisterID, [TimeIn] = @TimeIn, [TimeOut] = @TimeOut, [Hours] = @Hours, [CashierProfile] = @CashierProfile"
+            Dim strSQL As String = "UPDATE [TimeCard] SET [StoreID] = @StoreID, [ID] = @ID, [CashierID] = @CashierID, [RegisterID] = @RegisterID, [TimeIn] = @TimeIn, [TimeOut] = @TimeOut, [Hours] = @Hours, [CashierProfile] = @CashierProfile WHERE [StoreID] = @StoreID AND [ID] = @ID"
             Using cmDb As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmDb.CommandTimeout = 15
                 cmDb.Parameters.Add("@StoreID", SqlDbType.Int).Value = intStoreID
@@ -245,12 +252,15 @@ Partial Friend NotInheritable Class clsDbTimeCard
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         Dim strFields As New List(Of String)
+        Dim strKeys As New List(Of String)
         Try
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 strFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then strKeys.Add(strFields(strFields.Count - 1))
             Next
             Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", strFields.ToArray)
+            If strKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", strKeys.ToArray)
             Using cmDb As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmDb.CommandTimeout = 15
                 cmDb.Parameters.AddRange(aspParams)
