@@ -514,11 +514,14 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	''' </summary>
 #If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		' Only word characters, whitespace, square brackets, commas and dots pass, because this
-		' text is placed directly into ORDER BY instead of being sent as a parameter. "[TimeIn]
+		' Only a comma-separated list of column names, each optionally dotted, bracketed and
+		' followed by ASC or DESC, passes, because this text is placed directly into ORDER BY
+		' instead of being sent as a parameter. "[TimeIn]
 		' DESC, CashierID" passes. Anything with a quote, semicolon, dash or parenthesis is
 		' rejected.
-		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\[\]\w\s,\.]+$") Then
+		Dim strName As String = "(?:\[[\w\s]+\]|\w+)"
+		Dim strItem As String = strName & "(?:\." & strName & ")*(?:\s+(?:ASC|DESC))?"
+		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^\s*" & strItem & "(?:\s*,\s*" & strItem & ")*\s*$", RegexOptions.IgnoreCase) Then
 			' This is thrown before any query is built. The calling method's Catch then wraps it
 			' in an ApplicationException, the same as a database error.
 			Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
