@@ -499,8 +499,8 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 			  Throw New ApplicationException( _
 			  "Invalid ORDER BY clause: " & strOrderBy)
 
-			' The checked text is appended verbatim, so it must name real columns and optional
-			' ASC/DESC.
+			' The checked text, when not blank, is appended verbatim, so it must name real columns
+			' and optional ASC/DESC.
 			Dim strSql As String = "SELECT [ID], [StoreID], [TransactionType]" & _
 			  ", [HoldComment], [RecallID], [Comment], [PriceLevel]" & _
 			  ", [DiscountMethod], [DiscountPercent], [Taxable], [CustomerID]" & _
@@ -512,7 +512,9 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 			  ", [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType]" & _
 			  ", [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID]" & _
 			  ", [DefaultTaxChangeReasonCodeID], [BatchNumber]" & _
-			  " FROM [TransactionHold] ORDER BY " & strOrderBy
+			  " FROM [TransactionHold]"
+			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then _
+			  strSql &= " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(strSql, scConnection)
 				scCommand.CommandTimeout = 15
