@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				' parentheses and dashes are rejected. The accepted text is pasted into the SQL as
 				' is.
 				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-				strSql = strSql & " ORDER BY " & strOrderBy
+				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection)
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				Next
 				If strWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(strWhereColumns.ToArray, " AND ")
 				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-				strSql = strSql & " ORDER BY " & strOrderBy
+				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection)
@@ -215,7 +215,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				' The clause is checked before the statement is built, so a rejected clause never
 				' reaches the server.
 				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] WHERE [ID] = @ID ORDER BY " & strOrderBy
+				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] WHERE [ID] = @ID"
+				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 				Using scCommand As New SqlCommand(strSql, scConnection)
 					scCommand.CommandTimeout = 15
