@@ -9,9 +9,9 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
     ''' Check that an "ORDER BY" clause only names columns of the "VisaNetBatch" table.
     ''' </summary>
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' A null or empty sort string is returned as it is, without any check, and the caller
-        ' appends it after "ORDER BY" unchanged.
-        If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+        ' A null or empty sort string is returned as "(SELECT NULL)", which the caller can append
+        ' after "ORDER BY" and which leaves the rows in no particular order.
+        If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
 
         ' These names must stay in step with the SELECT column lists below. A column that is
         ' selected but missing here cannot be sorted on. The lookup ignores case, so "storeid" is
