@@ -535,8 +535,8 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 	''' </summary>
 #If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		' A null or empty sort list is returned without any check.
-		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+		' A null or empty sort list gives a sort term that leaves the rows in no particular order.
+		If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
 		' Because the list is split on commas, a bracketed name that itself contains a comma is
 		' cut in two and then rejected.
 		For Each strField As String In strOrderBy.Split(","c)
