@@ -387,9 +387,9 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 	End Sub
 
 	''' <summary>
-	''' Sets every column from the arguments, including ID. Nothing becomes NULL in the same way
-	''' as in Insert, so passing Nothing clears the stored value. ExecuteNonQuery's affected-row
-	''' count is not checked.
+	''' Sets every column of the row whose ID is intID from the arguments. Nothing becomes NULL
+	''' in the same way as in Insert, so passing Nothing clears the stored value.
+	''' ExecuteNonQuery's affected-row count is not checked.
 	''' </summary>
 	Friend Shared Sub Update( _
 	 ByVal intID As Integer, _
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		'Define the SQL UPDATE query.
 		Const strSQL As String = _
-		 "UPDATE [VisaNetBatch] SET [ID] = @ID, [StoreID] = @StoreID, [RequestTerminalNumber] = @RequestTerminalNumber, [RequestTransmissionDate] = @RequestTransmissionDate, [RequestBatchNumber] = @RequestBatchNumber, [ResponseRecordFormat] = @ResponseRecordFormat, [ResponseApplicationType] = @ResponseApplicationType, [ResponseX25RoutingID] = @ResponseX25RoutingID, [ResponseRecordType] = @ResponseRecordType, [ResponseBatchRecordCount] = @ResponseBatchRecordCount, [ResponseBatchNetDeposit] = @ResponseBatchNetDeposit, [ResponseBatchResponseCode] = @ResponseBatchResponseCode, [ResponseBatchNumber] = @ResponseBatchNumber, [ResponseBatchResponseText] = @ResponseBatchResponseText"
+		 "UPDATE [VisaNetBatch] SET [ID] = @ID, [StoreID] = @StoreID, [RequestTerminalNumber] = @RequestTerminalNumber, [RequestTransmissionDate] = @RequestTransmissionDate, [RequestBatchNumber] = @RequestBatchNumber, [ResponseRecordFormat] = @ResponseRecordFormat, [ResponseApplicationType] = @ResponseApplicationType, [ResponseX25RoutingID] = @ResponseX25RoutingID, [ResponseRecordType] = @ResponseRecordType, [ResponseBatchRecordCount] = @ResponseBatchRecordCount, [ResponseBatchNetDeposit] = @ResponseBatchNetDeposit, [ResponseBatchResponseCode] = @ResponseBatchResponseCode, [ResponseBatchNumber] = @ResponseBatchNumber, [ResponseBatchResponseText] = @ResponseBatchResponseText WHERE [ID] = @ID"
 
 		'Wrap the following code in an exception handler.
 		Try
