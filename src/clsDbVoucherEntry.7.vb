@@ -48,7 +48,9 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
          End If
 
-         sqlText &= " ORDER BY " & strOrderBy
+         If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+            sqlText &= " ORDER BY " & strOrderBy
+         End If
 
          ' The parameters are added to this command's collection. A SqlParameter can belong to
          ' only one collection, so each call needs its own parameter objects.
@@ -181,7 +183,9 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
          End If
 
-         sqlText &= " ORDER BY " & strOrderBy
+         If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
+            sqlText &= " ORDER BY " & strOrderBy
+         End If
 
          Using cmSelect As New SqlCommand(sqlText, scConnection, stTransaction)
             ' set the command timeout
