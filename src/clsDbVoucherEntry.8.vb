@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
         
         Public Overloads Function AddVoucherEntryRow(ByVal ID As Integer, ByVal StoreID As Integer, ByVal VoucherID As Integer, ByVal TransactionEntryID As Integer, ByVal TenderEntryID As Integer, ByVal [Date] As Date, ByVal Amount As Decimal, ByVal TransactionNumber As Integer, ByVal voucheronlineID As Integer) As clsDrVoucherEntry
             Dim rowVoucherEntryRow As clsDrVoucherEntry = CType(Me.NewRow,clsDrVoucherEntry)
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, VoucherID, TransactionEntryID, TenderEntryID, [Date], Amount, TransactionNumber, voucheronlineID}
+            Dim columnValuesArray() As Object = New Object() {ID, StoreID, VoucherID, TransactionEntryID, TenderEntryID, [Date], Amount, Nothing, TransactionNumber, voucheronlineID}
             rowVoucherEntryRow.ItemArray = columnValuesArray
             Me.Rows.Add(rowVoucherEntryRow)
             Return rowVoucherEntryRow
