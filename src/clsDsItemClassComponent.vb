@@ -147,7 +147,7 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
 			' NewRow goes through NewRowFromBuilder, which is why the cast to the typed row always
 			' succeeds.
 			Dim rowclsDrItemClassComponent As clsDrItemClassComponent = CType(Me.NewRow,clsDrItemClassComponent)
-			Dim columnValuesArray() As Object = New Object() {ID, ItemClassID, ItemID, Quantity, Detail1, Detail2, Detail3, LastUpdated, Price}
+			Dim columnValuesArray() As Object = New Object() {ID, ItemClassID, ItemID, Quantity, Detail1, Detail2, Detail3, LastUpdated, Nothing, Price}
 			rowclsDrItemClassComponent.ItemArray = columnValuesArray
 			Me.Rows.Add(rowclsDrItemClassComponent)
 			Return rowclsDrItemClassComponent
