@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 										DepositOverride, DepositPrevious, PaymentsPrevious, TaxPrevious, _
 										SalesRepID, ShipToID, TransactionTime, ExpirationOrDueDate, _
 										ReturnMode, ReferenceNumber, ShippingChargePurchased, ShippingChargeOverride, _
-										ShippingServiceID, ShippingTrackingNumber, ShippingNotes, ReasonCodeID, _
+										ShippingServiceID, ShippingTrackingNumber, ShippingNotes, Nothing, ReasonCodeID, _
 										ExchangeID, ChannelType, DefaultDiscountReasonCodeID, DefaultReturnReasonCodeID, _
 										DefaultTaxChangeReasonCodeID, BatchNumber}
 				rowTransactionHold.ItemArray = columnValuesArray
