@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
         Public Overloads Function AddShippingCarrierRow(ByVal ID As Integer, ByVal Name As String, ByVal URL As String, ByVal TrackingURL As String, ByVal ShippingURL As String, ByVal LastUpdated As Date, ByVal HQID As Integer, ByVal Code As String) As clsDrShippingCarrier
             Dim rowShippingCarrier As clsDrShippingCarrier = CType(Me.NewRow, clsDrShippingCarrier)
-            Dim columnValuesArray() As Object = New Object() {ID, Name, URL, TrackingURL, ShippingURL, LastUpdated, HQID, Code}
+            Dim columnValuesArray() As Object = New Object() {ID, Name, URL, TrackingURL, ShippingURL, LastUpdated, Nothing, HQID, Code}
             rowShippingCarrier.ItemArray = columnValuesArray
             ' Adding raises the changing and changed events, and constraint failures throw at this
             ' point.
