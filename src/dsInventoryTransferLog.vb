@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
 		Public Overloads Function AddInventoryTransferLogRow(ByVal ID As Integer, ByVal ItemID As Integer, ByVal DetailID As Integer, ByVal Quantity As Double, ByVal DateTransferred As Date, ByVal StoreID As Integer, ByVal ReferenceID As Integer, ByVal ReasonCodeID As Integer, ByVal CashierID As Integer, ByVal Type As Integer, ByVal ReferenceEntryID As Integer, ByVal Cost As Decimal, ByVal BatchNumber As Integer, ByVal ComputedQuantity As Double) As clsDrInventoryTransferLog
 			' NewRow goes through NewRowFromBuilder, so the cast to the typed row holds.
 			Dim rowclsDrInventoryTransferLog As clsDrInventoryTransferLog = CType(Me.NewRow, clsDrInventoryTransferLog)
-			rowclsDrInventoryTransferLog.ItemArray = New Object() {ID, ItemID, DetailID, Quantity, DateTransferred, StoreID, ReferenceID, ReasonCodeID, CashierID, Type, ReferenceEntryID, Cost, BatchNumber, ComputedQuantity}
+			rowclsDrInventoryTransferLog.ItemArray = New Object() {ID, ItemID, DetailID, Quantity, DateTransferred, StoreID, Nothing, ReferenceID, ReasonCodeID, CashierID, Type, ReferenceEntryID, Cost, BatchNumber, ComputedQuantity}
 			Me.Rows.Add(rowclsDrInventoryTransferLog)
 			Return rowclsDrInventoryTransferLog
 		End Function
