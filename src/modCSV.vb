@@ -25,7 +25,7 @@ Module modCSV
             strEscapedData = strEscapedData.Replace("""", """""")
         End If
 
-        If strData.Contains(",") Then
+        If strData.Contains(",") OrElse strData.Contains(vbCr) OrElse strData.Contains(vbLf) Then
             blnEscaped = True
         End If
 
