@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
             Dim drNew As clsDrSalesRep = CType(Me.NewRow, clsDrSalesRep)
             Dim anFields As Object() = New Object() {HQID, LastUpdated, Number, StoreID, ID, _
                                                      Name, PercentOfSale, PercentOfProfit, _
-                                                     FixedRate, EmailAddress, Telephone _
+                                                     FixedRate, EmailAddress, System.Convert.DBNull, Telephone _
                                                     }
             drNew.ItemArray = anFields
             Me.Rows.Add(drNew)
