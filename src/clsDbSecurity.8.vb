@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class clsDbSecurity
       Dim columnValuesArray() As Object = New Object() _
       {ID, FormName, ClassName, ControlType, ControlName, _
       ControlIndex, ReadDisableCode, ChangeDisableCode, _
-      ColumnTitle, StoreID}
+      ColumnTitle, Nothing, StoreID}
       drowSecurity.ItemArray = columnValuesArray
       Me.Rows.Add(drowSecurity)
       Return drowSecurity
