@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 				End If
 
 				' Add the ORDER BY clause
-				strSqlStatement &= " ORDER BY " & strOrderBy
+				If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSqlStatement &= " ORDER BY " & strOrderBy
 
 				' Define the ADO.NET objects we'll need
 				Using cmdToExecute As SqlCommand = New SqlCommand(strSqlStatement, scConnection, stTransaction)
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 				End If
 
 				' Add the ORDER BY clause
-				strSqlStatement &= " ORDER BY " & strOrderBy
+				If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSqlStatement &= " ORDER BY " & strOrderBy
 
 				' Define the ADO.NET objects we'll need
 				Using cmdToExecute As SqlCommand = New SqlCommand(strSqlStatement, scConnection, stTransaction)
