@@ -72,9 +72,9 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 			If lstConditions.Count > 0 Then strSql = strSql & " WHERE " & Join(lstConditions.ToArray(), " AND ")
 			' The sort text is joined into the SQL as it stands, so only word characters, spaces,
 			' square brackets, commas and dots are let through. Nothing is checked as an empty
-			' string.
+			' string, and blank text leaves out the ORDER BY.
 			If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-			strSql = strSql & " ORDER BY " & strOrderBy
+			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
 				scCommand.Parameters.AddRange(aspParams)
