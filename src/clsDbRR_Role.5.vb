@@ -39,9 +39,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 			End If
 
 			'Add the order by clause
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
-				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-			End If
+			CheckOrderBy(strOrderBy)
 			strSelect &= " ORDER BY " & strOrderBy
 
 			'Create the command
@@ -140,9 +138,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 			End If
 
 			'Add the order by clause
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
-				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-			End If
+			CheckOrderBy(strOrderBy)
 			strSelect &= " ORDER BY " & strOrderBy
 
 			'Create the command
@@ -203,9 +199,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsRR_Role
 		Try
 			'Build the select SQL
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
-				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
-			End If
+			CheckOrderBy(strOrderBy)
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role] WHERE [ID] = @ID ORDER BY " & strOrderBy
 
 			'Create the command
