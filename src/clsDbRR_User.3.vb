@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Try
       ' The sort expression is joined into the SQL text, not passed as a parameter, so it is
       ' checked before the statement is built.
-      CheckOrderBy(strOrderBy)
+      strOrderBy = CheckOrderBy(strOrderBy)
       ' Define SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] WHERE [ID] = @ID ORDER BY " & strOrderBy
       ' Create database objects.
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim lcmSelect As SqlCommand
     Dim ladSelect As SqlDataAdapter
     Try
-      CheckOrderBy(strOrderBy)
+      strOrderBy = CheckOrderBy(strOrderBy)
       ' Define SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] ORDER BY " & strOrderBy
       ' Create database objects.
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbRR_User
         strSQL &= " WHERE " & Join(strClause.ToArray(), " AND ")
       End If
       ' Add ORDER BY to SQL statement.
-      CheckOrderBy(strOrderBy)
+      strOrderBy = CheckOrderBy(strOrderBy)
       ' ORDER BY must come after the WHERE clause in SQL, so it is appended only once all
       ' conditions are in place.
       strSQL &= " ORDER BY " & strOrderBy
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbRR_User
         strSQL &= " WHERE " & Join(strClause.ToArray(), " AND ")
       End If
       ' Add ORDER BY to SQL statement.
-      CheckOrderBy(strOrderBy)
+      strOrderBy = CheckOrderBy(strOrderBy)
       strSQL &= " ORDER BY " & strOrderBy
       ' Create database objects.
       lcnSelect = New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim lcmSelect As SqlCommand
     Dim ladSelect As SqlDataAdapter
     Try
-      CheckOrderBy(strOrderBy)
+      strOrderBy = CheckOrderBy(strOrderBy)
       ' Define SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] WHERE [ID] = @ID ORDER BY " & strOrderBy
       ' Create database objects.

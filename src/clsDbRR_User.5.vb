@@ -425,8 +425,8 @@ Partial Friend NotInheritable Class clsDbRR_User
 
 	' Accepts only column names (optionally bracketed or qualified) with an optional ASC or DESC, separated by commas.
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		' An empty or Nothing sort expression is returned unchanged without being checked.
-		If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+		' An empty or Nothing sort expression becomes a constant sort, so rows come back unsorted.
+		If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
 
 		' Each term is one or more names joined by dots, each either bracketed or a plain
 		' identifier, with an optional ASC or DESC. For example, "[Name] DESC, Number" passes,
