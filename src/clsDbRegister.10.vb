@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class clsDbRegister
       If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       ' The connection must already be open, or the caller must accept that the adapter opens and
       ' closes it for this Fill.
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbRegister
       If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
-      strSql &= " ORDER BY " & strOrderBy
+      If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using scmCommand As New SqlClient.SqlCommand(strSql, scConnection)
         scmCommand.CommandTimeout = 15
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbRegister
       End If
 
       Dim strSql As String = _
-        "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register] WHERE [ID] = @ID ORDER BY " & strOrderBy
+        "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register] WHERE [ID] = @ID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
       Using scmCommand As New SqlClient.SqlCommand(strSql, scConnection)
         scmCommand.CommandTimeout = 15

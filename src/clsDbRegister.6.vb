@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbRegister
             End If
 
             ' Appended after any WHERE clause so the statement stays in valid order; an empty
-            ' strOrderBy fails here as in the other Sort methods.
+            ' strOrderBy becomes a constant sort in CheckOrderBy.
             strSelect &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             Using cnSelect As New SqlConnection(Settings.RmsConnectionString)
@@ -488,10 +488,9 @@ Partial Friend NotInheritable Class clsDbRegister
     ''' Ensures a sort expression holds only field names, each optionally followed by ASC or DESC.
     ''' </summary>
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-        ' Null or empty comes back unchanged, yet every caller appends the result after " ORDER BY
-        ' ", so the statement is then rejected by the server and reaches the caller as the wrapped
-        ' ApplicationException. Callers of the Sort methods must pass at least one term.
-        If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
+        ' Null or empty becomes a constant sort expression, because every caller appends the
+        ' result after " ORDER BY ", so the rows come back unsorted.
+        If String.IsNullOrEmpty(strOrderBy) Then Return "(SELECT NULL)"
         ' A stray or trailing comma yields a blank term, which the pattern below rejects.
         For Each strTerm As String In strOrderBy.Split(","c)
             ' Each comma-separated term must be one column name, bare or in brackets, made only of

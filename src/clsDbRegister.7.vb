@@ -82,8 +82,8 @@ Partial Friend NotInheritable Class clsDbRegister
             ' The pattern allows only word characters, square brackets, whitespace, commas and
             ' dots. For example "[Number] DESC, [ID]" and "Register.Description ASC" pass, while
             ' quotes, semicolons, parentheses and hyphens fail. An empty string also matches,
-            ' because of the *, which leaves a bare ORDER BY that SQL Server rejects. Nothing
-            ' makes IsMatch throw. Both cases end up as ApplicationException.
+            ' because of the *, and then no ORDER BY is added. Nothing makes IsMatch throw, which
+            ' ends up as ApplicationException.
             If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
                 ' This is thrown inside the Try, so the caller receives it wrapped in
                 ' ApplicationException, not as ArgumentException.
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbRegister
                                    "[SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], " & _
                                    "[DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], " & _
                                    "[RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] " & _
-                                    "FROM [Register] ORDER BY " & strOrderBy
+                                    "FROM [Register]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class clsDbRegister
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             ' ORDER BY is appended last because it must follow WHERE in a SELECT.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbRegister
             If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class clsDbRegister
         Try
 
             ' Same rule as GetDataSetSort: only word characters, brackets, whitespace, commas and
-            ' dots pass, and an empty string leaves a bare ORDER BY.
+            ' dots pass, and an empty string adds no ORDER BY.
             If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class clsDbRegister
                                    "[SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], " & _
                                    "[DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], " & _
                                    "[RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] " & _
-                                    "FROM [Register] WHERE [ID] = @ID ORDER BY " & strOrderBy
+                                    "FROM [Register] WHERE [ID] = @ID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()

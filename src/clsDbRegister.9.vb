@@ -217,11 +217,9 @@ Partial Friend NotInheritable Class clsDbRegister
          End If
 
          ' The sort check comes after the parameter checks, so a bad parameter name is reported
-         ' first.
-         CheckOrderBy(strOrderBy)
-         ' A Nothing or empty strOrderBy passes CheckOrderBy and leaves a bare " ORDER BY " at the
-         ' end of the statement. The server rejects it, and the error surfaces as the wrapped
-         ' ApplicationException below.
+         ' first. CheckOrderBy turns a Nothing or empty strOrderBy into a constant sort
+         ' expression, so the rows come back unsorted.
+         strOrderBy = CheckOrderBy(strOrderBy)
          strSql &= " ORDER BY " & strOrderBy
 
          Using scCom As New SqlClient.SqlCommand(strSql, scConnection)
@@ -450,10 +448,9 @@ Partial Friend NotInheritable Class clsDbRegister
          End If
 
          ' CheckOrderBy runs after the WHERE list is built, so a bad parameter name is reported
-         ' before a bad sort clause.
-         CheckOrderBy(strOrderBy)
-         ' A Nothing or empty strOrderBy passes CheckOrderBy and leaves a bare " ORDER BY ". The
-         ' server rejects it, and the error arrives wrapped like any other failure.
+         ' before a bad sort clause. It turns a Nothing or empty strOrderBy into a constant sort
+         ' expression, so the rows come back unsorted.
+         strOrderBy = CheckOrderBy(strOrderBy)
          strSql &= " ORDER BY " & strOrderBy
 
          Using scCom As New SqlClient.SqlCommand(strSql, scConnection)
@@ -582,9 +579,9 @@ Partial Friend NotInheritable Class clsDbRegister
       Try
          ' The sort clause is checked before the SQL is built, so a rejected clause never reaches
          ' the server. The ordering applies only within the rows matching @ID.
-         CheckOrderBy(strOrderBy)
-         ' strOrderBy is appended as is after the WHERE. A Nothing value leaves a bare ORDER BY,
-         ' which the server rejects.
+         strOrderBy = CheckOrderBy(strOrderBy)
+         ' strOrderBy is appended after the WHERE as CheckOrderBy returned it, so a Nothing value
+         ' becomes a constant sort expression.
          Dim strSql As String = "" & _
              "SELECT " & _
                    "[Description], " & _
@@ -774,9 +771,9 @@ Partial Friend NotInheritable Class clsDbRegister
       Try
          ' The sort clause is checked before the statement is built. With no WHERE clause, the
          ' ordering covers every row of Register.
-         CheckOrderBy(strOrderBy)
-         ' strOrderBy is appended as is. A Nothing value leaves a bare ORDER BY, which the server
-         ' rejects.
+         strOrderBy = CheckOrderBy(strOrderBy)
+         ' strOrderBy is appended as CheckOrderBy returned it, so a Nothing value becomes a
+         ' constant sort expression.
          Dim strSql As String = "" & _
              "SELECT " & _
                    "[Description], " & _
