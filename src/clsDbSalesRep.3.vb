@@ -88,8 +88,8 @@ Partial Friend NotInheritable Class clsDbSalesRep
                    "[PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], " & _
                    "[DBTimeStamp], [Telephone] " & _
                    "FROM [SalesRep] " & _
-                   "WHERE [ID] = @ID " & _
-                   "ORDER BY " & strOrderBy
+                   "WHERE [ID] = @ID" & _
+                   If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnSql As New SqlConnection(Settings.RmsConnectionString),
                   cmSql As New SqlCommand(strSql, cnSql), _
@@ -168,8 +168,8 @@ Partial Friend NotInheritable Class clsDbSalesRep
                    "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], " & _
                    "[PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], " & _
                    "[DBTimeStamp], [Telephone] " & _
-                   "FROM [SalesRep] " & _
-                   "ORDER BY " & strOrderBy
+                   "FROM [SalesRep]" & _
+                   If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnSql As New SqlConnection(Settings.RmsConnectionString),
                   cmSql As New SqlCommand(strSql, cnSql), _
@@ -281,7 +281,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 
             ' ORDER BY has to follow the optional WHERE, so this append stays after the criteria
             ' are joined.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             Using cnSql As New SqlConnection(Settings.RmsConnectionString),
                   cmSql As New SqlCommand(strSql, cnSql), _
@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
             If alsCriteria.Count > 0 Then strSql &= " WHERE " & Join(alsCriteria.ToArray(), " AND ")
 
             ' Must stay after the WHERE is appended.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 
             Using cnSql As New SqlConnection(Settings.RmsConnectionString),
@@ -479,8 +479,8 @@ Partial Friend NotInheritable Class clsDbSalesRep
                    "[PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], " & _
                    "[DBTimeStamp], [Telephone] " & _
                    "FROM [SalesRep] " & _
-                   "WHERE [ID] = @ID " & _
-                   "ORDER BY " & strOrderBy
+                   "WHERE [ID] = @ID" & _
+                   If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using cnSql As New SqlConnection(Settings.RmsConnectionString),
                   cmSql As New SqlCommand(strSql, cnSql), _
