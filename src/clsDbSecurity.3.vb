@@ -527,13 +527,11 @@ Partial Friend NotInheritable Class clsDbSecurity
     ''' <summary>Rejects a sort expression that holds anything but column names, brackets, commas, periods and sort keywords.</summary>
     ''' <param name="strOrderBy">Sort expression.</param>
     Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
-        ' The null check keeps Regex.IsMatch from throwing on Nothing, so Nothing and an empty
-        ' string both pass unchecked. Otherwise only word characters, whitespace, square brackets,
-        ' commas and periods are allowed. "[FormName] DESC, ID" passes, while "LEN(FormName)" or
-        ' anything holding a quote or semicolon is rejected.
-        If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
-            Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-        End If
+        ' Uses the same rule as CheckOrderBy: Nothing and an empty string both pass unchecked.
+        ' Otherwise only a comma-separated list of column names, each optionally followed by ASC
+        ' or DESC, is allowed. "[FormName] DESC, ID" passes, while "LEN(FormName)", any other
+        ' word, or anything holding a quote or semicolon is rejected.
+        CheckOrderBy(strOrderBy)
     End Sub
 
 #End Region
