@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
 			' The clause is validated before it is joined into the query text, so a rejected
 			' clause never reaches the server.
-			CheckOrderBy(strOrderBy)
+			strOrderBy = CheckOrderBy(strOrderBy)
 			Dim sql As String = "SELECT [ID], [Name], [URL], [TrackingURL], [ShippingURL], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingCarrier] ORDER BY " & strOrderBy
 
 			Using conn As New SqlConnection(Settings.RmsConnectionString)
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 			End If
 			' This check comes after the parameter loop, so a bad parameter name is reported
 			' before a bad sort clause.
-			CheckOrderBy(strOrderBy)
+			strOrderBy = CheckOrderBy(strOrderBy)
 			sql &= " ORDER BY " & strOrderBy
 
 			Using conn As New SqlConnection(Settings.RmsConnectionString)
@@ -509,7 +509,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 			If arrClauses.Count > 0 Then
 				sql &= " WHERE " & String.Join(" AND ", arrClauses.ToArray)
 			End If
-			CheckOrderBy(strOrderBy)
+			strOrderBy = CheckOrderBy(strOrderBy)
 			sql &= " ORDER BY " & strOrderBy
 
 			Using conn As New SqlConnection(Settings.RmsConnectionString)
