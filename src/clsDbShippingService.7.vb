@@ -75,13 +75,12 @@ Partial Friend NotInheritable Class clsDbShippingService
         ' and in InnerException.
         Try
 
-            ' Nothing is tested as an empty string so the match itself cannot throw. Only word
-            ' characters, square brackets, whitespace, commas and dots pass. "[Name] DESC,
-            ' [ID]" is accepted, while quotes, semicolons, parentheses and dashes are refused.
-            ' The expression is spliced into the SQL text as is, so this pattern is the only
-            ' check applied to it.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then _
-             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            ' CheckOrderByClause lets Nothing and an empty string through and otherwise accepts
+            ' only comma-separated column names with an optional ASC or DESC. "[Name] DESC,
+            ' [ID]" is accepted, while quotes, semicolons, parentheses, dashes and further words
+            ' are refused. The expression is spliced into the SQL text as is, so this check is
+            ' the only one applied to it.
+            CheckOrderByClause(strOrderBy)
 
             '****************************
             '* Define SQL 
@@ -189,8 +188,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
         Try
 
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then _
-             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            CheckOrderByClause(strOrderBy)
 
             '****************************
             '* Define SQL 
@@ -313,8 +311,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
             ' Same sort-expression check as the other sorting overloads. It runs before any
             ' SQL is built.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then _
-             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            CheckOrderByClause(strOrderBy)
 
             '****************************
             '* Define SQL 
@@ -423,8 +420,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Try
 
             ' Same sort-expression check as the other sorting overloads.
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then _
-             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+            CheckOrderByClause(strOrderBy)
 
             '****************************
             '* Define SQL 
