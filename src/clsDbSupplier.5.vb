@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class clsDbSupplier
             ' [State] = @State".
             If astrCriteria.Count > 0 Then strSelect &= " WHERE " & Join(astrCriteria.ToArray, " AND ")
             If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            strSelect &= " ORDER BY " & strOrderBy
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSelect &= " ORDER BY " & strOrderBy
             Using scmdTemp As New SqlClient.SqlCommand(strSelect, scConnection)
                 ' After fifteen seconds the query fails and surfaces as the wrapped
                 ' ApplicationException below.
@@ -90,7 +90,8 @@ Partial Friend NotInheritable Class clsDbSupplier
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer) As clsDsSupplier
         Try
             If strOrderBy IsNot Nothing AndAlso (strOrderBy.Contains(";") OrElse strOrderBy.Contains("'") OrElse strOrderBy.Contains("--") OrElse strOrderBy.Contains("/*")) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-            Dim strSelect As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [ValnevikRecordID] FROM [Supplier] WHERE [ID] = @ID ORDER BY " & strOrderBy
+            Dim strSelect As String = "SELECT [Country], [HQID], [LastUpdated], [State], [ID], [SupplierName], [ContactName], [Address1], [Address2], [City], [Zip], [EmailAddress], [WebPageAddress], [Code], [DBTimeStamp], [AccountNumber], [TaxNumber], [CurrencyID], [PhoneNumber], [FaxNumber], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomDate1], [CustomDate2], [CustomDate3], [CustomDate4], [CustomDate5], [Notes], [Terms], [ValnevikRecordID] FROM [Supplier] WHERE [ID] = @ID"
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSelect &= " ORDER BY " & strOrderBy
             Using scmdTemp As New SqlClient.SqlCommand(strSelect, scConnection)
                 scmdTemp.CommandTimeout = 15
                 scmdTemp.Parameters.AddWithValue("@ID", intID)
