@@ -256,9 +256,10 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
 		Try
 			' ORDER BY cannot be a SQL parameter, so the text is concatenated. The pattern admits
-			' only word characters, brackets, whitespace, commas and dots. "[Cost] DESC, ItemID"
-			' passes, while anything with quotes, semicolons, dashes or parentheses throws.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+			' only comma-separated column names, bracketed or dotted, each with an optional ASC or
+			' DESC. "[Cost] DESC, ItemID" passes, while anything else, such as quotes, semicolons,
+			' dashes, parentheses or further keywords, throws.
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			Dim strSql As String = "SELECT [MinimumOrder], [ID], [ItemID], [SupplierID], [Cost], [ReorderNumber], [MasterPackQuantity], [DBTimeStamp], [TaxRate] FROM [SupplierList] ORDER BY " & strOrderBy
@@ -358,7 +359,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 			End If
 			' The sort expression is validated after the WHERE text is built but before the
 			' connection opens, so a rejected expression never reaches the database.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			strSql &= " ORDER BY " & strOrderBy
@@ -464,7 +465,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 			If listCriteria.Count > 0 Then
 				strSql &= " WHERE " & Join(listCriteria.ToArray(), " AND ")
 			End If
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			strSql &= " ORDER BY " & strOrderBy

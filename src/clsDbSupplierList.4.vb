@@ -387,11 +387,12 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
         Try
 
-            ' Only word characters, whitespace, '.', ',', '[' and ']' pass. So "[Cost] DESC, [ID]"
-            ' is accepted, while quotes, parentheses, ';' or '-' are rejected. An empty string
-            ' fails the '+', and Nothing makes IsMatch throw; the caller receives either failure
+            ' Only comma-separated column names, bracketed or dotted, each with an optional ASC or
+            ' DESC, pass. So "[Cost] DESC, [ID]" is accepted, while quotes, parentheses, ';', '-'
+            ' or further keywords are rejected. An empty string fails the pattern, and Nothing
+            ' makes IsMatch throw; the caller receives either failure
             ' wrapped in an ApplicationException.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\.,\[\]]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New System.ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -532,7 +533,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
             ' Validated after the WHERE clause is built, so a bad parameter name is reported ahead
             ' of a bad sort expression.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\.,\[\]]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New System.ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -681,7 +682,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
                 strSQL &= " WHERE " & Join(arlParams.ToArray, " AND ")
             End If
 
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\.,\[\]]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New System.ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -783,7 +784,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
         Try
 
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\.,\[\]]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[\w+\]|\w+)(\.(\[\w+\]|\w+))*(\s+(ASC|DESC))?)*\s*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New System.ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
