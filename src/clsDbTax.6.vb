@@ -140,9 +140,9 @@ Partial Friend NotInheritable Class clsDbTax
 
 		Try
 			' The pattern admits only word characters, whitespace, square brackets, commas and
-			' periods, e.g. "[Code] DESC, [ID]". Nothing or an empty string also passes, but that
-			' leaves a bare ORDER BY which SQL Server rejects, so callers must pass a non-empty
-			' expression. This exception is thrown inside the Try, so it reaches callers wrapped
+			' periods, e.g. "[Code] DESC, [ID]". Nothing or an empty string also passes, and then
+			' the ORDER BY is left out, so the rows come back in the server's order. This
+			' exception is thrown inside the Try, so it reaches callers wrapped
 			' with the common "Error retrieving data" prefix.
 			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
@@ -164,7 +164,8 @@ Partial Friend NotInheritable Class clsDbTax
 			 & "[BracketValue21], [BracketValue22], [BracketValue23], [BracketValue24], " _
 			 & "[BracketValue25], [BracketValue26], [BracketValue27], [BracketValue28], " _
 			 & "[BracketValue29], [BracketValue30] " _
-			 & "FROM [Tax] ORDER BY " & strOrderBy
+			 & "FROM [Tax]"
+			If If(strOrderBy, "").Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using conRMS As New SqlConnection(Settings.RmsConnectionString)
 				conRMS.Open()
@@ -309,7 +310,7 @@ Partial Friend NotInheritable Class clsDbTax
 			' GetDataTableSort.
 			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow WHERE in SQL, so it is appended last.
-			strSql &= " ORDER BY " & strOrderBy
+			If If(strOrderBy, "").Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using conRMS As New SqlConnection(Settings.RmsConnectionString)
 				conRMS.Open()
@@ -462,11 +463,10 @@ Partial Friend NotInheritable Class clsDbTax
 			Next
 			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' Checked after the WHERE loop, so a parameter missing its '@' is reported first. An
-			' empty expression passes the pattern but leaves a bare ORDER BY that SQL Server
-			' rejects.
+			' empty expression passes the pattern, and then the ORDER BY is left out.
 			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow WHERE in SQL, so it is appended last.
-			strSql &= " ORDER BY " & strOrderBy
+			If If(strOrderBy, "").Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
 			Using conRMS As New SqlConnection(Settings.RmsConnectionString)
 				conRMS.Open()
