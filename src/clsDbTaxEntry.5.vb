@@ -51,17 +51,21 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                 ' Fifteen seconds, half the ADO.NET default of 30.
                 scCommand.CommandTimeout = 15
                 ' The parameters named in the WHERE clause are bound here. A SqlParameter can
-                ' belong to only one command's collection, so callers need new parameter objects
-                ' for each call.
+                ' belong to only one command's collection, so they are detached again below and
+                ' the caller can pass them to another call.
                 scCommand.Parameters.AddRange(aspParams)
-                Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                    Dim dsDataSet As New clsDsTaxEntry
-                    ' Fill opens the connection if it is closed and closes it again afterwards; an
-                    ' already open connection stays open. The name "TaxEntry" targets the typed
-                    ' dataset's table of that name.
-                    sdaDataAdapter.Fill(dsDataSet, "TaxEntry")
-                    Return dsDataSet
-                End Using
+                Try
+                    Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCommand)
+                        Dim dsDataSet As New clsDsTaxEntry
+                        ' Fill opens the connection if it is closed and closes it again afterwards; an
+                        ' already open connection stays open. The name "TaxEntry" targets the typed
+                        ' dataset's table of that name.
+                        sdaDataAdapter.Fill(dsDataSet, "TaxEntry")
+                        Return dsDataSet
+                    End Using
+                Finally
+                    scCommand.Parameters.Clear()
+                End Try
             End Using
         Catch exError As System.Threading.ThreadAbortException
             ' Rethrown as is, so a thread abort is not wrapped into the ApplicationException

@@ -612,10 +612,15 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 				' Load parameters
 				scCommand.Parameters.AddRange(aspParams)
 				' Execute the query
-				Using sdaAdapter As SqlDataAdapter = New SqlDataAdapter(scCommand)
-					dsVal = New clsDsTaxEntry
-					sdaAdapter.Fill(dsVal, "TaxEntry")
-				End Using
+				Try
+					Using sdaAdapter As SqlDataAdapter = New SqlDataAdapter(scCommand)
+						dsVal = New clsDsTaxEntry
+						sdaAdapter.Fill(dsVal, "TaxEntry")
+					End Using
+				Finally
+					' detach the caller's parameters so they can be reused
+					scCommand.Parameters.Clear()
+				End Try
 			End Using
 
 		Catch base_exception As Threading.ThreadAbortException
@@ -694,8 +699,8 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 
 	' Allow only column names, optionally qualified and followed by ASC or DESC, in a sort expression
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		' Nothing or an empty string skips the check and is returned as is, so the caller's "
-		' ORDER BY " is left with no column and the server rejects the query.
+		' Nothing or an empty string skips the check and is returned as "(SELECT NULL)", so the
+		' caller's " ORDER BY " still has an expression and the rows come in no set order.
 		If Not String.IsNullOrEmpty(strOrderBy) Then
 			For Each strItem As String In strOrderBy.Split(","c)
 				' Each comma-separated item must be a column name or a dotted name, each part bare
@@ -707,9 +712,9 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 				End If
 			Next
 		End If
-		' The input is returned unchanged, so the text that was checked is exactly the text
+		' Any other input is returned unchanged, so the text that was checked is exactly the text
 		' appended to the query.
-		Return strOrderBy
+		Return If(String.IsNullOrEmpty(strOrderBy), "(SELECT NULL)", strOrderBy)
 	End Function
 
 	' Allow only plain identifiers as parameter names, since they are used as column names
