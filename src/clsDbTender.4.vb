@@ -33,10 +33,10 @@ Partial Friend NotInheritable Class clsDbTender
          ' The sort text is concatenated into the SQL, so only letters, digits, underscores,
          ' brackets, whitespace, commas and dots are accepted. "Description, [ID] DESC" passes,
          ' while anything with quotes, semicolons, dashes or parentheses is rejected. This check
-         ' must stay ahead of the concatenation. An empty string passes, so callers must name at
-         ' least one column.
+         ' must stay ahead of the concatenation. An empty string passes and leaves the ORDER BY
+         ' out.
          If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-         strCmd &= " ORDER BY " & strOrderBy
+         If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmd &= " ORDER BY " & strOrderBy
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cn.Open()
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbTender
          ' The sort text is validated after the WHERE clause is built but before it is appended,
          ' so the same character rules apply here.
          If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-         strCmd &= " ORDER BY " & strOrderBy
+         If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmd &= " ORDER BY " & strOrderBy
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cn.Open()
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class clsDbTender
          ' Validated before the command text is built, because the sort text is appended directly
          ' after "ORDER BY".
          If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-         Dim strCmd As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID ORDER BY " & strOrderBy
+         Dim strCmd As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cn.Open()
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbTender
          ' Same character rules as the other sort methods. A rejected string throws before any
          ' connection is opened.
          If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-         Dim strCmd As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] ORDER BY " & strOrderBy
+         Dim strCmd As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cn.Open()
@@ -378,9 +378,9 @@ Partial Friend NotInheritable Class clsDbTender
          If aList.Count > 0 Then strCmd &= " WHERE " & Join(aList.ToArray, " AND ")
 
          ' The sort text is checked after the filter is built and before it is concatenated. An
-         ' empty string passes the check, so at least one column must be given.
+         ' empty string passes the check and leaves the ORDER BY out.
          If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-         strCmd &= " ORDER BY " & strOrderBy
+         If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmd &= " ORDER BY " & strOrderBy
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
             cn.Open()
