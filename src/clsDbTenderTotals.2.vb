@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
             ' The sort text is checked before it is concatenated into the SELECT, so a rejected
             ' value throws before any connection is opened.
             CheckOrderBy(strOrderBy)
-            Dim strSql As String = "SELECT [StoreID], [BatchNumber], [TenderID], [Open], [Shift], [Close], [Count], [DBTimeStamp], [OpenForeign], [CloseForeign], [ShiftForeign], [ShiftRoundingError], [ID] FROM [TenderTotals] ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [StoreID], [BatchNumber], [TenderID], [Open], [Shift], [Close], [Count], [DBTimeStamp], [OpenForeign], [CloseForeign], [ShiftForeign], [ShiftRoundingError], [ID] FROM [TenderTotals]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using conTenderTotals As New SqlConnection(Settings.RmsConnectionString)
 
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
             CheckOrderBy(strOrderBy)
             ' In T-SQL, ORDER BY must follow WHERE, so the sort is appended only after the filter
             ' clauses are in place.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' Connect, command & query
             Using conTenderTotals As New SqlConnection(Settings.RmsConnectionString)
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
             CheckOrderBy(strOrderBy)
             ' The sort is appended after the WHERE clause because T-SQL requires ORDER BY to come
             ' last.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' Connect, command & query
             Using conTenderTotals As New SqlConnection(Settings.RmsConnectionString)
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
             ' The sort text is checked before it is concatenated, so a rejected value throws
             ' before any connection is opened.
             CheckOrderBy(strOrderBy)
-            Dim strSql As String = "SELECT [StoreID], [BatchNumber], [TenderID], [Open], [Shift], [Close], [Count], [DBTimeStamp], [OpenForeign], [CloseForeign], [ShiftForeign], [ShiftRoundingError], [ID] FROM [TenderTotals] ORDER BY " & strOrderBy
+            Dim strSql As String = "SELECT [StoreID], [BatchNumber], [TenderID], [Open], [Shift], [Close], [Count], [DBTimeStamp], [OpenForeign], [CloseForeign], [ShiftForeign], [ShiftRoundingError], [ID] FROM [TenderTotals]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
             Using conTenderTotals As New SqlConnection(Settings.RmsConnectionString)
 
@@ -642,7 +642,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
             CheckOrderBy(strOrderBy)
             ' The sort is appended after the WHERE clause because T-SQL requires ORDER BY to come
             ' last.
-            strSql &= " ORDER BY " & strOrderBy
+            If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
             ' Connect, command & query
             Using conTenderTotals As New SqlConnection(Settings.RmsConnectionString)
@@ -677,7 +677,8 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 
     ''' <summary>Rejects a sort clause that holds anything but column names, brackets, commas and sort keywords.</summary>
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-        ' A null or empty sort string skips the pattern test and returns without an error.
+        ' A null or empty sort string skips the pattern test and returns without an error; the
+        ' callers then leave the ORDER BY out.
         If String.IsNullOrEmpty(strOrderBy) Then Return
         ' Only word characters, whitespace, square brackets, commas and dots pass, so "[StoreID]
         ' DESC, [BatchNumber]" is accepted while quotes, semicolons, parentheses and hyphens are
