@@ -78,8 +78,8 @@ Partial Friend NotInheritable Class clsDbTransactionHold
                 strSQL = strSQL & " WHERE " & Join(alstrWhereConds.ToArray, " AND ")
             End If
             ' ORDER BY has to follow the WHERE clause, so it is appended only after all conditions
-            ' are in place.
-            strSQL = strSQL & " ORDER BY " & strOrderBy
+            ' are in place, and only when sort text is given.
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             ' Retrieve the data
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
@@ -208,8 +208,8 @@ Partial Friend NotInheritable Class clsDbTransactionHold
  "[DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], " & _
  "[DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], " & _
  "[DefaultTaxChangeReasonCodeID], [BatchNumber] " & _
- "FROM [TransactionHold] WHERE [ID] = @ID " & _
- "ORDER BY " & strOrderBy
+ "FROM [TransactionHold] WHERE [ID] = @ID"
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSQL = strSQL & " ORDER BY " & strOrderBy
 
             ' Retrieve the data
             Using cmdSelect As New SqlCommand(strSQL, scConnection)
