@@ -6,15 +6,15 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 	''' <summary>
 	''' Returns every row ordered by strOrderBy. The sort text is spliced into the SQL, so it may
-	''' hold only word characters, square brackets, whitespace, commas and dots. "[StoreID], ID
-	''' DESC" passes and "ID; DROP" does not.
+	''' hold only a comma-separated list of column names, each optionally bracketed or dotted and
+	''' followed by ASC or DESC. "[StoreID], ID DESC" passes and "ID; DROP" does not.
 	''' </summary>
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsTransactionHoldEntry
 		Try
-			' Nothing becomes "", which fails the one-or-more match, so a missing sort expression
+			' Nothing becomes "", which fails the match, so a missing sort expression
 			' throws. That throw is inside Try, so the caller gets it wrapped by the catch below,
 			' with the original as InnerException.
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then _
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then _
 			 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry] ORDER BY " & strOrderBy
 			Using cnn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			Next
 			If (lstParams.Count > 0) Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			' Null or empty sort text throws here, before any connection is opened.
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then _
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then _
 			 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow WHERE, so it is appended only after the filter is complete.
 			strSql &= " ORDER BY " & strOrderBy
@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				End If
 			Next
 			If (lstParams.Count > 0) Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then _
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then _
 			 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			strSql &= " ORDER BY " & strOrderBy
 			Using cnn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 	''' </summary>
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsTransactionHoldEntry
 		Try
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then _
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then _
 			 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry] WHERE [ID] = @ID ORDER BY " & strOrderBy
 			Using cnn As New SqlClient.SqlConnection(Settings.RmsConnectionString)

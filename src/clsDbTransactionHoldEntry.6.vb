@@ -286,12 +286,12 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			' The ORDER BY text cannot be passed as a parameter, so it is limited to word
-			' characters, brackets, dots, commas and spaces. For example, "[StoreID] DESC, [ID]"
-			' is accepted, while quotes, semicolons, parentheses and hyphens are rejected. An
-			' empty string passes this check, but the server then rejects the query and the error
-			' comes back wrapped.
-			If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+			' The ORDER BY text cannot be passed as a parameter, so it is limited to a comma-
+			' separated list of column names, each optionally bracketed or dotted and followed by
+			' ASC or DESC. For example, "[StoreID] DESC, [ID]" is accepted, while other words,
+			' quotes, semicolons, parentheses and hyphens are rejected. An empty string passes
+			' this check, but the server then rejects the query and the error comes back wrapped.
+			If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 			End If
 			' The order text is checked only after the WHERE clause has been built, but still
 			' before any command is created, so a rejected value never reaches the server.
-			If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]*$") Then
+			If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			strSQL &= " ORDER BY " & strOrderBy

@@ -108,11 +108,12 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 			End If
 
-			' Only allow column names, brackets, commas, dots and spaces in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
-				' The pattern allows letters, digits, underscore, brackets, whitespace, commas and
-				' dots. That is enough for "[StoreID], [ID] DESC", while a semicolon, quote,
-				' hyphen or parenthesis makes it fail.
+			' Only allow column names, each optionally followed by ASC or DESC, in the sort
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
+				' The pattern allows a comma-separated list of column names, each optionally
+				' bracketed or dotted and followed by ASC or DESC. That is enough for "[StoreID],
+				' [ID] DESC", while any other word, a semicolon, quote, hyphen or parenthesis
+				' makes it fail.
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			' Validation comes before the command is created, so a rejected sort sends nothing to
@@ -189,8 +190,8 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 		' The sort is checked before any SQL is built, so a bad expression fails before the
 		' command exists.
 		Try
-			' Only allow column names, brackets, commas, dots and spaces in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			' Only allow column names, each optionally followed by ASC or DESC, in the sort
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -264,8 +265,8 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 		Dim daAdapter As SqlDataAdapter	' Data adapter
 
 		Try
-			' Only allow column names, brackets, commas, dots and spaces in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			' Only allow column names, each optionally followed by ASC or DESC, in the sort
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -368,8 +369,8 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 			End If
 
-			' Only allow column names, brackets, commas, dots and spaces in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			' Only allow column names, each optionally followed by ASC or DESC, in the sort
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			' The sort is appended after the WHERE clause, because ORDER BY must follow it in the
@@ -482,8 +483,8 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 			End If
 
-			' Only allow column names, brackets, commas, dots and spaces in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+			' Only allow column names, each optionally followed by ASC or DESC, in the sort
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			' The sort is validated above before it is appended, so no command is sent for a

@@ -120,11 +120,12 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			' The sort text is joined straight into the SQL, so it may hold only word characters,
-			' square brackets, dots, commas and whitespace. "[Price] DESC, ID" passes, while
-			' "Price-1" fails on the hyphen. The check runs before the command is built, so a
-			' rejected expression never reaches the server.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then
+			' The sort text is joined straight into the SQL, so it may hold only a comma-separated
+			' list of column names, each optionally bracketed or dotted and followed by ASC or
+			' DESC. "[Price] DESC, ID" passes, while "Price-1" fails on the hyphen and extra words
+			' fail too. The check runs before the command is built, so a rejected expression
+			' never reaches the server.
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -835,9 +836,9 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			' Same rule as the ID variant: only word characters, brackets, dots, commas and
-			' whitespace may be joined into the ORDER BY text.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then
+			' Same rule as the ID variant: only a list of column names, each optionally followed by
+			' ASC or DESC, may be joined into the ORDER BY text.
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*(?:,\s*(?:\[[\w\s]+\]|\w+)(?:\s*\.\s*(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?\s*)*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
