@@ -98,10 +98,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
-      ' strOrderBy must name at least one column. With Nothing or an empty string, ORDER BY has
-      ' nothing after it, and the server rejects the statement through the wrapped
-      ' ApplicationException below.
-      strSql &= " ORDER BY " & strOrderBy
+      ' With Nothing or an empty string no ORDER BY is added and the rows come back unsorted.
+      If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using scCN As New SqlConnection(Settings.RmsConnectionString)
         scCN.Open()
@@ -211,8 +209,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
-      ' strOrderBy must name at least one column, as in GetDataSetSort.
-      strSql &= " ORDER BY " & strOrderBy
+      ' As in GetDataSetSort, Nothing or an empty string adds no ORDER BY.
+      If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using scCN As New SqlConnection(Settings.RmsConnectionString)
         scCN.Open()
@@ -291,9 +289,10 @@ Partial Friend NotInheritable Class clsDbVersionHistory
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
-      ' strOrderBy must name at least one column, or the statement fails on the server.
+      ' Nothing or an empty string adds no ORDER BY.
       Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]" & _
-      " WHERE [ID] = @ID" & " ORDER BY " & strOrderBy
+      " WHERE [ID] = @ID"
+      If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
       Using scCN As New SqlConnection(Settings.RmsConnectionString)
         scCN.Open()
