@@ -2,9 +2,10 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 #Region " Update Methods "
 
     ''' <summary>
-    ''' Writes all fourteen data columns of VisaNetBatch and leaves DBTimeStamp untouched. The
-    ''' connection comes from the caller and must already be open; this method neither opens nor
-    ''' closes it. Nothing, or a Nullable without a value, is written as NULL.
+    ''' Writes all fourteen data columns of the VisaNetBatch row whose ID is intID and leaves
+    ''' DBTimeStamp untouched. The connection comes from the caller and must already be open;
+    ''' this method neither opens nor closes it. Nothing, or a Nullable without a value, is
+    ''' written as NULL.
     ''' </summary>
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal intID As Integer, _
@@ -25,7 +26,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             Dim strSQL As String = "UPDATE [VisaNetBatch] " & _
              "SET [ID] = @ID, [StoreID] = @StoreID, [RequestTerminalNumber] = @RequestTerminalNumber, [RequestTransmissionDate] = @RequestTransmissionDate, [RequestBatchNumber] = @RequestBatchNumber, [ResponseRecordFormat] = @ResponseRecordFormat, [ResponseApplicationType] = @ResponseApplicationType, " & _
              "[ResponseX25RoutingID] = @ResponseX25RoutingID, [ResponseRecordType] = @ResponseRecordType, [ResponseBatchRecordCount] = @ResponseBatchRecordCount, [ResponseBatchNetDeposit] = @ResponseBatchNetDeposit, [ResponseBatchResponseCode] = @ResponseBatchResponseCode, " & _
-             "[ResponseBatchNumber] = @ResponseBatchNumber, [ResponseBatchResponseText] = @ResponseBatchResponseText"
+             "[ResponseBatchNumber] = @ResponseBatchNumber, [ResponseBatchResponseText] = @ResponseBatchResponseText WHERE [ID] = @ID"
             Using scUpdate As New SqlClient.SqlCommand(strSQL, scConnection)
                 ' Fifteen seconds is half the ADO.NET default of 30. A timeout raises
                 ' SqlException, which is wrapped below.
@@ -167,7 +168,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             Dim strSQL As String = "UPDATE [VisaNetBatch] " & _
              "SET [ID] = @ID, [StoreID] = @StoreID, [RequestTerminalNumber] = @RequestTerminalNumber, [RequestTransmissionDate] = @RequestTransmissionDate, [RequestBatchNumber] = @RequestBatchNumber, [ResponseRecordFormat] = @ResponseRecordFormat, [ResponseApplicationType] = @ResponseApplicationType, " & _
              "[ResponseX25RoutingID] = @ResponseX25RoutingID, [ResponseRecordType] = @ResponseRecordType, [ResponseBatchRecordCount] = @ResponseBatchRecordCount, [ResponseBatchNetDeposit] = @ResponseBatchNetDeposit, [ResponseBatchResponseCode] = @ResponseBatchResponseCode, " & _
-             "[ResponseBatchNumber] = @ResponseBatchNumber, [ResponseBatchResponseText] = @ResponseBatchResponseText"
+             "[ResponseBatchNumber] = @ResponseBatchNumber, [ResponseBatchResponseText] = @ResponseBatchResponseText WHERE [ID] = @ID"
             ' The command must carry the transaction. A connection with a pending local
             ' transaction rejects commands without it and throws InvalidOperationException.
             Using scUpdate As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
