@@ -235,4 +235,20 @@ Public Class SyncSalesTests
         Assert.Equal("27", CompanyRows("SELECT OutstandingBalance FROM Sales"))
     End Sub
 
+    <Fact>
+    Public Sub AnAccountPaymentPaidWithTwoTendersIsSentOnce()
+        m_stSettings.SyncSales = ValtaVio.clsSettings.SyncType.None
+        clsStandIns.CompanyExecute("INSERT INTO Sales (InvoiceNumber, CardRecordID, SaleDate, TotalAmount, OutstandingBalance) VALUES ('V500', 2, '2026-11-30 00:00:00', 55, 55)")
+        clsStandIns.RmsScalar("INSERT INTO [AccountReceivable] ([CustomerID], [TransactionNumber], [OriginalAmount], [Balance], [ValneVikInvoiceNumber]) VALUES (1, 9, 55, 55, 'V500')")
+        clsStandIns.RmsScalar("INSERT INTO [AccountReceivableHistory] ([AccountReceivableID], [Amount], [PaymentID], [Date]) VALUES (1, -20, 7, '2026-12-02')")
+        clsStandIns.RmsScalar("INSERT INTO [TenderEntry] ([PaymentID], [Description], [Amount]) VALUES (7, 'Cash', 15)")
+        clsStandIns.RmsScalar("INSERT INTO [TenderEntry] ([PaymentID], [Description], [Amount]) VALUES (7, 'Cheque', 5)")
+
+        Dim slLog As ValtaVio.modSyncLog.SyncLog = RunSync()
+
+        Assert.True(Errors(slLog) = "", Errors(slLog))
+        Assert.Equal("1-1180|20", CompanyRows("SELECT DepositAccountNumber, AmountApplied FROM CustomerPayments"))
+        Assert.Equal("35", CompanyRows("SELECT OutstandingBalance FROM Sales"))
+    End Sub
+
 End Class
