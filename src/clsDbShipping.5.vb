@@ -69,15 +69,7 @@ Partial Friend NotInheritable Class clsDbShipping
 			End If
 
 			'Only column names, brackets, commas and sort keywords are allowed in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
-				' The sort text is joined into the SQL rather than sent as a parameter, so only a
-				' comma-separated list of column names, each optionally bracketed or dotted and
-				' followed by ASC or DESC, passes. "[City] DESC, [ID]" passes, while any other
-				' word, a quote, semicolon, hyphen or parenthesis is refused. This
-				' is thrown inside the Try, so the caller receives it wrapped in the outer
-				' ApplicationException, with this one as InnerException.
-				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-			End If
+			ValidateOrderByClause(strOrderBy)
 
 			'Add Order By Clause
 			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
@@ -221,11 +213,7 @@ Partial Friend NotInheritable Class clsDbShipping
 			Dim strCommandText As String
 
 			'Only column names, brackets, commas and sort keywords are allowed in the sort
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*(\[?\w+\]?\.)*\[?\w+\]?(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
-				' As with the LIKE search, this is wrapped by the Catch below, so the caller sees
-				' it as InnerException.
-				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
-			End If
+			ValidateOrderByClause(strOrderBy)
 
 			'Build the Select Command Text with the order by clause
 			strCommandText = "SELECT [ID], [StoreID], [ServiceID], " & _

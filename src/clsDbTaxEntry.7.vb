@@ -107,15 +107,10 @@ Partial Friend NotInheritable Class clsDbTaxEntry
          If astrCriteria.Count > 0 Then
             strSql &= " WHERE " & Join(astrCriteria.ToArray, " AND ")
          End If
-         ' Only a comma-separated list of plain, bracketed or dotted column names, each
-         ' optionally followed by ASC or DESC, is accepted, because this text is appended to the
-         ' SQL without parameters. For example, "[TransactionNumber] DESC, [ID]" passes, while
-         ' other words, quotes, semicolons, hyphens or parentheses throw. Nothing or blank text
-         ' leaves the ORDER BY out.
-         If strOrderBy IsNot Nothing AndAlso _
-            Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-            Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
-         End If
+         ' The sort text is appended to the SQL without parameters, so CheckOrderBy lets only
+         ' column names with an optional ASC or DESC through. Nothing or blank text leaves the
+         ' ORDER BY out.
+         If Not String.IsNullOrWhiteSpace(strOrderBy) Then CheckOrderBy(strOrderBy)
          If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim.Length > 0 Then
             strSql &= " ORDER BY " & strOrderBy
          End If

@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
         Try
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 AndAlso Not IsSafeOrderByClause(strOrderBy) Then
                 ' Reached unless the clause is a comma separated list of column names, each
                 ' optionally followed by ASC or DESC. "[TenderID], [Value] DESC" passes; a quote,
                 ' semicolon, parenthesis or hyphen fails. A Nothing clause skips the check.
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 AndAlso Not IsSafeOrderByClause(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 AndAlso Not IsSafeOrderByClause(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
         Try
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 AndAlso Not IsSafeOrderByClause(strOrderBy) Then
                 ' A Nothing clause skips this check. A clause is accepted only when it is a comma
                 ' separated list of column names, each optionally followed by ASC or DESC.
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
         Try
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 AndAlso Not IsSafeOrderByClause(strOrderBy) Then
                 ' A clause such as "[Value] DESC, [ID]" passes; one containing quotes, semicolons
                 ' or parentheses is rejected here.
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Only column lists are allowed in the sort clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?(\s*,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?)*)?\s*$", RegexOptions.IgnoreCase) Then
+            If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 AndAlso Not IsSafeOrderByClause(strOrderBy) Then
                 Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
             End If
 

@@ -65,14 +65,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 				strSql &= " WHERE " & Global.Microsoft.VisualBasic.Join(asParams.ToArray, " AND ")
 			End If
 			'// Only allow column names, brackets, commas and ASC/DESC in ORDER BY
-			If strOrderBy IsNot Nothing AndAlso Not Global.System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Global.System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-				' strOrderBy goes into the SQL text itself rather than through a parameter, so
-				' this pattern is the only check on it. Only a comma-separated list of column
-				' names, each optionally bracketed or dotted and followed by ASC or DESC, passes,
-				' e.g. "[TimeIn] DESC, [ID]". Any other word, a quote, semicolon, dash or
-				' parenthesis is rejected. Nothing or empty text passes and adds no ORDER BY.
-				Throw New Global.System.ApplicationException("Invalid ORDER BY clause.")
-			End If
+			If Not String.IsNullOrEmpty(strOrderBy) Then CheckOrderBy(strOrderBy)
 			'// Add ORDER BY clause to SQL
 			If Not String.IsNullOrEmpty(strOrderBy) Then
 				strSql &= " ORDER BY " & strOrderBy
@@ -239,11 +232,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 				strSql &= " WHERE " & Global.Microsoft.VisualBasic.Join(asParams.ToArray, " AND ")
 			End If
 			'// Only allow column names, brackets, commas and ASC/DESC in ORDER BY
-			If strOrderBy IsNot Nothing AndAlso Not Global.System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Global.System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-				' This is the same ORDER BY check as in GetDataSetSort. Keep the pattern identical
-				' in every overload that appends strOrderBy.
-				Throw New Global.System.ApplicationException("Invalid ORDER BY clause.")
-			End If
+			If Not String.IsNullOrEmpty(strOrderBy) Then CheckOrderBy(strOrderBy)
 			'// Add ORDER BY clause to SQL
 			If Not String.IsNullOrEmpty(strOrderBy) Then
 				strSql &= " ORDER BY " & strOrderBy
@@ -361,11 +350,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 		' command is created, so a rejected value is never sent to the server.
 		Try
 			'// Only allow column names, brackets, commas and ASC/DESC in ORDER BY
-			If strOrderBy IsNot Nothing AndAlso Not Global.System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$", Global.System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-				' This is the same ORDER BY pattern as the list overloads, applied before the ID
-				' query is built into a command.
-				Throw New Global.System.ApplicationException("Invalid ORDER BY clause.")
-			End If
+			If Not String.IsNullOrEmpty(strOrderBy) Then CheckOrderBy(strOrderBy)
 			Using scCmd As New SqlClient.SqlCommand(strSql, scConnection)
 				'// Set CommandTimeout
 				scCmd.CommandTimeout = 15
