@@ -1,5 +1,5 @@
 ''' <summary>
-''' Synchronise, steps a to c: customers and suppliers from VALNEVIK to RMS and the default
+''' Synchronise: customers and suppliers from VALNEVIK to RMS and the default
 ''' customer account type and credit limit, run through frmSync as the program runs them.
 ''' </summary>
 <Collection("StandIns")>
