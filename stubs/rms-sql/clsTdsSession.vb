@@ -382,13 +382,13 @@ Friend Class clsTdsSession
     End Sub
 
     ''' <summary>Reads TYPE_INFO and value of one RPC parameter.</summary>
-    Private Shared Function ReadParamValue(ByVal abyt As Byte(), ByRef intPos As Integer) As Object
-        Dim bytType As Byte = abyt(intPos)
+    Private Shared Function ReadParamValue(ByVal abytMessage As Byte(), ByRef intPos As Integer) As Object
+        Dim bytType As Byte = abytMessage(intPos)
         intPos += 1
         Select Case bytType
             Case &H26, &H68, &H6D, &H6E, &H6F, &H24 ' INTN, BITN, FLTN, MONEYN, DATETIMN, GUID
                 intPos += 1 ' max length
-                Dim intLen As Integer = abyt(intPos)
+                Dim intLen As Integer = abytMessage(intPos)
                 intPos += 1
                 If intLen = 0 Then Return DBNull.Value
                 Dim intAt As Integer = intPos
@@ -396,75 +396,75 @@ Friend Class clsTdsSession
                 Select Case bytType
                     Case &H26
                         Select Case intLen
-                            Case 1 : Return CInt(abyt(intAt))
-                            Case 2 : Return CInt(BitConverter.ToInt16(abyt, intAt))
-                            Case 4 : Return BitConverter.ToInt32(abyt, intAt)
-                            Case Else : Return BitConverter.ToInt64(abyt, intAt)
+                            Case 1 : Return CInt(abytMessage(intAt))
+                            Case 2 : Return CInt(BitConverter.ToInt16(abytMessage, intAt))
+                            Case 4 : Return BitConverter.ToInt32(abytMessage, intAt)
+                            Case Else : Return BitConverter.ToInt64(abytMessage, intAt)
                         End Select
-                    Case &H68 : Return abyt(intAt) <> 0
-                    Case &H6D : Return If(intLen = 4, CDbl(BitConverter.ToSingle(abyt, intAt)), BitConverter.ToDouble(abyt, intAt))
+                    Case &H68 : Return abytMessage(intAt) <> 0
+                    Case &H6D : Return If(intLen = 4, CDbl(BitConverter.ToSingle(abytMessage, intAt)), BitConverter.ToDouble(abytMessage, intAt))
                     Case &H6E
-                        If intLen = 4 Then Return CDec(BitConverter.ToInt32(abyt, intAt)) / 10000D
-                        Dim lngMoney As Long = (CLng(BitConverter.ToInt32(abyt, intAt)) << 32) Or CLng(BitConverter.ToUInt32(abyt, intAt + 4))
+                        If intLen = 4 Then Return CDec(BitConverter.ToInt32(abytMessage, intAt)) / 10000D
+                        Dim lngMoney As Long = (CLng(BitConverter.ToInt32(abytMessage, intAt)) << 32) Or CLng(BitConverter.ToUInt32(abytMessage, intAt + 4))
                         Return CDec(lngMoney) / 10000D
                     Case &H6F
-                        If intLen = 4 Then Return New DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(abyt, intAt)).AddMinutes(BitConverter.ToUInt16(abyt, intAt + 2))
-                        Dim dtValue As DateTime = New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(abyt, intAt))
-                        Return dtValue.AddMilliseconds(Math.Round(BitConverter.ToUInt32(abyt, intAt + 4) * 10 / 3.0))
+                        If intLen = 4 Then Return New DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(abytMessage, intAt)).AddMinutes(BitConverter.ToUInt16(abytMessage, intAt + 2))
+                        Dim dtValue As DateTime = New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(abytMessage, intAt))
+                        Return dtValue.AddMilliseconds(Math.Round(BitConverter.ToUInt32(abytMessage, intAt + 4) * 10 / 3.0))
                     Case Else
                         Dim abytGuid(15) As Byte
-                        Buffer.BlockCopy(abyt, intAt, abytGuid, 0, 16)
+                        Buffer.BlockCopy(abytMessage, intAt, abytGuid, 0, 16)
                         Return New Guid(abytGuid)
                 End Select
             Case &H6A, &H6C ' DECIMALN, NUMERICN
-                Dim intScale As Integer = abyt(intPos + 2)
+                Dim intScale As Integer = abytMessage(intPos + 2)
                 intPos += 3
-                Dim intLen As Integer = abyt(intPos)
+                Dim intLen As Integer = abytMessage(intPos)
                 intPos += 1
                 If intLen = 0 Then Return DBNull.Value
-                Dim blnPositive As Boolean = abyt(intPos) = 1
+                Dim blnPositive As Boolean = abytMessage(intPos) = 1
                 Dim aintParts(3) As Integer
                 For intByte As Integer = 0 To intLen - 2
-                    If intByte < 12 Then aintParts(intByte \ 4) = aintParts(intByte \ 4) Or (CInt(abyt(intPos + 1 + intByte)) << (8 * (intByte Mod 4)))
+                    If intByte < 12 Then aintParts(intByte \ 4) = aintParts(intByte \ 4) Or (CInt(abytMessage(intPos + 1 + intByte)) << (8 * (intByte Mod 4)))
                 Next
                 intPos += intLen
                 Return New Decimal(aintParts(0), aintParts(1), aintParts(2), Not blnPositive, CByte(intScale))
             Case &H28 ' DATEN
-                Dim intLen As Integer = abyt(intPos)
+                Dim intLen As Integer = abytMessage(intPos)
                 intPos += 1
                 If intLen = 0 Then Return DBNull.Value
-                Dim intDays As Integer = abyt(intPos) Or (CInt(abyt(intPos + 1)) << 8) Or (CInt(abyt(intPos + 2)) << 16)
+                Dim intDays As Integer = abytMessage(intPos) Or (CInt(abytMessage(intPos + 1)) << 8) Or (CInt(abytMessage(intPos + 2)) << 16)
                 intPos += 3
                 Return New DateTime(1, 1, 1).AddDays(intDays)
             Case &H2A ' DATETIME2N
-                Dim intScale As Integer = abyt(intPos)
+                Dim intScale As Integer = abytMessage(intPos)
                 intPos += 1
-                Dim intLen As Integer = abyt(intPos)
+                Dim intLen As Integer = abytMessage(intPos)
                 intPos += 1
                 If intLen = 0 Then Return DBNull.Value
                 Dim lngTime As Long = 0
                 For intByte As Integer = 0 To intLen - 4
-                    lngTime = lngTime Or (CLng(abyt(intPos + intByte)) << (8 * intByte))
+                    lngTime = lngTime Or (CLng(abytMessage(intPos + intByte)) << (8 * intByte))
                 Next
                 Dim intAt As Integer = intPos + intLen - 3
-                Dim intDays As Integer = abyt(intAt) Or (CInt(abyt(intAt + 1)) << 8) Or (CInt(abyt(intAt + 2)) << 16)
+                Dim intDays As Integer = abytMessage(intAt) Or (CInt(abytMessage(intAt + 1)) << 8) Or (CInt(abytMessage(intAt + 2)) << 16)
                 intPos += intLen
                 Return New DateTime(1, 1, 1).AddDays(intDays).AddTicks(lngTime * CLng(Math.Pow(10, 7 - intScale)))
             Case &HE7, &HA7, &HEF, &HAF, &HA5, &HAD ' NVARCHAR, VARCHAR, NCHAR, CHAR, VARBINARY, BINARY
-                Dim intMax As Integer = BitConverter.ToUInt16(abyt, intPos)
+                Dim intMax As Integer = BitConverter.ToUInt16(abytMessage, intPos)
                 intPos += 2
                 If bytType <> &HA5 AndAlso bytType <> &HAD Then intPos += 5 ' collation
                 Dim abytValue As Byte()
                 If intMax = &HFFFF Then
-                    abytValue = ReadPlp(abyt, intPos)
+                    abytValue = ReadPlp(abytMessage, intPos)
                 Else
-                    Dim intLen As Integer = BitConverter.ToUInt16(abyt, intPos)
+                    Dim intLen As Integer = BitConverter.ToUInt16(abytMessage, intPos)
                     intPos += 2
                     If intLen = &HFFFF Then
                         abytValue = Nothing
                     Else
                         abytValue = New Byte(intLen - 1) {}
-                        Buffer.BlockCopy(abyt, intPos, abytValue, 0, intLen)
+                        Buffer.BlockCopy(abytMessage, intPos, abytValue, 0, intLen)
                         intPos += intLen
                     End If
                 End If
@@ -477,11 +477,11 @@ Friend Class clsTdsSession
             Case &H63, &H23, &H22 ' NTEXT, TEXT, IMAGE
                 intPos += 4
                 If bytType <> &H22 Then intPos += 5
-                Dim intLen As Integer = BitConverter.ToInt32(abyt, intPos)
+                Dim intLen As Integer = BitConverter.ToInt32(abytMessage, intPos)
                 intPos += 4
                 If intLen < 0 Then Return DBNull.Value
                 Dim abytValue(intLen - 1) As Byte
-                Buffer.BlockCopy(abyt, intPos, abytValue, 0, intLen)
+                Buffer.BlockCopy(abytMessage, intPos, abytValue, 0, intLen)
                 intPos += intLen
                 If bytType = &H63 Then Return Encoding.Unicode.GetString(abytValue)
                 If bytType = &H23 Then Return Encoding.Default.GetString(abytValue)
@@ -491,16 +491,16 @@ Friend Class clsTdsSession
         End Select
     End Function
 
-    Private Shared Function ReadPlp(ByVal abyt As Byte(), ByRef intPos As Integer) As Byte()
-        Dim lngTotal As Long = BitConverter.ToInt64(abyt, intPos)
+    Private Shared Function ReadPlp(ByVal abytMessage As Byte(), ByRef intPos As Integer) As Byte()
+        Dim lngTotal As Long = BitConverter.ToInt64(abytMessage, intPos)
         intPos += 8
         If lngTotal = -1 Then Return Nothing
         Dim msValue As New MemoryStream
         Do
-            Dim intChunk As Integer = BitConverter.ToInt32(abyt, intPos)
+            Dim intChunk As Integer = BitConverter.ToInt32(abytMessage, intPos)
             intPos += 4
             If intChunk = 0 Then Exit Do
-            msValue.Write(abyt, intPos, intChunk)
+            msValue.Write(abytMessage, intPos, intChunk)
             intPos += intChunk
         Loop
         Return msValue.ToArray()
