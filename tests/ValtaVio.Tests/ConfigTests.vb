@@ -209,8 +209,7 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub WithNoRmsDatabaseYetTheFormOpensSaysWhyAndSavesTheNewConnection()
-        Dim strConnection As String = m_siStandIns.NewRmsDatabase()
-        Dim scbConnection As New SqlConnectionStringBuilder(strConnection)
+        Dim scbConnection As New SqlConnectionStringBuilder(m_siStandIns.NewRmsDatabase())
         ValtaVio.modDeclarations.Settings = New ValtaVio.clsSettings With {.ValnevikDatabase = m_siStandIns.NewCompanyFile()}
         ValtaVio.modDeclarations.Settings.SaveSettings()
         Dim lstMessages As New List(Of String)
