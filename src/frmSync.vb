@@ -10,7 +10,7 @@ Public Class frmSync
     Private m_intCurrentStep As Integer
     Private m_intTotalSteps As Integer
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSync_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         m_bwWorker.WorkerReportsProgress = True
         m_bwWorker.WorkerSupportsCancellation = True
         m_bwWorker.RunWorkerAsync()
