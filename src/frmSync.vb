@@ -53,7 +53,7 @@ Public Class frmSync
 
     Private Sub m_bwWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_bwWorker.RunWorkerCompleted
         Dim slLog As modSyncLog.SyncLog
-        Dim blnExceptions As Boolean = False
+        Dim blnShowSummary As Boolean = False
 
         If e.Error Is Nothing Then
             ' Result may be read only when the worker did not fail.
@@ -69,12 +69,12 @@ Public Class frmSync
             ' The summary is shown only when some entry inserted, updated or skipped records.
             For Each soOperation In slLog.Entries
                 If soOperation.RecordsInserted > 0 OrElse soOperation.RecordsUpdated > 0 OrElse soOperation.RecordsSkipped > 0 Then
-                    blnExceptions = True
+                    blnShowSummary = True
                     Exit For
                 End If
             Next
 
-            If blnExceptions Then
+            If blnShowSummary Then
                 Using frmSummary As New frmSummary
                     frmSummary.Log = slLog
                     frmSummary.ShowDialog()
