@@ -67,8 +67,8 @@ Public Class frmSync
             End If
 
             ' The summary is shown only when some entry inserted, updated or skipped records.
-            For Each soOperation In slLog.Entries
-                If soOperation.RecordsInserted > 0 OrElse soOperation.RecordsUpdated > 0 OrElse soOperation.RecordsSkipped > 0 Then
+            For Each sloOperation In slLog.Entries
+                If sloOperation.RecordsInserted > 0 OrElse sloOperation.RecordsUpdated > 0 OrElse sloOperation.RecordsSkipped > 0 Then
                     blnShowSummary = True
                     Exit For
                 End If
