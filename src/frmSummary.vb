@@ -19,12 +19,12 @@ Public Class frmSummary
     ''' the form loads, since Load builds the list from m_slLog.
     ''' </summary>
     Public Sub LoadSync(ByVal intSyncID As Integer)
-        Dim dtHeader As DataRow = clsDbMRS_Sync.GetDataTableWithTotal(intSyncID)
+        Dim drHeader As DataRow = clsDbMRS_Sync.GetDataTableWithTotal(intSyncID)
         Dim sloOperation As SyncLogOperation
 
-        sloOperation = New SyncLogOperation(dtHeader("Operation"))
-        sloOperation.Timestamp = dtHeader("Timestamp")
-        sloOperation.MachineName = dtHeader("MachineName")
+        sloOperation = New SyncLogOperation(drHeader("Operation"))
+        sloOperation.Timestamp = drHeader("Timestamp")
+        sloOperation.MachineName = drHeader("MachineName")
         sloOperation.SyncID = intSyncID
 
         Using dtItems As DataTable = clsDbMRS_SyncItem.GetDataTable(New SqlClient.SqlParameter("@SyncID", intSyncID))
