@@ -50,7 +50,7 @@ Public Class frmSummary
                 lviOperation.SubItems.Add(sloOperation.Operation)
 
                 ' Customer, supplier and item runs carry no money, so their Total cell stays blank.
-                If sloOperation.Operation <> "CustomersToRms" And sloOperation.Operation <> "SuppliersToRms" And sloOperation.Operation <> "ItemsToValnevik" Then
+                If sloOperation.Operation <> g_constCustomersToRms And sloOperation.Operation <> g_constSuppliersToRms And sloOperation.Operation <> g_constItemsToValnevik Then
                     Dim decTotal As Decimal = 0
 
                     For Each sliItem As SyncLogItem In sloOperation.Items
@@ -84,7 +84,7 @@ Public Class frmSummary
             lviAction.SubItems.Add(sliAction.PONumber)
 
             ' The Total sub-item is skipped for these runs, leaving that column empty.
-            If sloOperation.Operation <> "CustomersToRms" And sloOperation.Operation <> "SuppliersToRms" And sloOperation.Operation <> "ItemsToValnevik" Then
+            If sloOperation.Operation <> g_constCustomersToRms And sloOperation.Operation <> g_constSuppliersToRms And sloOperation.Operation <> g_constItemsToValnevik Then
                 lviAction.SubItems.Add(sliAction.Total.Value.ToString("C"))
             End If
 
