@@ -319,7 +319,7 @@ Module modOperations
                                 drShipping = Nothing
                             End If
 
-                            Dim strDescAndUOM As String
+                            Dim strSerialSuffix As String
                             dtTransactionEntry = clsDbTransactionEntry.GetDataTable(cn, New SqlParameter("@TransactionNumber", drTransaction.TransactionNumber))
                             blnValidTransaction = True
 
@@ -431,9 +431,9 @@ Module modOperations
                                     ' brackets.
                                     If drItem.ItemType = 1 Then
                                         drSerial = clsDbSerial.LookupDataRowFromTable(dtSerialDetail, New SqlParameter("@ID", drTransactionEntry.DetailID))
-                                        strDescAndUOM = " (" & drSerial.SerialNumber & ")"
+                                        strSerialSuffix = " (" & drSerial.SerialNumber & ")"
                                     Else
-                                        strDescAndUOM = ""
+                                        strSerialSuffix = ""
                                     End If
 
                                     If Not drItem Is Nothing Then
@@ -442,7 +442,7 @@ Module modOperations
                                         ' lookup code and description are carried only in the line
                                         ' description.
                                         ValnevikItem.ItemNumber = Settings.ValnevikSaleProduct
-                                        ValnevikItem.ItemDescription = drItem.ItemLookupCode & " - " & drItem.Description & strDescAndUOM
+                                        ValnevikItem.ItemDescription = drItem.ItemLookupCode & " - " & drItem.Description & strSerialSuffix
                                         ValnevikItem.ItemQuantity = drTransactionEntry.Quantity
                                         ' RMS Price is treated as tax-inclusive: the line's tax is
                                         ' taken off the line total and the rest is spread over the
