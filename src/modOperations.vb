@@ -263,7 +263,7 @@ Module modOperations
         Dim drShipping As clsDbShipping.clsDrShipping
         Dim drTransaction As clsDbTransaction.clsDrTransaction
         Dim drTransactionEntry As clsDbTransactionEntry.clsDrTransactionEntry
-        Dim dtSerial As DataTable
+        Dim dtAccountReceivablePayment As DataTable
 
         Dim dtCustomer As clsDbCustomer.clsDtCustomer
         Dim dtItem As clsDbItem.clsDtItem
@@ -294,7 +294,7 @@ Module modOperations
                     dtItem = clsDbItem.GetDataTable(cn)
                     dtCustomer = clsDbCustomer.GetDataTable(cn)
                     dtShipping = clsDbShipping.GetDataTable(cn)
-                    dtSerial = clsDbTenderEntry.GetAccountReceivablePayment(cn)
+                    dtAccountReceivablePayment = clsDbTenderEntry.GetAccountReceivablePayment(cn)
                     dtSerialDetail = clsDbSerial.GetDataTable(cn)
                     dtSalesRep = clsDbSalesRep.GetDataTable(cn)
                     ValnevikJobs = clsValnevik.ReadJobs(cnValnevik)
