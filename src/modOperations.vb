@@ -469,16 +469,16 @@ Module modOperations
                                     Dim dtTenderEntry As DataTable = clsDbTenderEntry.GetTenderEntryByTransaction(cn, drTransaction.TransactionNumber)
 
                                     Dim strAmount, strTenderDesc As String
-                                    Dim niTransactionNumber As Integer
+                                    Dim intTransactionNumber As Integer
                                     For i As Integer = 0 To dtTenderEntry.Rows.Count - 1
                                         Dim drTenderEntry As DataRow = dtTenderEntry(i)
-                                        niTransactionNumber = drTenderEntry("TransactionNumber")
+                                        intTransactionNumber = drTenderEntry("TransactionNumber")
                                         strTenderDesc = drTenderEntry("Description")
                                         strAmount = drTenderEntry("Amount")
                                         ' Tenders with TransactionNumber 0, or whose description
                                         ' is listed in RmsAccountPaymentTypes, add nothing to the
                                         ' sale's payment.
-                                        If niTransactionNumber > 0 And (Not Settings.RmsAccountPaymentTypes.Contains(strTenderDesc)) Then
+                                        If intTransactionNumber > 0 And (Not Settings.RmsAccountPaymentTypes.Contains(strTenderDesc)) Then
                                             Dim ValnevikPayment As New clsValnevik.ValnevikPayment()
                                             ValnevikPayment.PaymentAmount = CDec(strAmount)
                                             ' Every other tender counts toward decTotalPayment,
