@@ -105,7 +105,6 @@ Module modOperations
                                 (LimitStringLength(ValnevikCustomer.Phone, 30) <> drCustomer.PhoneNumber) OrElse _
                                 (LimitStringLength(ValnevikCustomer.Fax, 30) <> drCustomer.FaxNumber) OrElse _
                                 ((ValnevikCustomer.AccountBalance <> drCustomer.AccountBalance) And Settings.IncludeAccountBalance) Then
-                                    Dim strName As String = drCustomer.Company
                                     ' decAccountBalance is 0 when IncludeAccountBalance is off, so
                                     ' an update triggered by any other field also writes 0 to
                                     ' AccountBalance.
