@@ -704,9 +704,9 @@ Module modOperations
                                 ValnevikSale = New clsValnevik.ValnevikSale
                                 'Populate ValneVikInvoiceNumber
                                 If strInvoiceNumber.Trim <> "" Then
-                                    ValnevikSale.InvoiceNum = strInvoiceNumber.ToString
+                                    ValnevikSale.InvoiceNum = strInvoiceNumber
                                 Else
-                                    ValnevikSale.InvoiceNum = Settings.ValnevikInvoiceNumberPrefix & strTransactionNumber.ToString
+                                    ValnevikSale.InvoiceNum = Settings.ValnevikInvoiceNumberPrefix & strTransactionNumber
                                 End If
                                 strInvoiceNumber = ValnevikSale.InvoiceNum
                                 ValnevikSale.SaleDate = PaymentDate
