@@ -553,8 +553,7 @@ Public Class frmConfig
         txtCreditLimit.Text = Settings.AccountCreditLimit
 
         'Populate account types
-        Dim dtaccType As DataTable = clsDbAccountType.GetDataTableSort("[Description] ASC")
-        cmbAcctype.DataSource = dtaccType
+        cmbAcctype.DataSource = clsDbAccountType.GetDataTableSort("[Description] ASC")
         cmbAcctype.DisplayMember = "Description"
         cmbAcctype.ValueMember = "ID"
         ' SelectedValue is set after DataSource and ValueMember so it can be matched against the
@@ -597,8 +596,7 @@ Public Class frmConfig
         Next
 
         'Populate tender types list
-        Dim dtTender As DataTable = clsDbTender.GetDataTableSort("[Description] ASC", New SqlParameter("@Inactive", False))
-        cmbRMSTender.DataSource = dtTender
+        cmbRMSTender.DataSource = clsDbTender.GetDataTableSort("[Description] ASC", New SqlParameter("@Inactive", False))
         cmbRMSTender.DisplayMember = "Description"
         cmbRMSTender.ValueMember = "ID"
 
