@@ -805,7 +805,7 @@ Module modOperations
         Dim intCurrentPurchaseOrderCount As Integer
         Dim IntPurchaseOrderID As Integer
         Dim PurchaseOrderIDList As New List(Of Integer)
-        Dim dictIDivQty As New Dictionary(Of Integer, Single)
+        Dim dictQuantityReceivedByEntryID As New Dictionary(Of Integer, Single)
 
         Dim ValnevikItem As clsValnevik.ValnevikItem
         Dim ValnevikPurchase As clsValnevik.ValnevikPurchase
@@ -840,7 +840,7 @@ Module modOperations
 
                     For Each IntPurchaseOrderID In PurchaseOrderIDList
                         Try
-                            dictIDivQty.Clear()
+                            dictQuantityReceivedByEntryID.Clear()
                             decTotalPurchaseOrderValue = 0
                             drPurchaseOrder = clsDbPurchaseOrder.LookupDataRowFromTable(dtPurchaseOrder, _
                              New SqlParameter("@ID", IntPurchaseOrderID))
@@ -880,7 +880,7 @@ Module modOperations
                                                 ValnevikItem.Gst = False
                                                 ValnevikPurchase.Items.Add(ValnevikItem)
 
-                                                dictIDivQty.Add(drPurchaseOrderEntry.ID, drPurchaseOrderEntry.QuantityReceived + drPurchaseOrderEntry.QuantityReceivedToDate)
+                                                dictQuantityReceivedByEntryID.Add(drPurchaseOrderEntry.ID, drPurchaseOrderEntry.QuantityReceived + drPurchaseOrderEntry.QuantityReceivedToDate)
 
                                                 decTotalPurchaseOrderValue += ValnevikItem.ItemExPriceEach * ValnevikItem.ItemQuantity
                                             End If
@@ -892,11 +892,11 @@ Module modOperations
                                         Operation.Items.Add(New SyncLogItem("Added", "", ValnevikPurchase.SupplierName, ValnevikPurchase.CustomerPO, decTotalPurchaseOrderValue))
                                         Operation.RecordsInserted += 1
                                     End If
-                                    ' dictIDivQty holds exactly the lines added to the purchase,
+                                    ' dictQuantityReceivedByEntryID holds exactly the lines added to the purchase,
                                     ' so it is empty when nothing was written. The quantities are
                                     ' stored only after WritePurchase returns, so a failed write
                                     ' leaves them to be sent again.
-                                    For Each kvp As KeyValuePair(Of Integer, Single) In dictIDivQty
+                                    For Each kvp As KeyValuePair(Of Integer, Single) In dictQuantityReceivedByEntryID
                                         clsDbPurchaseOrderEntry.Update(cn, kvp.Key, New SqlParameter("@ValnevikQuantityReceived", kvp.Value))
                                     Next
                                 Else
