@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           ' No size is given for the NVarChar parameters, so SqlClient takes each size from the
           ' length of the string passed.
           scCommand.Parameters.Add("@POTitle", SqlDbType.NVarChar).Value = strPOTitle
-          scCommand.Parameters.Add("@POType", SqlDbType.Int).Value = CType(intPOType, Int32)
+          scCommand.Parameters.Add("@POType", SqlDbType.Int).Value = intPOType
           scCommand.Parameters.Add("@StoreID", SqlDbType.Int).Value = intStoreID
           scCommand.Parameters.Add("@WorksheetID", SqlDbType.Int).Value = intWorksheetID
           scCommand.Parameters.Add("@PONumber", SqlDbType.NVarChar).Value = strPONumber
@@ -93,10 +93,10 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           scCommand.Parameters.Add("@Terms", SqlDbType.NVarChar).Value = strTerms
           ' Real is single precision with about 7 significant digits, so a rate such as 0.0825 is
           ' stored as the nearest float value.
-          scCommand.Parameters.Add("@TaxRate", SqlDbType.Real).Value = CType(sngTaxRate, Single)
+          scCommand.Parameters.Add("@TaxRate", SqlDbType.Real).Value = sngTaxRate
           ' SQL money keeps four decimal places and a range of about ±922 trillion. A Decimal
           ' outside that range fails when the command runs.
-          scCommand.Parameters.Add("@Shipping", SqlDbType.Money).Value = CType(decShipping, Decimal)
+          scCommand.Parameters.Add("@Shipping", SqlDbType.Money).Value = decShipping
           scCommand.Parameters.Add("@Freight", SqlDbType.NVarChar).Value = strFreight
           ' Assigning Nothing to a parameter's Value does not send SQL NULL in ADO.NET, so a
           ' missing date is sent as DBNull.Value to store NULL.
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           Else
             ' Boxing a DateTime? that has a value gives a plain DateTime, so the parameter
             ' receives an ordinary date.
-            scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = CType(dtRequiredDate, DateTime?)
+            scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = dtRequiredDate
           End If
           scCommand.Parameters.Add("@ConfirmingTo", SqlDbType.NVarChar).Value = strConfirmingTo
           scCommand.Parameters.Add("@Remarks", SqlDbType.NVarChar).Value = strRemarks
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           scCommand.Parameters.Add("@CurrencyID", SqlDbType.Int).Value = intCurrencyID
           ' Float is double precision, so the Double exchange rate is sent without loss of
           ' precision.
-          scCommand.Parameters.Add("@ExchangeRate", SqlDbType.Float).Value = CType(dblExchangeRate, Double)
+          scCommand.Parameters.Add("@ExchangeRate", SqlDbType.Float).Value = dblExchangeRate
           scCommand.Parameters.Add("@OtherPOID", SqlDbType.Int).Value = intOtherPOID
           scCommand.Parameters.Add("@InventoryLocation", SqlDbType.Int).Value = intInventoryLocation
           ' Bit stores True as 1 and False as 0.
@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           If (Not (dtDatePlaced.HasValue)) Then
             scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = DBNull.Value
           Else
-            scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = CType(dtDatePlaced, DateTime?)
+            scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = dtDatePlaced
           End If
           scCommand.Parameters.Add("@BatchNumber", SqlDbType.Int).Value = intBatchNumber
           ' Every fee and shipping amount below is sent as money with the same four-decimal scale
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
           scCommand.Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = dtLastUpdated
           scCommand.Parameters.Add("@POTitle", SqlDbType.NVarChar).Value = strPOTitle
-          scCommand.Parameters.Add("@POType", SqlDbType.Int).Value = CType(intPOType, Int32)
+          scCommand.Parameters.Add("@POType", SqlDbType.Int).Value = intPOType
           scCommand.Parameters.Add("@StoreID", SqlDbType.Int).Value = intStoreID
           scCommand.Parameters.Add("@WorksheetID", SqlDbType.Int).Value = intWorksheetID
           ' The caller's ID goes into the column that the other overloads leave to the database.
@@ -269,22 +269,22 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           scCommand.Parameters.Add("@ShipVia", SqlDbType.NVarChar).Value = strShipVia
           scCommand.Parameters.Add("@FOBPoint", SqlDbType.NVarChar).Value = strFOBPoint
           scCommand.Parameters.Add("@Terms", SqlDbType.NVarChar).Value = strTerms
-          scCommand.Parameters.Add("@TaxRate", SqlDbType.Real).Value = CType(sngTaxRate, Single)
-          scCommand.Parameters.Add("@Shipping", SqlDbType.Money).Value = CType(decShipping, Decimal)
+          scCommand.Parameters.Add("@TaxRate", SqlDbType.Real).Value = sngTaxRate
+          scCommand.Parameters.Add("@Shipping", SqlDbType.Money).Value = decShipping
           scCommand.Parameters.Add("@Freight", SqlDbType.NVarChar).Value = strFreight
           ' A missing date must be sent as DBNull.Value, because a Value of Nothing would not
           ' store SQL NULL.
           If (Not (dtRequiredDate.HasValue)) Then
             scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = DBNull.Value
           Else
-            scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = CType(dtRequiredDate, DateTime?)
+            scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = dtRequiredDate
           End If
           scCommand.Parameters.Add("@ConfirmingTo", SqlDbType.NVarChar).Value = strConfirmingTo
           scCommand.Parameters.Add("@Remarks", SqlDbType.NVarChar).Value = strRemarks
           scCommand.Parameters.Add("@SupplierID", SqlDbType.Int).Value = intSupplierID
           scCommand.Parameters.Add("@OtherStoreID", SqlDbType.Int).Value = intOtherStoreID
           scCommand.Parameters.Add("@CurrencyID", SqlDbType.Int).Value = intCurrencyID
-          scCommand.Parameters.Add("@ExchangeRate", SqlDbType.Float).Value = CType(dblExchangeRate, Double)
+          scCommand.Parameters.Add("@ExchangeRate", SqlDbType.Float).Value = dblExchangeRate
           scCommand.Parameters.Add("@OtherPOID", SqlDbType.Int).Value = intOtherPOID
           scCommand.Parameters.Add("@InventoryLocation", SqlDbType.Int).Value = intInventoryLocation
           scCommand.Parameters.Add("@IsPlaced", SqlDbType.Bit).Value = blnIsPlaced
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           If (Not (dtDatePlaced.HasValue)) Then
             scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = DBNull.Value
           Else
-            scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = CType(dtDatePlaced, DateTime?)
+            scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = dtDatePlaced
           End If
           scCommand.Parameters.Add("@BatchNumber", SqlDbType.Int).Value = intBatchNumber
           scCommand.Parameters.Add("@EstShipping", SqlDbType.Money).Value = decEstShipping
@@ -393,7 +393,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
         scCommand.Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = dtLastUpdated
         scCommand.Parameters.Add("@POTitle", SqlDbType.NVarChar).Value = strPOTitle
-        scCommand.Parameters.Add("@POType", SqlDbType.Int).Value = CType(intPOType, Int32)
+        scCommand.Parameters.Add("@POType", SqlDbType.Int).Value = intPOType
         scCommand.Parameters.Add("@StoreID", SqlDbType.Int).Value = intStoreID
         scCommand.Parameters.Add("@WorksheetID", SqlDbType.Int).Value = intWorksheetID
         scCommand.Parameters.Add("@PONumber", SqlDbType.NVarChar).Value = strPONumber
@@ -405,22 +405,22 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
         scCommand.Parameters.Add("@ShipVia", SqlDbType.NVarChar).Value = strShipVia
         scCommand.Parameters.Add("@FOBPoint", SqlDbType.NVarChar).Value = strFOBPoint
         scCommand.Parameters.Add("@Terms", SqlDbType.NVarChar).Value = strTerms
-        scCommand.Parameters.Add("@TaxRate", SqlDbType.Real).Value = CType(sngTaxRate, Single)
-        scCommand.Parameters.Add("@Shipping", SqlDbType.Money).Value = CType(decShipping, Decimal)
+        scCommand.Parameters.Add("@TaxRate", SqlDbType.Real).Value = sngTaxRate
+        scCommand.Parameters.Add("@Shipping", SqlDbType.Money).Value = decShipping
         scCommand.Parameters.Add("@Freight", SqlDbType.NVarChar).Value = strFreight
         ' A missing date must be sent as DBNull.Value, because a Value of Nothing would not store
         ' SQL NULL.
         If (Not (dtRequiredDate.HasValue)) Then
           scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = DBNull.Value
         Else
-          scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = CType(dtRequiredDate, DateTime?)
+          scCommand.Parameters.Add("@RequiredDate", SqlDbType.DateTime).Value = dtRequiredDate
         End If
         scCommand.Parameters.Add("@ConfirmingTo", SqlDbType.NVarChar).Value = strConfirmingTo
         scCommand.Parameters.Add("@Remarks", SqlDbType.NVarChar).Value = strRemarks
         scCommand.Parameters.Add("@SupplierID", SqlDbType.Int).Value = intSupplierID
         scCommand.Parameters.Add("@OtherStoreID", SqlDbType.Int).Value = intOtherStoreID
         scCommand.Parameters.Add("@CurrencyID", SqlDbType.Int).Value = intCurrencyID
-        scCommand.Parameters.Add("@ExchangeRate", SqlDbType.Float).Value = CType(dblExchangeRate, Double)
+        scCommand.Parameters.Add("@ExchangeRate", SqlDbType.Float).Value = dblExchangeRate
         scCommand.Parameters.Add("@OtherPOID", SqlDbType.Int).Value = intOtherPOID
         scCommand.Parameters.Add("@InventoryLocation", SqlDbType.Int).Value = intInventoryLocation
         scCommand.Parameters.Add("@IsPlaced", SqlDbType.Bit).Value = blnIsPlaced
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
         If (Not (dtDatePlaced.HasValue)) Then
           scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = DBNull.Value
         Else
-          scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = CType(dtDatePlaced, DateTime?)
+          scCommand.Parameters.Add("@DatePlaced", SqlDbType.DateTime).Value = dtDatePlaced
         End If
         scCommand.Parameters.Add("@BatchNumber", SqlDbType.Int).Value = intBatchNumber
         scCommand.Parameters.Add("@EstShipping", SqlDbType.Money).Value = decEstShipping
