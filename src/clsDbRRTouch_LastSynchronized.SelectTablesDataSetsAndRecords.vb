@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 				' The leading '@' is required because the same name serves both as the placeholder
 				' and, with '@' trimmed, as the column. Without it the built clause would not
 				' reference the parameter.
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				' The parameter name doubles as the column name. "@TableName" becomes "[TableName]
@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Next
 			' With no parameters, no WHERE clause is added and every row in the table is returned.
 			' Multiple parameters are combined with AND.
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			Using cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -62,12 +62,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			' The ORDER BY text is concatenated rather than parameterized, so it must pass the
@@ -101,7 +101,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				' String values are compared with LIKE, so the caller supplies any '%' or '_'
@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 					astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			Using cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				If TypeOf spThisParam.Value Is String Then
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 					astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			CheckOrderBy(strOrderBy)
@@ -239,12 +239,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			Using cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -273,12 +273,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			CheckOrderBy(strOrderBy)
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				If TypeOf spThisParam.Value Is String Then
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 					astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			Using cnDb As New SqlConnection(Settings.RmsConnectionString)
@@ -349,7 +349,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 			Dim astrWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LastSynchronized]"
 			For Each spThisParam As SqlParameter In aspParams
-				If CBool(Not spThisParam.ParameterName.StartsWith("@")) Then
+				If Not spThisParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				If TypeOf spThisParam.Value Is String Then
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 					astrWhere.Add("[" & spThisParam.ParameterName.Trim(New Char() {Global.Microsoft.VisualBasic.ChrW(64)}) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
-			If CBool(astrWhere.Count > 0) Then
+			If astrWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(astrWhere.ToArray, " AND ")
 			End If
 			CheckOrderBy(strOrderBy)
