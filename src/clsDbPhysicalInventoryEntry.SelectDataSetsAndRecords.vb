@@ -44,17 +44,17 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         ' Fill would add a new untyped table and leave the typed one empty.
                         oAdp.Fill(GetDataSet, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 ' Closing here releases the connection as soon as the data is read. The
                 ' Dispose in Finally also closes it when Open, Fill or anything between them
                 ' throws.
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -101,14 +101,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSetSort = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSetSort, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -178,14 +178,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSet = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSet, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -251,14 +251,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSetSort = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSetSort, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -325,14 +325,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSetLike = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSetLike, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -398,14 +398,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSetLikeSort = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSetLikeSort, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -449,14 +449,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSet = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSet, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -502,14 +502,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetDataSetSort = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetDataSetSort, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -553,14 +553,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetRecord = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetRecord, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
@@ -619,14 +619,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventoryEntry
                         GetRecord = New clsDsPhysicalInventoryEntry()
                         oAdp.Fill(GetRecord, "PhysicalInventoryEntry")
                     Finally
-                        If Not oAdp Is Nothing Then DirectCast(oAdp, IDisposable).Dispose()
+                        If Not oAdp Is Nothing Then oAdp.Dispose()
                     End Try
                 Finally
-                    If Not oCmd Is Nothing Then DirectCast(oCmd, IDisposable).Dispose()
+                    If Not oCmd Is Nothing Then oCmd.Dispose()
                 End Try
                 oConn.Close()
             Finally
-                If Not oConn Is Nothing Then DirectCast(oConn, IDisposable).Dispose()
+                If Not oConn Is Nothing Then oConn.Dispose()
             End Try
 
         Catch ex As System.Threading.ThreadAbortException
