@@ -54,9 +54,9 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 					sqlComm.CommandTimeout = 15
 					Using sqlDa As New SqlDataAdapter(sqlComm)
 						GetDataTableSort = New clsDtRR_LoginAlias
-						' The cast selects the Fill(DataTable) overload, so the rows land directly
+						' Fill loads the rows directly
 						' in the typed table that is returned.
-						sqlDa.Fill(DirectCast(GetDataTableSort, DataTable))
+						sqlDa.Fill(GetDataTableSort)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -119,7 +119,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			scmComm.Parameters.AddRange(aspParams)
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataTable = New clsDtRR_LoginAlias
-			sdaAdap.Fill(DirectCast(GetDataTable, DataTable))
+			sdaAdap.Fill(GetDataTable)
 			End Using
 			End Using
 			scnConn.Close()
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			scmComm.Parameters.AddRange(aspParams)
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataTableSort = New clsDtRR_LoginAlias
-			sdaAdap.Fill(DirectCast(GetDataTableSort, DataTable))
+			sdaAdap.Fill(GetDataTableSort)
 			End Using
 			End Using
 			scnConn.Close()
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			scmComm.Parameters.AddRange(aspParams)
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataTableLike = New clsDtRR_LoginAlias
-			sdaAdap.Fill(DirectCast(GetDataTableLike, DataTable))
+			sdaAdap.Fill(GetDataTableLike)
 			End Using
 			End Using
 			scnConn.Close()
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			scmComm.Parameters.AddRange(aspParams)
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataTableLikeSort = New clsDtRR_LoginAlias
-			sdaAdap.Fill(DirectCast(GetDataTableLikeSort, DataTable))
+			sdaAdap.Fill(GetDataTableLikeSort)
 			End Using
 			End Using
 			scnConn.Close()
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 					sqlComm.Parameters.AddWithValue("@SID", strSID)
 					Using sqlDa As New SqlDataAdapter(sqlComm)
 						GetDataTable = New clsDtRR_LoginAlias
-						sqlDa.Fill(DirectCast(GetDataTable, DataTable))
+						sqlDa.Fill(GetDataTable)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 					sqlComm.Parameters.AddWithValue("@SID", strSID)
 					Using sqlDa As New SqlDataAdapter(sqlComm)
 						GetDataTableSort = New clsDtRR_LoginAlias
-						sqlDa.Fill(DirectCast(GetDataTableSort, DataTable))
+						sqlDa.Fill(GetDataTableSort)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 						' Fill puts the rows in the data set's table named "RR_LoginAlias" and
 						' adds a new table if none has that name, so changing this name sends the
 						' rows to a different table.
-						sqlDa.Fill(DirectCast(GetDataSet, DataSet), "RR_LoginAlias")
+						sqlDa.Fill(GetDataSet, "RR_LoginAlias")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -469,7 +469,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 						GetDataSetSort = New clsDsRR_LoginAlias
 						' The same table name as the other data set reads, so the rows go to the
 						' same table.
-						sqlDa.Fill(DirectCast(GetDataSetSort, DataSet), "RR_LoginAlias")
+						sqlDa.Fill(GetDataSetSort, "RR_LoginAlias")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -518,7 +518,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataSet = New clsDsRR_LoginAlias
 			' Rows go to the table named "RR_LoginAlias", which is added if the data set lacks it.
-			sdaAdap.Fill(DirectCast(GetDataSet, DataSet), "RR_LoginAlias")
+			sdaAdap.Fill(GetDataSet, "RR_LoginAlias")
 			End Using
 			End Using
 			scnConn.Close()
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			scmComm.Parameters.AddRange(aspParams)
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataSetSort = New clsDsRR_LoginAlias
-			sdaAdap.Fill(DirectCast(GetDataSetSort, DataSet), "RR_LoginAlias")
+			sdaAdap.Fill(GetDataSetSort, "RR_LoginAlias")
 			End Using
 			End Using
 			scnConn.Close()
@@ -622,7 +622,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginAlias
 			scmComm.Parameters.AddRange(aspParams)
 			Using sdaAdap As New SqlDataAdapter(scmComm)
 			GetDataSetLike = New clsDsRR_LoginAlias
-			sdaAdap.Fill(DirectCast(GetDataSetLike, DataSet), "RR_LoginAlias")
+			sdaAdap.Fill(GetDataSetLike, "RR_LoginAlias")
 			End Using
 			End Using
 			scnConn.Close()

@@ -109,10 +109,10 @@ Partial Friend NotInheritable Class clsDbRegister
 
             Using daData As New SqlDataAdapter(scCom)
                GetDataTable = New clsDtRegister
-               ' The cast selects the Fill(DataTable) overload. Fill opens the caller's connection
+               ' Fill opens the caller's connection
                ' if it is closed and closes it again afterwards; a connection that is already open
                ' is left open. The connection belongs to the caller and is not disposed here.
-               daData.Fill(DirectCast(GetDataTable, DataTable))
+               daData.Fill(GetDataTable)
             End Using
          End Using
 
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
             Using daData As New SqlDataAdapter(scCom)
                GetDataTableSort = New clsDtRegister
-               daData.Fill(DirectCast(GetDataTableSort, DataTable))
+               daData.Fill(GetDataTableSort)
             End Using
          End Using
 
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
             Using daData As New SqlDataAdapter(scCom)
                GetDataTableLike = New clsDtRegister
-               daData.Fill(DirectCast(GetDataTableLike, DataTable))
+               daData.Fill(GetDataTableLike)
             End Using
          End Using
 
@@ -459,7 +459,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
             Using daData As New SqlDataAdapter(scCom)
                GetDataTableLikeSort = New clsDtRegister
-               daData.Fill(DirectCast(GetDataTableLikeSort, DataTable))
+               daData.Fill(GetDataTableLikeSort)
             End Using
          End Using
 
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
             Using daData As New SqlDataAdapter(scCom)
                GetDataTable = New clsDtRegister
-               daData.Fill(DirectCast(GetDataTable, DataTable))
+               daData.Fill(GetDataTable)
             End Using
          End Using
 
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
             Using daData As New SqlDataAdapter(scCom)
                GetDataTableSort = New clsDtRegister
-               daData.Fill(DirectCast(GetDataTableSort, DataTable))
+               daData.Fill(GetDataTableSort)
             End Using
          End Using
 
