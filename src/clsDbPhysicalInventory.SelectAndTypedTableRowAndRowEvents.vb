@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         For Each drThis In adrSelects
           ' ImportRow copies the row with its values and row state into the result table. The
           ' source table is unchanged.
-          dtResultTable.ImportRow(CType(drThis, DataRow))
+          dtResultTable.ImportRow(drThis)
         Next drThis
       End If
 
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
     Public Event PhysicalInventoryRowDeleted As PhysicalInventoryRowChangeEventHandler
 
     Public Overloads Sub AddPhysicalInventoryRow(ByVal row As clsDrPhysicalInventory)
-      Me.Rows.Add(CType(row, DataRow))
+      Me.Rows.Add(row)
     End Sub
 
     ''' <summary>
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
       Dim drNew As clsDrPhysicalInventory = CType(Me.NewRow, clsDrPhysicalInventory)
       Dim aoValues() As Object = New Object() {ID, StoreID, OpenTime, CloseTime, Status, LastRefresh, Description, Code}
       drNew.ItemArray = aoValues
-      Me.Rows.Add(CType(drNew, DataRow))
+      Me.Rows.Add(drNew)
       Return drNew
     End Function
 
@@ -394,7 +394,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
     End Sub
 
     Public Sub RemovePhysicalInventoryRow(ByVal row As clsDrPhysicalInventory)
-      Me.Rows.Remove(CType(row, DataRow))
+      Me.Rows.Remove(row)
     End Sub
 
     Public Delegate Sub PhysicalInventoryRowChangeEventHandler(ByVal sender As Object, ByVal e As clsDtPhysicalInventoryRowChangeEventArgs)
