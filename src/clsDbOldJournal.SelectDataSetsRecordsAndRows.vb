@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       ' Returns every row of OldJournal in the order given by strOrderBy. That text goes into the
       ' SQL itself rather than being passed as a parameter.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       ' The ThreadAbortException handler must stay ahead of the general one. Otherwise an abort
       ' would be wrapped instead of being rethrown as is.
@@ -30,10 +30,10 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.CommandTimeout = 15
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
+                  dsData = New clsDsOldJournal
                   ' The name "OldJournal" directs the rows into the typed data set's OldJournal
                   ' table rather than a new table named "Table".
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -50,9 +50,9 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      ' Reached only after Fill succeeded, because every failure path throws. sdtTable is
+      ' Reached only after Fill succeeded, because every failure path throws. dsData is
       ' therefore always assigned here.
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
          ) As clsDsOldJournal
 
       ' Builds one equality test per parameter. An empty parameter list returns the whole table.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -96,8 +96,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddRange(aspParams)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
          ) As clsDsOldJournal
 
       ' Same filtering as GetDataSet with parameters, with the rows then sorted by strOrderBy.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -149,8 +149,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddRange(aspParams)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       ' String values are matched with LIKE, so the caller supplies wildcards such as "%" or "_".
       ' All other values, including DBNull, use "=".
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -206,8 +206,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddRange(aspParams)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
          ) As clsDsOldJournal
 
       ' Same pattern matching as GetDataSetLike, followed by ORDER BY strOrderBy.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -264,8 +264,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddRange(aspParams)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
    Friend Overloads Shared Function GetDataSet(ByVal intID As Integer) As clsDsOldJournal
 
       ' Returns the rows whose ID equals intID, or an empty OldJournal table when none match.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -309,8 +309,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddWithValue("@ID", intID)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
    Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal intID As Integer) As clsDsOldJournal
 
       ' The sort applies only among the rows that share this ID.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -353,8 +353,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddWithValue("@ID", intID)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
    Friend Overloads Shared Function GetRecord(ByVal intID As Integer) As clsDsOldJournal
 
       ' Same query and result as GetDataSet(intID); only the error message prefix differs.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -400,8 +400,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddWithValue("@ID", intID)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       ' Same query as GetDataSet with parameters: each parameter becomes an equality test joined
       ' with AND.
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -451,8 +451,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddRange(aspParams)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
          ) As clsDsOldJournal
 
       ' Same query as GetDataSetLike: strings use LIKE, other values use "=".
-      Dim sdtTable As clsDsOldJournal
+      Dim dsData As clsDsOldJournal
 
       Try
 
@@ -505,8 +505,8 @@ Partial Friend NotInheritable Class clsDbOldJournal
                scCommand.Parameters.AddRange(aspParams)
 
                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
-                  sdtTable = New clsDsOldJournal
-                  sdaAdapter.Fill(sdtTable, "OldJournal")
+                  dsData = New clsDsOldJournal
+                  sdaAdapter.Fill(dsData, "OldJournal")
                End Using
             End Using
             scConnection.Close()
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
 
       End Try
 
-      Return sdtTable
+      Return dsData
 
    End Function
 
