@@ -50,11 +50,11 @@ Partial Friend NotInheritable Class clsDbRR_User
 				' cannot be passed to a second call.
 				scmdT.Parameters.AddRange(aspParams)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
+					Dim dsData As clsDsRR_User = New clsDsRR_User
 					' The table name must match the typed table in clsDsRR_User. No matching
 					' rows gives an empty table, not Nothing.
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -113,9 +113,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddRange(aspParams)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -175,9 +175,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddRange(aspParams)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -237,9 +237,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddRange(aspParams)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -280,9 +280,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddWithValue("@ID", intID)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -327,9 +327,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddWithValue("@ID", intID)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -382,9 +382,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddRange(aspParams)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
@@ -441,9 +441,9 @@ Partial Friend NotInheritable Class clsDbRR_User
 				scmdT.CommandTimeout = 15
 				scmdT.Parameters.AddRange(aspParams)
 				Using sdaT As SqlDataAdapter = New SqlDataAdapter(scmdT)
-					Dim dtData As clsDsRR_User = New clsDsRR_User
-					sdaT.Fill(dtData, "RR_User")
-					Return dtData
+					Dim dsData As clsDsRR_User = New clsDsRR_User
+					sdaT.Fill(dsData, "RR_User")
+					Return dsData
 				End Using
 			End Using
 
