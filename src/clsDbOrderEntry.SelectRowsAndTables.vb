@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     ''' or Nothing if none match. All conditions are joined with AND.
     ''' </summary>
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrOrderEntry
-        Dim dtrv_DataTable As clsDrOrderEntry = Nothing
+        Dim drReturn As clsDrOrderEntry = Nothing
 
         Try
             Dim listFields As New List(Of String)
@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                             ' Only the first row of the result is returned. Nothing is
                             ' returned when no row matches. Without an ORDER BY, the server
                             ' decides which row comes first when several match.
-                            If dtrv_temp.Rows.Count > 0 Then dtrv_DataTable = DirectCast(dtrv_temp.Rows(0), clsDrOrderEntry)
+                            If dtrv_temp.Rows.Count > 0 Then drReturn = DirectCast(dtrv_temp.Rows(0), clsDrOrderEntry)
                         End Using
                     End Using
                 End Using
@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             Throw New ApplicationException("clsDbOrderEntry.GetDataRow: Error retrieving data from table ""OrderEntry"": " & exp.Message, exp)
         End Try
 
-        Return dtrv_DataTable
+        Return drReturn
     End Function
 
     ''' <summary>
@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     ''' and "=" for others, or Nothing if none match.
     ''' </summary>
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrOrderEntry
-        Dim dtrv_DataTable As clsDrOrderEntry = Nothing
+        Dim drReturn As clsDrOrderEntry = Nothing
 
         Try
             Dim listFields As New List(Of String)
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                             dtad.Fill(dtrv_temp)
                             ' Nothing is returned when no row matches. Otherwise this is the
                             ' first row the server returns, in no guaranteed order.
-                            If dtrv_temp.Rows.Count > 0 Then dtrv_DataTable = DirectCast(dtrv_temp.Rows(0), clsDrOrderEntry)
+                            If dtrv_temp.Rows.Count > 0 Then drReturn = DirectCast(dtrv_temp.Rows(0), clsDrOrderEntry)
                         End Using
                     End Using
                 End Using
@@ -130,14 +130,14 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             Throw New ApplicationException("clsDbOrderEntry.GetDataRow: Error retrieving data from table ""OrderEntry"": " & exp.Message, exp)
         End Try
 
-        Return dtrv_DataTable
+        Return drReturn
     End Function
 
     ''' <summary>
     ''' Returns the OrderEntry row with the given ID, or Nothing if there is none.
     ''' </summary>
     Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrOrderEntry
-        Dim dtrv_DataTable As clsDrOrderEntry = Nothing
+        Dim drReturn As clsDrOrderEntry = Nothing
 
         Try
             Dim strSql As String = "SELECT [Cost], [StoreID], [ID], [OrderID], [ItemID], [FullPrice]," & _
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
                     Using dtad As New SqlDataAdapter(dbcmd)
                         Using dtrv_temp As New clsDtOrderEntry
                             dtad.Fill(dtrv_temp)
-                            If dtrv_temp.Rows.Count > 0 Then dtrv_DataTable = DirectCast(dtrv_temp.Rows(0), clsDrOrderEntry)
+                            If dtrv_temp.Rows.Count > 0 Then drReturn = DirectCast(dtrv_temp.Rows(0), clsDrOrderEntry)
                         End Using
                     End Using
                 End Using
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
             Throw New ApplicationException("clsDbOrderEntry.GetDataRow: Error retrieving data from table ""OrderEntry"": " & exp.Message, exp)
         End Try
 
-        Return dtrv_DataTable
+        Return drReturn
     End Function
 
     ''' <summary>
