@@ -69,15 +69,15 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
 
                 Using dadData As New SqlClient.SqlDataAdapter(cmdData)
 
-                    Dim dsData As New clsDtRRTouch_LocalLayout
+                    Dim dtData As New clsDtRRTouch_LocalLayout
                     ' Fill leaves an already open connection open and loads the rows into the
                     ' typed table. An empty result gives a table with no rows, not Nothing.
-                    dadData.Fill(dsData)
+                    dadData.Fill(dtData)
 
                     ' The command and adapter are disposed as this Return leaves the Using blocks.
                     ' The returned table holds its rows in memory and does not depend on either of
                     ' them.
-                    Return dsData
+                    Return dtData
 
                 End Using
             End Using
@@ -151,10 +151,10 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
 
                 Using dadData As New SqlClient.SqlDataAdapter(cmdData)
 
-                    Dim dsData As New clsDtRRTouch_LocalLayout
-                    dadData.Fill(dsData)
+                    Dim dtData As New clsDtRRTouch_LocalLayout
+                    dadData.Fill(dtData)
 
-                    Return dsData
+                    Return dtData
 
                 End Using
             End Using
@@ -223,10 +223,10 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
 
                 Using dadData As New SqlClient.SqlDataAdapter(cmdData)
 
-                    Dim dsData As New clsDtRRTouch_LocalLayout
-                    dadData.Fill(dsData)
+                    Dim dtData As New clsDtRRTouch_LocalLayout
+                    dadData.Fill(dtData)
 
-                    Return dsData
+                    Return dtData
 
                 End Using
             End Using
