@@ -27,11 +27,11 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddWithValue("@ID", intID)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dtData As New clsDtRR_AppRole
 					' Fill opens the connection if it is closed and closes it again afterwards. An
 					' already open connection is left open.
-					dtTmp.Fill(dtData)
+					daTmp.Fill(dtData)
 					GetDataTableSort = dtData
 				End Using
 
@@ -84,11 +84,11 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 
 				cmdTmp.CommandTimeout = 15
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
 					' The source table name maps the rows into the typed "RR_AppRole" table of the
 					' data set. Another name would make Fill add a separate untyped table.
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSet = dsData
 				End Using
 
@@ -136,9 +136,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 
 				cmdTmp.CommandTimeout = 15
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSetSort = dsData
 				End Using
 
@@ -210,9 +210,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				' call needs fresh parameter objects.
 				cmdTmp.Parameters.AddRange(aspParams)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSet = dsData
 				End Using
 
@@ -279,9 +279,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddRange(aspParams)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSetSort = dsData
 				End Using
 
@@ -351,9 +351,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddRange(aspParams)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSetLike = dsData
 				End Using
 
@@ -424,9 +424,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddRange(aspParams)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSetLikeSort = dsData
 				End Using
 
@@ -477,9 +477,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				' [ID].
 				cmdTmp.Parameters.AddWithValue("@ID", intID)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSet = dsData
 				End Using
 
@@ -527,9 +527,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddWithValue("@ID", intID)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetDataSetSort = dsData
 				End Using
 
@@ -584,9 +584,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddWithValue("@ID", intID)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetRecord = dsData
 				End Using
 
@@ -654,9 +654,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddRange(aspParams)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetRecord = dsData
 				End Using
 
@@ -725,9 +725,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				cmdTmp.CommandTimeout = 15
 				cmdTmp.Parameters.AddRange(aspParams)
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Dim dsData As New clsDsRR_AppRole
-					dtTmp.Fill(dsData, "RR_AppRole")
+					daTmp.Fill(dsData, "RR_AppRole")
 					GetRecordLike = dsData
 				End Using
 
@@ -785,9 +785,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 
 				cmdTmp.CommandTimeout = 15
 
-				Using dtTmp As New SqlClient.SqlDataAdapter(cmdTmp)
+				Using daTmp As New SqlClient.SqlDataAdapter(cmdTmp)
 					Using dtData As New clsDtRR_AppRole
-						dtTmp.Fill(dtData)
+						daTmp.Fill(dtData)
 						' There is no ORDER BY, so which row comes first is up to the server.
 						If dtData.Rows.Count > 0 Then
 							GetDataRow = DirectCast(dtData.Rows(0), clsDbRR_AppRole.clsDrRR_AppRole)
