@@ -16,12 +16,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     Try
       ' Exact-match search with a caller-chosen sort. With no parameters there is no WHERE clause,
       ' and every row is returned in strOrderBy order.
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -40,26 +40,26 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           ' This is thrown inside the Try, so the general Catch below wraps it again and callers
           ' find it as the InnerException. An unset ParameterName reads as an empty string and
           ' ends up here too.
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
           ' The column name is the parameter name with the "@" trimmed, so each name must equal a
           ' column of PoleDisplayMessage. For example "@StoreID" adds "[StoreID] = @StoreID".
           ' Several parts are joined with AND, so a row must match every argument.
-          mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-           " = " & mspParam.ParameterName)
+          lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+           " = " & spParam.ParameterName)
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Add the ORDER BY clause.
       If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
@@ -68,10 +68,10 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
       ' each with an optional ASC or DESC, and tests Nothing as an empty string. "[StoreID]
       ' DESC, [ID]" passes. Other words, quotes, semicolons, dashes or parentheses are rejected
       ' before any SQL runs.
-      If If(strOrderBy, "").Trim() <> "" Then mstrCmd &= " ORDER BY " & strOrderBy
+      If If(strOrderBy, "").Trim() <> "" Then strCmd &= " ORDER BY " & strOrderBy
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         ' Fifteen seconds, half the SqlCommand default of 30. A query that runs longer raises a
         ' SqlException, which is wrapped below.
         cmdTemp.CommandTimeout = 15
@@ -116,12 +116,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -140,33 +140,33 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
           ' All should be "LIKE" except for non-string values
-          If TypeOf (mspParam.Value) Is String Then
+          If TypeOf (spParam.Value) Is String Then
             ' String values are compared with LIKE, so the caller supplies any % or _ wildcards.
             ' "Sale%" matches values starting with "Sale", and a value without wildcards behaves
             ' much like an exact match. Values that are not a String, including Nothing and
             ' DBNull, take the = branch.
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " LIKE " & mspParam.ParameterName)
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " LIKE " & spParam.ParameterName)
           Else
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " = " & mspParam.ParameterName)
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddRange(aspParams)
 
@@ -199,12 +199,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -223,36 +223,36 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
           ' All should be "LIKE" except for non-string values
-          If TypeOf (mspParam.Value) Is String Then
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " LIKE " & mspParam.ParameterName)
+          If TypeOf (spParam.Value) Is String Then
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " LIKE " & spParam.ParameterName)
           Else
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " = " & mspParam.ParameterName)
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Add the ORDER BY clause.
       If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
        Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' Appended after the WHERE clause because SQL requires WHERE before ORDER BY, so these two
       ' steps cannot be swapped.
-      If If(strOrderBy, "").Trim() <> "" Then mstrCmd &= " ORDER BY " & strOrderBy
+      If If(strOrderBy, "").Trim() <> "" Then strCmd &= " ORDER BY " & strOrderBy
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddRange(aspParams)
 
@@ -284,10 +284,10 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim mstrCmd As String
+      Dim strCmd As String
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        "FROM [PoleDisplayMessage] WHERE [ID] = @ID"
 
       ' Retrieve all rows for the requested primary key value
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         ' AddWithValue infers SqlDbType.Int from the Integer argument, which fills the @ID
         ' placeholder in the command text.
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim mstrCmd As String
+      Dim strCmd As String
 
       ' The sort text is checked before the command string is built, so a rejected value never
       ' reaches SQL. The filter is on a single ID, so the sort only matters if several rows share
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -362,10 +362,10 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        "[DBTimeStamp], " & _
        "[StoreID] " & _
        "FROM [PoleDisplayMessage] WHERE [ID] = @ID"
-      If If(strOrderBy, "").Trim() <> "" Then mstrCmd &= " ORDER BY " & strOrderBy
+      If If(strOrderBy, "").Trim() <> "" Then strCmd &= " ORDER BY " & strOrderBy
 
       ' Retrieve all rows for the requested primary key value
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddWithValue("@ID", intID)
 
@@ -398,10 +398,10 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim mstrCmd As String
+      Dim strCmd As String
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        "FROM [PoleDisplayMessage] WHERE [ID] = @ID"
 
       ' Retrieve all rows for the requested primary key value
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddWithValue("@ID", intID)
 
@@ -452,12 +452,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     Try
       ' With no parameters this returns every row. A caller wanting a single record must pass
       ' arguments that identify one.
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -476,23 +476,23 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
-          mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-           " = " & mspParam.ParameterName)
+          lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+           " = " & spParam.ParameterName)
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddRange(aspParams)
 
@@ -521,12 +521,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -545,29 +545,29 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
           ' All should be "LIKE" except for non-string values
-          If TypeOf (mspParam.Value) Is String Then
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " LIKE " & mspParam.ParameterName)
+          If TypeOf (spParam.Value) Is String Then
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " LIKE " & spParam.ParameterName)
           Else
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " = " & mspParam.ParameterName)
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddRange(aspParams)
 
@@ -601,10 +601,10 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' There is no WHERE or ORDER BY here. Which row comes back is up to the server, and an empty
     ' table gives Nothing.
     Try
-      Dim mstrCmd As String
+      Dim strCmd As String
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -622,7 +622,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
        "FROM [PoleDisplayMessage]"
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection, stTransaction)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection, stTransaction)
         ' The command carries stTransaction because SqlClient will not run a command on a
         ' connection with a pending transaction unless that transaction is set. Nothing is
         ' accepted when there is none.
@@ -668,12 +668,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' This uses the same equality WHERE as GetRecord, but runs inside stTransaction and returns
     ' only the first row, or Nothing when no row matches.
     Try
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -692,23 +692,23 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
-          mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-           " = " & mspParam.ParameterName)
+          lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+           " = " & spParam.ParameterName)
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection, stTransaction)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection, stTransaction)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddRange(aspParams)
 
@@ -749,12 +749,12 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     GetDataRowLike = Nothing
 
     Try
-      Dim mlstrWhereParts As New List(Of String)
-      Dim mstrCmd As String
-      Dim mspParam As SqlParameter
+      Dim lststrWhereParts As New List(Of String)
+      Dim strCmd As String
+      Dim spParam As SqlParameter
 
       ' Build SELECT command.
-      mstrCmd = "SELECT " & _
+      strCmd = "SELECT " & _
        "[ID], " & _
        "[Description], " & _
        "[MessageLine1], " & _
@@ -773,29 +773,29 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
       ' Append a WHERE clause if arguments were passed
       ' Build a list of search arguments in the WHERE clause
-      For Each mspParam In aspParams
+      For Each spParam In aspParams
         ' Check the parameter name
-        If Not mspParam.ParameterName.StartsWith("@") Then
+        If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
-           "Parameter: " & mspParam.ParameterName)
+           "Parameter: " & spParam.ParameterName)
         Else
           ' All should be "LIKE" except for non-string values
-          If TypeOf (mspParam.Value) Is String Then
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " LIKE " & mspParam.ParameterName)
+          If TypeOf (spParam.Value) Is String Then
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " LIKE " & spParam.ParameterName)
           Else
-            mlstrWhereParts.Add("[" & mspParam.ParameterName.Trim("@"c) & "]" & _
-             " = " & mspParam.ParameterName)
+            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+             " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If mlstrWhereParts.Count > 0 Then _
-       mstrCmd &= (" WHERE " & Join(mlstrWhereParts.ToArray, " AND "))
+      If lststrWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
-      Using cmdTemp As New SqlCommand(mstrCmd, scConnection, stTransaction)
+      Using cmdTemp As New SqlCommand(strCmd, scConnection, stTransaction)
         cmdTemp.CommandTimeout = 15
         cmdTemp.Parameters.AddRange(aspParams)
 
