@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       End If
 
       ' Initialise data table
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           ' This is in seconds. A query that runs longer than 15 seconds fails and is reported
           ' through the wrapped ApplicationException below.
           cmSelect.CommandTimeout = 15
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     Try
 
       ' Initialise data table
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       ' The connection is opened per call and disposed at End Using, even when Fill throws.
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           Using daSelect As New SqlClient.SqlDataAdapter(cmSelect)
             ds = New clsDsOrderEntry
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       End If
 
       ' Initialise data table
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           Using daSelect As New SqlClient.SqlDataAdapter(cmSelect)
             ds = New clsDsOrderEntry
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     Try
       ' Initialise data table
       Dim oclPredicate As New List(Of String)
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -313,12 +313,12 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       If oclPredicate.Count > 0 Then
         ' All predicates are joined with AND, so a row must match every supplied parameter. For
         ' example, "[StoreID] = @StoreID AND [OrderID] = @OrderID".
-        stbSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
       End If
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           ' The caller's own parameter objects are attached, so their names line up one-for-one
           ' with the placeholders built above.
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       ' Initialise data table
       Dim oclPredicate As New List(Of String)
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -399,15 +399,15 @@ Partial Friend NotInheritable Class clsDbOrderEntry
         oclPredicate.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
       If oclPredicate.Count > 0 Then
-        stbSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
       End If
       ' ORDER BY has to come after WHERE in the statement, so it is appended only once the
       ' predicates are in place.
-      stbSelect &= " ORDER BY " & strOrderBy
+      strSelect &= " ORDER BY " & strOrderBy
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           cmSelect.Parameters.AddRange(aspParams)
           Using daSelect As New SqlClient.SqlDataAdapter(cmSelect)
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     Try
       ' Initialise data table
       Dim oclPredicate As New List(Of String)
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -490,12 +490,12 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       ' As in the exact-match overloads, an empty parameter list leaves out WHERE and returns
       ' every row.
       If oclPredicate.Count > 0 Then
-        stbSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
       End If
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           cmSelect.Parameters.AddRange(aspParams)
           Using daSelect As New SqlClient.SqlDataAdapter(cmSelect)
@@ -539,7 +539,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       ' Initialise data table
       Dim oclPredicate As New List(Of String)
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -578,14 +578,14 @@ Partial Friend NotInheritable Class clsDbOrderEntry
         End If
       Next
       If oclPredicate.Count > 0 Then
-        stbSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
       End If
       ' This is appended after the WHERE clause, because SQL requires ORDER BY to follow it.
-      stbSelect &= " ORDER BY " & strOrderBy
+      strSelect &= " ORDER BY " & strOrderBy
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           cmSelect.Parameters.AddRange(aspParams)
           Using daSelect As New SqlClient.SqlDataAdapter(cmSelect)
@@ -623,7 +623,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
     Try
       ' Initialise data table
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           ' This has the same single-row filter as GetRecord(intID). It returns an empty table,
           ' not Nothing, when no row has this ID.
@@ -696,7 +696,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       End If
 
       ' Initialise data table
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -725,7 +725,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           ' A sort only changes the result when [ID] is not unique, since every returned row
           ' shares this ID.
@@ -765,7 +765,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
     Try
       ' Initialise data table
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -793,7 +793,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           ' No row with this ID gives an empty OrderEntry table. Callers should check the row
           ' count before reading row 0.
@@ -834,7 +834,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
     Try
       ' Initialise data table
       Dim oclPredicate As New List(Of String)
-      Dim stbSelect As String = "SELECT " _
+      Dim strSelect As String = "SELECT " _
        & "[Cost], " _
        & "[StoreID], " _
        & "[ID], " _
@@ -870,12 +870,12 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       Next
       ' Calling with no parameters returns the whole table, not a single record.
       If oclPredicate.Count > 0 Then
-        stbSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(oclPredicate.ToArray, " AND ")
       End If
 
       Using cnSelect As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         cnSelect.Open()
-        Using cmSelect As New SqlClient.SqlCommand(stbSelect, cnSelect)
+        Using cmSelect As New SqlClient.SqlCommand(strSelect, cnSelect)
           cmSelect.CommandTimeout = 15
           cmSelect.Parameters.AddRange(aspParams)
           Using daSelect As New SqlClient.SqlDataAdapter(cmSelect)
