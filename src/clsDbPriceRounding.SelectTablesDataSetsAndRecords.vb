@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
             Dim strWhereList As New List(Of String)()
             ' The statement is built up as a string: first the base SELECT, then an optional
             ' WHERE, then the command is created from the finished text.
-            Dim sbSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
+            Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             For Each sp As SqlParameter In aspParams
                 ' The name after the '@' becomes the column name in the WHERE clause, so each
                 ' parameter must be named after a PriceRounding column. For example, "@HQID" gives
@@ -153,11 +153,11 @@ Partial Friend NotInheritable Class clsDbPriceRounding
             ' Each parameter adds one condition and they are joined with AND, so a row must
             ' satisfy all of them. With no parameters the WHERE clause is left out and every row
             ' is returned. Two parameters with the same name fail when the statement runs.
-            If strWhereList.Count > 0 Then sbSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
+            If strWhereList.Count > 0 Then strSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(sbSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     ' The caller's SqlParameter objects are attached to this command as they are,
                     ' and ADO.NET lets a parameter belong to only one collection. Passing the same
@@ -196,21 +196,21 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         Try
 
             Dim strWhereList As New List(Of String)()
-            Dim sbSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
+            Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             For Each sp As SqlParameter In aspParams
                 ' The same leading-'@' rule applies here, so every condition is built as "[column]
                 ' = @column".
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 strWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If strWhereList.Count > 0 Then sbSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
+            If strWhereList.Count > 0 Then strSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the conditions
             ' are built. An empty strOrderBy leaves a bare ORDER BY, and the statement fails.
-            sbSql &= " ORDER BY " & strOrderBy
+            strSql &= " ORDER BY " & strOrderBy
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(sbSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter1 As New SqlDataAdapter(sqlCommand)
@@ -247,7 +247,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         Try
 
             Dim strWhereList As New List(Of String)()
-            Dim sbSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
+            Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' Parameter names are checked before the connection is opened, so a malformed name
             ' fails without touching the database.
             For Each sp As SqlParameter In aspParams
@@ -261,11 +261,11 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                     strWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If strWhereList.Count > 0 Then sbSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
+            If strWhereList.Count > 0 Then strSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(sbSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     ' Parameters are added after the SQL text is built, and their names must match
                     ' the placeholders produced in the loop above.
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         Try
 
             Dim strWhereList As New List(Of String)()
-            Dim sbSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
+            Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' The LIKE-or-equals choice per parameter is the same as in GetDataSetLike. Sorting is
             ' applied after the WHERE clause.
             For Each sp As SqlParameter In aspParams
@@ -317,13 +317,13 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                     strWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If strWhereList.Count > 0 Then sbSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
+            If strWhereList.Count > 0 Then strSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
             ' strOrderBy is added last, after any conditions.
-            sbSql &= " ORDER BY " & strOrderBy
+            strSql &= " ORDER BY " & strOrderBy
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(sbSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter1 As New SqlDataAdapter(sqlCommand)
@@ -461,17 +461,17 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         Try
 
             Dim strWhereList As New List(Of String)()
-            Dim sbSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
+            Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' Parameters are matched by exact equality only, with no LIKE, even for string values.
             For Each sp As SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 strWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If strWhereList.Count > 0 Then sbSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
+            If strWhereList.Count > 0 Then strSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(sbSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter1 As New SqlDataAdapter(sqlCommand)
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         Try
 
             Dim strWhereList As New List(Of String)()
-            Dim sbSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
+            Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' As in GetDataSetLike, only String values use LIKE, and the caller supplies any
             ' wildcards.
             For Each sp As SqlParameter In aspParams
@@ -518,13 +518,13 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                     strWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If strWhereList.Count > 0 Then sbSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
+            If strWhereList.Count > 0 Then strSql &= " WHERE " & Join(strWhereList.ToArray(), " AND ")
 
             ' A new connection is opened for each call and disposed before the method returns, so
             ' no connection outlives the call.
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(sbSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter1 As New SqlDataAdapter(sqlCommand)
