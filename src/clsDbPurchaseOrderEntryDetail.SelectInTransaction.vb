@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -33,21 +33,21 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' Each parameter name doubles as the column name, so a name without a leading "@"
                 ' is rejected before any SQL is built or sent.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
                 ' The column name is the parameter name with its "@" stripped, so "@StoreID"
                 ' becomes "[StoreID] = @StoreID". Each parameter must therefore be named after a
                 ' real column of this table.
                 lstWhere.Add("[" & _
-                 aspParam.ParameterName.Trim("@"c) & _
-                 "] = " & aspParam.ParameterName)
-            Next aspParam
+                 spParam.ParameterName.Trim("@"c) & _
+                 "] = " & spParam.ParameterName)
+            Next spParam
             ' Several parameters are joined with AND, so a row must match all of them. With none,
             ' no WHERE is added and every row is returned.
             If lstWhere.Count > 0 Then
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -126,27 +126,27 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
                 ' Only a String value selects LIKE, so the caller supplies the wildcards. For
                 ' example, "@SerialNumber1" set to "AB%" matches every serial starting with "AB".
                 ' A string with no % or _ matches much like equality.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] LIKE " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] LIKE " & spParam.ParameterName)
                 Else
                     ' Numbers, dates and any value that is not a String are compared exactly, even
                     ' in the Like methods.
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] = " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -206,24 +206,24 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
                 ' The choice between LIKE and equality is made per parameter, so one call can mix
                 ' pattern and exact filters.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] LIKE " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] LIKE " & spParam.ParameterName)
                 Else
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] = " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
@@ -460,7 +460,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
       ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -477,18 +477,18 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
+            For Each spParam In aspParams
                 ' A parameter name without "@" cannot be mapped to a column, so it is rejected
                 ' before the query runs.
-                If Not aspParam.ParameterName.StartsWith("@") Then
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
                 lstWhere.Add("[" & _
-                 aspParam.ParameterName.Trim("@"c) & _
-                 "] = " & aspParam.ParameterName)
-            Next aspParam
+                 spParam.ParameterName.Trim("@"c) & _
+                 "] = " & spParam.ParameterName)
+            Next spParam
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
            As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -545,16 +545,16 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
                 lstWhere.Add("[" & _
-                 aspParam.ParameterName.Trim("@"c) & _
-                 "] = " & aspParam.ParameterName)
-            Next aspParam
+                 spParam.ParameterName.Trim("@"c) & _
+                 "] = " & spParam.ParameterName)
+            Next spParam
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
@@ -594,7 +594,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
       ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -611,24 +611,24 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
                 ' Only String values become LIKE, so wildcards such as % and _ in the value take
                 ' effect only for strings.
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] LIKE " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] LIKE " & spParam.ParameterName)
                 Else
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] = " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
@@ -666,7 +666,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
             ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPurchaseOrderEntryDetail
         Try ' Retrieve data from DB table "PurchaseOrderEntryDetail".
             Dim lstWhere As New List(Of String)
-            Dim aspParam As SqlClient.SqlParameter
+            Dim spParam As SqlClient.SqlParameter
             Dim strSql As String = "" _
              & "SELECT " _
              & "[ID], " _
@@ -683,22 +683,22 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
              & "FROM [PurchaseOrderEntryDetail]"
 
             ' Use the passed parameters to compose the WHERE clause.
-            For Each aspParam In aspParams
-                If Not aspParam.ParameterName.StartsWith("@") Then
+            For Each spParam In aspParams
+                If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. " _
-                     & "Parameter: " & aspParam.ParameterName)
+                     & "Parameter: " & spParam.ParameterName)
                 End If
-                If TypeOf aspParam.Value Is String Then
+                If TypeOf spParam.Value Is String Then
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] LIKE " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] LIKE " & spParam.ParameterName)
                 Else
                     lstWhere.Add("[" & _
-                     aspParam.ParameterName.Trim("@"c) & _
-                     "] = " & aspParam.ParameterName)
+                     spParam.ParameterName.Trim("@"c) & _
+                     "] = " & spParam.ParameterName)
                 End If
-            Next aspParam
+            Next spParam
             If lstWhere.Count > 0 Then
                 strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
