@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbOrder
 		Try
 
 			Dim strSelect As String
-			Dim aiList As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			strSelect = "SELECT [StoreID], [ID], [Closed], [Time], [Type], [Comment], [CustomerID], [ShipToID], [DepositOverride], [Deposit], [Tax], [Total], [LastUpdated], [ExpirationOrDueDate], [Taxable], [SalesRepID], [ReferenceNumber], [ShippingChargeOnOrder], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID] FROM [Order]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -33,9 +33,9 @@ Partial Friend NotInheritable Class clsDbOrder
 				' in the value itself. Other types use '='. Nothing and DBNull are not Strings, so
 				' they also get '=' and, under SQL null comparison, match no rows.
 				If TypeOf spParam.Value Is String Then
-					aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class clsDbOrder
 			' With no parameters, no WHERE clause is added and every order is returned. With
 			' several filters all must hold, e.g. "[StoreID] = @StoreID AND [Comment] LIKE
 			' @Comment".
-			If aiList.Count > 0 Then strSelect &= " WHERE " & Join(aiList.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then strSelect &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			' strOrderBy is appended exactly as given, so it must be a column list such as "[Time]
 			' DESC". An empty value leaves a bare ORDER BY and the query fails.
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class clsDbOrder
 		Try
 
 			Dim strSelect As String
-			Dim aiList As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			strSelect = "SELECT [StoreID], [ID], [Closed], [Time], [Type], [Comment], [CustomerID], [ShipToID], [DepositOverride], [Deposit], [Tax], [Total], [LastUpdated], [ExpirationOrDueDate], [Taxable], [SalesRepID], [ReferenceNumber], [ShippingChargeOnOrder], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID] FROM [Order]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -234,11 +234,11 @@ Partial Friend NotInheritable Class clsDbOrder
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
-			If aiList.Count > 0 Then strSelect &= " WHERE " & Join(aiList.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then strSelect &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbOrder
 		Try
 
 			Dim strSelect As String
-			Dim aiList As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			strSelect = "SELECT [StoreID], [ID], [Closed], [Time], [Type], [Comment], [CustomerID], [ShipToID], [DepositOverride], [Deposit], [Tax], [Total], [LastUpdated], [ExpirationOrDueDate], [Taxable], [SalesRepID], [ReferenceNumber], [ShippingChargeOnOrder], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID] FROM [Order]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -289,14 +289,14 @@ Partial Friend NotInheritable Class clsDbOrder
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is String Then
-					aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
 
-			If aiList.Count > 0 Then strSelect &= " WHERE " & Join(aiList.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then strSelect &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbOrder
 		Try
 
 			Dim strSelect As String
-			Dim aiList As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			strSelect = "SELECT [StoreID], [ID], [Closed], [Time], [Type], [Comment], [CustomerID], [ShipToID], [DepositOverride], [Deposit], [Tax], [Total], [LastUpdated], [ExpirationOrDueDate], [Taxable], [SalesRepID], [ReferenceNumber], [ShippingChargeOnOrder], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID] FROM [Order]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -396,11 +396,11 @@ Partial Friend NotInheritable Class clsDbOrder
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next
 
-			If aiList.Count > 0 Then strSelect &= " WHERE " & Join(aiList.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then strSelect &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection)
 
@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbOrder
 		Try
 
 			Dim strSelect As String
-			Dim aiList As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			strSelect = "SELECT [StoreID], [ID], [Closed], [Time], [Type], [Comment], [CustomerID], [ShipToID], [DepositOverride], [Deposit], [Tax], [Total], [LastUpdated], [ExpirationOrDueDate], [Taxable], [SalesRepID], [ReferenceNumber], [ShippingChargeOnOrder], [ShippingChargeOverride], [ShippingServiceID], [ShippingTrackingNumber], [ShippingNotes], [DBTimeStamp], [ReasonCodeID], [ExchangeID], [ChannelType], [DefaultDiscountReasonCodeID], [DefaultReturnReasonCodeID], [DefaultTaxChangeReasonCodeID] FROM [Order]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -454,14 +454,14 @@ Partial Friend NotInheritable Class clsDbOrder
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is String Then
-					aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					aiList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 
 			Next
 
-			If aiList.Count > 0 Then strSelect &= " WHERE " & Join(aiList.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then strSelect &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			Using scCommand As New SqlClient.SqlCommand(strSelect, scConnection)
 
