@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 		' Exact-match filter on every parameter, with sorting. All rows come back when no
 		' parameters are given.
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -44,14 +44,14 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 
 				' The parameter name doubles as the column name, so "@RoleID" becomes "[RoleID] =
 				' @RoleID". Callers must name each parameter after an RR_Privileges column.
-				aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 				' With no parameters no WHERE clause is added and every row in the table is
 				' returned. With two it reads e.g. "WHERE [UserID] = @UserID AND [RoleID] =
 				' @RoleID".
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			'sort here
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 		' Same as the exact-match filter, except that string parameters use LIKE. No order is
 		' imposed on the result.
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -127,17 +127,17 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 				If TypeOf spParam.Value Is String Then
 					' String values are compared with LIKE, so the caller supplies any % or _
 					' wildcards. A string with no wildcards behaves as an exact match.
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
 					' Non-string values, including DBNull, use =. Under the default ANSI_NULLS
 					' setting, "= NULL" matches no row.
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQLSelect, scConnection)
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 
 		' LIKE filtering for string parameters, with sorting.
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -198,15 +198,15 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 				End If
 
 				If TypeOf spParam.Value Is String Then
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			'sort here
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 
 		' Exact-match filter without sorting. Every matching row is returned, not just one.
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -415,11 +415,11 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQLSelect, scConnection)
@@ -459,7 +459,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 
 		' LIKE form of the filtered GetRecord. Every matching row is returned.
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -478,15 +478,15 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 				End If
 
 				If TypeOf spParam.Value Is String Then
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQLSelect, scConnection)
@@ -591,7 +591,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 		GetDataRow = Nothing
 
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -609,11 +609,11 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 
-				aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQLSelect, scConnection, stTransaction)
@@ -660,7 +660,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 		GetDataRowLike = Nothing
 
 		Try
-			Dim aspWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQLSelect As String = _
 				"SELECT " & _
 					"[ID], " & _
@@ -679,15 +679,15 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
 				End If
 
 				If TypeOf spParam.Value Is String Then
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
-					aspWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 
 			Next
 			' add where clause to strSQLSelect
-			If aspWhere.Count > 0 Then
-				strSQLSelect &= " WHERE " & VB.Join(aspWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQLSelect &= " WHERE " & VB.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQLSelect, scConnection, stTransaction)
