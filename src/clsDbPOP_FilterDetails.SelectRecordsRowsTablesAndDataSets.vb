@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         ' No transaction is passed to this command, so it cannot run on a connection with a
         ' pending local transaction, because SqlClient rejects such a command. Any failure in
@@ -60,23 +60,23 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                     ' Trim strips '@' from both ends, so "@FilterName" becomes "[FilterName]
                     ' LIKE @FilterName". The brackets quote the column name, and the value
                     ' itself stays a parameter and is never written into the SQL text.
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] LIKE " & sparamParam.ParameterName)
                 Else
                     ' A DBNull value lands here. Under the ANSI_NULLS setting SqlClient uses,
                     ' = never matches NULL, so such a condition returns no rows.
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] = " & sparamParam.ParameterName)
                 End If
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' Every condition must hold. Two parameters give, for example, "WHERE
                 ' [FilterType] = @FilterType AND [FilterName] LIKE @FilterName". An empty
                 ' array adds no WHERE and every row comes back, while passing Nothing as the
                 ' array fails in the loop above.
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             'Create database command object
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         ' Unlike the Like variants, every condition here is an exact match, and string values
         ' use = as well.
@@ -232,15 +232,15 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 End If
                 ' "@ID" gives "[ID] = @ID". When several rows match, only the first is kept
                 ' and the rest are dropped.
-                aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                  "@"c) & "] = " & sparamParam.ParameterName)
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' An empty array adds no WHERE, so this overload then behaves like the one
                 ' without parameters.
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             'Create database command object
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         ' Any failure in this block, including a missing '@', reaches the caller as an
         ' ApplicationException wrapping the cause.
@@ -322,19 +322,19 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 ' A string pattern such as "Cust%" can match several rows, and only the first
                 ' is returned, in no fixed order.
                 If TypeOf sparamParam.Value Is String Then
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] LIKE " & sparamParam.ParameterName)
                 Else
                     ' Non-string values, DBNull included, use =, and a DBNull condition
                     ' returns no rows.
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] = " & sparamParam.ParameterName)
                 End If
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             'Create database command object
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         ' Passing Nothing as the array fails in the loop and comes back as an
         ' ApplicationException.
@@ -532,14 +532,14 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                      "Parameter: " & sparamParam.ParameterName)
                 End If
                 ' This is always an exact match, so string values get = here, not LIKE.
-                aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                  "@"c) & "] = " & sparamParam.ParameterName)
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' An empty array adds no WHERE and every row is returned.
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             'Create database command object
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         Try
             ' The sort text is checked first so that a disallowed character stops the call
@@ -619,14 +619,14 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                      "Parameter name missing leading '@'. " & _
                      "Parameter: " & sparamParam.ParameterName)
                 End If
-                aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                  "@"c) & "] = " & sparamParam.ParameterName)
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' Every condition must hold, since they are joined with AND.
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' ORDER BY must come after WHERE in SQL, so the sort is appended only once the
@@ -689,7 +689,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         ' Any failure in this block comes back wrapped in an ApplicationException that names
         ' GetDataTable.
@@ -710,18 +710,18 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 ' Only string values get LIKE, so wildcards such as '%' are the caller's to
                 ' add. Everything else, DBNull included, uses =.
                 If TypeOf sparamParam.Value Is String Then
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] LIKE " & sparamParam.ParameterName)
                 Else
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] = " & sparamParam.ParameterName)
                 End If
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' An empty array adds no WHERE and returns every row.
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             'Create database command object
@@ -782,7 +782,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
         'List of individual where conditions
         'e.g. "[ParamName]=@ParamName"
-        Dim aclsWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
 
         Try
             ' The sort text is checked before the conditions so that a disallowed character
@@ -805,17 +805,17 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 ' String values become LIKE patterns, for example "@FilterName" with "Cust%"
                 ' gives "[FilterName] LIKE @FilterName".
                 If TypeOf sparamParam.Value Is String Then
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] LIKE " & sparamParam.ParameterName)
                 Else
-                    aclsWhere.Add("[" & sparamParam.ParameterName.Trim( _
+                    lstWhere.Add("[" & sparamParam.ParameterName.Trim( _
                      "@"c) & "] = " & sparamParam.ParameterName)
                 End If
             Next
 
             'Build all conditions into one string and add to sql
-            If aclsWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(aclsWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' ORDER BY has to follow the WHERE clause, so it is appended last.
