@@ -22,14 +22,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDtPOP_AdvItemUpdateLayout).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -48,14 +48,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' Trim strips every leading and trailing '@', so "@UserID" yields "[UserID] = @UserID".
         ' Two parameters yield "[UserID] = @UserID AND [LayoutField] = @LayoutField", and a row
         ' must satisfy both.
-        adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Return a table based on the SQL.
       Using sqlConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -111,14 +111,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDtPOP_AdvItemUpdateLayout).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -133,14 +133,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' As in GetDataTable, the parameter name without its '@' must match a column, because it
         ' is used as one.
         If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-        adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Add the sort command.
       strSql &= " ORDER BY " & strOrderBy
@@ -191,14 +191,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDtPOP_AdvItemUpdateLayout).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -216,19 +216,19 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         If TypeOf spParam.Value Is String Then
           ' "_" and "[" inside a string value are also LIKE pattern characters, so "A_B" also
           ' matches "AxB".
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
           ' A DBNull value produces "= NULL", which matches no row under SQL Server's default
           ' ANSI_NULLS setting.
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Return a table based on the SQL.
       Using sqlConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -275,14 +275,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDtPOP_AdvItemUpdateLayout).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -298,17 +298,17 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' String values become LIKE patterns and any other value uses equality, as in
         ' GetDataTableLike.
         If TypeOf spParam.Value Is String Then
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Add the sort command.
       strSql &= " ORDER BY " & strOrderBy
@@ -445,14 +445,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDsPOP_AdvItemUpdateLayout.POP_AdvItemUpdateLayoutDataTable).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -467,14 +467,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' The name after the '@' doubles as the column name, so it must match a column of
         ' POP_AdvItemUpdateLayout.
         If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-        adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Return a dataset based on the SQL.
       Using sqlConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -522,14 +522,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDsPOP_AdvItemUpdateLayout.POP_AdvItemUpdateLayoutDataTable).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -544,14 +544,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' A missing '@' is rejected before the SQL is built, so a malformed name never reaches the
         ' server.
         If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-        adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Add the sort command.
       strSql &= " ORDER BY " & strOrderBy
@@ -600,14 +600,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDsPOP_AdvItemUpdateLayout.POP_AdvItemUpdateLayoutDataTable).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -623,17 +623,17 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' The test is on the runtime type of Value, not on SqlDbType, so a parameter declared as
         ' NVarChar with a non-string value still uses "=".
         If TypeOf spParam.Value Is String Then
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Return a dataset based on the SQL.
       Using sqlConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -680,14 +680,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
       ' SqlParamters, there will be two conditions in this list which will be joined into
       ' a WHERE clause using the AND logical operator. In this example, if both 
       ' conditions were true, then the row would be returned.
-      Dim adFilters As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       ' This is the SQL command which will be the source of the data for this strongly-
       ' typed datatable (clsDsPOP_AdvItemUpdateLayout.POP_AdvItemUpdateLayoutDataTable).
       Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
       ' Enumerate the WHERE criteria passed in and build the necessary WHERE filter
-      ' (stored in adFilters, next loop). A typical parameter passed in might look like
+      ' (stored in lstWhere, next loop). A typical parameter passed in might look like
       ' this:
       '
       ' New SqlParameter("@Field", ModelField)
@@ -703,17 +703,17 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         ' String values become LIKE patterns and all other values use equality. Both forms are
         ' joined with AND.
         If TypeOf spParam.Value Is String Then
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          adFilters.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      ' If the length of adFilters is greater than zero then there must be conditions 
+      ' If the length of lstWhere is greater than zero then there must be conditions 
       ' present. Join them into a WHERE clause by using the AND logical operator. strSql
       ' was initialized with a basic SELECT statement, other code in this file will
       ' produce a variant of the command so that the filters fit different needs.
-      If adFilters.Count > 0 Then strSql &= " WHERE " & Join(adFilters.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       ' Add the sort command.
       strSql &= " ORDER BY " & strOrderBy
