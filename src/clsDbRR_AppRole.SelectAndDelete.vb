@@ -8,17 +8,17 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     Friend Shared Function GetDataSet(ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsRR_AppRole
 
         Try
-            Dim sbCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [DBTimeStamp], [AppID], [Code], [Name], [Inactive], [Options], [Privileges], [Rules], [DefaultTo] FROM [RR_AppRole]"
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
                 ' The parameter name doubles as the column name, so "@Code" filters on [Code];
                 ' Trim removes every leading and trailing '@', and the name is inserted into the
                 ' SQL as written.
-                sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
             ' With no parameters no WHERE clause is added and every row of the table is returned.
-            If sbCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", sbCriteria.ToArray)
+            If lstCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", lstCriteria.ToArray)
             Using sqlCmd As New SqlCommand(strSQL, scConnection, stTransaction)
                 ' The timeout is in seconds; a slow query fails after 15 seconds instead of the
                 ' ADO.NET default of 30.
@@ -45,13 +45,13 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsRR_AppRole
 
         Try
-            Dim sbCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [DBTimeStamp], [AppID], [Code], [Name], [Inactive], [Options], [Privileges], [Rules], [DefaultTo] FROM [RR_AppRole]"
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
-                sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If sbCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", sbCriteria.ToArray)
+            If lstCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", lstCriteria.ToArray)
             ' strOrderBy is inserted into the SQL as written and must be a non-empty ORDER BY list
             ' such as "[Code] ASC"; an empty string leaves a bare "ORDER BY" that the server
             ' rejects.
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     Friend Shared Function GetDataSetLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsRR_AppRole
 
         Try
-            Dim sbCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [DBTimeStamp], [AppID], [Code], [Name], [Inactive], [Options], [Privileges], [Rules], [DefaultTo] FROM [RR_AppRole]"
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
@@ -84,12 +84,12 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
                 ' e.g. "AB%" for codes starting with AB; a value without wildcards behaves as an
                 ' exact match.
                 If TypeOf pParam.Value Is String Then
-                    sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName)
+                    lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName)
                 Else
-                    sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                    lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
                 End If
             Next
-            If sbCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", sbCriteria.ToArray)
+            If lstCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", lstCriteria.ToArray)
             Using sqlCmd As New SqlCommand(strSQL, scConnection, stTransaction)
                 sqlCmd.CommandTimeout = 15
                 sqlCmd.Parameters.AddRange(aspParams)
@@ -110,17 +110,17 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsRR_AppRole
 
         Try
-            Dim sbCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [DBTimeStamp], [AppID], [Code], [Name], [Inactive], [Options], [Privileges], [Rules], [DefaultTo] FROM [RR_AppRole]"
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
                 If TypeOf pParam.Value Is String Then
-                    sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName)
+                    lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName)
                 Else
-                    sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                    lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
                 End If
             Next
-            If sbCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", sbCriteria.ToArray)
+            If lstCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", lstCriteria.ToArray)
             strSQL &= " " & "ORDER BY" & " " & strOrderBy
             Using sqlCmd As New SqlCommand(strSQL, scConnection, stTransaction)
                 sqlCmd.CommandTimeout = 15
@@ -192,13 +192,13 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     Friend Shared Function GetRecord(ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsRR_AppRole
 
         Try
-            Dim sbCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [DBTimeStamp], [AppID], [Code], [Name], [Inactive], [Options], [Privileges], [Rules], [DefaultTo] FROM [RR_AppRole]"
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
-                sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If sbCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", sbCriteria.ToArray)
+            If lstCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", lstCriteria.ToArray)
             Using sqlCmd As New SqlCommand(strSQL, scConnection, stTransaction)
                 sqlCmd.CommandTimeout = 15
                 sqlCmd.Parameters.AddRange(aspParams)
@@ -219,17 +219,17 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     Friend Shared Function GetRecordLike(ByVal scConnection As System.Data.SqlClient.SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDsRR_AppRole
 
         Try
-            Dim sbCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [DBTimeStamp], [AppID], [Code], [Name], [Inactive], [Options], [Privileges], [Rules], [DefaultTo] FROM [RR_AppRole]"
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
                 If TypeOf pParam.Value Is String Then
-                    sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName)
+                    lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName)
                 Else
-                    sbCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                    lstCriteria.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
                 End If
             Next
-            If sbCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", sbCriteria.ToArray)
+            If lstCriteria.Count > 0 Then strSQL &= " " & "WHERE" & " " & String.Join(" " & "AND" & " ", lstCriteria.ToArray)
             Using sqlCmd As New SqlCommand(strSQL, scConnection, stTransaction)
                 sqlCmd.CommandTimeout = 15
                 sqlCmd.Parameters.AddRange(aspParams)
@@ -324,24 +324,24 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
     ''' </summary>
     Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDtRR_AppRole, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter) As clsDrRR_AppRole
 
-        Dim sbClause As New List(Of String)
+        Dim lstFilter As New List(Of String)
         Try
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
                 If TypeOf pParam.Value Is String Then
                     ' Single quotes are doubled so a value like O'Brien stays inside the filter
                     ' literal.
-                    sbClause.Add(pParam.ParameterName.Substring(1) & " = '" & CStr(pParam.Value).Replace("'", "''") & "'")
+                    lstFilter.Add(pParam.ParameterName.Substring(1) & " = '" & CStr(pParam.Value).Replace("'", "''") & "'")
                 ElseIf TypeOf pParam.Value Is Boolean Then
                     ' Booleans are written as 'True' or 'False', which the filter converts back to
                     ' the column's Boolean type.
-                    sbClause.Add(pParam.ParameterName.Substring(1) & " = '" & CStr(CBool(pParam.Value)) & "'")
+                    lstFilter.Add(pParam.ParameterName.Substring(1) & " = '" & CStr(CBool(pParam.Value)) & "'")
                 ElseIf TypeOf pParam.Value Is Date Then
-                    sbClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, pParam.ParameterName.Substring(1) & " = #{0}#", pParam.Value))
+                    lstFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, pParam.ParameterName.Substring(1) & " = #{0}#", pParam.Value))
                 ElseIf IsNumeric(pParam.Value) Then
                     ' Invariant culture keeps the decimal point a '.', so 1.5 is written as 1.5
                     ' and not as 1,5 under cultures that use a comma.
-                    sbClause.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, pParam.ParameterName.Substring(1) & " = {0}", pParam.Value))
+                    lstFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, pParam.ParameterName.Substring(1) & " = {0}", pParam.Value))
                 Else
                     ' Any other type, including DBNull, cannot be expressed in the filter and is
                     ' rejected.
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
             Next
             ' Substring(1) strips exactly one leading '@'; with no parameters the filter is empty
             ' and Select returns every row.
-            Dim drResults() As clsDrRR_AppRole = CType(dtTable.Select(String.Join(" AND ", sbClause.ToArray)), clsDrRR_AppRole())
+            Dim drResults() As clsDrRR_AppRole = CType(dtTable.Select(String.Join(" AND ", lstFilter.ToArray)), clsDrRR_AppRole())
             ' Zero matches returns Nothing rather than raising, so callers must check for Nothing.
             If (drResults Is Nothing) OrElse (drResults.Length = 0) Then Return Nothing
             ' Only the first match is returned even when several rows satisfy the filter.
