@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Dim drPoleDisplayMessages() As clsDrPoleDisplayMessage
         Dim drPoleDisplayMessage As clsDrPoleDisplayMessage
         Dim dtPoleDisplayMessage As clsDtPoleDisplayMessage
-        Dim sbFilterString As New Generic.List(Of String)
+        Dim lstFilter As New Generic.List(Of String)
 
         Try
             dtPoleDisplayMessage = New clsDtPoleDisplayMessage
@@ -24,20 +24,20 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                 ' quoted and compared as text. Single quotes are doubled so a value like O'Brien
                 ' does not end the literal early.
                 If TypeOf param.Value Is String Then
-                    sbFilterString.Add(param.ParameterName.Substring(1) & " = '" & CType(param.Value, String).Replace("'", "''") & "'")
+                    lstFilter.Add(param.ParameterName.Substring(1) & " = '" & CType(param.Value, String).Replace("'", "''") & "'")
                 ElseIf TypeOf param.Value Is Boolean Then
                     ' Boolean must be tested before IsNumeric, because IsNumeric also accepts
                     ' Boolean values. Concatenation turns the value into the text True or False
                     ' inside quotes.
-                    sbFilterString.Add(param.ParameterName.Substring(1) & " = '" & CType(param.Value, Boolean) & "'")
+                    lstFilter.Add(param.ParameterName.Substring(1) & " = '" & CType(param.Value, Boolean) & "'")
                 ElseIf TypeOf param.Value Is DateTime Then
                     ' The invariant culture fixes the date layout no matter what regional settings
                     ' the till machine uses.
-                    sbFilterString.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = #{0}#", param.Value))
+                    lstFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, param.ParameterName.Substring(1) & " = #{0}#", param.Value))
                 ElseIf IsNumeric(param.Value) Then
                     ' The invariant number format always writes "." as the decimal separator, so
                     ' 1.5 appears as "1.5" and not "1,5".
-                    sbFilterString.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, param.ParameterName.Substring(1) & " = {0}", param.Value))
+                    lstFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, param.ParameterName.Substring(1) & " = {0}", param.Value))
                 Else
                     ' Any other type, including DBNull, is refused, so a filter cannot test a
                     ' column for null.
@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
             ' The array returned by Select is created with the type from GetRowType, so this
             ' DirectCast to the typed row array holds as long as GetRowType keeps returning
             ' clsDrPoleDisplayMessage.
-            drPoleDisplayMessages = DirectCast(dtTable.Select(String.Join(" AND ", sbFilterString.ToArray)), clsDrPoleDisplayMessage())
+            drPoleDisplayMessages = DirectCast(dtTable.Select(String.Join(" AND ", lstFilter.ToArray)), clsDrPoleDisplayMessage())
             If Not drPoleDisplayMessages Is Nothing Then
                 For Each drPoleDisplayMessage In drPoleDisplayMessages
                     ' ImportRow copies each match into the new table with its values and RowState,
