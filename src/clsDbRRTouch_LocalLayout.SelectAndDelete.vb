@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' </summary>
     Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         Try
-            Dim alQueder As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
             For Each spParam In aspParams
                 ' A name without the leading '@' is rejected before any SQL is built, and the
@@ -48,11 +48,11 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                 ' The parameter name doubles as the column name, so "@Name" yields "[Name] =
                 ' @Name". The name must match a column of RRTouch_LocalLayout exactly, apart from
                 ' the '@'.
-                alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' With no parameters the WHERE clause is left out and every row is returned. Several
             ' parameters must all match, because they are joined with AND.
-            If alQueder.Count > 0 Then strQuery &= " WHERE " & Join(alQueder.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strQuery &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using cmdToExecute As SqlCommand = New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
                 ' Parameters are attached only after the text is built, so each placeholder in the
@@ -76,13 +76,13 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         ' This combines the equality filters of GetDataSet with a caller-supplied sort order.
         Try
-            Dim alQueder As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If alQueder.Count > 0 Then strQuery &= " WHERE " & Join(alQueder.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strQuery &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY must follow the WHERE clause, so it is appended only after the filters.
             strQuery &= " ORDER BY " & strOrderBy
             Using cmdToExecute As SqlCommand = New SqlCommand(strQuery, scConnection, stTransaction)
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' </summary>
     Friend Shared Overloads Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         Try
-            Dim alQueder As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -116,12 +116,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                 ' acts as an exact match. Non-string values, including DBNull.Value, use "=", and
                 ' "= NULL" matches no row under default ANSI_NULLS.
                 If TypeOf (spParam.Value) Is String Then
-                    alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If alQueder.Count > 0 Then strQuery &= " WHERE " & Join(alQueder.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strQuery &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using cmdToExecute As SqlCommand = New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
@@ -145,17 +145,17 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         ' This combines the LIKE filtering of GetDataSetLike with a caller-supplied sort order.
         Try
-            Dim alQueder As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf (spParam.Value) Is String Then
-                    alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If alQueder.Count > 0 Then strQuery &= " WHERE " & Join(alQueder.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strQuery &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             strQuery &= " ORDER BY " & strOrderBy
             Using cmdToExecute As SqlCommand = New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
@@ -198,13 +198,13 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' </summary>
     Friend Shared Overloads Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         Try
-            Dim alQueder As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If alQueder.Count > 0 Then strQuery &= " WHERE " & Join(alQueder.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strQuery &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using cmdToExecute As SqlCommand = New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
@@ -227,17 +227,17 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' </summary>
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsRRTouch_LocalLayout
         Try
-            Dim alQueder As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strQuery As String = "SELECT [Id], [Name], [Configuration], [LocalConfiguration], [LayoutStyle], [MenuNumbers], [LastUpdated], [DBTimeStamp] FROM [RRTouch_LocalLayout]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf (spParam.Value) Is String Then
-                    alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    alQueder.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If alQueder.Count > 0 Then strQuery &= " WHERE " & Join(alQueder.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strQuery &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using cmdToExecute As SqlCommand = New SqlCommand(strQuery, scConnection, stTransaction)
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ''' parameters become a DataTable.Select filter joined with AND.
     ''' </summary>
     Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDbRRTouch_LocalLayout.clsDtRRTouch_LocalLayout, ByVal ParamArray aspParams() As SqlParameter) As clsDbRRTouch_LocalLayout.clsDrRRTouch_LocalLayout
-        Dim alQueder As New List(Of String)
+        Dim lstWhere As New List(Of String)
         Dim drResults() As clsDbRRTouch_LocalLayout.clsDrRRTouch_LocalLayout
         Try
             For Each spParam In aspParams
@@ -336,17 +336,17 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                 If TypeOf (spParam.Value) Is String Then
                     ' Field names are used without brackets. String values are quoted with their
                     ' single quotes doubled, so "Bar's" becomes 'Bar''s'.
-                    alQueder.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
+                    lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
                 ElseIf TypeOf (spParam.Value) Is Boolean Then
                     ' Booleans are compared as the strings 'True' or 'False', which the filter
                     ' converts to the column's Boolean type.
-                    alQueder.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CType(spParam.Value, Boolean)) & "'")
+                    lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CType(spParam.Value, Boolean)) & "'")
                 ElseIf TypeOf (spParam.Value) Is Date Then
-                    alQueder.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' Invariant formatting keeps the decimal point as '.', so 2.5 stays "2.5" even
                     ' where the machine culture writes "2,5".
-                    alQueder.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
                 Else
                     ' Any other type, including DBNull.Value, cannot be expressed in the filter
                     ' and stops the lookup.
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             Next
             ' With no parameters the filter is empty and Select returns every row, so the first
             ' row of the table comes back.
-            drResults = CType(dtTable.Select(String.Join(" AND ", alQueder.ToArray)), clsDrRRTouch_LocalLayout())
+            drResults = CType(dtTable.Select(String.Join(" AND ", lstWhere.ToArray)), clsDrRRTouch_LocalLayout())
             ' No match gives Nothing rather than an exception, so callers must check for it.
             If drResults Is Nothing OrElse drResults.Length = 0 Then Return Nothing
             ' Extra matches are ignored; only the first row returned by Select is used.
