@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrderEntry
         Dim DsPurchaseOrderEntry As clsDsPurchaseOrderEntry
         Try
-            Dim lstses As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ItemDescription], [LastUpdated], [QuantityReceivedToDate], " & _
              "[StoreID], [ID], [PurchaseOrderID], [QuantityOrdered], [QuantityReceived], " & _
              "[ItemID], [OrderNumber], [Price], [DBTimeStamp], [TaxRate], [InventoryOfflineID], " & _
@@ -107,11 +107,11 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
                 ' Trim removes '@' from both ends. For example, "@StoreID" gives "[StoreID] =
                 ' @StoreID". A name that matches no column fails on the server as an invalid
                 ' column.
-                lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
             Next
             ' Clauses are joined with AND only, so every parameter must match. A parameter whose
             ' value is DBNull compares with "=" and matches no rows, not the NULL rows.
-            If lstses.Count > 0 Then strSql &= " WHERE " & Join(lstses.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using SqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 SqlConnection.Open()
                 Using SqlCommand As New SqlCommand(strSql, SqlConnection)
@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrderEntry
         Dim DsPurchaseOrderEntry As clsDsPurchaseOrderEntry
         Try
-            Dim lstses As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ItemDescription], [LastUpdated], [QuantityReceivedToDate], " & _
              "[StoreID], [ID], [PurchaseOrderID], [QuantityOrdered], [QuantityReceived], " & _
              "[ItemID], [OrderNumber], [Price], [DBTimeStamp], [TaxRate], [InventoryOfflineID], " & _
@@ -152,9 +152,9 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
              "FROM [PurchaseOrderEntry]"
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
             Next
-            If lstses.Count > 0 Then strSql &= " WHERE " & Join(lstses.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY is added after WHERE, because SQL requires that order. With no parameters
             ' the statement becomes a plain SELECT with ORDER BY.
             strSql &= " ORDER BY " & strOrderBy
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrderEntry
         Dim DsPurchaseOrderEntry As clsDsPurchaseOrderEntry
         Try
-            Dim lstses As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ItemDescription], [LastUpdated], [QuantityReceivedToDate], " & _
              "[StoreID], [ID], [PurchaseOrderID], [QuantityOrdered], [QuantityReceived], " & _
              "[ItemID], [OrderNumber], [Price], [DBTimeStamp], [TaxRate], [InventoryOfflineID], " & _
@@ -195,14 +195,14 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
                 ' without '%' or '_' works as an exact match. Any '%', '_' or '[' inside the value
                 ' is read as a pattern character.
                 If TypeOf spParam.Value Is String Then
-                    lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' Numbers, dates and DBNull fall back to equality, with the same NULL
                     ' behaviour as in GetDataSet.
-                    lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lstses.Count > 0 Then strSql &= " WHERE " & Join(lstses.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using SqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 SqlConnection.Open()
                 Using SqlCommand As New SqlCommand(strSql, SqlConnection)
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrderEntry
         Dim DsPurchaseOrderEntry As clsDsPurchaseOrderEntry
         Try
-            Dim lstses As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ItemDescription], [LastUpdated], [QuantityReceivedToDate], " & _
              "[StoreID], [ID], [PurchaseOrderID], [QuantityOrdered], [QuantityReceived], " & _
              "[ItemID], [OrderNumber], [Price], [DBTimeStamp], [TaxRate], [InventoryOfflineID], " & _
@@ -241,12 +241,12 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lstses.Count > 0 Then strSql &= " WHERE " & Join(lstses.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' This follows the WHERE clause, so it still works when no parameters are given.
             strSql &= " ORDER BY " & strOrderBy
             Using SqlConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
     Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsPurchaseOrderEntry
         Dim DsPurchaseOrderEntry As clsDsPurchaseOrderEntry
         Try
-            Dim lstses As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ItemDescription], [LastUpdated], [QuantityReceivedToDate], " & _
               "[StoreID], [ID], [PurchaseOrderID], [QuantityOrdered], [QuantityReceived], " & _
               "[ItemID], [OrderNumber], [Price], [DBTimeStamp], [TaxRate], [InventoryOfflineID], " & _
@@ -393,10 +393,10 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
               "FROM [PurchaseOrderEntry]"
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lstses.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
             Next
             ' The clauses are ANDed, so each extra parameter narrows the match further.
-            If lstses.Count > 0 Then strSql &= " WHERE " & Join(lstses.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             Using SqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 SqlConnection.Open()
                 Using SqlCommand As New SqlCommand(strSql, SqlConnection)
