@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
 		Dim drData As clsDrPIC_OrderDetail = Nothing
 		Try
-			Dim stParamWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -72,12 +72,12 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 				' The parameter name without its '@' is used as the column name, so "@ItemID"
 				' yields "[ItemID] = @ItemID". Each name must therefore match a column of
 				' PIC_OrderDetail.
-				stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			' Conditions are joined with AND. With no parameters there is no WHERE clause, and
 			' every row of the table is read.
-			If stParamWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(stParamWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
 		Dim drData As clsDrPIC_OrderDetail = Nothing
 		Try
-			Dim stParamWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -128,13 +128,13 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 				' wildcards. "ABC%" matches by prefix, while "ABC" matches only the exact text.
 				' Values of other types are compared with =.
 				If TypeOf spParam.Value Is String Then
-					stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If stParamWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(stParamWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
 		Dim dtData As clsDtPIC_OrderDetail
 		Try
-			Dim stParamWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -307,10 +307,10 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 					 "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName _
 					)
 				End If
-				stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If stParamWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(stParamWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
 		Dim dtData As clsDtPIC_OrderDetail
 		Try
-			Dim stParamWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -352,10 +352,10 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 					 "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName _
 					)
 				End If
-				stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If stParamWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(stParamWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' ORDER BY must come after the WHERE clause, so it is appended only once the
 			' conditions are in place.
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
 		Dim dtData As clsDtPIC_OrderDetail
 		Try
-			Dim stParamWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -399,13 +399,13 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 					)
 				End If
 				If TypeOf spParam.Value Is String Then
-					stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If stParamWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(stParamWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
 		Dim dtData As clsDtPIC_OrderDetail
 		Try
-			Dim stParamWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -444,13 +444,13 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 					)
 				End If
 				If TypeOf spParam.Value Is String Then
-					stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					stParamWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If stParamWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(stParamWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			strSql &= " ORDER BY " & GetSafeOrderBy(strOrderBy)
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
