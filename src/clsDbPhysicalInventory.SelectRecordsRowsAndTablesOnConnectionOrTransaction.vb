@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				' The '@' check throws inside the Try, so the caller gets it wrapped again by the
 				' general handler below. This text then appears after the "Error retrieving data"
@@ -27,9 +27,9 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 					' The column name is the parameter name with '@' trimmed from both ends. For
 					' example, "@Description" with value "Count%" gives "[Description] LIKE
 					' @Description", which matches any Description starting with "Count".
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			
@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 			' With several parameters the conditions are joined by AND, so a row must satisfy all
 			' of them.
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			' This overload passes no transaction. If the connection has a pending local
 			' transaction, SqlCommand refuses to execute and raises InvalidOperationException,
@@ -135,16 +135,16 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Matching here is always "=", even for strings, so '%' and '_' in a value are
 				' compared as literal characters rather than as wildcards.
-				iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -185,18 +185,18 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -349,14 +349,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -392,14 +392,14 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			' ORDER BY has to come after the WHERE clause, so it is appended only once the
 			' conditions are in place.
@@ -438,20 +438,20 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
 					' A string without '%' or '_' behaves much like an exact match. With
 					' wildcards, "A%" matches every value starting with "A".
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15
@@ -487,18 +487,18 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
 		Try
 
-			Dim iWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					iWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			
 			Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]" & _
-				If(iWhere.Count > 0, " WHERE " & Join(iWhere.ToArray(), " AND "), "")
+				If(lstWhere.Count > 0, " WHERE " & Join(lstWhere.ToArray(), " AND "), "")
 			
 			' ORDER BY has to come after the WHERE clause, so it is appended only once the
 			' conditions are in place.
