@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' Returns every row of the table, unfiltered and in whatever order the server returns them.
     ''' </summary>
     Friend Shared Function GetDataSet() As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Const strSql As String = "SELECT [ID], " & _
                                            "[OrderID], " & _
@@ -148,10 +148,10 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 Using SqlCommand As New SqlCommand(strSql, SqlConnection)
                     SqlCommand.CommandTimeout = 15
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
+                        dsData = New clsDsPIC_OrderDetail()
                         ' Rows go into the dataset table named "PIC_OrderDetail", the name
                         ' consumers read the data back from.
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' DESC".
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Dim strSql As String = "SELECT [ID], " & _
                                            "[OrderID], " & _
@@ -189,8 +189,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 Using SqlCommand As New SqlCommand(strSql, SqlConnection)
                     SqlCommand.CommandTimeout = 15
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -200,11 +200,11 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     Friend Shared Function GetDataSet(ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             ' Holds one condition per parameter, in the order the parameters were passed.
             Dim asFilter As New List(Of String)
@@ -249,8 +249,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     ' collection, so callers need fresh parameters for each call.
                     SqlCommand.Parameters.AddRange(aspParams)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -260,14 +260,14 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
     ''' Exact-match filter as in GetDataSet(ParamArray), followed by a validated ORDER BY.
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Dim asFilter As New List(Of String)
 
@@ -304,8 +304,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddRange(aspParams)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' conditions, combined with AND.
     ''' </summary>
     Friend Shared Function GetDataSetLike(ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Dim asFilter As New List(Of String)
 
@@ -363,8 +363,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddRange(aspParams)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -374,14 +374,14 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
     ''' Same mixed LIKE and "=" filter as GetDataSetLike, followed by a validated ORDER BY.
     ''' </summary>
     Friend Shared Function GetDataSetLikeSort(strOrderBy As String, ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Dim asFilter As New List(Of String)
 
@@ -424,8 +424,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddRange(aspParams)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' returned dataset.
     ''' </summary>
     Friend Shared Function GetDataSet(intID As Int32) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Const strSql As String = "SELECT [ID], " & _
                                            "[OrderID], " & _
@@ -464,8 +464,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -475,14 +475,14 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
     ''' ID lookup sorted by strOrderBy. The WHERE clause comes before ORDER BY in the fixed text.
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String, intID As Int32) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Dim strSql As String = "SELECT [ID], " & _
                                            "[OrderID], " & _
@@ -504,8 +504,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataSet: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
 
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' limits the result to one row.
     ''' </summary>
     Friend Shared Function GetRecord(intID As Int32) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Const strSql As String = "SELECT [ID], " & _
                                            "[OrderID], " & _
@@ -545,8 +545,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetRecord: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     ''' <summary>
@@ -564,7 +564,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' parameters are given. Only the error text differs.
     ''' </summary>
     Friend Shared Function GetRecord(ParamArray aspParams() As SqlParameter) As clsDsPIC_OrderDetail
-        Dim clsDsPIC_OrderDetail As clsDsPIC_OrderDetail
+        Dim dsData As clsDsPIC_OrderDetail
         Try
             Dim asFilter As New List(Of String)
 
@@ -602,8 +602,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     ' must be the same instances whose names produced those placeholders.
                     SqlCommand.Parameters.AddRange(aspParams)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDsPIC_OrderDetail = New clsDsPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDsPIC_OrderDetail, "PIC_OrderDetail")
+                        dsData = New clsDsPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dsData, "PIC_OrderDetail")
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -613,7 +613,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetRecord: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDsPIC_OrderDetail
+        Return dsData
     End Function
 
     #End Region
