@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
       Using scComm As New SqlCommand(strCmdText, scConnection)
         scComm.CommandTimeout = 15 'sec
         ' An Integer value makes AddWithValue send @ID as SQL int.
-        scComm.Parameters.AddWithValue("@ID", CType(intID, Integer))
+        scComm.Parameters.AddWithValue("@ID", intID)
 
         Using sdaAdapter As New SqlDataAdapter(scComm)
           Dim dsItemClassComponent As New clsDsItemClassComponent()
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
             " ORDER BY " & strOrderBy
       Using scComm As New SqlCommand(strCmdText, scConnection)
         scComm.CommandTimeout = 15 'sec
-        scComm.Parameters.AddWithValue("@ID", CType(intID, Integer))
+        scComm.Parameters.AddWithValue("@ID", intID)
 
         Using sdaAdapter As New SqlDataAdapter(scComm)
           Dim dsItemClassComponent As New clsDsItemClassComponent()
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
       Using scComm As New SqlCommand(strCmdText, scConnection)
         scComm.CommandTimeout = 15 'sec
         ' An ID that does not exist gives an empty table, not an exception.
-        scComm.Parameters.AddWithValue("@ID", CType(intID, Integer))
+        scComm.Parameters.AddWithValue("@ID", intID)
 
         Using sdaAdapter As New SqlDataAdapter(scComm)
           Dim dsItemClassComponent As New clsDsItemClassComponent()
