@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 			' Instantiate command and adapter
 			Using scmSelectCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 				scmSelectCommand.CommandTimeout = 15
-				scmSelectCommand.Parameters.AddWithValue("@Property", CStr(strProperty))
+				scmSelectCommand.Parameters.AddWithValue("@Property", strProperty)
 
 				Using sdaTable As New SqlDataAdapter(scmSelectCommand)
 					Using dtSource As New clsDtMRS_Config()
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 			' Instantiate command and adapter
 			Using scmSelectCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 				scmSelectCommand.CommandTimeout = 15
-				scmSelectCommand.Parameters.AddWithValue("@Property", CStr(strProperty))
+				scmSelectCommand.Parameters.AddWithValue("@Property", strProperty)
 
 				Using sdaTable As New SqlDataAdapter(scmSelectCommand)
 					Dim dtReturnTable As New clsDtMRS_Config()
@@ -540,7 +540,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 			' Instantiate command and adapter
 			Using scmSelectCommand As New SqlCommand(strSelect, scConnection, stTransaction)
 				scmSelectCommand.CommandTimeout = 15
-				scmSelectCommand.Parameters.AddWithValue("@Property", CStr(strProperty))
+				scmSelectCommand.Parameters.AddWithValue("@Property", strProperty)
 
 				Using sdaTable As New SqlDataAdapter(scmSelectCommand)
 					Dim dtReturnTable As New clsDtMRS_Config()
