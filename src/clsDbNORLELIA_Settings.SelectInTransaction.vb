@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
 
                         ' Fill opens scConnection if it is closed and closes it again afterwards.
                         ' An already open connection is left open.
-                        CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                        adpAdapter.Fill(dtTable)
 
                         If dtTable.Rows.Count > 0 Then
                             ' The cast holds only while clsDtNORLELIA_Settings creates its rows as
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     Using dtTable As New clsDtNORLELIA_Settings
 
-                        CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                        adpAdapter.Fill(dtTable)
 
                         If dtTable.Rows.Count > 0 Then
                             drRow = CType(dtTable.Rows(0), clsDrNORLELIA_Settings)
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     Using dtTable As New clsDtNORLELIA_Settings
 
-                        CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                        adpAdapter.Fill(dtTable)
 
                         If dtTable.Rows.Count > 0 Then
                             drRow = CType(dtTable.Rows(0), clsDrNORLELIA_Settings)
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                     ' is the return value.
                     dtTable = New clsDtNORLELIA_Settings
 
-                    CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                    adpAdapter.Fill(dtTable)
                 End Using
             End Using
 
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     dtTable = New clsDtNORLELIA_Settings
 
-                    CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                    adpAdapter.Fill(dtTable)
                 End Using
             End Using
 
@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     dtTable = New clsDtNORLELIA_Settings
 
-                    CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                    adpAdapter.Fill(dtTable)
                 End Using
             End Using
 
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     dtTable = New clsDtNORLELIA_Settings
 
-                    CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                    adpAdapter.Fill(dtTable)
                 End Using
             End Using
 
@@ -542,7 +542,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     dtTable = New clsDtNORLELIA_Settings
 
-                    CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                    adpAdapter.Fill(dtTable)
                 End Using
             End Using
 
@@ -618,7 +618,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 Using adpAdapter As New SqlDataAdapter(scCommand)
                     dtTable = New clsDtNORLELIA_Settings
 
-                    CType(adpAdapter, SqlDataAdapter).Fill(dtTable)
+                    adpAdapter.Fill(dtTable)
                 End Using
             End Using
 
