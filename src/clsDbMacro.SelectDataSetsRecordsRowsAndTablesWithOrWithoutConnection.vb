@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbMacro
                         da.Fill(dt)
                         ' Returns only the first row, and Nothing when no rows come back. With no
                         ' ORDER BY, the server decides which of several rows comes first.
-                        If dt.Rows.Count > 0 Then dr = DirectCast(CObj(dt.Rows(0)), clsDrMacro)
+                        If dt.Rows.Count > 0 Then dr = DirectCast(dt.Rows(0), clsDrMacro)
                     End Using
                 End Using
             End Using
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class clsDbMacro
                         ' Fill opens and closes a closed connection itself and leaves an open one
                         ' open.
                         da.Fill(dt)
-                        If dt.Rows.Count > 0 Then dr = DirectCast(CObj(dt.Rows(0)), clsDrMacro)
+                        If dt.Rows.Count > 0 Then dr = DirectCast(dt.Rows(0), clsDrMacro)
                     End Using
                 End Using
             End Using
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbMacro
                         da.Fill(dt)
                         ' With wildcards, several rows may match, and only the first one returned
                         ' is kept.
-                        If dt.Rows.Count > 0 Then dr = DirectCast(CObj(dt.Rows(0)), clsDrMacro)
+                        If dt.Rows.Count > 0 Then dr = DirectCast(dt.Rows(0), clsDrMacro)
                     End Using
                 End Using
             End Using
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class clsDbMacro
                         ' Fill restores the connection to the open or closed state it had on
                         ' entry.
                         da.Fill(dt)
-                        If dt.Rows.Count > 0 Then dr = DirectCast(CObj(dt.Rows(0)), clsDrMacro)
+                        If dt.Rows.Count > 0 Then dr = DirectCast(dt.Rows(0), clsDrMacro)
                     End Using
                 End Using
             End Using
