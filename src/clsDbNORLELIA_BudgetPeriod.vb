@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                             ' returns first. When no rows come back, drReturn stays Nothing. The
                             ' cast relies on clsDtNORLELIA_BudgetPeriod creating rows of type
                             ' clsDrNORLELIA_BudgetPeriod.
-                            If dtTable.Rows.Count > 0 Then drReturn = DirectCast(CObj(dtTable.Rows(0)), clsDrNORLELIA_BudgetPeriod)
+                            If dtTable.Rows.Count > 0 Then drReturn = DirectCast(dtTable.Rows(0), clsDrNORLELIA_BudgetPeriod)
                         End Using
                     End Using
                 End Using
@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                             sdaAdapter.Fill(dtTable)
                             ' Only the first matching row is returned, in no defined order.
                             ' Callers get Nothing when nothing matches.
-                            If dtTable.Rows.Count > 0 Then drReturn = DirectCast(CObj(dtTable.Rows(0)), clsDrNORLELIA_BudgetPeriod)
+                            If dtTable.Rows.Count > 0 Then drReturn = DirectCast(dtTable.Rows(0), clsDrNORLELIA_BudgetPeriod)
                         End Using
                     End Using
                 End Using
