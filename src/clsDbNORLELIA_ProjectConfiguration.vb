@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
                             da.Fill(dt)
 
                             'Check for record.
-                            If dt.Rows.Count > 0 Then GetDataRow = CType(CObj(dt.Rows(0)), clsDrNORLELIA_ProjectConfiguration)
+                            If dt.Rows.Count > 0 Then GetDataRow = CType(dt.Rows(0), clsDrNORLELIA_ProjectConfiguration)
 
                         End Using
                     End Using
@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
                             da.Fill(dt)
 
                             'Check for record.
-                            If dt.Rows.Count > 0 Then GetDataRow = CType(CObj(dt.Rows(0)), clsDrNORLELIA_ProjectConfiguration)
+                            If dt.Rows.Count > 0 Then GetDataRow = CType(dt.Rows(0), clsDrNORLELIA_ProjectConfiguration)
 
                         End Using
                     End Using
@@ -707,7 +707,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
                             da.Fill(dt)
 
                             'Check for record.
-                            If dt.Rows.Count > 0 Then GetDataRowLike = CType(CObj(dt.Rows(0)), clsDrNORLELIA_ProjectConfiguration)
+                            If dt.Rows.Count > 0 Then GetDataRowLike = CType(dt.Rows(0), clsDrNORLELIA_ProjectConfiguration)
 
                         End Using
                     End Using
