@@ -200,19 +200,19 @@ Partial Friend NotInheritable Class clsDbItem
                   .Parameters.Add("@BinLocation", SqlDbType.NVarChar).Value = strBinLocation
                   ' Money keeps four decimal places, so a value such as 1.23456 is not stored as
                   ' written. A value outside the money range fails when sent.
-                  .Parameters.Add("@BuydownPrice", SqlDbType.Money).Value = CObj(decBuydownPrice)
-                  .Parameters.Add("@BuydownQuantity", SqlDbType.Float).Value = CObj(dblBuydownQuantity)
-                  .Parameters.Add("@CommissionAmount", SqlDbType.Money).Value = CObj(decCommissionAmount)
-                  .Parameters.Add("@CommissionMaximum", SqlDbType.Money).Value = CObj(decCommissionMaximum)
-                  .Parameters.Add("@CommissionMode", SqlDbType.Int).Value = CObj(intCommissionMode)
+                  .Parameters.Add("@BuydownPrice", SqlDbType.Money).Value = decBuydownPrice
+                  .Parameters.Add("@BuydownQuantity", SqlDbType.Float).Value = dblBuydownQuantity
+                  .Parameters.Add("@CommissionAmount", SqlDbType.Money).Value = decCommissionAmount
+                  .Parameters.Add("@CommissionMaximum", SqlDbType.Money).Value = decCommissionMaximum
+                  .Parameters.Add("@CommissionMode", SqlDbType.Int).Value = intCommissionMode
                   ' Real is single precision and matches the Single argument. The Float parameters
                   ' below match Double.
-                  .Parameters.Add("@CommissionPercentProfit", SqlDbType.Real).Value = CObj(sngCommissionPercentProfit)
-                  .Parameters.Add("@CommissionPercentSale", SqlDbType.Real).Value = CObj(sngCommissionPercentSale)
-                  .Parameters.Add("@Description", SqlDbType.NVarChar).Value = CObj(strDescription)
-                  .Parameters.Add("@FoodStampable", SqlDbType.Bit).Value = CObj(blnFoodStampable)
-                  .Parameters.Add("@HQID", SqlDbType.Int).Value = CObj(intHQID)
-                  .Parameters.Add("@ItemNotDiscountable", SqlDbType.Bit).Value = CObj(blnItemNotDiscountable)
+                  .Parameters.Add("@CommissionPercentProfit", SqlDbType.Real).Value = sngCommissionPercentProfit
+                  .Parameters.Add("@CommissionPercentSale", SqlDbType.Real).Value = sngCommissionPercentSale
+                  .Parameters.Add("@Description", SqlDbType.NVarChar).Value = strDescription
+                  .Parameters.Add("@FoodStampable", SqlDbType.Bit).Value = blnFoodStampable
+                  .Parameters.Add("@HQID", SqlDbType.Int).Value = intHQID
+                  .Parameters.Add("@ItemNotDiscountable", SqlDbType.Bit).Value = blnItemNotDiscountable
                   ' An empty Nullable must become DBNull.Value. Boxing it directly gives Nothing,
                   ' which SqlClient treats as an unsupplied parameter rather than SQL NULL. The
                   ' same pattern repeats for each nullable date and flag below.
@@ -224,25 +224,25 @@ Partial Friend NotInheritable Class clsDbItem
                   ' DateTime accepts only 1753-01-01 onward and keeps about 1/300 of a second, so
                   ' 12:00:00.001 is stored as 12:00:00.000. This argument is not nullable, so an
                   ' unset Date (0001-01-01) is out of range and the call fails.
-                  .Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = CObj(dtLastUpdated)
+                  .Parameters.Add("@LastUpdated", SqlDbType.DateTime).Value = dtLastUpdated
                   ' Notes, like NumberFormat, maps Nothing to SQL NULL instead of failing.
                   If (strNotes Is Nothing) Then
                      .Parameters.Add("@Notes", SqlDbType.NVarChar).Value = DBNull.Value
                   Else
-                     .Parameters.Add("@Notes", SqlDbType.NVarChar).Value = CObj(strNotes)
+                     .Parameters.Add("@Notes", SqlDbType.NVarChar).Value = strNotes
                   End If
-                  .Parameters.Add("@QuantityCommitted", SqlDbType.Float).Value = CObj(dblQuantityCommitted)
-                  .Parameters.Add("@SerialNumberCount", SqlDbType.Int).Value = CObj(intSerialNumberCount)
-                  .Parameters.Add("@TareWeightPercent", SqlDbType.Float).Value = CObj(dblTareWeightPercent)
-                  .Parameters.Add("@ItemLookupCode", SqlDbType.NVarChar).Value = CObj(strItemLookupCode)
-                  .Parameters.Add("@DepartmentID", SqlDbType.Int).Value = CObj(intDepartmentID)
-                  .Parameters.Add("@CategoryID", SqlDbType.Int).Value = CObj(intCategoryID)
-                  .Parameters.Add("@MessageID", SqlDbType.Int).Value = CObj(intMessageID)
-                  .Parameters.Add("@Price", SqlDbType.Money).Value = CObj(decPrice)
-                  .Parameters.Add("@PriceA", SqlDbType.Money).Value = CObj(decPriceA)
-                  .Parameters.Add("@PriceB", SqlDbType.Money).Value = CObj(decPriceB)
-                  .Parameters.Add("@PriceC", SqlDbType.Money).Value = CObj(decPriceC)
-                  .Parameters.Add("@SalePrice", SqlDbType.Money).Value = CObj(decSalePrice)
+                  .Parameters.Add("@QuantityCommitted", SqlDbType.Float).Value = dblQuantityCommitted
+                  .Parameters.Add("@SerialNumberCount", SqlDbType.Int).Value = intSerialNumberCount
+                  .Parameters.Add("@TareWeightPercent", SqlDbType.Float).Value = dblTareWeightPercent
+                  .Parameters.Add("@ItemLookupCode", SqlDbType.NVarChar).Value = strItemLookupCode
+                  .Parameters.Add("@DepartmentID", SqlDbType.Int).Value = intDepartmentID
+                  .Parameters.Add("@CategoryID", SqlDbType.Int).Value = intCategoryID
+                  .Parameters.Add("@MessageID", SqlDbType.Int).Value = intMessageID
+                  .Parameters.Add("@Price", SqlDbType.Money).Value = decPrice
+                  .Parameters.Add("@PriceA", SqlDbType.Money).Value = decPriceA
+                  .Parameters.Add("@PriceB", SqlDbType.Money).Value = decPriceB
+                  .Parameters.Add("@PriceC", SqlDbType.Money).Value = decPriceC
+                  .Parameters.Add("@SalePrice", SqlDbType.Money).Value = decSalePrice
                   If Not dtSaleStartDate.HasValue Then
                      .Parameters.Add("@SaleStartDate", SqlDbType.DateTime).Value = DBNull.Value
                   Else
@@ -253,74 +253,74 @@ Partial Friend NotInheritable Class clsDbItem
                   Else
                      .Parameters.Add("@SaleEndDate", SqlDbType.DateTime).Value = dtSaleEndDate
                   End If
-                  .Parameters.Add("@QuantityDiscountID", SqlDbType.Int).Value = CObj(intQuantityDiscountID)
-                  .Parameters.Add("@TaxID", SqlDbType.Int).Value = CObj(intTaxID)
-                  .Parameters.Add("@ItemType", SqlDbType.SmallInt).Value = CObj(shtItemType)
-                  .Parameters.Add("@Cost", SqlDbType.Money).Value = CObj(decCost)
-                  .Parameters.Add("@Quantity", SqlDbType.Float).Value = CObj(dblQuantity)
-                  .Parameters.Add("@ReorderPoint", SqlDbType.Float).Value = CObj(dblReorderPoint)
-                  .Parameters.Add("@RestockLevel", SqlDbType.Float).Value = CObj(dblRestockLevel)
-                  .Parameters.Add("@TareWeight", SqlDbType.Float).Value = CObj(dblTareWeight)
-                  .Parameters.Add("@SupplierID", SqlDbType.Int).Value = CObj(intSupplierID)
-                  .Parameters.Add("@TagAlongItem", SqlDbType.Int).Value = CObj(intTagAlongItem)
-                  .Parameters.Add("@TagAlongQuantity", SqlDbType.Float).Value = CObj(dblTagAlongQuantity)
-                  .Parameters.Add("@ParentItem", SqlDbType.Int).Value = CObj(intParentItem)
-                  .Parameters.Add("@ParentQuantity", SqlDbType.Float).Value = CObj(dblParentQuantity)
-                  .Parameters.Add("@BarcodeFormat", SqlDbType.SmallInt).Value = CObj(shtBarcodeFormat)
-                  .Parameters.Add("@PriceLowerBound", SqlDbType.Money).Value = CObj(decPriceLowerBound)
-                  .Parameters.Add("@PriceUpperBound", SqlDbType.Money).Value = CObj(decPriceUpperBound)
-                  .Parameters.Add("@PictureName", SqlDbType.NVarChar).Value = CObj(strPictureName)
+                  .Parameters.Add("@QuantityDiscountID", SqlDbType.Int).Value = intQuantityDiscountID
+                  .Parameters.Add("@TaxID", SqlDbType.Int).Value = intTaxID
+                  .Parameters.Add("@ItemType", SqlDbType.SmallInt).Value = shtItemType
+                  .Parameters.Add("@Cost", SqlDbType.Money).Value = decCost
+                  .Parameters.Add("@Quantity", SqlDbType.Float).Value = dblQuantity
+                  .Parameters.Add("@ReorderPoint", SqlDbType.Float).Value = dblReorderPoint
+                  .Parameters.Add("@RestockLevel", SqlDbType.Float).Value = dblRestockLevel
+                  .Parameters.Add("@TareWeight", SqlDbType.Float).Value = dblTareWeight
+                  .Parameters.Add("@SupplierID", SqlDbType.Int).Value = intSupplierID
+                  .Parameters.Add("@TagAlongItem", SqlDbType.Int).Value = intTagAlongItem
+                  .Parameters.Add("@TagAlongQuantity", SqlDbType.Float).Value = dblTagAlongQuantity
+                  .Parameters.Add("@ParentItem", SqlDbType.Int).Value = intParentItem
+                  .Parameters.Add("@ParentQuantity", SqlDbType.Float).Value = dblParentQuantity
+                  .Parameters.Add("@BarcodeFormat", SqlDbType.SmallInt).Value = shtBarcodeFormat
+                  .Parameters.Add("@PriceLowerBound", SqlDbType.Money).Value = decPriceLowerBound
+                  .Parameters.Add("@PriceUpperBound", SqlDbType.Money).Value = decPriceUpperBound
+                  .Parameters.Add("@PictureName", SqlDbType.NVarChar).Value = strPictureName
                   If Not dtLastSold.HasValue Then
                      .Parameters.Add("@LastSold", SqlDbType.DateTime).Value = DBNull.Value
                   Else
                      .Parameters.Add("@LastSold", SqlDbType.DateTime).Value = dtLastSold
                   End If
-                  .Parameters.Add("@ExtendedDescription", SqlDbType.NVarChar).Value = CObj(strExtendedDescription)
-                  .Parameters.Add("@SubDescription1", SqlDbType.NVarChar).Value = CObj(strSubDescription1)
-                  .Parameters.Add("@SubDescription2", SqlDbType.NVarChar).Value = CObj(strSubDescription2)
-                  .Parameters.Add("@SubDescription3", SqlDbType.NVarChar).Value = CObj(strSubDescription3)
-                  .Parameters.Add("@UnitOfMeasure", SqlDbType.NVarChar).Value = CObj(strUnitOfMeasure)
-                  .Parameters.Add("@SubCategoryID", SqlDbType.Int).Value = CObj(intSubCategoryID)
-                  .Parameters.Add("@QuantityEntryNotAllowed", SqlDbType.Bit).Value = CObj(blnQuantityEntryNotAllowed)
-                  .Parameters.Add("@PriceMustBeEntered", SqlDbType.Bit).Value = CObj(blnPriceMustBeEntered)
-                  .Parameters.Add("@BlockSalesReason", SqlDbType.NVarChar).Value = CObj(strBlockSalesReason)
+                  .Parameters.Add("@ExtendedDescription", SqlDbType.NVarChar).Value = strExtendedDescription
+                  .Parameters.Add("@SubDescription1", SqlDbType.NVarChar).Value = strSubDescription1
+                  .Parameters.Add("@SubDescription2", SqlDbType.NVarChar).Value = strSubDescription2
+                  .Parameters.Add("@SubDescription3", SqlDbType.NVarChar).Value = strSubDescription3
+                  .Parameters.Add("@UnitOfMeasure", SqlDbType.NVarChar).Value = strUnitOfMeasure
+                  .Parameters.Add("@SubCategoryID", SqlDbType.Int).Value = intSubCategoryID
+                  .Parameters.Add("@QuantityEntryNotAllowed", SqlDbType.Bit).Value = blnQuantityEntryNotAllowed
+                  .Parameters.Add("@PriceMustBeEntered", SqlDbType.Bit).Value = blnPriceMustBeEntered
+                  .Parameters.Add("@BlockSalesReason", SqlDbType.NVarChar).Value = strBlockSalesReason
                   If Not dtBlockSalesAfterDate.HasValue Then
                      .Parameters.Add("@BlockSalesAfterDate", SqlDbType.DateTime).Value = DBNull.Value
                   Else
                      .Parameters.Add("@BlockSalesAfterDate", SqlDbType.DateTime).Value = dtBlockSalesAfterDate
                   End If
-                  .Parameters.Add("@Weight", SqlDbType.Float).Value = CObj(dblWeight)
-                  .Parameters.Add("@Taxable", SqlDbType.Bit).Value = CObj(blnTaxable)
+                  .Parameters.Add("@Weight", SqlDbType.Float).Value = dblWeight
+                  .Parameters.Add("@Taxable", SqlDbType.Bit).Value = blnTaxable
                   If Not dtBlockSalesBeforeDate.HasValue Then
                      .Parameters.Add("@BlockSalesBeforeDate", SqlDbType.DateTime).Value = DBNull.Value
                   Else
                      .Parameters.Add("@BlockSalesBeforeDate", SqlDbType.DateTime).Value = dtBlockSalesBeforeDate
                   End If
-                  .Parameters.Add("@LastCost", SqlDbType.Money).Value = CObj(decLastCost)
-                  .Parameters.Add("@ReplacementCost", SqlDbType.Money).Value = CObj(decReplacementCost)
-                  .Parameters.Add("@WebItem", SqlDbType.Bit).Value = CObj(blnWebItem)
-                  .Parameters.Add("@BlockSalesType", SqlDbType.Int).Value = CObj(intBlockSalesType)
-                  .Parameters.Add("@BlockSalesScheduleID", SqlDbType.Int).Value = CObj(intBlockSalesScheduleID)
-                  .Parameters.Add("@SaleType", SqlDbType.Int).Value = CObj(intSaleType)
-                  .Parameters.Add("@SaleScheduleID", SqlDbType.Int).Value = CObj(intSaleScheduleID)
-                  .Parameters.Add("@Consignment", SqlDbType.Bit).Value = CObj(blnConsignment)
-                  .Parameters.Add("@Inactive", SqlDbType.Bit).Value = CObj(blnInactive)
+                  .Parameters.Add("@LastCost", SqlDbType.Money).Value = decLastCost
+                  .Parameters.Add("@ReplacementCost", SqlDbType.Money).Value = decReplacementCost
+                  .Parameters.Add("@WebItem", SqlDbType.Bit).Value = blnWebItem
+                  .Parameters.Add("@BlockSalesType", SqlDbType.Int).Value = intBlockSalesType
+                  .Parameters.Add("@BlockSalesScheduleID", SqlDbType.Int).Value = intBlockSalesScheduleID
+                  .Parameters.Add("@SaleType", SqlDbType.Int).Value = intSaleType
+                  .Parameters.Add("@SaleScheduleID", SqlDbType.Int).Value = intSaleScheduleID
+                  .Parameters.Add("@Consignment", SqlDbType.Bit).Value = blnConsignment
+                  .Parameters.Add("@Inactive", SqlDbType.Bit).Value = blnInactive
                   If Not dtLastCounted.HasValue Then
                      .Parameters.Add("@LastCounted", SqlDbType.DateTime).Value = DBNull.Value
                   Else
                      .Parameters.Add("@LastCounted", SqlDbType.DateTime).Value = dtLastCounted
                   End If
-                  .Parameters.Add("@DoNotOrder", SqlDbType.Bit).Value = CObj(blnDoNotOrder)
-                  .Parameters.Add("@MSRP", SqlDbType.Money).Value = CObj(decMSRP)
+                  .Parameters.Add("@DoNotOrder", SqlDbType.Bit).Value = blnDoNotOrder
+                  .Parameters.Add("@MSRP", SqlDbType.Money).Value = decMSRP
                   ' DateCreated is overwritten on every call and follows the same DateTime range
                   ' rule as LastUpdated.
-                  .Parameters.Add("@DateCreated", SqlDbType.DateTime).Value = CObj(dtDateCreated)
+                  .Parameters.Add("@DateCreated", SqlDbType.DateTime).Value = dtDateCreated
                   .Parameters.Add("@Content", SqlDbType.NVarChar).Value = strContent
-                  .Parameters.Add("@UsuallyShip", SqlDbType.NVarChar).Value = CObj(strUsuallyShip)
+                  .Parameters.Add("@UsuallyShip", SqlDbType.NVarChar).Value = strUsuallyShip
                   If (strNumberFormat Is Nothing) Then
                      .Parameters.Add("@NumberFormat", SqlDbType.NVarChar).Value = DBNull.Value
                   Else
-                     .Parameters.Add("@NumberFormat", SqlDbType.NVarChar).Value = CObj(strNumberFormat)
+                     .Parameters.Add("@NumberFormat", SqlDbType.NVarChar).Value = strNumberFormat
                   End If
                   ' These flags are three-state. No value writes NULL, which is distinct from
                   ' False.
@@ -339,13 +339,13 @@ Partial Friend NotInheritable Class clsDbItem
                   Else
                      .Parameters.Add("@IsAutogenerated", SqlDbType.Bit).Value = blnIsAutogenerated
                   End If
-                  .Parameters.Add("@IsGlobalvoucher", SqlDbType.Bit).Value = CObj(blnIsGlobalvoucher)
+                  .Parameters.Add("@IsGlobalvoucher", SqlDbType.Bit).Value = blnIsGlobalvoucher
                   If Not blnDeleteZeroBalanceEntry.HasValue Then
                      .Parameters.Add("@DeleteZeroBalanceEntry", SqlDbType.Bit).Value = DBNull.Value
                   Else
                      .Parameters.Add("@DeleteZeroBalanceEntry", SqlDbType.Bit).Value = blnDeleteZeroBalanceEntry
                   End If
-                  .Parameters.Add("@TenderID", SqlDbType.Int).Value = CObj(intTenderID)
+                  .Parameters.Add("@TenderID", SqlDbType.Int).Value = intTenderID
                   ' The affected-row count is discarded. An ID that matches no row completes
                   ' without error and changes nothing.
                   .ExecuteNonQuery()
