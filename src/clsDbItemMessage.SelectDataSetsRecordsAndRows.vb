@@ -52,16 +52,16 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         ' that name rather than into a new default table.
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 ' The Dispose in the Finally below also closes the connection, so it is released
                 ' even when Fill throws before this line.
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -113,14 +113,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -174,14 +174,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -236,14 +236,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -287,14 +287,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -337,14 +337,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -408,14 +408,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -463,14 +463,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -520,14 +520,14 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         dsData = New clsDsItemMessage()
                         adData.Fill(dsData, "ItemMessage")
                     Finally
-                        If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                        If Not adData Is Nothing Then adData.Dispose()
                     End Try
                 Finally
-                    If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                    If Not cmdData Is Nothing Then cmdData.Dispose()
                 End Try
                 scData.Close()
             Finally
-                If Not scData Is Nothing Then DirectCast(scData, IDisposable).Dispose()
+                If Not scData Is Nothing Then scData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -575,13 +575,13 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         ' table is read to get it.
                         If dtData.Rows.Count > 0 Then drAnswer = DirectCast(dtData.Rows(0), clsDrItemMessage)
                     Finally
-                        If Not dtData Is Nothing Then DirectCast(dtData, IDisposable).Dispose()
+                        If Not dtData Is Nothing Then dtData.Dispose()
                     End Try
                 Finally
-                    If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                    If Not adData Is Nothing Then adData.Dispose()
                 End Try
             Finally
-                If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                If Not cmdData Is Nothing Then cmdData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
@@ -637,13 +637,13 @@ Partial Friend NotInheritable Class clsDbItemMessage
                         ' ORDER BY, which row comes first is up to the server.
                         If dtData.Rows.Count > 0 Then drAnswer = DirectCast(dtData.Rows(0), clsDrItemMessage)
                     Finally
-                        If Not dtData Is Nothing Then DirectCast(dtData, IDisposable).Dispose()
+                        If Not dtData Is Nothing Then dtData.Dispose()
                     End Try
                 Finally
-                    If Not adData Is Nothing Then DirectCast(adData, IDisposable).Dispose()
+                    If Not adData Is Nothing Then adData.Dispose()
                 End Try
             Finally
-                If Not cmdData Is Nothing Then DirectCast(cmdData, IDisposable).Dispose()
+                If Not cmdData Is Nothing Then cmdData.Dispose()
             End Try
         Catch exThread As Threading.ThreadAbortException
             Throw
