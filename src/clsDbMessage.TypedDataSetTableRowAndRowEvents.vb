@@ -112,8 +112,7 @@ Partial Friend NotInheritable Class clsDbMessage
         ''' filled throws InvalidCastException.
         ''' </summary>
         Public Function NewMessageRow() As clsDrMessage
-            Dim r As clsDrMessage = CType(Me.NewRow, clsDrMessage)
-            Return r
+            Return CType(Me.NewRow, clsDrMessage)
         End Function
 
         Protected Overrides Function NewRowFromBuilder(ByVal builder As System.Data.DataRowBuilder) As System.Data.DataRow
