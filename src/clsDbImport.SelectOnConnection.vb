@@ -388,12 +388,12 @@ Partial Friend NotInheritable Class clsDbImport
             Using comm As New System.Data.SqlClient.SqlCommand(strSQL, scConnection)
                 comm.CommandTimeout = 15
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
+                    Dim ds As New clsDsImport
                     ' The table name selects which table of the data set receives the rows. If
                     ' clsDsImport has no table called "Import", Fill adds one with columns taken
                     ' from the result.
-                    da.Fill(dt, "Import")
-                    Return dt
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -433,9 +433,9 @@ Partial Friend NotInheritable Class clsDbImport
             Using comm As New System.Data.SqlClient.SqlCommand(strSQL, scConnection)
                 comm.CommandTimeout = 15
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -491,9 +491,9 @@ Partial Friend NotInheritable Class clsDbImport
                 comm.CommandTimeout = 15
                 comm.Parameters.AddRange(aspParams)
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -552,9 +552,9 @@ Partial Friend NotInheritable Class clsDbImport
                 comm.CommandTimeout = 15
                 comm.Parameters.AddRange(aspParams)
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -613,9 +613,9 @@ Partial Friend NotInheritable Class clsDbImport
                 comm.CommandTimeout = 15
                 comm.Parameters.AddRange(aspParams)
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -679,9 +679,9 @@ Partial Friend NotInheritable Class clsDbImport
                 comm.CommandTimeout = 15
                 comm.Parameters.AddRange(aspParams)
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -722,9 +722,9 @@ Partial Friend NotInheritable Class clsDbImport
                 ' The Integer argument makes @ID an int parameter.
                 comm.Parameters.AddWithValue("@ID", intID)
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
@@ -766,9 +766,9 @@ Partial Friend NotInheritable Class clsDbImport
                 comm.CommandTimeout = 15
                 comm.Parameters.AddWithValue("@ID", intID)
                 Using da As New System.Data.SqlClient.SqlDataAdapter(comm)
-                    Dim dt As New clsDsImport
-                    da.Fill(dt, "Import")
-                    Return dt
+                    Dim ds As New clsDsImport
+                    da.Fill(ds, "Import")
+                    Return ds
                 End Using
             End Using
 
