@@ -52,11 +52,11 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 ' parameters.
                 cmdSelect.Parameters.AddRange(aspParams)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
+                    Dim ds As New clsDsItemClassComponent
                     ' The table name must match the typed table in clsDsItemClassComponent so the
                     ' rows land in that typed table. No match gives an empty table, not Nothing.
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -110,9 +110,9 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 cmdSelect.CommandTimeout = 15
                 cmdSelect.Parameters.AddRange(aspParams)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    Dim ds As New clsDsItemClassComponent
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -165,9 +165,9 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 cmdSelect.CommandTimeout = 15
                 cmdSelect.Parameters.AddRange(aspParams)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    Dim ds As New clsDsItemClassComponent
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -198,9 +198,9 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 ' int.
                 cmdSelect.Parameters.AddWithValue("@ID", intID)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    Dim ds As New clsDsItemClassComponent
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -228,9 +228,9 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 cmdSelect.CommandTimeout = 15
                 cmdSelect.Parameters.AddWithValue("@ID", intID)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    Dim ds As New clsDsItemClassComponent
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -274,9 +274,9 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 cmdSelect.CommandTimeout = 15
                 cmdSelect.Parameters.AddRange(aspParams)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    Dim ds As New clsDsItemClassComponent
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -324,9 +324,9 @@ Partial Friend NotInheritable Class clsDbItemClassComponent
                 cmdSelect.CommandTimeout = 15
                 cmdSelect.Parameters.AddRange(aspParams)
                 Using daAdapter As New SqlDataAdapter(cmdSelect)
-                    Dim dt As New clsDsItemClassComponent
-                    daAdapter.Fill(dt, "ItemClassComponent")
-                    Return dt
+                    Dim ds As New clsDsItemClassComponent
+                    daAdapter.Fill(ds, "ItemClassComponent")
+                    Return ds
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
