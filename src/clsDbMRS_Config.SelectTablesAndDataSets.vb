@@ -474,13 +474,13 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Using sqlDA As New SqlClient.SqlDataAdapter(sqlComm)
 
             ' Create a new DataSet object for inserting the selected rows.
-            Dim dt As New clsDsMRS_Config
+            Dim ds As New clsDsMRS_Config
 
             ' Fill the data set.
-            sqlDA.Fill(dt, "MRS_Config")
+            sqlDA.Fill(ds, "MRS_Config")
 
             ' Return the data set.
-            Return dt
+            Return ds
           End Using
         End Using
         sqlConn.Close()
@@ -522,13 +522,13 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Using sqlDA As New SqlClient.SqlDataAdapter(sqlComm)
 
             ' Create a new DataSet object for inserting the selected rows.
-            Dim dt As New clsDsMRS_Config
+            Dim ds As New clsDsMRS_Config
 
             ' Fill the data set.
-            sqlDA.Fill(dt, "MRS_Config")
+            sqlDA.Fill(ds, "MRS_Config")
 
             ' Return the data set.
-            Return dt
+            Return ds
           End Using
         End Using
         sqlConn.Close()
@@ -596,14 +596,14 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Using sqlDA As New SqlDataAdapter(sqlComm)
 
             ' Create a new DataSet object for inserting the selected rows.
-            Dim dt As New clsDsMRS_Config
+            Dim ds As New clsDsMRS_Config
 
             ' Fill the data set.
-            sqlDA.Fill(dt, _
+            sqlDA.Fill(ds, _
                "MRS_Config")
 
             ' Return the data set.
-            Return dt
+            Return ds
           End Using
         End Using
         sqlConn.Close()
@@ -673,14 +673,14 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Using sqlDA As New SqlClient.SqlDataAdapter(sqlComm)
 
             ' Create a new DataSet object for inserting the selected rows.
-            Dim dt As New clsDsMRS_Config
+            Dim ds As New clsDsMRS_Config
 
             ' Fill the current DataSet using the specified mapping.
-            sqlDA.Fill(dt, _
+            sqlDA.Fill(ds, _
               "MRS_Config")
 
             ' Return the data set.
-            Return dt
+            Return ds
           End Using
         End Using
         sqlConn.Close()
@@ -753,14 +753,14 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Using sqlDA As New SqlDataAdapter(sqlComm)
 
             ' Create a new DataSet object for inserting the selected rows.
-            Dim dt As New clsDsMRS_Config
+            Dim ds As New clsDsMRS_Config
 
             ' Fill the data set.
-            sqlDA.Fill(dt, _
+            sqlDA.Fill(ds, _
                "MRS_Config")
 
             ' Return the data set.
-            Return dt
+            Return ds
           End Using
         End Using
         sqlConn.Close()
@@ -835,14 +835,14 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Using sqlDA As New SqlClient.SqlDataAdapter(sqlComm)
 
             ' Create a new DataSet object for inserting the selected rows.
-            Dim dt As New clsDsMRS_Config
+            Dim ds As New clsDsMRS_Config
 
             ' Fill the current DataSet using the specified mapping.
-            sqlDA.Fill(dt, _
+            sqlDA.Fill(ds, _
               "MRS_Config")
 
             ' Return the data set.
-            Return dt
+            Return ds
           End Using
         End Using
         sqlConn.Close()
