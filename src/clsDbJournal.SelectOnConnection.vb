@@ -184,11 +184,11 @@ Partial Friend NotInheritable Class clsDbJournal
 
 				Using adtSql As New SqlDataAdapter(cmdSql)
 
-					Dim dtSet As New clsDsJournal()
+					Dim dsJournal As New clsDsJournal()
 					' The table name must match the typed data set's Journal table, so that
 					' the rows land there and not in a new untyped table.
-					adtSql.Fill(dtSet, "Journal")
-					Return (dtSet)
+					adtSql.Fill(dsJournal, "Journal")
+					Return (dsJournal)
 
 				End Using
 
@@ -222,9 +222,9 @@ Partial Friend NotInheritable Class clsDbJournal
 
 				Using adtSql As New SqlDataAdapter(cmdSql)
 
-					Dim dtSet As New clsDsJournal()
-					adtSql.Fill(dtSet, "Journal")
-					Return (dtSet)
+					Dim dsJournal As New clsDsJournal()
+					adtSql.Fill(dsJournal, "Journal")
+					Return (dsJournal)
 
 				End Using
 
