@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrNORLELIA_BudgetPeriod
         ' This stays Nothing when no row matches, which is the "not found" result callers must
         ' check for.
-        Dim dtlResults As clsDrNORLELIA_BudgetPeriod = Nothing
+        Dim drResult As clsDrNORLELIA_BudgetPeriod = Nothing
 
         Try
             'Declarations
@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                                 ' The cast relies on clsDtNORLELIA_BudgetPeriod creating rows of type
                                 ' clsDrNORLELIA_BudgetPeriod; a failed cast is wrapped by the catch
                                 ' below.
-                                dtlResults = DirectCast(dtlOutput.Rows(0), clsDrNORLELIA_BudgetPeriod)
+                                drResult = DirectCast(dtlOutput.Rows(0), clsDrNORLELIA_BudgetPeriod)
                             End If
                         End Using
                     End Using
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Throw New ApplicationException("clsDbNORLELIA_BudgetPeriod.GetDataRow: Error retrieving data from table ""NORLELIA_BudgetPeriod"": " & ex.Message, ex)
         End Try
 
-        Return dtlResults
+        Return drResult
     End Function
 
     ''' <summary>
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSet() As clsDsNORLELIA_BudgetPeriod
 
-        Dim dtlResults As clsDsNORLELIA_BudgetPeriod
+        Dim dsResults As clsDsNORLELIA_BudgetPeriod
 
         Try
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
@@ -400,11 +400,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
                     'Run the query 
                     Using objAdapter As New SqlClient.SqlDataAdapter(objCommand)
-                        dtlResults = New clsDsNORLELIA_BudgetPeriod()
+                        dsResults = New clsDsNORLELIA_BudgetPeriod()
                         ' The source table name sends the rows into the data set's table named
                         ' "NORLELIA_BudgetPeriod". Without it the adapter would use its default name
                         ' "Table" and add a separate table instead.
-                        objAdapter.Fill(dtlResults, "NORLELIA_BudgetPeriod")
+                        objAdapter.Fill(dsResults, "NORLELIA_BudgetPeriod")
                     End Using
 
                 End Using
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Throw New ApplicationException("clsDbNORLELIA_BudgetPeriod.GetDataSet: Error retrieving data from table ""NORLELIA_BudgetPeriod"": " & ex.Message, ex)
         End Try
 
-        Return dtlResults
+        Return dsResults
     End Function
 
     ''' <summary>
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String) As clsDsNORLELIA_BudgetPeriod
 
-        Dim dtlResults As clsDsNORLELIA_BudgetPeriod
+        Dim dsResults As clsDsNORLELIA_BudgetPeriod
 
         Try
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod] ORDER BY " & CheckOrderBy(strOrderBy)
@@ -442,8 +442,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
                     'Run the query 
                     Using objAdapter As New SqlClient.SqlDataAdapter(objCommand)
-                        dtlResults = New clsDsNORLELIA_BudgetPeriod()
-                        objAdapter.Fill(dtlResults, "NORLELIA_BudgetPeriod")
+                        dsResults = New clsDsNORLELIA_BudgetPeriod()
+                        objAdapter.Fill(dsResults, "NORLELIA_BudgetPeriod")
                     End Using
 
                 End Using
@@ -458,7 +458,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Throw New ApplicationException("clsDbNORLELIA_BudgetPeriod.GetDataSet: Error retrieving data from table ""NORLELIA_BudgetPeriod"": " & ex.Message, ex)
         End Try
 
-        Return dtlResults
+        Return dsResults
     End Function
 
     ''' <summary>
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsNORLELIA_BudgetPeriod
 
-        Dim dtlResults As clsDsNORLELIA_BudgetPeriod
+        Dim dsResults As clsDsNORLELIA_BudgetPeriod
 
         Try
             'Declarations
@@ -491,8 +491,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
                     'Run the query 
                     Using objAdapter As New SqlClient.SqlDataAdapter(objCommand)
-                        dtlResults = New clsDsNORLELIA_BudgetPeriod()
-                        objAdapter.Fill(dtlResults, "NORLELIA_BudgetPeriod")
+                        dsResults = New clsDsNORLELIA_BudgetPeriod()
+                        objAdapter.Fill(dsResults, "NORLELIA_BudgetPeriod")
                     End Using
 
                 End Using
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Throw New ApplicationException("clsDbNORLELIA_BudgetPeriod.GetDataSet: Error retrieving data from table ""NORLELIA_BudgetPeriod"": " & ex.Message, ex)
         End Try
 
-        Return dtlResults
+        Return dsResults
     End Function
 
     ''' <summary>
@@ -515,7 +515,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsNORLELIA_BudgetPeriod
 
-        Dim dtlResults As clsDsNORLELIA_BudgetPeriod
+        Dim dsResults As clsDsNORLELIA_BudgetPeriod
 
         Try
             'Declarations
@@ -541,8 +541,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
                     'Run the query 
                     Using objAdapter As New SqlClient.SqlDataAdapter(objCommand)
-                        dtlResults = New clsDsNORLELIA_BudgetPeriod()
-                        objAdapter.Fill(dtlResults, "NORLELIA_BudgetPeriod")
+                        dsResults = New clsDsNORLELIA_BudgetPeriod()
+                        objAdapter.Fill(dsResults, "NORLELIA_BudgetPeriod")
                     End Using
 
                 End Using
@@ -557,7 +557,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Throw New ApplicationException("clsDbNORLELIA_BudgetPeriod.GetDataSet: Error retrieving data from table ""NORLELIA_BudgetPeriod"": " & ex.Message, ex)
         End Try
 
-        Return dtlResults
+        Return dsResults
     End Function
 
     ''' <summary>
