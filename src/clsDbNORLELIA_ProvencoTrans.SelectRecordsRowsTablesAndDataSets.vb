@@ -47,11 +47,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
         ' needs its own parameter objects.
         cmSelect.Parameters.AddRange(aspParams)
         Using daSelect As New SqlDataAdapter(cmSelect)
-          Dim tblResults As New clsDsNORLELIA_ProvencoTrans()
+          Dim dsResults As New clsDsNORLELIA_ProvencoTrans()
           ' Fill puts the rows into the data set's table of this name; any other name would make
           ' Fill add a separate table instead of filling the typed one.
-          daSelect.Fill(tblResults, "NORLELIA_ProvencoTrans")
-          Return tblResults
+          daSelect.Fill(dsResults, "NORLELIA_ProvencoTrans")
+          Return dsResults
         End Using
       End Using
     Catch expException As Threading.ThreadAbortException
@@ -402,9 +402,9 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
       Using cmSelect As New SqlCommand(strSql, scConnection, stTransaction)
         cmSelect.CommandTimeout = 15
         Using daSelect As New SqlDataAdapter(cmSelect)
-          Dim tblResults As New clsDsNORLELIA_ProvencoTrans()
-          daSelect.Fill(tblResults, "NORLELIA_ProvencoTrans")
-          Return tblResults
+          Dim dsResults As New clsDsNORLELIA_ProvencoTrans()
+          daSelect.Fill(dsResults, "NORLELIA_ProvencoTrans")
+          Return dsResults
         End Using
       End Using
     Catch expException As Threading.ThreadAbortException
