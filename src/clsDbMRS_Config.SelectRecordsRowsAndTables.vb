@@ -55,11 +55,11 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 				scmSelectCommand.Parameters.AddRange(aspParams)
 
 				Using sdaMrs_Config As New SqlDataAdapter(scmSelectCommand)
-					Dim nRecords As New clsDsMRS_Config()
+					Dim dsRecords As New clsDsMRS_Config()
 					' Filling by the name "MRS_Config" puts the rows into that named table of the
 					' typed dataset and not into a default table.
-					sdaMrs_Config.Fill(nRecords, "MRS_Config")
-					Return nRecords
+					sdaMrs_Config.Fill(dsRecords, "MRS_Config")
+					Return dsRecords
 				End Using
 			End Using
 
