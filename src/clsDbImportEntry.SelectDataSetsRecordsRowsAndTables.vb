@@ -47,14 +47,14 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
+            Using scCommand As New SqlCommand(strSql, scConnection)
                 ' The timeout is in seconds. A query that runs longer fails, and the catch
                 ' below wraps the timeout.
-                spCommand.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' ADO.NET lets a SqlParameter belong to only one command's collection at a
                 ' time, so callers pass new parameter objects on each call.
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     ' The name "ImportEntry" makes Fill load the typed table of that name in
                     ' the data set. Any other name would add a separate untyped table.
@@ -108,10 +108,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             End If
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -164,10 +164,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -200,11 +200,11 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql = "SELECT [ID], [ImportID], [ItemID], [Previous], [New], [Field], [AdditionalInfo], [DBTimeStamp] FROM [ImportEntry] WHERE [ID] = @ID"
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
                 ' AddWithValue infers the SQL type from the Integer argument.
-                spCommand.Parameters.AddWithValue("@ID", intID)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+                scCommand.Parameters.AddWithValue("@ID", intID)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -239,10 +239,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql = "SELECT [ID], [ImportID], [ItemID], [Previous], [New], [Field], [AdditionalInfo], [DBTimeStamp] FROM [ImportEntry] WHERE [ID] = @ID ORDER BY " & CheckOrderBy(strOrderBy)
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddWithValue("@ID", intID)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddWithValue("@ID", intID)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -275,10 +275,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql = "SELECT [ID], [ImportID], [ItemID], [Previous], [New], [Field], [AdditionalInfo], [DBTimeStamp] FROM [ImportEntry] WHERE [ID] = @ID"
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddWithValue("@ID", intID)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddWithValue("@ID", intID)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -321,10 +321,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             End If
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -371,10 +371,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             End If
 
             ' populate data set
-            Using spCommand As New SqlCommand(strSql, scConnection)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dsTemp As New clsDsImportEntry
                     sdaAdapter.Fill(dsTemp, "ImportEntry")
                     Return dsTemp
@@ -412,9 +412,9 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql = "SELECT [ID], [ImportID], [ItemID], [Previous], [New], [Field], [AdditionalInfo], [DBTimeStamp] FROM [ImportEntry]"
 
             ' populate data row
-            Using spCommand As New SqlCommand(strSql, scConnection, stTransaction)
-                spCommand.CommandTimeout = 15
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
+                scCommand.CommandTimeout = 15
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Using dtTemp As New clsDbImportEntry.clsDtImportEntry
                         sdaAdapter.Fill(dtTemp)
                         ' Only the first row is kept; any other matches are dropped.
@@ -468,10 +468,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             End If
 
             ' populate data row
-            Using spCommand As New SqlCommand(strSql, scConnection, stTransaction)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Using dtTemp As New clsDbImportEntry.clsDtImportEntry
                         sdaAdapter.Fill(dtTemp)
                         If dtTemp.Rows.Count > 0 Then
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
                         End If
                     End Using
                 End Using
-                spCommand.Parameters.Clear()
+                scCommand.Parameters.Clear()
             End Using
 
         Catch ex As Threading.ThreadAbortException
@@ -527,10 +527,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             End If
 
             ' populate data row
-            Using spCommand As New SqlCommand(strSql, scConnection, stTransaction)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddRange(aspParams)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Using dtTemp As New clsDbImportEntry.clsDtImportEntry
                         sdaAdapter.Fill(dtTemp)
                         If dtTemp.Rows.Count > 0 Then
@@ -567,10 +567,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql = "SELECT [ID], [ImportID], [ItemID], [Previous], [New], [Field], [AdditionalInfo], [DBTimeStamp] FROM [ImportEntry] WHERE [ID] = @ID"
 
             ' populate data row
-            Using spCommand As New SqlCommand(strSql, scConnection, stTransaction)
-                spCommand.CommandTimeout = 15
-                spCommand.Parameters.AddWithValue("@ID", intID)
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
+                scCommand.CommandTimeout = 15
+                scCommand.Parameters.AddWithValue("@ID", intID)
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Using dtTemp As New clsDbImportEntry.clsDtImportEntry
                         sdaAdapter.Fill(dtTemp)
                         ' A missing ID is not an error; the caller has to test for Nothing.
@@ -607,9 +607,9 @@ Partial Friend NotInheritable Class clsDbImportEntry
             strSql = "SELECT [ID], [ImportID], [ItemID], [Previous], [New], [Field], [AdditionalInfo], [DBTimeStamp] FROM [ImportEntry]"
 
             ' populate data table
-            Using spCommand As New SqlCommand(strSql, scConnection, stTransaction)
-                spCommand.CommandTimeout = 15
-                Using sdaAdapter As New SqlDataAdapter(spCommand)
+            Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
+                scCommand.CommandTimeout = 15
+                Using sdaAdapter As New SqlDataAdapter(scCommand)
                     Dim dtTemp As New clsDbImportEntry.clsDtImportEntry
                     sdaAdapter.Fill(dtTemp)
                     Return dtTemp
