@@ -51,37 +51,37 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			If slWhereTerms.Count > 0 Then strSQL &= " WHERE " & Join(slWhereTerms.ToArray, " AND ")
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve a single row of data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object based on parameters to this function.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
-						Using dtExample As New clsDtNORLELIA_ProvencoTrans
+						Using dtTable As New clsDtNORLELIA_ProvencoTrans
 
 							' Retrieve data from the database.
-							daExample.Fill(dtExample)
+							daSelect.Fill(dtTable)
 
 							' If we have data, create datarow object.
-							If dtExample.Rows.Count > 0 Then drReturn = DirectCast(dtExample.Rows(0), clsDrNORLELIA_ProvencoTrans)
+							If dtTable.Rows.Count > 0 Then drReturn = DirectCast(dtTable.Rows(0), clsDrNORLELIA_ProvencoTrans)
 
-						End Using ' dtExample
+						End Using ' dtTable
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -121,29 +121,29 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 				"FROM [NORLELIA_ProvencoTrans]"
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
 						dtReturn = New clsDtNORLELIA_ProvencoTrans
 
 						' Retrieve data from the database.
-						daExample.Fill(dtReturn)
+						daSelect.Fill(dtReturn)
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -182,29 +182,29 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 				"ORDER BY " & GetCheckedOrderBy(strOrderBy)
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
 						dtReturn = New clsDtNORLELIA_ProvencoTrans
 
 						' Retrieve data from the database.
-						daExample.Fill(dtReturn)
+						daSelect.Fill(dtReturn)
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -256,32 +256,32 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			If slWhereTerms.Count > 0 Then strSQL &= " WHERE " & Join(slWhereTerms.ToArray, " AND ")
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
 						dtReturn = New clsDtNORLELIA_ProvencoTrans
 
 						' Retrieve filtered data from the database.
-						daExample.Fill(dtReturn)
+						daSelect.Fill(dtReturn)
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -334,32 +334,32 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			strSQL &= " ORDER BY " & GetCheckedOrderBy(strOrderBy)
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
 						dtReturn = New clsDtNORLELIA_ProvencoTrans
 
 						' Retrieve filtered data from the database.
-						daExample.Fill(dtReturn)
+						daSelect.Fill(dtReturn)
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -414,32 +414,32 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			If slWhereTerms.Count > 0 Then strSQL &= " WHERE " & Join(slWhereTerms.ToArray, " AND ")
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
 						dtReturn = New clsDtNORLELIA_ProvencoTrans
 
 						' Retrieve filtered data from the database.
-						daExample.Fill(dtReturn)
+						daSelect.Fill(dtReturn)
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -497,32 +497,32 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			strSQL &= " ORDER BY " & GetCheckedOrderBy(strOrderBy)
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create datatable to hold the data.
 						dtReturn = New clsDtNORLELIA_ProvencoTrans
 
 						' Retrieve filtered data from the database.
-						daExample.Fill(dtReturn)
+						daSelect.Fill(dtReturn)
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -562,29 +562,29 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 				"FROM [NORLELIA_ProvencoTrans]"
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create dataset to hold the data.
 						dsReturn = New clsDsNORLELIA_ProvencoTrans
 
 						' Retrieve data from the database.
-						daExample.Fill(dsReturn, "NORLELIA_ProvencoTrans")
+						daSelect.Fill(dsReturn, "NORLELIA_ProvencoTrans")
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -622,29 +622,29 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 				"ORDER BY " & GetCheckedOrderBy(strOrderBy)
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create dataset to hold the data.
 						dsReturn = New clsDsNORLELIA_ProvencoTrans
 
 						' Retrieve data from the database.
-						daExample.Fill(dsReturn, "NORLELIA_ProvencoTrans")
+						daSelect.Fill(dsReturn, "NORLELIA_ProvencoTrans")
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -693,32 +693,32 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			If slWhereTerms.Count > 0 Then strSQL &= " WHERE " & Join(slWhereTerms.ToArray, " AND ")
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create dataset to hold the data.
 						dsReturn = New clsDsNORLELIA_ProvencoTrans
 
 						' Retrieve filtered data from the database.
-						daExample.Fill(dsReturn, "NORLELIA_ProvencoTrans")
+						daSelect.Fill(dsReturn, "NORLELIA_ProvencoTrans")
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
@@ -772,32 +772,32 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 			strSQL &= " ORDER BY " & GetCheckedOrderBy(strOrderBy)
 
 			' Open a connection to the data store.
-			Using dcExample As New SqlConnection(Settings.RmsConnectionString)
-				dcExample.Open()
+			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
 				' Create command we'll use to retrieve data.
-				Using dcSelect As New SqlCommand(strSQL, dcExample)
+				Using cmdSelect As New SqlCommand(strSQL, scConnection)
 					' Change command timeout.
-					dcSelect.CommandTimeout = 15
+					cmdSelect.CommandTimeout = 15
 
 					' Add parameters to command object.
-					dcSelect.Parameters.AddRange(aspParams)
+					cmdSelect.Parameters.AddRange(aspParams)
 
 					' Create database adapter for executing select command.
-					Using daExample As New SqlDataAdapter(dcSelect)
+					Using daSelect As New SqlDataAdapter(cmdSelect)
 
 						' Create dataset to hold the data.
 						dsReturn = New clsDsNORLELIA_ProvencoTrans
 
 						' Retrieve filtered data from the database.
-						daExample.Fill(dsReturn, "NORLELIA_ProvencoTrans")
+						daSelect.Fill(dsReturn, "NORLELIA_ProvencoTrans")
 
-					End Using ' daExample
+					End Using ' daSelect
 
-				End Using ' dcSelect
+				End Using ' cmdSelect
 
-				dcExample.Close()
-			End Using ' dcExample
+				scConnection.Close()
+			End Using ' scConnection
 
 		Catch ex As Threading.ThreadAbortException
 			Throw
