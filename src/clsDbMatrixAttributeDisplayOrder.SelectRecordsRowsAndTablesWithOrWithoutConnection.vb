@@ -37,23 +37,23 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
 
             ' Unlike the other methods, this one opens and closes its own connection from
             ' Settings.RmsConnectionString instead of taking one from the caller.
-            Using scValnevik As New SqlConnection(Settings.RmsConnectionString)
-                scValnevik.Open()
-                Using cmdValnevik As New SqlCommand(strSql, scValnevik)
+            Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using cmdSelect As New SqlCommand(strSql, scConnection)
                     ' A query that takes longer than 15 seconds throws a timeout, which reaches
                     ' the caller wrapped in ApplicationException.
-                    cmdValnevik.CommandTimeout = 15
+                    cmdSelect.CommandTimeout = 15
                     ' The caller's own SqlParameter objects are attached to this command rather
                     ' than copied, so each call needs freshly created parameters.
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlDataAdapter(cmdValnevik)
+                    cmdSelect.Parameters.AddRange(aspParams)
+                    Using daAdapter As New SqlDataAdapter(cmdSelect)
                         GetRecord = New clsDsMatrixAttributeDisplayOrder
                         ' The rows are filled into a table named "MatrixAttributeDisplayOrder" in
                         ' the returned dataset. Callers read them from that table.
-                        daValnevik.Fill(GetRecord, "MatrixAttributeDisplayOrder")
+                        daAdapter.Fill(GetRecord, "MatrixAttributeDisplayOrder")
                     End Using
                 End Using
-                scValnevik.Close()
+                scConnection.Close()
             End Using
         Catch ex As System.Threading.ThreadAbortException
             ' A ThreadAbortException is rethrown unchanged so that it is not wrapped in the
@@ -101,19 +101,19 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' This opens and closes its own connection, the same as GetRecord.
-            Using scValnevik As New SqlConnection(Settings.RmsConnectionString)
-                scValnevik.Open()
-                Using cmdValnevik As New SqlCommand(strSql, scValnevik)
-                    cmdValnevik.CommandTimeout = 15
+            Using scConnection As New SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using cmdSelect As New SqlCommand(strSql, scConnection)
+                    cmdSelect.CommandTimeout = 15
                     ' These are the caller's own parameter objects, so each call needs new
                     ' instances.
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlDataAdapter(cmdValnevik)
+                    cmdSelect.Parameters.AddRange(aspParams)
+                    Using daAdapter As New SqlDataAdapter(cmdSelect)
                         GetRecordLike = New clsDsMatrixAttributeDisplayOrder
-                        daValnevik.Fill(GetRecordLike, "MatrixAttributeDisplayOrder")
+                        daAdapter.Fill(GetRecordLike, "MatrixAttributeDisplayOrder")
                     End Using
                 End Using
-                scValnevik.Close()
+                scConnection.Close()
             End Using
         Catch ex As System.Threading.ThreadAbortException
             Throw
@@ -144,16 +144,16 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
 
             ' Use the connection as given. When the connection is already open,
             ' SqlDataAdapter.Fill leaves it open, so closing it remains the caller's job.
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
-                    Using dtValnevik As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                        daValnevik.Fill(dtValnevik)
-                        If dtValnevik.Rows.Count > 0 Then
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
+                    Using dtTable As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
+                        daAdapter.Fill(dtTable)
+                        If dtTable.Rows.Count > 0 Then
                             ' The DirectCast relies on the typed table creating
                             ' clsDrMatrixAttributeDisplayOrder rows. Any other row type would
                             ' throw InvalidCastException, which the catch would wrap.
-                            GetDataRow = DirectCast(dtValnevik.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
+                            GetDataRow = DirectCast(dtTable.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
                         End If
                     End Using
                 End Using
@@ -195,17 +195,17 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             ' result.
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
                 ' The parameters are attached to this command, so each call needs new instances.
-                cmdValnevik.Parameters.AddRange(aspParams)
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
-                    Using dtValnevik As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                        daValnevik.Fill(dtValnevik)
+                cmdSelect.Parameters.AddRange(aspParams)
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
+                    Using dtTable As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
+                        daAdapter.Fill(dtTable)
                         ' When several rows match, only the first is kept. Without an ORDER BY,
                         ' which row comes first is not defined.
-                        If dtValnevik.Rows.Count > 0 Then
-                            GetDataRow = DirectCast(dtValnevik.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
+                        If dtTable.Rows.Count > 0 Then
+                            GetDataRow = DirectCast(dtTable.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
                         End If
                     End Using
                 End Using
@@ -251,16 +251,16 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             Next
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
-                cmdValnevik.Parameters.AddRange(aspParams)
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
-                    Using dtValnevik As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                        daValnevik.Fill(dtValnevik)
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
+                cmdSelect.Parameters.AddRange(aspParams)
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
+                    Using dtTable As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
+                        daAdapter.Fill(dtTable)
                         ' When several rows match, only the first is returned, in no defined
                         ' order.
-                        If dtValnevik.Rows.Count > 0 Then
-                            GetDataRowLike = DirectCast(dtValnevik.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
+                        If dtTable.Rows.Count > 0 Then
+                            GetDataRowLike = DirectCast(dtTable.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
                         End If
                     End Using
                 End Using
@@ -289,18 +289,18 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
                         "[ID], [ItemClassID], [Dimension], [Attribute], [Code], [DisplayOrder], [Inactive], [HQID] " & _
                         "FROM [MatrixAttributeDisplayOrder] " & _
                         "WHERE [ID] = @ID"
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
                 ' The parameter type is inferred from the Integer argument, so the comparison with
                 ' [ID] is numeric.
-                cmdValnevik.Parameters.AddWithValue("@ID", intID)
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
-                    Using dtValnevik As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                        daValnevik.Fill(dtValnevik)
-                        If dtValnevik.Rows.Count > 0 Then
+                cmdSelect.Parameters.AddWithValue("@ID", intID)
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
+                    Using dtTable As New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
+                        daAdapter.Fill(dtTable)
+                        If dtTable.Rows.Count > 0 Then
                             ' [ID] is looked up by equality, so normally at most one row comes
                             ' back. Only the first is used either way.
-                            GetDataRow = DirectCast(dtValnevik.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
+                            GetDataRow = DirectCast(dtTable.Rows(0), clsDbMatrixAttributeDisplayOrder.clsDrMatrixAttributeDisplayOrder)
                         End If
                     End Using
                 End Using
@@ -325,13 +325,13 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             Dim strSql As String = "SELECT " & _
                         "[ID], [ItemClassID], [Dimension], [Attribute], [Code], [DisplayOrder], [Inactive], [HQID] " & _
                         "FROM [MatrixAttributeDisplayOrder]"
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
                     ' The table is created before Fill runs, so an empty result gives an empty
                     ' table rather than Nothing.
                     GetDataTable = New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                    daValnevik.Fill(GetDataTable)
+                    daAdapter.Fill(GetDataTable)
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -355,11 +355,11 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             Dim strSql As String = "SELECT " & _
                         "[ID], [ItemClassID], [Dimension], [Attribute], [Code], [DisplayOrder], [Inactive], [HQID] " & _
                         "FROM [MatrixAttributeDisplayOrder] ORDER BY " & strOrderBy
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
                     GetDataTableSort = New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                    daValnevik.Fill(GetDataTableSort)
+                    daAdapter.Fill(GetDataTableSort)
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -397,14 +397,14 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             ' condition must hold.
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
                 ' The parameters are attached to this command, so each call needs new instances.
-                cmdValnevik.Parameters.AddRange(aspParams)
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
+                cmdSelect.Parameters.AddRange(aspParams)
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
                     ' An empty table is returned when nothing matches.
                     GetDataTable = New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                    daValnevik.Fill(GetDataTable)
+                    daAdapter.Fill(GetDataTable)
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -446,12 +446,12 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             ' strOrderBy is inserted as written and takes a column list without the keyword, for
             ' example "[Dimension], [DisplayOrder]".
             strSql &= " ORDER BY " & strOrderBy
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
-                cmdValnevik.Parameters.AddRange(aspParams)
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
+                cmdSelect.Parameters.AddRange(aspParams)
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
                     GetDataTableSort = New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                    daValnevik.Fill(GetDataTableSort)
+                    daAdapter.Fill(GetDataTableSort)
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -496,13 +496,13 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
             ' the whole table is returned.
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
-            Using cmdValnevik As New SqlCommand(strSql, scConnection)
-                cmdValnevik.CommandTimeout = 15
-                cmdValnevik.Parameters.AddRange(aspParams)
-                Using daValnevik As New SqlDataAdapter(cmdValnevik)
+            Using cmdSelect As New SqlCommand(strSql, scConnection)
+                cmdSelect.CommandTimeout = 15
+                cmdSelect.Parameters.AddRange(aspParams)
+                Using daAdapter As New SqlDataAdapter(cmdSelect)
                     ' An empty table is returned when nothing matches.
                     GetDataTableLike = New clsDbMatrixAttributeDisplayOrder.clsDtMatrixAttributeDisplayOrder
-                    daValnevik.Fill(GetDataTableLike)
+                    daAdapter.Fill(GetDataTableLike)
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
