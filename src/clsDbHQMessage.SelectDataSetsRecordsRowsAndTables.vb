@@ -189,12 +189,12 @@ Partial Friend NotInheritable Class clsDbHQMessage
                     scCommand.CommandTimeout = 15
 
                     ' Fill dataset
-                    Using dtpAdapt As New SqlDataAdapter(scCommand)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         GetRecord = New clsDsHQMessage
 
                         ' The source table name "HQMessage" directs the rows into the typed
                         ' dataset's table of that name.
-                        dtpAdapt.Fill(GetRecord, "HQMessage")
+                        sdaAdapter.Fill(GetRecord, "HQMessage")
 
                     End Using
                 End Using
