@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	 , ByVal stTransaction As SqlTransaction _
 	 ) As clsDbExchange.clsDrExchange
 		Const _SUBNAME As String = "GetDataRow"
-		Dim m_Result As clsDbExchange.clsDrExchange = Nothing
+		Dim drResult As clsDbExchange.clsDrExchange = Nothing
 		Try
 
 			Dim strSQL As String = _
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbExchange
 						If dtExchange.Rows.Count > 0 Then
 							' There is no ORDER BY, so which row comes first is up to the server.
 							' Without a filter, this is any row in the table.
-							m_Result = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
+							drResult = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
 						End If
 					End Using
 
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class clsDbExchange
 			 & exc.Message, exc _
 			 )
 		End Try
-		Return m_Result
+		Return drResult
 	End Function
 
 	''' <summary>
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	 , ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDbExchange.clsDrExchange
 		Const _SUBNAME As String = "GetDataRow"
-		Dim m_Result As clsDbExchange.clsDrExchange = Nothing
+		Dim drResult As clsDbExchange.clsDrExchange = Nothing
 		Try
 
 			'Build WHERE clause, if required
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbExchange
 
 						' Return first record as DataRow
 						If dtExchange.Rows.Count > 0 Then
-							m_Result = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
+							drResult = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
 						End If
 					End Using
 
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class clsDbExchange
 			 & exc.Message, exc _
 			 )
 		End Try
-		Return m_Result
+		Return drResult
 	End Function
 
 	''' <summary>
@@ -456,7 +456,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	 , ByVal ParamArray aspParams() As SqlParameter _
 	 ) As clsDbExchange.clsDrExchange
 		Const _SUBNAME As String = "GetDataRow"
-		Dim m_Result As clsDbExchange.clsDrExchange = Nothing
+		Dim drResult As clsDbExchange.clsDrExchange = Nothing
 		Try
 
 			'Build WHERE clause, if required
@@ -491,7 +491,7 @@ Partial Friend NotInheritable Class clsDbExchange
 
 						' Return first record as DataRow
 						If dtExchange.Rows.Count > 0 Then
-							m_Result = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
+							drResult = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
 						End If
 					End Using
 
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class clsDbExchange
 			 & exc.Message, exc _
 			 )
 		End Try
-		Return m_Result
+		Return drResult
 	End Function
 
 	''' <summary>
@@ -519,7 +519,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	 , ByVal intID As Integer _
 	 ) As clsDbExchange.clsDrExchange
 		Const _SUBNAME As String = "GetDataRow"
-		Dim m_Result As clsDbExchange.clsDrExchange = Nothing
+		Dim drResult As clsDbExchange.clsDrExchange = Nothing
 		Try
 
 			Dim strSQL As String = _
@@ -537,7 +537,7 @@ Partial Friend NotInheritable Class clsDbExchange
 
 						' Return first record as DataRow
 						If dtExchange.Rows.Count > 0 Then
-							m_Result = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
+							drResult = CType(dtExchange.Rows(0), clsDbExchange.clsDrExchange)
 						End If
 					End Using
 
@@ -553,7 +553,7 @@ Partial Friend NotInheritable Class clsDbExchange
 			 & exc.Message, exc _
 			 )
 		End Try
-		Return m_Result
+		Return drResult
 	End Function
 
 #End Region
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	 , ByVal stTransaction As SqlTransaction _
 	 ) As clsDbExchange.clsDtExchange
 		Const _SUBNAME As String = "GetDataTable"
-		Dim m_Result As clsDbExchange.clsDtExchange
+		Dim dtResult As clsDbExchange.clsDtExchange
 		Try
 
 			' This returns every row in the table. There is no paging or limit, so the time taken
@@ -581,8 +581,8 @@ Partial Friend NotInheritable Class clsDbExchange
 				Using daData As New SqlDataAdapter(cmdDb)
 
 					' Create and fill typed DataTable
-					m_Result = New clsDbExchange.clsDtExchange
-					daData.Fill(m_Result)
+					dtResult = New clsDbExchange.clsDtExchange
+					daData.Fill(dtResult)
 
 				End Using
 			End Using
@@ -596,7 +596,7 @@ Partial Friend NotInheritable Class clsDbExchange
 			 & exc.Message, exc _
 			 )
 		End Try
-		Return m_Result
+		Return dtResult
 	End Function
 
 	Friend Shared Function GetDataTableSort( _
@@ -605,7 +605,7 @@ Partial Friend NotInheritable Class clsDbExchange
 	 , ByVal stTransaction As SqlTransaction _
 	 ) As clsDbExchange.clsDtExchange
 		Const _SUBNAME As String = "GetDataTable"
-		Dim m_Result As clsDbExchange.clsDtExchange
+		Dim dtResult As clsDbExchange.clsDtExchange
 		Try
 
 			' The sort clause is validated while this string is built, before the command exists,
@@ -618,8 +618,8 @@ Partial Friend NotInheritable Class clsDbExchange
 				Using daData As New SqlDataAdapter(cmdDb)
 
 					' Create and fill typed DataTable
-					m_Result = New clsDbExchange.clsDtExchange
-					daData.Fill(m_Result)
+					dtResult = New clsDbExchange.clsDtExchange
+					daData.Fill(dtResult)
 
 				End Using
 			End Using
@@ -633,7 +633,7 @@ Partial Friend NotInheritable Class clsDbExchange
 			 & exc.Message, exc _
 			 )
 		End Try
-		Return m_Result
+		Return dtResult
 	End Function
 
 #End Region
