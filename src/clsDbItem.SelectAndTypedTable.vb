@@ -12,7 +12,7 @@ Friend NotInheritable Partial Class clsDbItem
     Friend Shared Function LookupDataTableFromTable(ByVal dtTable As clsDtItem, ByVal ParamArray aspParams() As SqlParameter) As clsDtItem
         Dim sparam As SqlParameter
         Dim oRow As clsDrItem
-        Dim arrow() As clsDrItem
+        Dim adrRows() As clsDrItem
         Dim Selection As New List(Of String)
         Dim dtReturn As clsDtItem
 
@@ -60,9 +60,9 @@ Friend NotInheritable Partial Class clsDbItem
             Next
             ' All conditions are joined with AND. Two parameters give a filter such as
             ' "DepartmentID = 3 AND Inactive = 'False'".
-            arrow = dtTable.Select(String.Join(" AND ", Selection.ToArray()))
-            If Not arrow Is Nothing Then
-                For Each oRow In arrow
+            adrRows = dtTable.Select(String.Join(" AND ", Selection.ToArray()))
+            If Not adrRows Is Nothing Then
+                For Each oRow In adrRows
                     dtReturn.ImportRow(oRow)
                 Next
             End If
