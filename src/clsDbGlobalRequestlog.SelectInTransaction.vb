@@ -29,20 +29,20 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
 
       ' If stTransaction is not Nothing it must belong to scConnection. ADO.NET also requires it
       ' whenever that connection has an open local transaction.
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
         ' The timeout is in seconds and is half the ADO.NET default of 30. A slow scan of a large
         ' log fails here and is wrapped below.
-        cmdGuard.CommandTimeout = 15
+        cmdSelect.CommandTimeout = 15
         ' A SqlParameter can sit in only one parameter collection at a time. Passing the same
         ' instances to a second call without removing them throws ArgumentException.
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdtData As New clsDtGlobalRequestlog
 
           ' Fill opens the connection if it is closed and closes it again afterwards. An already
           ' open connection is left open.
-          adaGuard.Fill(pdtData)
+          adaSelect.Fill(pdtData)
           Return pdtData
         End Using
       End Using
@@ -82,14 +82,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
       ' joined.
       pstrSQL &= " ORDER BY " & strOrderBy
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdtData As New clsDtGlobalRequestlog
 
-          adaGuard.Fill(pdtData)
+          adaSelect.Fill(pdtData)
           Return pdtData
         End Using
       End Using
@@ -130,14 +130,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
         pstrSQL &= " WHERE " & Join(lstrCriteria.ToArray, " AND ")
       End If
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdtData As New clsDtGlobalRequestlog
 
-          adaGuard.Fill(pdtData)
+          adaSelect.Fill(pdtData)
           Return pdtData
         End Using
       End Using
@@ -174,14 +174,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
       End If
       pstrSQL &= " ORDER BY " & strOrderBy
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdtData As New clsDtGlobalRequestlog
 
-          adaGuard.Fill(pdtData)
+          adaSelect.Fill(pdtData)
           Return pdtData
         End Using
       End Using
@@ -204,15 +204,15 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Try
       Dim pstrSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp]" & _
        " FROM [GlobalRequestlog]"
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
           ' The source table name makes the adapter fill the data set's GlobalRequestlog table.
           ' Under another name a new untyped table would be added instead.
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
@@ -233,13 +233,13 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Try
       Dim pstrSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp]" & _
        " FROM [GlobalRequestlog] ORDER BY " & strOrderBy
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
@@ -272,14 +272,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
         pstrSQL &= " WHERE " & Join(lstrCriteria.ToArray, " AND ")
       End If
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
@@ -312,14 +312,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
       End If
       pstrSQL &= " ORDER BY " & strOrderBy
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
@@ -356,14 +356,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
         pstrSQL &= " WHERE " & Join(lstrCriteria.ToArray, " AND ")
       End If
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
@@ -401,14 +401,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
       End If
       pstrSQL &= " ORDER BY " & strOrderBy
 
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        cmdGuard.Parameters.AddRange(aspParams)
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        cmdSelect.Parameters.AddRange(aspParams)
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
@@ -430,13 +430,13 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Try
       Dim pstrSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp]" & _
        " FROM [GlobalRequestlog]"
-      Using cmdGuard As New SqlCommand(pstrSQL, scConnection, stTransaction)
+      Using cmdSelect As New SqlCommand(pstrSQL, scConnection, stTransaction)
 
-        cmdGuard.CommandTimeout = 15
-        Using adaGuard As New SqlDataAdapter(cmdGuard)
+        cmdSelect.CommandTimeout = 15
+        Using adaSelect As New SqlDataAdapter(cmdSelect)
           Dim pdsData As New clsDsGlobalRequestlog
 
-          adaGuard.Fill(pdsData, "GlobalRequestlog")
+          adaSelect.Fill(pdsData, "GlobalRequestlog")
           Return pdsData
         End Using
       End Using
