@@ -57,14 +57,14 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 ' objects on each call.
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDtNORLELIA_Configuration As New clsDtNORLELIA_Configuration
+                    Dim dtNORLELIA_Configuration As New clsDtNORLELIA_Configuration
                     ' Fill opens the connection if it is closed and closes it again afterwards; an
                     ' already open connection is left open. When no rows match, the table comes
                     ' back empty rather than Nothing.
-                    sdaAdapter.Fill(clsDtNORLELIA_Configuration)
+                    sdaAdapter.Fill(dtNORLELIA_Configuration)
                     ' Returning inside the Using blocks disposes the adapter and command, and the
                     ' filled table does not depend on either of them.
-                    Return clsDtNORLELIA_Configuration
+                    Return dtNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -127,9 +127,9 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDtNORLELIA_Configuration As New clsDtNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDtNORLELIA_Configuration)
-                    Return clsDtNORLELIA_Configuration
+                    Dim dtNORLELIA_Configuration As New clsDtNORLELIA_Configuration
+                    sdaAdapter.Fill(dtNORLELIA_Configuration)
+                    Return dtNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -184,9 +184,9 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDtNORLELIA_Configuration As New clsDtNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDtNORLELIA_Configuration)
-                    Return clsDtNORLELIA_Configuration
+                    Dim dtNORLELIA_Configuration As New clsDtNORLELIA_Configuration
+                    sdaAdapter.Fill(dtNORLELIA_Configuration)
+                    Return dtNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -221,12 +221,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
             Using cmdToExecute As New SqlCommand(strSql, scConnection)
                 cmdToExecute.CommandTimeout = 15
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
                     ' Naming the source table puts the rows into the dataset's NORLELIA_Configuration
                     ' table instead of a new table named "Table".
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -262,10 +262,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
             Using cmdToExecute As New SqlCommand(strSql, scConnection)
                 cmdToExecute.CommandTimeout = 15
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -313,10 +313,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -366,10 +366,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -421,10 +421,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -478,10 +478,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -516,10 +516,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
             Using cmdToExecute As New SqlCommand(strSql, scConnection)
                 cmdToExecute.CommandTimeout = 15
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
@@ -567,10 +567,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Configuration
                 cmdToExecute.CommandTimeout = 15
                 cmdToExecute.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(cmdToExecute)
-                    Dim clsDsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
-                    sdaAdapter.Fill(clsDsNORLELIA_Configuration, _
+                    Dim dsNORLELIA_Configuration As New clsDsNORLELIA_Configuration
+                    sdaAdapter.Fill(dsNORLELIA_Configuration, _
                         "NORLELIA_Configuration")
-                    Return clsDsNORLELIA_Configuration
+                    Return dsNORLELIA_Configuration
                 End Using
             End Using
         Catch ex As System.Threading.ThreadAbortException
