@@ -64,14 +64,14 @@ Partial Friend NotInheritable Class clsDbStore
 				' build new ones for each call.
 				cmdSelect.Parameters.AddRange(aspParams)
 				Using adSelect As New SqlDataAdapter(cmdSelect)
-					Dim dstData As New clsDtStore
+					Dim dtData As New clsDtStore
 					' Fill matches result columns to the typed table's columns by name, so the
 					' SELECT list and clsDtStore must keep the same names. Fill also opens a
 					' closed connection and closes it again afterwards.
-					adSelect.Fill(dstData)
+					adSelect.Fill(dtData)
 					' Returning inside Using still disposes the command and the adapter. The
 					' table stays usable because its rows are already loaded.
-					Return dstData
+					Return dtData
 				End Using
 			End Using
 
@@ -132,9 +132,9 @@ Partial Friend NotInheritable Class clsDbStore
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddRange(aspParams)
 				Using adSelect As New SqlDataAdapter(cmdSelect)
-					Dim dstData As New clsDtStore
-					adSelect.Fill(dstData)
-					Return dstData
+					Dim dtData As New clsDtStore
+					adSelect.Fill(dtData)
+					Return dtData
 				End Using
 			End Using
 
@@ -191,9 +191,9 @@ Partial Friend NotInheritable Class clsDbStore
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddRange(aspParams)
 				Using adSelect As New SqlDataAdapter(cmdSelect)
-					Dim dstData As New clsDtStore
-					adSelect.Fill(dstData)
-					Return dstData
+					Dim dtData As New clsDtStore
+					adSelect.Fill(dtData)
+					Return dtData
 				End Using
 			End Using
 
