@@ -767,7 +767,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
     Friend Overloads Shared Function GetDataSet( _
     ) As clsDsUserTopic
 
-      Dim dtUserTopic As clsDsUserTopic
+      Dim dsUserTopic As clsDsUserTopic
 
       Try
 
@@ -786,10 +786,10 @@ Partial Friend NotInheritable Class clsDbUserTopic
             Using da As New SqlDataAdapter(cmd)
 
               ' create the strongly typed DataSet and fill it
-              dtUserTopic = New clsDsUserTopic
+              dsUserTopic = New clsDsUserTopic
               ' Rows are loaded into the data set's table named "UserTopic". If the data set holds
               ' no table by that name, Fill creates a new one and the typed table stays empty.
-              da.Fill(dtUserTopic, "UserTopic")
+              da.Fill(dsUserTopic, "UserTopic")
 
             End Using
           End Using
@@ -808,7 +808,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
           "clsDbUserTopic.GetDataSet: Error retrieving data from table ""UserTopic"": " + ex.Message, ex)
       End Try
 
-      Return dtUserTopic
+      Return dsUserTopic
 
     End Function
 
@@ -820,7 +820,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
       ByVal strOrderBy As String _
     ) As clsDsUserTopic
 
-      Dim dtUserTopic As clsDsUserTopic
+      Dim dsUserTopic As clsDsUserTopic
 
       Try
 
@@ -842,10 +842,10 @@ Partial Friend NotInheritable Class clsDbUserTopic
             Using da As New SqlDataAdapter(cmd)
 
               ' create the strongly typed DataSet and fill it
-              dtUserTopic = New clsDsUserTopic
+              dsUserTopic = New clsDsUserTopic
               ' The table name must stay "UserTopic" to match the typed data set, as in
               ' GetDataSet.
-              da.Fill(dtUserTopic, "UserTopic")
+              da.Fill(dsUserTopic, "UserTopic")
 
             End Using
           End Using
@@ -864,7 +864,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
           "clsDbUserTopic.GetDataSet: Error retrieving data from table ""UserTopic"": " + ex.Message, ex)
       End Try
 
-      Return dtUserTopic
+      Return dsUserTopic
 
     End Function
 
