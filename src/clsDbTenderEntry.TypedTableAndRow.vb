@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                     ByVal IsCreateNew As Boolean) As clsDrTenderEntry
 
             ' NewRow goes through NewRowFromBuilder, so this cast always succeeds.
-            Dim strClassInstance As clsDrTenderEntry = CType(Me.NewRow, clsDrTenderEntry)
+            Dim rowclsDrTenderEntry As clsDrTenderEntry = CType(Me.NewRow, clsDrTenderEntry)
 
             Dim columnValuesArray() As Object = New Object() {BatchNumber, CreditCardExpiration, _
                         OrderHistoryID, DropPayoutID, _
@@ -381,11 +381,11 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                         BirthDate, TransitNumber, _
                         VisaNetAuthorizationID, _
                         DebitSurcharge, CashBackSurcharge, IsCreateNew}
-            strClassInstance.ItemArray = columnValuesArray
+            rowclsDrTenderEntry.ItemArray = columnValuesArray
             ' Rows.Add checks the non-null columns set up in InitClass and throws if any of them
             ' still holds DBNull.
-            Me.Rows.Add(strClassInstance)
-            Return strClassInstance
+            Me.Rows.Add(rowclsDrTenderEntry)
+            Return rowclsDrTenderEntry
 
         End Function
 
@@ -395,9 +395,9 @@ Partial Friend NotInheritable Class clsDbTenderEntry
         ''' still point at this table's columns.
         ''' </summary>
         Public Overrides Function Clone() As DataTable
-            Dim strClassInstance As clsDtTenderEntry = CType(MyBase.Clone, clsDtTenderEntry)
-            strClassInstance.InitVars()
-            Return strClassInstance
+            Dim cln As clsDtTenderEntry = CType(MyBase.Clone, clsDtTenderEntry)
+            cln.InitVars()
+            Return cln
         End Function
 
         ''' <summary>
