@@ -301,13 +301,13 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.CommandTimeout = 15
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Using stbTransactionEntry As New clsDtTransactionEntry
-						sdaAdapter.Fill(stbTransactionEntry)
+					Using dtTransactionEntry As New clsDtTransactionEntry
+						sdaAdapter.Fill(dtTransactionEntry)
 						' Without ORDER BY the server may return rows in any order, so "first" is
 						' whichever row arrives first. The whole table is still read to get it. An
 						' empty table gives Nothing.
-						If stbTransactionEntry.Rows.Count > 0 Then
-							drTransactionEntry = CType(stbTransactionEntry.Rows(0), clsDrTransactionEntry)
+						If dtTransactionEntry.Rows.Count > 0 Then
+							drTransactionEntry = CType(dtTransactionEntry.Rows(0), clsDrTransactionEntry)
 						End If
 					End Using
 				End Using
@@ -378,12 +378,12 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.Parameters.AddRange(aspParams)
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Using stbTransactionEntry As New clsDtTransactionEntry
-						sdaAdapter.Fill(stbTransactionEntry)
+					Using dtTransactionEntry As New clsDtTransactionEntry
+						sdaAdapter.Fill(dtTransactionEntry)
 						' When several rows match, only the first one read is returned, in no
 						' guaranteed order. When none match, Nothing is returned.
-						If stbTransactionEntry.Rows.Count > 0 Then
-							drTransactionEntry = CType(stbTransactionEntry.Rows(0), clsDrTransactionEntry)
+						If dtTransactionEntry.Rows.Count > 0 Then
+							drTransactionEntry = CType(dtTransactionEntry.Rows(0), clsDrTransactionEntry)
 						End If
 					End Using
 				End Using
@@ -462,11 +462,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.Parameters.AddRange(aspParams)
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Using stbTransactionEntry As New clsDtTransactionEntry
-						sdaAdapter.Fill(stbTransactionEntry)
+					Using dtTransactionEntry As New clsDtTransactionEntry
+						sdaAdapter.Fill(dtTransactionEntry)
 						' When no row matches, Nothing is returned rather than an exception.
-						If stbTransactionEntry.Rows.Count > 0 Then
-							drTransactionEntry = CType(stbTransactionEntry.Rows(0), clsDrTransactionEntry)
+						If dtTransactionEntry.Rows.Count > 0 Then
+							drTransactionEntry = CType(dtTransactionEntry.Rows(0), clsDrTransactionEntry)
 						End If
 					End Using
 				End Using
@@ -530,11 +530,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.Parameters.AddWithValue("@ID", intID)
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Using stbTransactionEntry As New clsDtTransactionEntry
-						sdaAdapter.Fill(stbTransactionEntry)
+					Using dtTransactionEntry As New clsDtTransactionEntry
+						sdaAdapter.Fill(dtTransactionEntry)
 						' ID is matched here, so Nothing means no row carries that ID.
-						If stbTransactionEntry.Rows.Count > 0 Then
-							drTransactionEntry = CType(stbTransactionEntry.Rows(0), clsDrTransactionEntry)
+						If dtTransactionEntry.Rows.Count > 0 Then
+							drTransactionEntry = CType(dtTransactionEntry.Rows(0), clsDrTransactionEntry)
 						End If
 					End Using
 				End Using
@@ -600,9 +600,9 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
 					' The table is created outside any Using and returned undisposed, so the
 					' caller owns it.
-					Dim stbTransactionEntry As New clsDtTransactionEntry
-					sdaAdapter.Fill(stbTransactionEntry)
-					Return stbTransactionEntry
+					Dim dtTransactionEntry As New clsDtTransactionEntry
+					sdaAdapter.Fill(dtTransactionEntry)
+					Return dtTransactionEntry
 				End Using
 			End Using
 
@@ -659,9 +659,9 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.CommandTimeout = 15
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Dim stbTransactionEntry As New clsDtTransactionEntry
-					sdaAdapter.Fill(stbTransactionEntry)
-					Return stbTransactionEntry
+					Dim dtTransactionEntry As New clsDtTransactionEntry
+					sdaAdapter.Fill(dtTransactionEntry)
+					Return dtTransactionEntry
 				End Using
 			End Using
 
@@ -726,9 +726,9 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.Parameters.AddRange(aspParams)
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Dim stbTransactionEntry As New clsDtTransactionEntry
-					sdaAdapter.Fill(stbTransactionEntry)
-					Return stbTransactionEntry
+					Dim dtTransactionEntry As New clsDtTransactionEntry
+					sdaAdapter.Fill(dtTransactionEntry)
+					Return dtTransactionEntry
 				End Using
 			End Using
 
@@ -796,9 +796,9 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
 				scCommand.Parameters.AddRange(aspParams)
 
 				Using sdaAdapter As New SqlDataAdapter(scCommand)
-					Dim stbTransactionEntry As New clsDtTransactionEntry
-					sdaAdapter.Fill(stbTransactionEntry)
-					Return stbTransactionEntry
+					Dim dtTransactionEntry As New clsDtTransactionEntry
+					sdaAdapter.Fill(dtTransactionEntry)
+					Return dtTransactionEntry
 				End Using
 			End Using
 
