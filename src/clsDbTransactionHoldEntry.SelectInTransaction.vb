@@ -42,14 +42,14 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDtTransactionHoldEntry
+                    Dim dtData As New clsDtTransactionHoldEntry
 
                     ' Fill matches result columns to the typed table by name. A column added to or
                     ' removed from this SELECT list must also change in every other copy of the
                     ' list in this class.
-                    sdaAdapter.Fill(ctheData)
+                    sdaAdapter.Fill(dtData)
 
-                    Return ctheData
+                    Return dtData
 
                 End Using
 
@@ -110,11 +110,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDtTransactionHoldEntry
+                    Dim dtData As New clsDtTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData)
+                    sdaAdapter.Fill(dtData)
 
-                    Return ctheData
+                    Return dtData
 
                 End Using
 
@@ -168,11 +168,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDtTransactionHoldEntry
+                    Dim dtData As New clsDtTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData)
+                    sdaAdapter.Fill(dtData)
 
-                    Return ctheData
+                    Return dtData
 
                 End Using
 
@@ -226,11 +226,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDtTransactionHoldEntry
+                    Dim dtData As New clsDtTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData)
+                    sdaAdapter.Fill(dtData)
 
-                    Return ctheData
+                    Return dtData
 
                 End Using
 
@@ -268,11 +268,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDtTransactionHoldEntry
+                    Dim dtData As New clsDtTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData)
+                    sdaAdapter.Fill(dtData)
 
-                    Return ctheData
+                    Return dtData
 
                 End Using
 
@@ -312,11 +312,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDtTransactionHoldEntry
+                    Dim dtData As New clsDtTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData)
+                    sdaAdapter.Fill(dtData)
 
-                    Return ctheData
+                    Return dtData
 
                 End Using
 
@@ -349,13 +349,13 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDsTransactionHoldEntry
+                    Dim dsData As New clsDsTransactionHoldEntry
 
                     ' Rows go into the data set table with this name. A different name would make
                     ' Fill add a separate untyped table, and the typed table would stay empty.
-                    sdaAdapter.Fill(ctheData, "TransactionHoldEntry")
+                    sdaAdapter.Fill(dsData, "TransactionHoldEntry")
 
-                    Return ctheData
+                    Return dsData
 
                 End Using
 
@@ -392,11 +392,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDsTransactionHoldEntry
+                    Dim dsData As New clsDsTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData, "TransactionHoldEntry")
+                    sdaAdapter.Fill(dsData, "TransactionHoldEntry")
 
-                    Return ctheData
+                    Return dsData
 
                 End Using
 
@@ -442,11 +442,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDsTransactionHoldEntry
+                    Dim dsData As New clsDsTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData, "TransactionHoldEntry")
+                    sdaAdapter.Fill(dsData, "TransactionHoldEntry")
 
-                    Return ctheData
+                    Return dsData
 
                 End Using
 
@@ -498,11 +498,11 @@ ByVal ParamArray aspParams As SqlParameter() _
 
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
 
-                    Dim ctheData As New clsDsTransactionHoldEntry
+                    Dim dsData As New clsDsTransactionHoldEntry
 
-                    sdaAdapter.Fill(ctheData, "TransactionHoldEntry")
+                    sdaAdapter.Fill(dsData, "TransactionHoldEntry")
 
-                    Return ctheData
+                    Return dsData
 
                 End Using
 
