@@ -497,8 +497,7 @@ Partial Friend NotInheritable Class clsDbTax
                     ' table. Without it, Fill would create a separate table named "Table".
                     sdaAdapter.Fill(dtsReturn, "Tax")
 
-                    ' dtsReturn is already a clsDsTax, so CType only restates the declared type.
-                    Return CType(dtsReturn, clsDsTax)
+                    Return dtsReturn
 
                 End Using
             End Using
@@ -563,7 +562,7 @@ Partial Friend NotInheritable Class clsDbTax
                     ' clsDsTax.
                     sdaAdapter.Fill(dtsReturn, "Tax")
 
-                    Return CType(dtsReturn, clsDsTax)
+                    Return dtsReturn
 
                 End Using
             End Using
@@ -655,7 +654,7 @@ Partial Friend NotInheritable Class clsDbTax
                     ' a new default table.
                     sdaAdapter.Fill(dtsReturn, "Tax")
 
-                    Return CType(dtsReturn, clsDsTax)
+                    Return dtsReturn
 
                 End Using
             End Using
