@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 			Using cmdSelect As New SqlCommand(mySelectQuery, scConnection)
 				cmdSelect.CommandTimeout = 15
 				' AddWithValue infers the SQL type from the Integer, so @ID is sent as int.
-				cmdSelect.Parameters.AddWithValue("@ID", CType(intID, Integer))
+				cmdSelect.Parameters.AddWithValue("@ID", intID)
 				Using daScheduleSegment As New SqlDataAdapter(cmdSelect)
 					' Use a temporary table
 					Using dtScheduleSegment As New clsDtScheduleSegment
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 			Dim mySelectQuery As String = "SELECT [ID], [HQID], [ScheduleID], [StartDay], [EndDay], [StartTime], [EndTime], [DBTimeStamp] FROM [ScheduleSegment] WHERE [ID] = @ID"
 			Using cmdSelect As New SqlCommand(mySelectQuery, scConnection)
 				cmdSelect.CommandTimeout = 15
-				cmdSelect.Parameters.AddWithValue("@ID", CType(intID, Integer))
+				cmdSelect.Parameters.AddWithValue("@ID", intID)
 				Using daScheduleSegment As New SqlDataAdapter(cmdSelect)
 					dtScheduleSegment = New clsDtScheduleSegment
 					daScheduleSegment.Fill(dtScheduleSegment)
@@ -554,7 +554,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 			Dim mySelectQuery As String = "SELECT [ID], [HQID], [ScheduleID], [StartDay], [EndDay], [StartTime], [EndTime], [DBTimeStamp] FROM [ScheduleSegment] WHERE [ID] = @ID" & " ORDER BY " & strOrderBy
 			Using cmdSelect As New SqlCommand(mySelectQuery, scConnection)
 				cmdSelect.CommandTimeout = 15
-				cmdSelect.Parameters.AddWithValue("@ID", CType(intID, Integer))
+				cmdSelect.Parameters.AddWithValue("@ID", intID)
 				Using daScheduleSegment As New SqlDataAdapter(cmdSelect)
 					dtScheduleSegment = New clsDtScheduleSegment
 					daScheduleSegment.Fill(dtScheduleSegment)

@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
                 ' Fifteen seconds. A timeout raises a SqlException, which the outer Catch wraps.
                 cmdToExecute.CommandTimeout = 15
                 ' AddWithValue infers SqlDbType.Int from the Integer value.
-                cmdToExecute.Parameters.AddWithValue("@ID", CType(intID, Int32))
+                cmdToExecute.Parameters.AddWithValue("@ID", intID)
 
                 Dim da As New SqlDataAdapter(cmdToExecute)
                 Try
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 
                 cmdToExecute.CommandTimeout = 15
                 ' Same rules as the unsorted lookup: an ID with no row gives an empty table.
-                cmdToExecute.Parameters.AddWithValue("@ID", CType(intID, Int32))
+                cmdToExecute.Parameters.AddWithValue("@ID", intID)
 
                 Dim da As New SqlDataAdapter(cmdToExecute)
                 Try
