@@ -58,17 +58,17 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         Else
                             ' No size is given, so SqlClient sizes the NVarChar parameter from the
                             ' length of each string.
-                            .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = CType(strFontName, String)
+                            .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = strFontName
                         End If
                         If strColor Is Nothing Then
                             .Parameters.Add("@Color", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@Color", SqlDbType.NVarChar).Value = CType(strColor, String)
+                            .Parameters.Add("@Color", SqlDbType.NVarChar).Value = strColor
                         End If
                         If strCaptionCustom Is Nothing Then
                             .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = CType(strCaptionCustom, String)
+                            .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = strCaptionCustom
                         End If
                         If intFontOption Is Nothing Then
                             .Parameters.Add("@FontOption", SqlDbType.Int).Value = DBNull.Value
@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If abytImage Is Nothing Then
                             .Parameters.Add("@Image", SqlDbType.Image).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@Image", SqlDbType.Image).Value = CType(abytImage, Byte())
+                            .Parameters.Add("@Image", SqlDbType.Image).Value = abytImage
                         End If
                         If intButtonIndex Is Nothing Then
                             .Parameters.Add("@ButtonIndex", SqlDbType.Int).Value = DBNull.Value
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If strObjectID Is Nothing Then
                             .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = CType(strObjectID, String)
+                            .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = strObjectID
                         End If
                         If intImageAlignment Is Nothing Then
                             .Parameters.Add("@ImageAlignment", SqlDbType.Int).Value = DBNull.Value
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If strFontColor Is Nothing Then
                             .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = CType(strFontColor, String)
+                            .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = strFontColor
                         End If
                         If intHQID Is Nothing Then
                             .Parameters.Add("@HQID", SqlDbType.Int).Value = DBNull.Value
@@ -182,17 +182,17 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If strFontName Is Nothing Then
                             .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = CType(strFontName, String)
+                            .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = strFontName
                         End If
                         If strColor Is Nothing Then
                             .Parameters.Add("@Color", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@Color", SqlDbType.NVarChar).Value = CType(strColor, String)
+                            .Parameters.Add("@Color", SqlDbType.NVarChar).Value = strColor
                         End If
                         If strCaptionCustom Is Nothing Then
                             .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = CType(strCaptionCustom, String)
+                            .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = strCaptionCustom
                         End If
                         If intFontOption Is Nothing Then
                             .Parameters.Add("@FontOption", SqlDbType.Int).Value = DBNull.Value
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If abytImage Is Nothing Then
                             .Parameters.Add("@Image", SqlDbType.Image).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@Image", SqlDbType.Image).Value = CType(abytImage, Byte())
+                            .Parameters.Add("@Image", SqlDbType.Image).Value = abytImage
                         End If
                         If intButtonIndex Is Nothing Then
                             .Parameters.Add("@ButtonIndex", SqlDbType.Int).Value = DBNull.Value
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If strObjectID Is Nothing Then
                             .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = CType(strObjectID, String)
+                            .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = strObjectID
                         End If
                         If intImageAlignment Is Nothing Then
                             .Parameters.Add("@ImageAlignment", SqlDbType.Int).Value = DBNull.Value
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                         If strFontColor Is Nothing Then
                             .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = DBNull.Value
                         Else
-                            .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = CType(strFontColor, String)
+                            .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = strFontColor
                         End If
                         If intHQID Is Nothing Then
                             .Parameters.Add("@HQID", SqlDbType.Int).Value = DBNull.Value
@@ -285,17 +285,17 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strFontName Is Nothing Then
                         .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = CType(strFontName, String)
+                        .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = strFontName
                     End If
                     If strColor Is Nothing Then
                         .Parameters.Add("@Color", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@Color", SqlDbType.NVarChar).Value = CType(strColor, String)
+                        .Parameters.Add("@Color", SqlDbType.NVarChar).Value = strColor
                     End If
                     If strCaptionCustom Is Nothing Then
                         .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = CType(strCaptionCustom, String)
+                        .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = strCaptionCustom
                     End If
                     If intFontOption Is Nothing Then
                         .Parameters.Add("@FontOption", SqlDbType.Int).Value = DBNull.Value
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If abytImage Is Nothing Then
                         .Parameters.Add("@Image", SqlDbType.Image).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@Image", SqlDbType.Image).Value = CType(abytImage, Byte())
+                        .Parameters.Add("@Image", SqlDbType.Image).Value = abytImage
                     End If
                     If intButtonIndex Is Nothing Then
                         .Parameters.Add("@ButtonIndex", SqlDbType.Int).Value = DBNull.Value
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strObjectID Is Nothing Then
                         .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = CType(strObjectID, String)
+                        .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = strObjectID
                     End If
                     If intImageAlignment Is Nothing Then
                         .Parameters.Add("@ImageAlignment", SqlDbType.Int).Value = DBNull.Value
@@ -325,7 +325,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strFontColor Is Nothing Then
                         .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = CType(strFontColor, String)
+                        .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = strFontColor
                     End If
                     If intHQID Is Nothing Then
                         .Parameters.Add("@HQID", SqlDbType.Int).Value = DBNull.Value
@@ -392,17 +392,17 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strFontName Is Nothing Then
                         .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = CType(strFontName, String)
+                        .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = strFontName
                     End If
                     If strColor Is Nothing Then
                         .Parameters.Add("@Color", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@Color", SqlDbType.NVarChar).Value = CType(strColor, String)
+                        .Parameters.Add("@Color", SqlDbType.NVarChar).Value = strColor
                     End If
                     If strCaptionCustom Is Nothing Then
                         .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = CType(strCaptionCustom, String)
+                        .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = strCaptionCustom
                     End If
                     If intFontOption Is Nothing Then
                         .Parameters.Add("@FontOption", SqlDbType.Int).Value = DBNull.Value
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If abytImage Is Nothing Then
                         .Parameters.Add("@Image", SqlDbType.Image).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@Image", SqlDbType.Image).Value = CType(abytImage, Byte())
+                        .Parameters.Add("@Image", SqlDbType.Image).Value = abytImage
                     End If
                     If intButtonIndex Is Nothing Then
                         .Parameters.Add("@ButtonIndex", SqlDbType.Int).Value = DBNull.Value
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strObjectID Is Nothing Then
                         .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = CType(strObjectID, String)
+                        .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = strObjectID
                     End If
                     If intImageAlignment Is Nothing Then
                         .Parameters.Add("@ImageAlignment", SqlDbType.Int).Value = DBNull.Value
@@ -432,7 +432,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strFontColor Is Nothing Then
                         .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = CType(strFontColor, String)
+                        .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = strFontColor
                     End If
                     If intHQID Is Nothing Then
                         .Parameters.Add("@HQID", SqlDbType.Int).Value = DBNull.Value
@@ -493,17 +493,17 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strFontName Is Nothing Then
                         .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = CType(strFontName, String)
+                        .Parameters.Add("@FontName", SqlDbType.NVarChar).Value = strFontName
                     End If
                     If strColor Is Nothing Then
                         .Parameters.Add("@Color", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@Color", SqlDbType.NVarChar).Value = CType(strColor, String)
+                        .Parameters.Add("@Color", SqlDbType.NVarChar).Value = strColor
                     End If
                     If strCaptionCustom Is Nothing Then
                         .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = CType(strCaptionCustom, String)
+                        .Parameters.Add("@CaptionCustom", SqlDbType.NVarChar).Value = strCaptionCustom
                     End If
                     If intFontOption Is Nothing Then
                         .Parameters.Add("@FontOption", SqlDbType.Int).Value = DBNull.Value
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If abytImage Is Nothing Then
                         .Parameters.Add("@Image", SqlDbType.Image).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@Image", SqlDbType.Image).Value = CType(abytImage, Byte())
+                        .Parameters.Add("@Image", SqlDbType.Image).Value = abytImage
                     End If
                     If intButtonIndex Is Nothing Then
                         .Parameters.Add("@ButtonIndex", SqlDbType.Int).Value = DBNull.Value
@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strObjectID Is Nothing Then
                         .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = CType(strObjectID, String)
+                        .Parameters.Add("@ObjectID", SqlDbType.NVarChar).Value = strObjectID
                     End If
                     If intImageAlignment Is Nothing Then
                         .Parameters.Add("@ImageAlignment", SqlDbType.Int).Value = DBNull.Value
@@ -533,7 +533,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                     If strFontColor Is Nothing Then
                         .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = DBNull.Value
                     Else
-                        .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = CType(strFontColor, String)
+                        .Parameters.Add("@FontColor", SqlDbType.NVarChar).Value = strFontColor
                     End If
                     If intHQID Is Nothing Then
                         .Parameters.Add("@HQID", SqlDbType.Int).Value = DBNull.Value
