@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
     ''' empty.
     ''' </summary>
     Friend Shared Function GetDataRow() As clsDrTenderDenominations
-        Dim drData As clsDrTenderDenominations = CType(Nothing, clsDrTenderDenominations)
+        Dim drData As clsDrTenderDenominations = Nothing
 
         Try
 
@@ -489,7 +489,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
     ''' </summary>
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTenderDenominations
 
-        Dim drData As clsDrTenderDenominations = CType(Nothing, clsDrTenderDenominations)
+        Dim drData As clsDrTenderDenominations = Nothing
 
         Try
 
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
     ''' </summary>
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTenderDenominations
 
-        Dim drData As clsDrTenderDenominations = CType(Nothing, clsDrTenderDenominations)
+        Dim drData As clsDrTenderDenominations = Nothing
 
         Try
 
