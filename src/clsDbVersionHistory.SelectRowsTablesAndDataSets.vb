@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	'           o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrVersionHistory
-		Dim aoData As clsDrVersionHistory = Nothing		' Object to be returned by this function.
+		Dim drData As clsDrVersionHistory = Nothing		' Object to be returned by this function.
 
 		Try
 			' Build a list of parameters
@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 								' The cast relies on clsDtVersionHistory creating its rows as
 								' clsDrVersionHistory. With no ORDER BY, which matching row comes
 								' first is up to the server.
-								aoData = DirectCast(dt.Rows(0), clsDrVersionHistory)
+								drData = DirectCast(dt.Rows(0), clsDrVersionHistory)
 							End If
 						End Using
 					End Using
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 		End Try
 
 		' Nothing is returned when no row matches, so callers must test for it.
-		Return (aoData)
+		Return (drData)
 
 	End Function
 
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	' Notes:	o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataRow(ByVal intID As Integer) As clsDrVersionHistory
-		Dim aoData As clsDrVersionHistory = Nothing		' Object to be returned by this function.
+		Dim drData As clsDrVersionHistory = Nothing		' Object to be returned by this function.
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] WHERE [" & _
@@ -115,7 +115,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 						Using dt As New clsDtVersionHistory
 							sqlDA.Fill(dt)
 							If (dt.Rows.Count > 0) Then
-								aoData = DirectCast(dt.Rows(0), clsDrVersionHistory)
+								drData = DirectCast(dt.Rows(0), clsDrVersionHistory)
 							End If
 						End Using
 					End Using
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 		End Try
 
 		' Nothing is returned when no row has this ID.
-		Return (aoData)
+		Return (drData)
 
 	End Function
 
@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	' Notes:	o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataTable() As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
@@ -151,10 +151,10 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				Using sqlComm As New SqlCommand(strSQL, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
+						dtData = New clsDtVersionHistory
 						' The connection is already open, so Fill leaves it open for the Using
 						' block to close.
-						sqlDA.Fill(aoData)
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	'             conditions you need to sort (ORDER BY).
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			' CheckOrderBy throws on an invalid, empty or Nothing clause before any connection is
@@ -192,8 +192,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				Using sqlComm As New SqlCommand(strSQL, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
-						sqlDA.Fill(aoData)
+						dtData = New clsDtVersionHistory
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	' Notes:	o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			' Build a list of parameters
@@ -245,8 +245,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
-						sqlDA.Fill(aoData)
+						dtData = New clsDtVersionHistory
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	Friend Shared Function GetDataTableSort( _
 					ByVal strOrderBy As String, _
 					ByVal ParamArray aspParams() As SqlParameter) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			' Build a list of parameters
@@ -307,8 +307,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
-						sqlDA.Fill(aoData)
+						dtData = New clsDtVersionHistory
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	' Notes:	o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			' Build a list of parameters
@@ -369,8 +369,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
-						sqlDA.Fill(aoData)
+						dtData = New clsDtVersionHistory
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	Friend Shared Function GetDataTableLikeSort( _
 					ByVal strOrderBy As String, _
 					ByVal ParamArray aspParams() As SqlParameter) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			' Build a list of parameters
@@ -435,8 +435,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
-						sqlDA.Fill(aoData)
+						dtData = New clsDtVersionHistory
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -460,7 +460,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	' Notes:	o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataTable(ByVal intID As Integer) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] WHERE [" & _
@@ -472,9 +472,9 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddWithValue("@ID", intID)
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
+						dtData = New clsDtVersionHistory
 						' An ID with no row gives an empty table, not Nothing.
-						sqlDA.Fill(aoData)
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	Friend Shared Function GetDataTableSort( _
 					ByVal strOrderBy As String, _
 					ByVal intID As Integer) As clsDtVersionHistory
-		Dim aoData As clsDtVersionHistory		' Object to be returned by this function.
+		Dim dtData As clsDtVersionHistory		' Object to be returned by this function.
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] WHERE [" & _
@@ -515,8 +515,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddWithValue("@ID", intID)
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDtVersionHistory
-						sqlDA.Fill(aoData)
+						dtData = New clsDtVersionHistory
+						sqlDA.Fill(dtData)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -530,7 +530,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dtData)
 
 	End Function
 
@@ -539,7 +539,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	' Notes:	o Throws an exception if an error occurs.
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataSet() As clsDsVersionHistory
-		Dim aoData As clsDsVersionHistory		' Object to be returned by this function.
+		Dim dsData As clsDsVersionHistory		' Object to be returned by this function.
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
@@ -549,10 +549,10 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				Using sqlComm As New SqlCommand(strSQL, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDsVersionHistory
+						dsData = New clsDsVersionHistory
 						' Rows go to the table named "VersionHistory" in the dataset. If
 						' clsDsVersionHistory has no table by that name, Fill adds a new one.
-						sqlDA.Fill(aoData, "VersionHistory")
+						sqlDA.Fill(dsData, "VersionHistory")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dsData)
 
 	End Function
 
@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 	'             conditions you need to sort (ORDER BY).
 	' -----------------------------------------------------------------
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsVersionHistory
-		Dim aoData As clsDsVersionHistory		' Object to be returned by this function.
+		Dim dsData As clsDsVersionHistory		' Object to be returned by this function.
 
 		Try
 			Dim strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] ORDER BY " & CheckOrderBy(strOrderBy)
@@ -588,8 +588,8 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				Using sqlComm As New SqlCommand(strSQL, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using sqlDA As New SqlDataAdapter(sqlComm)
-						aoData = New clsDsVersionHistory
-						sqlDA.Fill(aoData, "VersionHistory")
+						dsData = New clsDsVersionHistory
+						sqlDA.Fill(dsData, "VersionHistory")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -603,7 +603,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 		End Try
 
-		Return (aoData)
+		Return (dsData)
 
 	End Function
 
