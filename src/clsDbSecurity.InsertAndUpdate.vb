@@ -1392,7 +1392,7 @@ Partial Friend NotInheritable Class clsDbSecurity
 
             ' If aspParams is empty, the SET list is empty and SQL Server rejects the statement as
             ' a syntax error when it runs.
-            Dim sqlComm As String = "UPDATE [Security] SET " & _
+            Dim strSQL As String = "UPDATE [Security] SET " & _
                 String.Join(", ", salCommands.ToArray) & _
                 " WHERE [ID] = @ID"
 
@@ -1400,7 +1400,7 @@ Partial Friend NotInheritable Class clsDbSecurity
 
                 sqlConn.Open()
 
-                Using sqlComd As New SqlClient.SqlCommand(sqlComm, _
+                Using sqlComd As New SqlClient.SqlCommand(strSQL, _
                                                     sqlConn)
 
                     With sqlComd
