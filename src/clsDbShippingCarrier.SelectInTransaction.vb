@@ -92,12 +92,12 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				' from the same array, so their names stay in step.
 				cmdCommand.Parameters.AddRange(aspParams)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Using dtData AS New clsDtShippingCarrier
 						' Fill opens a closed connection and closes it again afterwards, while an
 						' already open connection is left open.
-						dtAdapter.Fill(dtData)
+						sdaAdapter.Fill(dtData)
 
 						' With no ORDER BY, the "first" row is whichever the server returns first,
 						' so when several rows match, which one is returned is not fixed. If
@@ -163,10 +163,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				' AddWithValue infers SqlDbType.Int from the Integer argument.
 				cmdCommand.Parameters.AddWithValue("@ID", intID)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Using dtData AS New clsDtShippingCarrier
-						dtAdapter.Fill(dtData)
+						sdaAdapter.Fill(dtData)
 
 						' If several rows share the ID, only the first is kept. If none match,
 						' Nothing is returned.
@@ -217,12 +217,12 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
 				cmdCommand.CommandTimeout = 15
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					' The table is not in a Using block because it is handed to the caller, who
 					' owns it after return.
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					' Returning from inside the Using blocks still disposes the adapter and the
 					' command.
@@ -313,10 +313,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				' aspParams, so they stay in step.
 				cmdCommand.Parameters.AddRange(aspParams)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -406,10 +406,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddRange(aspParams)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -458,10 +458,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
 				cmdCommand.CommandTimeout = 15
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -549,10 +549,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddRange(aspParams)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -645,10 +645,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddRange(aspParams)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -703,10 +703,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddWithValue("@ID", intID)
 
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter As New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -761,10 +761,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddWithValue("@ID", intID)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dtReturn AS New clsDtShippingCarrier
-					dtAdapter.Fill(dtReturn)
+					sdaAdapter.Fill(dtReturn)
 
 					Return dtReturn
 
@@ -810,13 +810,13 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
 				cmdCommand.CommandTimeout = 15
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dsReturn AS New clsDsShippingCarrier
 					' Fill loads the rows into the data set table named "ShippingCarrier",
 					' creating that table if the data set has none of that name. Code reading the
 					' result must use the same name.
-					dtAdapter.Fill( dsReturn, "ShippingCarrier" )
+					sdaAdapter.Fill( dsReturn, "ShippingCarrier" )
 
 					Return dsReturn
 
@@ -860,10 +860,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
 				cmdCommand.CommandTimeout = 15
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dsReturn AS New clsDsShippingCarrier
-					dtAdapter.Fill( dsReturn, "ShippingCarrier" )
+					sdaAdapter.Fill( dsReturn, "ShippingCarrier" )
 
 					Return dsReturn
 
@@ -948,10 +948,10 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				' aspParams. A parameter already attached to another command cannot be added here.
 				cmdCommand.Parameters.AddRange(aspParams)
 
-				Using dtAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
+				Using sdaAdapter AS New SqlClient.SqlDataAdapter(cmdCommand)
 
 					Dim dsReturn AS New clsDsShippingCarrier
-					dtAdapter.Fill( dsReturn, "ShippingCarrier" )
+					sdaAdapter.Fill( dsReturn, "ShippingCarrier" )
 
 					Return dsReturn
 
