@@ -53,25 +53,25 @@ Partial Friend NotInheritable Class clsDbStore
                 strSql &= " WHERE " & Join(lstClauses.ToArray, " AND ")
             End If
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
+                Using scCommand As New SqlCommand(strSql, scConnection)
                     ' The query is given 15 seconds instead of the library default of 30. A
                     ' timeout during Fill is reported through the wrapping catch below.
-                    spCmd.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
                     ' A SqlParameter can be in only one command's parameter collection at a time,
                     ' so callers should build new parameter objects for each call instead of
                     ' reusing them.
-                    spCmd.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         dt = New clsDtStore
-                        spDad.Fill(dt)
+                        sdaAdapter.Fill(dt)
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -133,20 +133,20 @@ Partial Friend NotInheritable Class clsDbStore
             ' reaches the database.
             strSql &= " ORDER BY " & strOrderBy
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
-                    spCmd.Parameters.AddRange(aspParams)
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         dt = New clsDtStore
-                        spDad.Fill(dt)
+                        sdaAdapter.Fill(dt)
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -203,20 +203,20 @@ Partial Friend NotInheritable Class clsDbStore
                 strSql &= " WHERE " & Join(lstClauses.ToArray, " AND ")
             End If
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
-                    spCmd.Parameters.AddRange(aspParams)
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         dt = New clsDtStore
-                        spDad.Fill(dt)
+                        sdaAdapter.Fill(dt)
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -275,20 +275,20 @@ Partial Friend NotInheritable Class clsDbStore
             End If
             strSql &= " ORDER BY " & strOrderBy
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
-                    spCmd.Parameters.AddRange(aspParams)
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         dt = New clsDtStore
-                        spDad.Fill(dt)
+                        sdaAdapter.Fill(dt)
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -318,22 +318,22 @@ Partial Friend NotInheritable Class clsDbStore
 
             Dim strSql As String = "SELECT [ID], [Name], [StoreCode], [Region], [Address1], [Address2], [City], [Country], [FaxNumber], [PhoneNumber], [State], [Zip], [ParentStoreID], [ScheduleHourMask1], [ScheduleHourMask2], [ScheduleHourMask3], [ScheduleHourMask4], [ScheduleHourMask5], [ScheduleHourMask6], [ScheduleHourMask7], [ScheduleMinute], [RetryCount], [RetryDelay], [LastUpdated], [AccountName], [Password], [DBTimeStamp], [Inactive], [SyncedStoreStatus] FROM [Store]"
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         ds = New clsDsStore
                         ' The table name "Store" makes Fill put the rows into the typed set's
                         ' Store table. Without it, Fill would use a new table called "Table", and
                         ' the typed table would stay empty.
-                        spDad.Fill(ds, "Store")
+                        sdaAdapter.Fill(ds, "Store")
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -365,19 +365,19 @@ Partial Friend NotInheritable Class clsDbStore
             End If
             Dim strSql As String = "SELECT [ID], [Name], [StoreCode], [Region], [Address1], [Address2], [City], [Country], [FaxNumber], [PhoneNumber], [State], [Zip], [ParentStoreID], [ScheduleHourMask1], [ScheduleHourMask2], [ScheduleHourMask3], [ScheduleHourMask4], [ScheduleHourMask5], [ScheduleHourMask6], [ScheduleHourMask7], [ScheduleMinute], [RetryCount], [RetryDelay], [LastUpdated], [AccountName], [Password], [DBTimeStamp], [Inactive], [SyncedStoreStatus] FROM [Store] ORDER BY " & strOrderBy
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         ds = New clsDsStore
-                        spDad.Fill(ds, "Store")
+                        sdaAdapter.Fill(ds, "Store")
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -424,20 +424,20 @@ Partial Friend NotInheritable Class clsDbStore
                 strSql &= " WHERE " & Join(lstClauses.ToArray, " AND ")
             End If
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
-                    spCmd.Parameters.AddRange(aspParams)
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         ds = New clsDsStore
-                        spDad.Fill(ds, "Store")
+                        sdaAdapter.Fill(ds, "Store")
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -489,20 +489,20 @@ Partial Friend NotInheritable Class clsDbStore
             End If
             strSql &= " ORDER BY " & strOrderBy
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
-                    spCmd.Parameters.AddRange(aspParams)
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         ds = New clsDsStore
-                        spDad.Fill(ds, "Store")
+                        sdaAdapter.Fill(ds, "Store")
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
@@ -555,21 +555,21 @@ Partial Friend NotInheritable Class clsDbStore
                 strSql &= " WHERE " & Join(lstClauses.ToArray, " AND ")
             End If
 
-            Using spConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
-                spConn.Open()
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+                scConnection.Open()
 
-                Using spCmd As New SqlCommand(strSql, spConn)
-                    spCmd.CommandTimeout = 15
-                    spCmd.Parameters.AddRange(aspParams)
+                Using scCommand As New SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
 
-                    Using spDad As New SqlDataAdapter(spCmd)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         ds = New clsDsStore
                         ' Rows go into the typed set's Store table, as in GetDataSet.
-                        spDad.Fill(ds, "Store")
+                        sdaAdapter.Fill(ds, "Store")
                     End Using
                 End Using
 
-                spConn.Close()
+                scConnection.Close()
             End Using
 
         Catch ex As System.Threading.ThreadAbortException
