@@ -26,31 +26,31 @@ Partial Friend NotInheritable Class clsDbTender
 		Try
 			Dim ConditionClauses As New List(Of String)
 
-			Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+			Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
 			' Each parameter becomes one condition, and all conditions are joined with AND. An
 			' empty array gives no WHERE clause, so every row of Tender is returned.
-			For Each K_sprmParam In aspParams
+			For Each sprmParam In aspParams
 
 				' The parameter name, minus its '@', is used as the column name. It must therefore
 				' be '@' plus an exact Tender column, e.g. "@Code" for [Code]. An unknown column
 				' makes SQL Server reject the query, which surfaces as the wrapped
 				' ApplicationException.
-				If Not K_sprmParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+				If Not sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
                 End If
 
                 ' String values are matched with LIKE, so '%' and '_' in the value act as
                 ' wildcards: "CASH%" matches any value starting with CASH. A string with no
                 ' wildcards acts much like an equality test.
-                If TypeOf (K_sprmParam.Value) Is String Then
+                If TypeOf (sprmParam.Value) Is String Then
                     ' Trim removes every leading and trailing '@', so "@Code" yields [Code].
-                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] LIKE " & K_sprmParam.ParameterName)
+                    ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] LIKE " & sprmParam.ParameterName)
                 Else
                     ' Non-string values, including DBNull.Value, are compared with '='. Under the
                     ' default ANSI_NULLS setting a DBNull value therefore matches no rows rather
                     ' than finding NULL columns.
-                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                    ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] = " & sprmParam.ParameterName)
                 End If
 
             Next
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class clsDbTender
             If ConditionClauses.Count > 0 Then
                 ' For parameters "@Code" (a string) and "@Inactive" (a Boolean) this gives "[Code]
                 ' LIKE @Code AND [Inactive] = @Inactive".
-                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
             End If
 
             ' The sort text goes into the SQL unparameterised, so it is limited to word
@@ -70,38 +70,38 @@ Partial Friend NotInheritable Class clsDbTender
             End If
 
             If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
-                K_strSQL &= " ORDER BY " & strOrderBy
+                strSQL &= " ORDER BY " & strOrderBy
             End If
 
             ' This overload opens its own connection from Settings.RmsConnectionString. The Using
             ' blocks dispose the connection, command and adapter even though Return leaves from
             ' inside them.
-            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+            Using scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
-                K_scRmsConnection.Open()
+                scRmsConnection.Open()
 
-                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
+                Using scmdTender As New SqlCommand(strSQL, scRmsConnection)
                     ' Fifteen seconds, half the SqlCommand default of 30. A timeout surfaces as
                     ' the wrapped ApplicationException.
-                    K_scmdTender.CommandTimeout = 15
+                    scmdTender.CommandTimeout = 15
                     ' A SqlParameter can belong to only one parameter collection, so the objects
                     ' passed in cannot be added to a second command. Callers need new parameter
                     ' objects for each call.
-                    K_scmdTender.Parameters.AddRange(aspParams)
+                    scmdTender.Parameters.AddRange(aspParams)
 
-                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                        Dim K_dstTender As New clsDsTender()
+                    Using sdaTender As New SqlDataAdapter(scmdTender)
+                        Dim dstTender As New clsDsTender()
                         ' Rows go into the dataset's table named "Tender". A different name would
                         ' make Fill add a separate, untyped table.
-                        K_sdaTender.Fill(K_dstTender, "Tender")
+                        sdaTender.Fill(dstTender, "Tender")
 
-                        Return K_dstTender
+                        Return dstTender
 
                     End Using
 
                 End Using
 
-                K_scRmsConnection.Close()
+                scRmsConnection.Close()
 
             End Using
 
@@ -134,30 +134,30 @@ Partial Friend NotInheritable Class clsDbTender
 		' Single-key lookup. An ID with no row gives a dataset whose Tender table is empty, not
 		' Nothing.
 		Try
-			Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+			Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
 
-			Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+			Using scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
-				K_scRmsConnection.Open()
+				scRmsConnection.Open()
 
-				Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
-					K_scmdTender.CommandTimeout = 15
+				Using scmdTender As New SqlCommand(strSQL, scRmsConnection)
+					scmdTender.CommandTimeout = 15
 
 					' The ID is bound as a parameter, not concatenated into the SQL. AddWithValue
 					' infers SqlDbType.Int from the Integer argument.
-					K_scmdTender.Parameters.AddWithValue("@ID", intID)
+					scmdTender.Parameters.AddWithValue("@ID", intID)
 
-					Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-						Dim K_dstTender As New clsDsTender()
-						K_sdaTender.Fill(K_dstTender, "Tender")
+					Using sdaTender As New SqlDataAdapter(scmdTender)
+						Dim dstTender As New clsDsTender()
+						sdaTender.Fill(dstTender, "Tender")
 
-						Return K_dstTender
+						Return dstTender
 
 					End Using
 
 				End Using
 
-				K_scRmsConnection.Close()
+				scRmsConnection.Close()
 
 			End Using
 
@@ -193,31 +193,31 @@ Partial Friend NotInheritable Class clsDbTender
             End If
 
             ' The ordering only affects the result if more than one row has this ID.
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
             If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
-                K_strSQL &= " ORDER BY " & strOrderBy
+                strSQL &= " ORDER BY " & strOrderBy
             End If
 
-            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+            Using scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
-                K_scRmsConnection.Open()
+                scRmsConnection.Open()
 
-                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
-                    K_scmdTender.CommandTimeout = 15
+                Using scmdTender As New SqlCommand(strSQL, scRmsConnection)
+                    scmdTender.CommandTimeout = 15
 
-                    K_scmdTender.Parameters.AddWithValue("@ID", intID)
+                    scmdTender.Parameters.AddWithValue("@ID", intID)
 
-                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                        Dim K_dstTender As New clsDsTender()
-                        K_sdaTender.Fill(K_dstTender, "Tender")
+                    Using sdaTender As New SqlDataAdapter(scmdTender)
+                        Dim dstTender As New clsDsTender()
+                        sdaTender.Fill(dstTender, "Tender")
 
-                        Return K_dstTender
+                        Return dstTender
 
                     End Using
 
                 End Using
 
-                K_scRmsConnection.Close()
+                scRmsConnection.Close()
 
             End Using
 
@@ -247,28 +247,28 @@ Partial Friend NotInheritable Class clsDbTender
         ' Runs the same query as GetDataSet(Integer) and returns a whole dataset, not a single
         ' row.
         Try
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
 
-            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+            Using scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
-                K_scRmsConnection.Open()
+                scRmsConnection.Open()
 
-                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
-                    K_scmdTender.CommandTimeout = 15
+                Using scmdTender As New SqlCommand(strSQL, scRmsConnection)
+                    scmdTender.CommandTimeout = 15
 
-                    K_scmdTender.Parameters.AddWithValue("@ID", intID)
+                    scmdTender.Parameters.AddWithValue("@ID", intID)
 
-                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                        Dim K_dstTender As New clsDsTender()
-                        K_sdaTender.Fill(K_dstTender, "Tender")
+                    Using sdaTender As New SqlDataAdapter(scmdTender)
+                        Dim dstTender As New clsDsTender()
+                        sdaTender.Fill(dstTender, "Tender")
 
-                        Return K_dstTender
+                        Return dstTender
 
                     End Using
 
                 End Using
 
-                K_scRmsConnection.Close()
+                scRmsConnection.Close()
 
             End Using
 
@@ -298,44 +298,44 @@ Partial Friend NotInheritable Class clsDbTender
 
         Try
 			Dim ConditionClauses As New List(Of String)
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
             ' Unlike the Like variants, every parameter here is compared with '='. String values
             ' are matched exactly and '%' is taken literally.
-            For Each K_sprmParam In aspParams
+            For Each sprmParam In aspParams
 
-                If Not K_sprmParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                If Not sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
                 End If
 
-                ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] = " & sprmParam.ParameterName)
 
             Next
 
             If ConditionClauses.Count > 0 Then
-                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
             End If
 
-			Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+			Using scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
-				K_scRmsConnection.Open()
+				scRmsConnection.Open()
 
-				Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
-					K_scmdTender.CommandTimeout = 15
+				Using scmdTender As New SqlCommand(strSQL, scRmsConnection)
+					scmdTender.CommandTimeout = 15
 
-					K_scmdTender.Parameters.AddRange(aspParams)
+					scmdTender.Parameters.AddRange(aspParams)
 
-					Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-						Dim K_dstTender As New clsDsTender()
-						K_sdaTender.Fill(K_dstTender, "Tender")
+					Using sdaTender As New SqlDataAdapter(scmdTender)
+						Dim dstTender As New clsDsTender()
+						sdaTender.Fill(dstTender, "Tender")
 
-						Return K_dstTender
+						Return dstTender
 
 					End Using
 
 				End Using
 
-				K_scRmsConnection.Close()
+				scRmsConnection.Close()
 
 			End Using
 
@@ -355,46 +355,46 @@ Partial Friend NotInheritable Class clsDbTender
 
         Try
             Dim ConditionClauses As New List(Of String)
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
-            For Each K_sprmParam In aspParams
+            For Each sprmParam In aspParams
 
-                If Not K_sprmParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                If Not sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
                 End If
 
-                If TypeOf (K_sprmParam.Value) Is String Then
-                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] LIKE " & K_sprmParam.ParameterName)
+                If TypeOf (sprmParam.Value) Is String Then
+                    ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] LIKE " & sprmParam.ParameterName)
                 Else
-                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                    ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] = " & sprmParam.ParameterName)
                 End If
 
             Next
 
             If ConditionClauses.Count > 0 Then
-                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
             End If
 
-            Using K_scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
+            Using scRmsConnection As New SqlConnection(Settings.RmsConnectionString)
 
-                K_scRmsConnection.Open()
+                scRmsConnection.Open()
 
-                Using K_scmdTender As New SqlCommand(K_strSQL, K_scRmsConnection)
-                    K_scmdTender.CommandTimeout = 15
+                Using scmdTender As New SqlCommand(strSQL, scRmsConnection)
+                    scmdTender.CommandTimeout = 15
 
-                    K_scmdTender.Parameters.AddRange(aspParams)
+                    scmdTender.Parameters.AddRange(aspParams)
 
-                    Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                        Dim K_dstTender As New clsDsTender()
-                        K_sdaTender.Fill(K_dstTender, "Tender")
+                    Using sdaTender As New SqlDataAdapter(scmdTender)
+                        Dim dstTender As New clsDsTender()
+                        sdaTender.Fill(dstTender, "Tender")
 
-                        Return K_dstTender
+                        Return dstTender
 
                     End Using
 
                 End Using
 
-                K_scRmsConnection.Close()
+                scRmsConnection.Close()
 
             End Using
 
@@ -423,28 +423,28 @@ Partial Friend NotInheritable Class clsDbTender
     Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDbTender.clsDrTender
 
         ' Stays Nothing when no row matches, and that is what callers receive in that case.
-        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+        Dim drReturnValue As clsDbTender.clsDrTender = Nothing
 
         Try
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
             ' Uses the caller's connection and neither closes nor disposes it. If the connection
             ' is closed, Fill opens it and closes it again afterwards, so the caller owns its
             ' state.
-            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
-                K_scmdTender.CommandTimeout = 15
+            Using scmdTender As New SqlCommand(strSQL, scConnection)
+                scmdTender.CommandTimeout = 15
 
-                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                    Using K_dtTender As New clsDtTender()
-                        K_sdaTender.Fill(K_dtTender)
+                Using sdaTender As New SqlDataAdapter(scmdTender)
+                    Using dtTender As New clsDtTender()
+                        sdaTender.Fill(dtTender)
 
                         ' Only the first row is kept. Without an ORDER BY, which row comes first
                         ' when several match is not defined.
-                        If K_dtTender.Rows.Count > 0 Then
+                        If dtTender.Rows.Count > 0 Then
                             ' The cast relies on clsDtTender creating clsDrTender rows. Any other
                             ' row type throws InvalidCastException, which is wrapped below like
                             ' every other error.
-                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+                            drReturnValue = DirectCast(dtTender.Rows(0), clsDbTender.clsDrTender)
 
                         End If
 
@@ -460,7 +460,7 @@ Partial Friend NotInheritable Class clsDbTender
              "Error retrieving data from table ""Tender"": " & ex.Message, ex)
         End Try
 
-        Return K_drReturnValue
+        Return drReturnValue
 
     End Function
 
@@ -480,39 +480,39 @@ Partial Friend NotInheritable Class clsDbTender
     ''' 
     Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbTender.clsDrTender
 
-        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+        Dim drReturnValue As clsDbTender.clsDrTender = Nothing
 
         Try
             Dim ConditionClauses As New List(Of String)
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
-            For Each K_sprmParam In aspParams
+            For Each sprmParam In aspParams
 
-                If Not K_sprmParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                If Not sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
                 End If
 
                 ' Every condition uses '=' here. GetDataRowLike is the variant that
                 ' pattern-matches string values.
-                ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] = " & sprmParam.ParameterName)
 
             Next
 
             If ConditionClauses.Count > 0 Then
-                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
             End If
 
-            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
-                K_scmdTender.CommandTimeout = 15
+            Using scmdTender As New SqlCommand(strSQL, scConnection)
+                scmdTender.CommandTimeout = 15
 
-                K_scmdTender.Parameters.AddRange(aspParams)
+                scmdTender.Parameters.AddRange(aspParams)
 
-                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                    Using K_dtTender As New clsDtTender()
-                        K_sdaTender.Fill(K_dtTender)
+                Using sdaTender As New SqlDataAdapter(scmdTender)
+                    Using dtTender As New clsDtTender()
+                        sdaTender.Fill(dtTender)
 
-                        If K_dtTender.Rows.Count > 0 Then
-                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+                        If dtTender.Rows.Count > 0 Then
+                            drReturnValue = DirectCast(dtTender.Rows(0), clsDbTender.clsDrTender)
 
                         End If
 
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class clsDbTender
              "Error retrieving data from table ""Tender"": " & ex.Message, ex)
         End Try
 
-        Return K_drReturnValue
+        Return drReturnValue
 
     End Function
 
@@ -538,41 +538,41 @@ Partial Friend NotInheritable Class clsDbTender
     ''' </summary>
     Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbTender.clsDrTender
 
-        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+        Dim drReturnValue As clsDbTender.clsDrTender = Nothing
 
         Try
             Dim ConditionClauses As New List(Of String)
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
-            For Each K_sprmParam In aspParams
+            For Each sprmParam In aspParams
 
-                If Not K_sprmParam.ParameterName.StartsWith("@") Then
-                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & K_sprmParam.ParameterName)
+                If Not sprmParam.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
                 End If
 
-                If TypeOf (K_sprmParam.Value) Is String Then
-                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] LIKE " & K_sprmParam.ParameterName)
+                If TypeOf (sprmParam.Value) Is String Then
+                    ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] LIKE " & sprmParam.ParameterName)
                 Else
-                    ConditionClauses.Add("[" & K_sprmParam.ParameterName.Trim("@"c) & "] = " & K_sprmParam.ParameterName)
+                    ConditionClauses.Add("[" & sprmParam.ParameterName.Trim("@"c) & "] = " & sprmParam.ParameterName)
                 End If
 
             Next
 
             If ConditionClauses.Count > 0 Then
-                K_strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(ConditionClauses.ToArray(), " AND ")
             End If
 
-            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
-                K_scmdTender.CommandTimeout = 15
+            Using scmdTender As New SqlCommand(strSQL, scConnection)
+                scmdTender.CommandTimeout = 15
 
-                K_scmdTender.Parameters.AddRange(aspParams)
+                scmdTender.Parameters.AddRange(aspParams)
 
-                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                    Using K_dtTender As New clsDtTender()
-                        K_sdaTender.Fill(K_dtTender)
+                Using sdaTender As New SqlDataAdapter(scmdTender)
+                    Using dtTender As New clsDtTender()
+                        sdaTender.Fill(dtTender)
 
-                        If K_dtTender.Rows.Count > 0 Then
-                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+                        If dtTender.Rows.Count > 0 Then
+                            drReturnValue = DirectCast(dtTender.Rows(0), clsDbTender.clsDrTender)
 
                         End If
 
@@ -588,7 +588,7 @@ Partial Friend NotInheritable Class clsDbTender
              "Error retrieving data from table ""Tender"": " & ex.Message, ex)
         End Try
 
-        Return K_drReturnValue
+        Return drReturnValue
 
     End Function
 
@@ -599,22 +599,22 @@ Partial Friend NotInheritable Class clsDbTender
      ByVal scConnection As SqlConnection, _
      ByVal intID As Integer) As clsDbTender.clsDrTender
 
-        Dim K_drReturnValue As clsDbTender.clsDrTender = Nothing
+        Dim drReturnValue As clsDbTender.clsDrTender = Nothing
 
         Try
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID"
 
-            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
-                K_scmdTender.CommandTimeout = 15
+            Using scmdTender As New SqlCommand(strSQL, scConnection)
+                scmdTender.CommandTimeout = 15
 
-                K_scmdTender.Parameters.AddWithValue("@ID", intID)
+                scmdTender.Parameters.AddWithValue("@ID", intID)
 
-                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
-                    Using K_dtTender As New clsDtTender()
-                        K_sdaTender.Fill(K_dtTender)
+                Using sdaTender As New SqlDataAdapter(scmdTender)
+                    Using dtTender As New clsDtTender()
+                        sdaTender.Fill(dtTender)
 
-                        If K_dtTender.Rows.Count > 0 Then
-                            K_drReturnValue = DirectCast(K_dtTender.Rows(0), clsDbTender.clsDrTender)
+                        If dtTender.Rows.Count > 0 Then
+                            drReturnValue = DirectCast(dtTender.Rows(0), clsDbTender.clsDrTender)
 
                         End If
 
@@ -631,7 +631,7 @@ Partial Friend NotInheritable Class clsDbTender
              "Error retrieving data from table ""Tender"": " & ex.Message, ex)
         End Try
 
-        Return K_drReturnValue
+        Return drReturnValue
 
     End Function
 
@@ -650,17 +650,17 @@ Partial Friend NotInheritable Class clsDbTender
         ' Returns every row of Tender, unfiltered and unsorted, using the caller's connection. An
         ' empty Tender table gives an empty data table rather than Nothing.
         Try
-            Dim K_strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
+            Dim strSQL As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]"
 
-            Using K_scmdTender As New SqlCommand(K_strSQL, scConnection)
-                K_scmdTender.CommandTimeout = 15
+            Using scmdTender As New SqlCommand(strSQL, scConnection)
+                scmdTender.CommandTimeout = 15
 
-                Using K_sdaTender As New SqlDataAdapter(K_scmdTender)
+                Using sdaTender As New SqlDataAdapter(scmdTender)
                     ' Not disposed here; the returned table passes to the caller.
-                    Dim K_dtTender As New clsDtTender()
-                    K_sdaTender.Fill(K_dtTender)
+                    Dim dtTender As New clsDtTender()
+                    sdaTender.Fill(dtTender)
 
-                    Return K_dtTender
+                    Return dtTender
 
                 End Using
 
