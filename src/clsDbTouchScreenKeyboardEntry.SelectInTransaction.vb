@@ -50,7 +50,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                     ' catch below, with this message appended to the outer one.
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 ' The column name is the parameter name with the @ removed, so the name must spell
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 ' The choice depends on the runtime type of Value, not on SqlDbType. A String
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 If TypeOf spParam.Value Is String Then
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 ' Exact match only: unlike GetDataSetLike, string values are compared with =, so %
@@ -615,7 +615,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 ' Exact match for every type, strings included, so wildcards here are not
@@ -696,7 +696,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 ' A String value gets LIKE and any other type gets =. Only the type of Value
@@ -781,7 +781,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then
                     Throw New ApplicationException( _
                      "Parameter name missing leading '@'. Parameter: " & _
-                     CStr(spParam.ParameterName))
+                     spParam.ParameterName)
                 End If
 
                 ' LIKE applies only when Value is a String, so "K%" finds every match starting
