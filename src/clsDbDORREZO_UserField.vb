@@ -20,13 +20,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                     ' ApplicationException below.
                     scCommand.CommandTimeout = 15
 
-                    scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
-                    scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = CType(strName, String)
-                    scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = CType(shtFType, Int16)
-                    scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = CType(intLength, Int32)
-                    scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = CType(strFormat, String)
-                    scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = CType(intFormat1, Int32)
-                    scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = CType(intFormat2, Int32)
+                    scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
+                    scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = strName
+                    scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = shtFType
+                    scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = intLength
+                    scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = strFormat
+                    scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = intFormat1
+                    scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = intFormat2
 
                     ' A parameter whose Value is Nothing is not sent at all, and the statement
                     ' fails for a missing value. Mapping Nothing to DBNull stores NULL
@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                     Else
                         ' ListValues goes as VarChar while Name and Format go as NVarChar, so
                         ' this text is sent as non-Unicode.
-                        scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = CType(strListValues, String)
+                        scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = strListValues
                     End If
 
                     scCommand.ExecuteNonQuery()
@@ -67,18 +67,18 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
             Using scCommand As New SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
 
-                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
-                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = CType(strName, String)
-                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = CType(shtFType, Int16)
-                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = CType(intLength, Int32)
-                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = CType(strFormat, String)
-                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = CType(intFormat1, Int32)
-                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = CType(intFormat2, Int32)
+                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
+                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = strName
+                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = shtFType
+                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = intLength
+                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = strFormat
+                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = intFormat1
+                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = intFormat2
 
                 If strListValues Is Nothing Then
                     scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = CType(strListValues, String)
+                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = strListValues
                 End If
 
                 scCommand.ExecuteNonQuery()
@@ -101,18 +101,18 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
             Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
 
-                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
-                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = CType(strName, String)
-                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = CType(shtFType, Int16)
-                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = CType(intLength, Int32)
-                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = CType(strFormat, String)
-                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = CType(intFormat1, Int32)
-                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = CType(intFormat2, Int32)
+                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
+                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = strName
+                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = shtFType
+                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = intLength
+                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = strFormat
+                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = intFormat1
+                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = intFormat2
 
                 If strListValues Is Nothing Then
                     scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = CType(strListValues, String)
+                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = strListValues
                 End If
 
                 scCommand.ExecuteNonQuery()
@@ -139,18 +139,18 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using scCommand As New SqlCommand(strSql, scConnection)
                     scCommand.CommandTimeout = 15
 
-                    scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
-                    scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = CType(strName, String)
-                    scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = CType(shtFType, Int16)
-                    scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = CType(intLength, Int32)
-                    scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = CType(strFormat, String)
-                    scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = CType(intFormat1, Int32)
-                    scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = CType(intFormat2, Int32)
+                    scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
+                    scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = strName
+                    scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = shtFType
+                    scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = intLength
+                    scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = strFormat
+                    scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = intFormat1
+                    scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = intFormat2
 
                     If strListValues Is Nothing Then
                         scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = DBNull.Value
                     Else
-                        scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = CType(strListValues, String)
+                        scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = strListValues
                     End If
 
                     scCommand.ExecuteNonQuery()
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                     ' Number is added here, so aspParams must not also hold "@Number", or the
                     ' command fails on the repeated name. These overloads never change Number
                     ' itself.
-                    scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
+                    scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
                     ' These are the caller's own SqlParameter objects. A SqlParameter can
                     ' belong to only one parameter collection at a time.
                     scCommand.Parameters.AddRange(aspParams)
@@ -219,18 +219,18 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
             Using scCommand As New SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
 
-                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
-                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = CType(strName, String)
-                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = CType(shtFType, Int16)
-                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = CType(intLength, Int32)
-                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = CType(strFormat, String)
-                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = CType(intFormat1, Int32)
-                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = CType(intFormat2, Int32)
+                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
+                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = strName
+                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = shtFType
+                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = intLength
+                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = strFormat
+                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = intFormat1
+                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = intFormat2
 
                 If strListValues Is Nothing Then
                     scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = CType(strListValues, String)
+                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = strListValues
                 End If
 
                 scCommand.ExecuteNonQuery()
@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
             Using scCommand As New SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
 
-                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
+                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
                 scCommand.Parameters.AddRange(aspParams)
                 scCommand.ExecuteNonQuery()
             End Using
@@ -284,18 +284,18 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
             Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
 
-                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
-                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = CType(strName, String)
-                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = CType(shtFType, Int16)
-                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = CType(intLength, Int32)
-                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = CType(strFormat, String)
-                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = CType(intFormat1, Int32)
-                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = CType(intFormat2, Int32)
+                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
+                scCommand.Parameters.Add("@Name", SqlDbType.NVarChar).Value = strName
+                scCommand.Parameters.Add("@FType", SqlDbType.SmallInt).Value = shtFType
+                scCommand.Parameters.Add("@Length", SqlDbType.Int).Value = intLength
+                scCommand.Parameters.Add("@Format", SqlDbType.NVarChar).Value = strFormat
+                scCommand.Parameters.Add("@Format1", SqlDbType.Int).Value = intFormat1
+                scCommand.Parameters.Add("@Format2", SqlDbType.Int).Value = intFormat2
 
                 If strListValues Is Nothing Then
                     scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = CType(strListValues, String)
+                    scCommand.Parameters.Add("@ListValues", SqlDbType.VarChar).Value = strListValues
                 End If
 
                 scCommand.ExecuteNonQuery()
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
             Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
 
-                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = CType(intNumber, Int32)
+                scCommand.Parameters.Add("@Number", SqlDbType.Int).Value = intNumber
                 scCommand.Parameters.AddRange(aspParams)
                 scCommand.ExecuteNonQuery()
             End Using
