@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbCategory
                 Using cm As New SqlClient.SqlCommand(strSQL, cn)
 
                     cm.CommandTimeout = 15
-                    cm.Parameters.AddWithValue("@ID", CInt(intID))
+                    cm.Parameters.AddWithValue("@ID", intID)
 
                     Using da As New SqlClient.SqlDataAdapter(cm)
 
@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class clsDbCategory
                 Using cm As New SqlClient.SqlCommand(strSQL, cn)
 
                     cm.CommandTimeout = 15
-                    cm.Parameters.AddWithValue("@ID", CInt(intID))
+                    cm.Parameters.AddWithValue("@ID", intID)
 
                     Using da As New SqlClient.SqlDataAdapter(cm)
 
@@ -577,7 +577,7 @@ Partial Friend NotInheritable Class clsDbCategory
                 Using cm As New SqlClient.SqlCommand(strSQL, cn)
 
                     cm.CommandTimeout = 15
-                    cm.Parameters.AddWithValue("@ID", CInt(intID))
+                    cm.Parameters.AddWithValue("@ID", intID)
 
                     Using da As New SqlClient.SqlDataAdapter(cm)
 
