@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
             Using scmCommand As New SqlCommand(strSelect, scConnection)
                 scmCommand.CommandTimeout = 15
                 ' AddWithValue infers SqlDbType.Int from the Integer value.
-                scmCommand.Parameters.AddWithValue("@ID", CType(intID, Integer))
+                scmCommand.Parameters.AddWithValue("@ID", intID)
 
                 ' Fill the data table.
                 Using sdaAdapter As New SqlDataAdapter(scmCommand)
