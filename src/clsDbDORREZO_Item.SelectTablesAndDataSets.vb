@@ -49,30 +49,30 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
       ' ApplicationException below.
       strSQL &= " ORDER BY " & strOrderBy
 
-      Using cnBh As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnBh.Open()
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
         ' Each query waits at most 15 seconds, half the ADO.NET default of 30.
-        Using cmBh As New SqlClient.SqlCommand(strSQL, cnBh)
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmBh.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
           ' supply SqlParameters, if any
-          cmBh.Parameters.AddRange(aspParams)
+          cm.Parameters.AddRange(aspParams)
 
           ' The parameters now belong to this command's collection. A SqlParameter can be held by
           ' only one collection, so the same parameter objects cannot be passed to a later call.
-          Using dpBh As New SqlClient.SqlDataAdapter(cmBh)
+          Using da As New SqlClient.SqlDataAdapter(cm)
             ' The typed table gets its columns from its own definition. A filter that matches
             ' nothing still returns this empty table, never Nothing.
-            Dim dtBh As New clsDtDORREZO_Item
-            dpBh.Fill(dtBh)
+            Dim dt As New clsDtDORREZO_Item
+            da.Fill(dt)
             ' Returning from inside the Using blocks still disposes the adapter, the command and
             ' the connection.
-            Return dtBh
-          End Using ' dpBh disposed.
-        End Using ' cmBh disposed.
-        cnBh.Close()
-      End Using ' cnBh disposed.
+            Return dt
+          End Using ' da disposed.
+        End Using ' cm disposed.
+        cn.Close()
+      End Using ' cn disposed.
 
     Catch ex As Threading.ThreadAbortException
       ' ThreadAbortException is caught first and rethrown unchanged so that an abort is not
@@ -99,23 +99,23 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item] WHERE [ID] = @ID"
 
-      Using cnBb As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnBb.Open()
-        Using cmBb As New SqlClient.SqlCommand(strSQL, cnBb)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmBb.CommandTimeout = 15
+          cm.CommandTimeout = 15
           ' AddWithValue takes its SQL type from the Integer argument, so the ID needs no quoting
           ' or conversion.
-          cmBb.Parameters.AddWithValue("@ID", intID)
+          cm.Parameters.AddWithValue("@ID", intID)
 
-          Using dpBb As New SqlClient.SqlDataAdapter(cmBb)
-            Dim dtBb As New clsDtDORREZO_Item
-            dpBb.Fill(dtBb)
-            Return dtBb
-          End Using ' dpBb, disposed.
-        End Using ' cmBb, disposed.
-        cnBb.Close()
-      End Using ' cnBb, disposed.
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim dt As New clsDtDORREZO_Item
+            da.Fill(dt)
+            Return dt
+          End Using ' da, disposed.
+        End Using ' cm, disposed.
+        cn.Close()
+      End Using ' cn, disposed.
 
     Catch xTa As Threading.ThreadAbortException
       Throw
@@ -141,21 +141,21 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item] WHERE [ID] = @ID" & _
  " ORDER BY " & strOrderBy
 
-      Using cnAa As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnAa.Open()
-        Using cmAa As New SqlClient.SqlCommand(strSQL, cnAa)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmAa.CommandTimeout = 15
-          cmAa.Parameters.AddWithValue("@ID", intID)
+          cm.CommandTimeout = 15
+          cm.Parameters.AddWithValue("@ID", intID)
 
-          Using dpAa As New SqlClient.SqlDataAdapter(cmAa)
-            Dim dtAa As New clsDtDORREZO_Item
-            dpAa.Fill(dtAa)
-            Return dtAa
-          End Using ' dpAa, disposed.
-        End Using ' cmAa, disposed.
-        cnAa.Close()
-      End Using ' cnAa, disposed.
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim dt As New clsDtDORREZO_Item
+            da.Fill(dt)
+            Return dt
+          End Using ' da, disposed.
+        End Using ' cm, disposed.
+        cn.Close()
+      End Using ' cn, disposed.
 
     Catch xTa As Threading.ThreadAbortException
       Throw
@@ -178,22 +178,22 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]"
 
-      Using cnBa As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnBa.Open()
-        Using cmBa As New SqlClient.SqlCommand(strSQL, cnBa)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmBa.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
-          Using dpBa As New SqlClient.SqlDataAdapter(cmBa)
-            Dim dsBa As New clsDsDORREZO_Item
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim ds As New clsDsDORREZO_Item
             ' Fill loads the table named "DORREZO_Item" in the DataSet and creates it under that name
             ' if it is absent. With no name given, Fill would use "Table".
-            dpBa.Fill(dsBa, "DORREZO_Item")
-            Return dsBa
-          End Using ' dpBa, disposed.
-        End Using ' cmBa, disposed.
-        cnBa.Close()
-      End Using ' cnBa, disposed.
+            da.Fill(ds, "DORREZO_Item")
+            Return ds
+          End Using ' da, disposed.
+        End Using ' cm, disposed.
+        cn.Close()
+      End Using ' cn, disposed.
 
     Catch xTa As Threading.ThreadAbortException
       Throw
@@ -221,20 +221,20 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]" & _
  " ORDER BY " & strOrderBy
 
-      Using cnAh As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnAh.Open()
-        Using cmAh As New SqlClient.SqlCommand(strSQL, cnAh)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmAh.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
-          Using dpAh As New SqlClient.SqlDataAdapter(cmAh)
-            Dim dsAh As New clsDsDORREZO_Item
-            dpAh.Fill(dsAh, "DORREZO_Item")
-            Return dsAh
-          End Using ' dpAh, disposed.
-        End Using ' cmAh, disposed.
-        cnAh.Close()
-      End Using ' cnAh, disposed.
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim ds As New clsDsDORREZO_Item
+            da.Fill(ds, "DORREZO_Item")
+            Return ds
+          End Using ' da, disposed.
+        End Using ' cm, disposed.
+        cn.Close()
+      End Using ' cn, disposed.
 
     Catch xTa As Threading.ThreadAbortException
       Throw
@@ -275,25 +275,25 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         strSQL &= " WHERE " & Join(List.ToArray, " AND ")
       End If
 
-      Using cnX As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnX.Open()
-        Using cmX As New SqlClient.SqlCommand(strSQL, cnX)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmX.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
           ' supply SqlParameters, if any
-          cmX.Parameters.AddRange(aspParams)
+          cm.Parameters.AddRange(aspParams)
 
-          Using dpX As New SqlClient.SqlDataAdapter(cmX)
-            Dim dsX As New clsDsDORREZO_Item
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim ds As New clsDsDORREZO_Item
             ' Rows load into the DataSet's "DORREZO_Item" table so that callers find them under that
             ' name.
-            dpX.Fill(dsX, "DORREZO_Item")
-            Return dsX
-          End Using ' dpX disposed.
-        End Using ' cmX disposed.
-        cnX.Close()
-      End Using ' cnX disposed.
+            da.Fill(ds, "DORREZO_Item")
+            Return ds
+          End Using ' da disposed.
+        End Using ' cm disposed.
+        cn.Close()
+      End Using ' cn disposed.
 
     Catch ex As Threading.ThreadAbortException
       Throw
@@ -332,23 +332,23 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
       ' ORDER BY is added only after the WHERE, whether or not any condition was built.
       strSQL &= " ORDER BY " & strOrderBy
 
-      Using cnBc As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnBc.Open()
-        Using cmBc As New SqlClient.SqlCommand(strSQL, cnBc)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmBc.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
           ' supply SqlParameters, if any
-          cmBc.Parameters.AddRange(aspParams)
+          cm.Parameters.AddRange(aspParams)
 
-          Using dpBc As New SqlClient.SqlDataAdapter(cmBc)
-            Dim dsBc As New clsDsDORREZO_Item
-            dpBc.Fill(dsBc, "DORREZO_Item")
-            Return dsBc
-          End Using ' dpBc disposed.
-        End Using ' cmBc disposed.
-        cnBc.Close()
-      End Using ' cnBc disposed.
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim ds As New clsDsDORREZO_Item
+            da.Fill(ds, "DORREZO_Item")
+            Return ds
+          End Using ' da disposed.
+        End Using ' cm disposed.
+        cn.Close()
+      End Using ' cn disposed.
 
     Catch ex As Threading.ThreadAbortException
       Throw
@@ -395,24 +395,24 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         strSQL &= " WHERE " & Join(List.ToArray, " AND ")
       End If
 
-      Using cnBe As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnBe.Open()
-        Using cmBe As New SqlClient.SqlCommand(strSQL, cnBe)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmBe.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
           ' supply SqlParameters, if any
-          cmBe.Parameters.AddRange(aspParams)
+          cm.Parameters.AddRange(aspParams)
 
-          Using dpBe As New SqlClient.SqlDataAdapter(cmBe)
-            Dim dsBe As New clsDsDORREZO_Item
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim ds As New clsDsDORREZO_Item
             ' Fill writes into the "DORREZO_Item" table, the same name the other DataSet methods use.
-            dpBe.Fill(dsBe, "DORREZO_Item")
-            Return dsBe
-          End Using ' dpBe disposed.
-        End Using ' cmBe disposed.
-        cnBe.Close()
-      End Using ' cnBe disposed.
+            da.Fill(ds, "DORREZO_Item")
+            Return ds
+          End Using ' da disposed.
+        End Using ' cm disposed.
+        cn.Close()
+      End Using ' cn disposed.
 
     Catch ex As Threading.ThreadAbortException
       Throw
@@ -458,25 +458,25 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
       ' ORDER BY has to follow the WHERE. strOrderBy must be valid sort text and not empty.
       strSQL &= " ORDER BY " & strOrderBy
 
-      Using cnBg As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
-        cnBg.Open()
-        Using cmBg As New SqlClient.SqlCommand(strSQL, cnBg)
+      Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
+        cn.Open()
+        Using cm As New SqlClient.SqlCommand(strSQL, cn)
           ' set command time-out
-          cmBg.CommandTimeout = 15
+          cm.CommandTimeout = 15
 
           ' supply SqlParameters, if any
-          cmBg.Parameters.AddRange(aspParams)
+          cm.Parameters.AddRange(aspParams)
 
-          Using dpBg As New SqlClient.SqlDataAdapter(cmBg)
-            Dim dsBg As New clsDsDORREZO_Item
+          Using da As New SqlClient.SqlDataAdapter(cm)
+            Dim ds As New clsDsDORREZO_Item
             ' Rows go into the "DORREZO_Item" table of the DataSet, which is created under that name
             ' if absent.
-            dpBg.Fill(dsBg, "DORREZO_Item")
-            Return dsBg
-          End Using ' dpBg disposed.
-        End Using ' cmBg disposed.
-        cnBg.Close()
-      End Using ' cnBg disposed.
+            da.Fill(ds, "DORREZO_Item")
+            Return ds
+          End Using ' da disposed.
+        End Using ' cm disposed.
+        cn.Close()
+      End Using ' cn disposed.
 
     Catch ex As Threading.ThreadAbortException
       ' Rethrown before the general handler so an abort keeps its own type.
