@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return dt
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             ' Rethrown unchanged so that a thread abort is not wrapped in the ApplicationException
             ' below.
             Throw
@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return dt
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     Return ds
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                     End Using
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException( _

@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                 End Using
                 scMyConnection.Close()
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             ' A thread abort is passed on as it is rather than wrapped, so callers still see it as
             ' an abort.
             Throw
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                 End Using
                 scMyConnection.Close()
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetRecord: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     End Using
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataRow: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     End Using
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataRow: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     End Using
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataRow: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     End Using
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataRow: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     sdaAdapater.Fill(dtReturn)
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataTable: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -429,7 +429,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     sdaAdapater.Fill(dtReturn)
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataTable: Error retrieving data from table ""Customer"": " & ex.Message, ex)
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbCustomer
                     sdaAdapater.Fill(dtReturn)
                 End Using
             End Using
-        Catch exSql As System.Threading.ThreadAbortException
+        Catch exThreadAbort As System.Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbCustomer.GetDataTable: Error retrieving data from table ""Customer"": " & ex.Message, ex)

@@ -51,7 +51,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dsDimension, "Dimension")
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetRecord: Error retrieving " & _
@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dsDimension, "Dimension")
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetRecord: Error retrieving " & _
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dsDimension, "Dimension")
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetRecord: Error retrieving " & _
@@ -229,7 +229,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     End Using
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataRow: Error retrieving " & _
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     End Using
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataRow: Error retrieving " & _
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     End Using
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataRow: Error retrieving " & _
@@ -394,7 +394,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     End Using
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataRow: Error retrieving " & _
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dtDimension)
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving " & _
@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dtDimension)
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving " & _
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dtDimension)
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving " & _
@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dtDimension)
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving " & _
@@ -633,7 +633,7 @@ Partial Friend NotInheritable Class clsDbDimension
                     dadTmp.Fill(dtDimension)
                 End Using
             End Using
-        Catch exSql As Threading.ThreadAbortException
+        Catch exThreadAbort As Threading.ThreadAbortException
             Throw
         Catch ex As Exception
             Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving " & _
