@@ -73,17 +73,17 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             strSQL &= " ORDER BY " & strOrderBy
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' AddRange attaches the caller's own SqlParameter objects. A SqlParameter can
                 ' belong to only one parameter collection, so passing the same objects to a later
                 ' call fails with an ArgumentException. Build new ones for each call.
-                sdaDataAdapter.Parameters.AddRange(aspParams)
+                scCommand.Parameters.AddRange(aspParams)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataTable
                     Dim dtData As New clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -98,7 +98,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -135,16 +135,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
              & "FROM [DORREZO_Item] WHERE [ID] = @ID"
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' AddWithValue infers an Int parameter from the Integer, so [ID] is compared as a
                 ' number.
-                sdaDataAdapter.Parameters.AddWithValue("@ID", intID)
+                scCommand.Parameters.AddWithValue("@ID", intID)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataTable
                     Dim dtData As New clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -197,15 +197,15 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
              & " ORDER BY " & strOrderBy
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' The sort applies only to the rows returned for this ID.
-                sdaDataAdapter.Parameters.AddWithValue("@ID", intID)
+                scCommand.Parameters.AddWithValue("@ID", intID)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataTable
                     Dim dtData As New clsDbDORREZO_Item.clsDtDORREZO_Item
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -257,13 +257,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
              & "FROM [DORREZO_Item]"
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataSet
                     Dim dsData As New clsDsDORREZO_Item
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -316,13 +316,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
              & " ORDER BY " & strOrderBy
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataSet
                     Dim dsData As New clsDsDORREZO_Item
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -391,16 +391,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             End If
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' The caller's SqlParameter objects stay attached to this command's collection, so
                 ' pass fresh objects on each call.
-                sdaDataAdapter.Parameters.AddRange(aspParams)
+                scCommand.Parameters.AddRange(aspParams)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataSet
                     Dim dsData As New clsDsDORREZO_Item
@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -472,16 +472,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             strSQL &= " ORDER BY " & strOrderBy
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' The parameters join this command's collection and cannot be reused in another
                 ' call.
-                sdaDataAdapter.Parameters.AddRange(aspParams)
+                scCommand.Parameters.AddRange(aspParams)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataSet
                     Dim dsData As New clsDsDORREZO_Item
@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -554,16 +554,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             End If
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' The parameters join this command's collection and cannot be reused in another
                 ' call.
-                sdaDataAdapter.Parameters.AddRange(aspParams)
+                scCommand.Parameters.AddRange(aspParams)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataSet
                     Dim dsData As New clsDsDORREZO_Item
@@ -575,7 +575,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
@@ -641,16 +641,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             strSQL &= " ORDER BY " & strOrderBy
 
             ' Create the command object
-            Using sdaDataAdapter As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
+            Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Setup the command
-                sdaDataAdapter.CommandTimeout = 15
+                scCommand.CommandTimeout = 15
                 ' The parameters join this command's collection and cannot be reused in another
                 ' call.
-                sdaDataAdapter.Parameters.AddRange(aspParams)
+                scCommand.Parameters.AddRange(aspParams)
 
                 ' Setup the data adapter
-                Using sdaAdapter As New SqlClient.SqlDataAdapter(sdaDataAdapter)
+                Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 
                     ' Fill the DataSet
                     Dim dsData As New clsDsDORREZO_Item
@@ -662,7 +662,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
                 End Using  ' sdaAdapter
 
-            End Using  ' sdaDataAdapter
+            End Using  ' scCommand
 
         Catch exError As System.Threading.ThreadAbortException
             ' No need for handling here
