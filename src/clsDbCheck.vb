@@ -368,10 +368,10 @@ Partial Friend NotInheritable Class clsDbCheck
                 scConnection.Open()
                 Using scCommand As New SqlCommand(strSql, scConnection)
                     scCommand.CommandTimeout = 15
-                    Using adCommand As New SqlDataAdapter(scCommand)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         ' The typed table is what allows the row to be cast to clsDrCheck below.
                         Using dtCheck As New clsDtCheck
-                            adCommand.Fill(dtCheck)
+                            sdaAdapter.Fill(dtCheck)
                             If dtCheck.Rows.Count > 0 Then
                                 GetDataRow = CType(dtCheck.Rows(0), clsDrCheck)
                             End If
@@ -413,9 +413,9 @@ Partial Friend NotInheritable Class clsDbCheck
                     ' The parameter objects join this command's collection and cannot be reused in
                     ' another command afterwards.
                     scCommand.Parameters.AddRange(aspParams)
-                    Using adCommand As New SqlDataAdapter(scCommand)
+                    Using sdaAdapter As New SqlDataAdapter(scCommand)
                         Using dtCheck As New clsDtCheck
-                            adCommand.Fill(dtCheck)
+                            sdaAdapter.Fill(dtCheck)
                             ' Only the first match is returned and any others are ignored. With no
                             ' match the result stays Nothing.
                             If dtCheck.Rows.Count > 0 Then
