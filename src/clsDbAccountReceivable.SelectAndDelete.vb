@@ -299,9 +299,9 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 scCmdSql.CommandTimeout = 15  '15 seconds
                 scCmdSql.Parameters.AddWithValue("@ID", intID)
                 Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCmdSql)
-                    Dim dt As New clsDsAccountReceivable()
-                    sdaDataAdapter.Fill(dt, "AccountReceivable")
-                    Return dt
+                    Dim ds As New clsDsAccountReceivable()
+                    sdaDataAdapter.Fill(ds, "AccountReceivable")
+                    Return ds
                 End Using
             End Using
         Catch exThreadAbort As Threading.ThreadAbortException
@@ -330,9 +330,9 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 scCmdSql.CommandTimeout = 15  '15 seconds
                 scCmdSql.Parameters.AddRange(aspParams)
                 Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCmdSql)
-                    Dim dt As New clsDsAccountReceivable()
-                    sdaDataAdapter.Fill(dt, "AccountReceivable")
-                    Return dt
+                    Dim ds As New clsDsAccountReceivable()
+                    sdaDataAdapter.Fill(ds, "AccountReceivable")
+                    Return ds
                 End Using
             End Using
         Catch exThreadAbort As Threading.ThreadAbortException
@@ -365,9 +365,9 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 scCmdSql.CommandTimeout = 15  '15 seconds
                 scCmdSql.Parameters.AddRange(aspParams)
                 Using sdaDataAdapter As New SqlClient.SqlDataAdapter(scCmdSql)
-                    Dim dt As New clsDsAccountReceivable()
-                    sdaDataAdapter.Fill(dt, "AccountReceivable")
-                    Return dt
+                    Dim ds As New clsDsAccountReceivable()
+                    sdaDataAdapter.Fill(ds, "AccountReceivable")
+                    Return ds
                 End Using
             End Using
         Catch exThreadAbort As Threading.ThreadAbortException
