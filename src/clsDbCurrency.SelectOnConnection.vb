@@ -21,45 +21,45 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim drReturn As clsDrCurrency = Nothing
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
 				' The parameter name does two jobs. With the "@" trimmed it becomes the column
 				' name, and as written it is the placeholder, so "@HQID" gives "[HQID] = @HQID". A
 				' name that is not a column fails on the server. This check throws inside the Try,
 				' so the caller gets it wrapped a second time by the general handler below.
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' A String value turns this condition into LIKE, so "%" and "_" in the value act
 				' as wildcards. Any other type, DBNull included, is compared with "=". For example
 				' "@Code" holding "U%" becomes "[Code] LIKE @Code" and matches every code that
 				' starts with U.
-				If TypeOf zspParam.Value Is String Then
+				If TypeOf spParam.Value Is String Then
 					' Looks like we doing a like clause
-					zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] LIKE " & zspParam.ParameterName)
+					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' With no parameters no WHERE clause is added and the whole table is read. Here that
 			' means the first row the server happens to return, since there is no ORDER BY.
-			If zstrWhereList.Count > 0 Then
+			If lststrWhere.Count > 0 Then
 				' The conditions are joined with AND, so every parameter must match. "@Code" and
 				' "@LocaleID" together give "WHERE [Code] LIKE @Code AND [LocaleID] = @LocaleID".
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
 				' The value is in seconds. A query that runs longer raises a SqlException, which
 				' the handler below wraps.
-				zcmdCommand.CommandTimeout = 15
+				cmdCommand.CommandTimeout = 15
 				' These are the caller's own SqlParameter objects, and ADO.NET lets a parameter
 				' belong to only one collection. Each call therefore needs parameter objects that
 				' have not already been given to another command.
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					Using dt As New clsDtCurrency
 						' Fill leaves the connection as it found it. A closed connection is opened
 						' and closed again, and an open one stays open.
-						zdaAdapter.Fill(dt)
+						daAdapter.Fill(dt)
 						' Only the first row is kept, even when several rows match. The cast
 						' relies on clsDtCurrency creating its rows as clsDrCurrency; otherwise
 						' the InvalidCastException is wrapped below.
@@ -97,15 +97,15 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp]" _
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp]" _
 			 & " FROM [Currency] WHERE [ID] = @ID"
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
 				' An Int32 value makes AddWithValue send @ID as an int parameter.
-				zcmdCommand.Parameters.AddWithValue("@ID", intID)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+				cmdCommand.Parameters.AddWithValue("@ID", intID)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					Using dt As New clsDtCurrency
-						zdaAdapter.Fill(dt)
+						daAdapter.Fill(dt)
 						' At most the first returned row is used. With no match drReturn stays
 						' Nothing.
 						If dt.Rows.Count > 0 Then drReturn = DirectCast(dt.Rows(0), clsDrCurrency)
@@ -138,15 +138,15 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					' The table is created inside the Try. On any failure the exception leaves
 					' before dtReturn can be returned unassigned, and on success the caller owns
 					' the returned table.
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -177,12 +177,12 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] ORDER BY " & strOrderBy
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] ORDER BY " & strOrderBy
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -213,25 +213,25 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Unlike the Like variants, every parameter here is compared with "=". A String
 				' containing "%" therefore matches only that literal text.
-				zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters the whole table is returned, the same as the parameterless
 			' overload.
-			If zstrWhereList.Count > 0 Then
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+			If lststrWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -262,25 +262,25 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
-				zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If zstrWhereList.Count > 0 Then
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+			If lststrWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
 			' ORDER BY must come after the WHERE clause, so it is appended only once the
 			' conditions are in place. strOrderBy follows the same rule as in the overload without
 			' parameters.
-			zstrSQL &= " ORDER BY " & strOrderBy
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			strSQL &= " ORDER BY " & strOrderBy
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -311,30 +311,30 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Same rule as GetDataRowLike: String values use LIKE and all other values use
 				' "=". Here every matching row is returned, not just the first.
-				If TypeOf zspParam.Value Is String Then
+				If TypeOf spParam.Value Is String Then
 					' Looks like we doing a like clause
-					zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] LIKE " & zspParam.ParameterName)
+					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If zstrWhereList.Count > 0 Then
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+			If lststrWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
 				' The same one-collection rule for SqlParameter objects applies here as in
 				' GetDataRowLike.
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -365,29 +365,29 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
-				If TypeOf zspParam.Value Is String Then
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
 					' Looks like we doing a like clause
-					zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] LIKE " & zspParam.ParameterName)
+					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If zstrWhereList.Count > 0 Then
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+			If lststrWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
 			' The sort is appended after the WHERE clause. An empty strOrderBy leaves "ORDER BY"
 			' with nothing after it, and the statement fails.
-			zstrSQL &= " ORDER BY " & strOrderBy
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			strSQL &= " ORDER BY " & strOrderBy
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -418,15 +418,15 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp]" _
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp]" _
 			 & " FROM [Currency] WHERE [ID] = @ID"
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddWithValue("@ID", intID)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddWithValue("@ID", intID)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
 					' An ID that is not found gives an empty table, not Nothing.
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -458,14 +458,14 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp]" _
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp]" _
 			 & " FROM [Currency] WHERE [ID] = @ID ORDER BY " & strOrderBy
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddWithValue("@ID", intID)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddWithValue("@ID", intID)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDtCurrency
-					zdaAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -496,15 +496,15 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dsReturn = New clsDsCurrency
 					' The rows go into the data set's table named "Currency". If clsDsCurrency has
 					' no table of that name, Fill adds a new one, so this name must match its
 					' typed table for typed access to see the rows.
-					zdaAdapter.Fill(dsReturn, "Currency")
+					daAdapter.Fill(dsReturn, "Currency")
 				End Using
 			End Using
 
@@ -534,14 +534,14 @@ Partial Friend NotInheritable Class clsDbCurrency
 
 			' The explicit declaration of columns here is to ensure any changes to the SQL is caught
 			' via the unit tests.
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] ORDER BY " & strOrderBy
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency] ORDER BY " & strOrderBy
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dsReturn = New clsDsCurrency
 					' The table name must match the typed table in clsDsCurrency, as in
 					' GetDataSet.
-					zdaAdapter.Fill(dsReturn, "Currency")
+					daAdapter.Fill(dsReturn, "Currency")
 				End Using
 			End Using
 
@@ -572,25 +572,25 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDsCurrency
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Exact "=" comparison for every value. String patterns are not treated as
 				' wildcards in the data set overloads.
-				zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If zstrWhereList.Count > 0 Then
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+			If lststrWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDsCurrency
 					' With no parameters the whole table is loaded into the "Currency" table of
 					' the data set.
-					zdaAdapter.Fill(dtReturn, "Currency")
+					daAdapter.Fill(dtReturn, "Currency")
 				End Using
 			End Using
 
@@ -621,24 +621,24 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDsCurrency
 
 		Try
-			Dim zstrWhereList As New List(Of String)
-			Dim zstrSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
-			For Each zspParam As SqlParameter In aspParams
-				If Not zspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & zspParam.ParameterName)
-				zstrWhereList.Add("[" & zspParam.ParameterName.Trim("@"c) & "] = " & zspParam.ParameterName)
+			Dim lststrWhere As New List(Of String)
+			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
+			For Each spParam As SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If zstrWhereList.Count > 0 Then
-				zstrSQL &= " WHERE " & Join(zstrWhereList.ToArray, " AND ")
+			If lststrWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 			End If
 			' The sort goes after the conditions. strOrderBy is inserted as written and must be a
 			' valid ORDER BY list.
-			zstrSQL &= " ORDER BY " & strOrderBy
-			Using zcmdCommand As New SqlCommand(zstrSQL, scConnection)
-				zcmdCommand.CommandTimeout = 15
-				zcmdCommand.Parameters.AddRange(aspParams)
-				Using zdaAdapter As New SqlDataAdapter(zcmdCommand)
+			strSQL &= " ORDER BY " & strOrderBy
+			Using cmdCommand As New SqlCommand(strSQL, scConnection)
+				cmdCommand.CommandTimeout = 15
+				cmdCommand.Parameters.AddRange(aspParams)
+				Using daAdapter As New SqlDataAdapter(cmdCommand)
 					dtReturn = New clsDsCurrency
-					zdaAdapter.Fill(dtReturn, "Currency")
+					daAdapter.Fill(dtReturn, "Currency")
 				End Using
 			End Using
 
