@@ -569,7 +569,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 	'''             New SqlParameter("@IDCurrency", YourValue))</code></remarks>
 	Friend Shared Function GetDataSet(scConnection As SqlConnection, ParamArray aspParams() As SqlParameter) As clsDsCurrency
 
-		Dim dtReturn As clsDsCurrency
+		Dim dsReturn As clsDsCurrency
 
 		Try
 			Dim lststrWhere As New List(Of String)
@@ -587,10 +587,10 @@ Partial Friend NotInheritable Class clsDbCurrency
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddRange(aspParams)
 				Using daAdapter As New SqlDataAdapter(cmdCommand)
-					dtReturn = New clsDsCurrency
+					dsReturn = New clsDsCurrency
 					' With no parameters the whole table is loaded into the "Currency" table of
 					' the data set.
-					daAdapter.Fill(dtReturn, "Currency")
+					daAdapter.Fill(dsReturn, "Currency")
 				End Using
 			End Using
 
@@ -600,7 +600,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 			Throw New ApplicationException("clsDbCurrency.GetDataSet: Error retrieving data from table ""Currency"": " & ex.Message, ex)
 		End Try
 
-		Return dtReturn
+		Return dsReturn
 
 	End Function
 
@@ -618,7 +618,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 	'''             New SqlParameter("@IDCurrency", YourValue))</code></remarks>
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, scConnection As SqlConnection, ParamArray aspParams() As SqlParameter) As clsDsCurrency
 
-		Dim dtReturn As clsDsCurrency
+		Dim dsReturn As clsDsCurrency
 
 		Try
 			Dim lststrWhere As New List(Of String)
@@ -637,8 +637,8 @@ Partial Friend NotInheritable Class clsDbCurrency
 				cmdCommand.CommandTimeout = 15
 				cmdCommand.Parameters.AddRange(aspParams)
 				Using daAdapter As New SqlDataAdapter(cmdCommand)
-					dtReturn = New clsDsCurrency
-					daAdapter.Fill(dtReturn, "Currency")
+					dsReturn = New clsDsCurrency
+					daAdapter.Fill(dsReturn, "Currency")
 				End Using
 			End Using
 
@@ -648,7 +648,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 			Throw New ApplicationException("clsDbCurrency.GetDataSet: Error retrieving data from table ""Currency"": " & ex.Message, ex)
 		End Try
 
-		Return dtReturn
+		Return dsReturn
 
 	End Function
 
