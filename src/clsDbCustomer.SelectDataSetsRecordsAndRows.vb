@@ -36,11 +36,11 @@ Partial Friend NotInheritable Class clsDbCustomer
                 ' the same parameter objects to another command while this one holds them throws.
                 scmdQuery.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(scmdQuery)
-                    Dim dtTable As New clsDsCustomer
+                    Dim ds As New clsDsCustomer
                     ' Rows go into the dataset's table named "Customer". If the dataset had no
                     ' table of that name, Fill would add a new untyped one.
-                    sdaAdapter.Fill(dtTable, "Customer")
-                    Return dtTable
+                    sdaAdapter.Fill(ds, "Customer")
+                    Return ds
                 End Using
             End Using
         Catch exThread As Threading.ThreadAbortException
@@ -80,9 +80,9 @@ Partial Friend NotInheritable Class clsDbCustomer
                 scmdQuery.CommandTimeout = 15
                 scmdQuery.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(scmdQuery)
-                    Dim dtTable As New clsDsCustomer
-                    sdaAdapter.Fill(dtTable, "Customer")
-                    Return dtTable
+                    Dim ds As New clsDsCustomer
+                    sdaAdapter.Fill(ds, "Customer")
+                    Return ds
                 End Using
             End Using
         Catch exThread As Threading.ThreadAbortException
@@ -187,9 +187,9 @@ Partial Friend NotInheritable Class clsDbCustomer
                 scmdQuery.CommandTimeout = 15
                 scmdQuery.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(scmdQuery)
-                    Dim dtTable As New clsDsCustomer
-                    sdaAdapter.Fill(dtTable, "Customer")
-                    Return dtTable
+                    Dim ds As New clsDsCustomer
+                    sdaAdapter.Fill(ds, "Customer")
+                    Return ds
                 End Using
             End Using
         Catch exThread As Threading.ThreadAbortException
@@ -221,9 +221,9 @@ Partial Friend NotInheritable Class clsDbCustomer
                 scmdQuery.CommandTimeout = 15
                 scmdQuery.Parameters.AddRange(aspParams)
                 Using sdaAdapter As New SqlDataAdapter(scmdQuery)
-                    Dim dtTable As New clsDsCustomer
-                    sdaAdapter.Fill(dtTable, "Customer")
-                    Return dtTable
+                    Dim ds As New clsDsCustomer
+                    sdaAdapter.Fill(ds, "Customer")
+                    Return ds
                 End Using
             End Using
         Catch exThread As Threading.ThreadAbortException
