@@ -39,14 +39,14 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
+                    Dim dt As New clsDtDORREZO_UserField
                     ' Fill opens the connection if it is closed and closes it again afterwards; an
                     ' already open connection is left open. Columns are matched to the typed table
                     ' by name, so the SELECT must keep these column names.
-                    daDb.Fill(dc)
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -105,11 +105,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -197,11 +197,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -285,11 +285,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -378,11 +378,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -470,11 +470,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -541,11 +541,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
@@ -609,11 +609,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_UserField
                 Using daDb As New SqlClient.SqlDataAdapter(cmdDb)
 
                     ' Fill the data set
-                    Dim dc As New clsDtDORREZO_UserField
-                    daDb.Fill(dc)
+                    Dim dt As New clsDtDORREZO_UserField
+                    daDb.Fill(dt)
 
                     ' Return dataset
-                    Return dc
+                    Return dt
 
                 End Using
 
