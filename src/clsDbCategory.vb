@@ -544,11 +544,11 @@ Partial Friend NotInheritable Class clsDbCategory
                     scmCommand.CommandTimeout = 15
 
                     Using sdaAdapter As New SqlClient.SqlDataAdapter(scmCommand)
-                        Using dstDataSet As New clsDbCategory.clsDtCategory
-                            sdaAdapter.Fill(dstDataSet)
+                        Using dtDataTable As New clsDbCategory.clsDtCategory
+                            sdaAdapter.Fill(dtDataTable)
 
                             ' Any rows after the first are dropped.
-                            If (dstDataSet.Rows.Count > 0) Then GetDataRow = CType(dstDataSet.Rows(0), clsDbCategory.clsDrCategory)
+                            If (dtDataTable.Rows.Count > 0) Then GetDataRow = CType(dtDataTable.Rows(0), clsDbCategory.clsDrCategory)
                         End Using
                     End Using
                 End Using
@@ -599,12 +599,12 @@ Partial Friend NotInheritable Class clsDbCategory
                     scmCommand.Parameters.AddRange(aspParams)
 
                     Using sdaAdapter As New SqlClient.SqlDataAdapter(scmCommand)
-                        Using dstDataSet As New clsDbCategory.clsDtCategory
-                            sdaAdapter.Fill(dstDataSet)
+                        Using dtDataTable As New clsDbCategory.clsDtCategory
+                            sdaAdapter.Fill(dtDataTable)
 
                             ' Only the first matching row is returned. Nothing means that no row
                             ' matched.
-                            If (dstDataSet.Rows.Count > 0) Then GetDataRow = CType(dstDataSet.Rows(0), clsDbCategory.clsDrCategory)
+                            If (dtDataTable.Rows.Count > 0) Then GetDataRow = CType(dtDataTable.Rows(0), clsDbCategory.clsDrCategory)
                         End Using
                     End Using
                 End Using
