@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         Try
             ' Build WHERE clause.
             Dim lstrWhere As New List(Of String)
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
             For Each sParam As SqlParameter In aspParams
                 ' The text after '@' becomes the column name in the WHERE clause, so every
@@ -49,12 +49,12 @@ Partial Friend NotInheritable Class clsDbDepartment
                 ' With no parameters there is no WHERE clause and every row is returned. Example:
                 ' "@Name" = "Gro%" and "@HQID" = 3 give "WHERE [Name] LIKE @Name AND [HQID] =
                 ' @HQID".
-                lstrSql = lstrSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
+                strSql = strSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
             End If
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     ' The timeout is fifteen seconds. A query that runs longer fails and reaches
                     ' the caller as the ApplicationException below.
                     sqlCommand.CommandTimeout = 15
@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         Try
             ' Build SELECT.
             Dim lstrWhere As New List(Of String)
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
             For Each sParam As SqlParameter In aspParams
                 If Not sParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. " & _
@@ -114,16 +114,16 @@ Partial Friend NotInheritable Class clsDbDepartment
                 End If
             Next
             If lstrWhere.Count > 0 Then
-                lstrSql = lstrSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
+                strSql = strSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
             End If
             ' SQL Server cannot take an ORDER BY column list as a parameter, so the text is
             ' concatenated here. CheckOrderByClause first limits it to Department columns with
             ' optional ASC or DESC.
-            lstrSql = lstrSql & " ORDER BY " & CheckOrderByClause(strOrderBy)
+            strSql = strSql & " ORDER BY " & CheckOrderByClause(strOrderBy)
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -159,11 +159,11 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' is empty when none do.
         Try
             ' Build SELECT.
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID"
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID"
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     ' AddWithValue infers SqlDbType.Int from the Int32 argument.
                     sqlCommand.Parameters.AddWithValue("@ID", intID)
@@ -196,11 +196,11 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' one ID.
         Try
             ' Build SELECT.
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID ORDER BY " & CheckOrderByClause(strOrderBy)
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID ORDER BY " & CheckOrderByClause(strOrderBy)
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -233,11 +233,11 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Nothing.
         Try
             ' Build SELECT.
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID"
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID"
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         Try
             ' Build WHERE clause.
             Dim lstrWhere As New List(Of String)
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
             For Each sParam As SqlParameter In aspParams
                 If Not sParam.ParameterName.StartsWith("@") Then
@@ -284,12 +284,12 @@ Partial Friend NotInheritable Class clsDbDepartment
                  sParam.ParameterName)
             Next
             If lstrWhere.Count > 0 Then
-                lstrSql = lstrSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
+                strSql = strSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
             End If
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         Try
             ' Build WHERE clause.
             Dim lstrWhere As New List(Of String)
-            Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+            Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
             For Each sParam As SqlParameter In aspParams
                 If Not sParam.ParameterName.StartsWith("@") Then
@@ -334,12 +334,12 @@ Partial Friend NotInheritable Class clsDbDepartment
                 End If
             Next
             If lstrWhere.Count > 0 Then
-                lstrSql = lstrSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
+                strSql = strSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
             End If
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
-                Using sqlCommand As New SqlCommand(lstrSql, sqlConnection)
+                Using sqlCommand As New SqlCommand(strSql, sqlConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -375,9 +375,9 @@ Partial Friend NotInheritable Class clsDbDepartment
             ' open connection open.
             Dim drReturn As clsDrDepartment = Nothing
             Try
-                Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+                Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
-                Using sqlCommand As New SqlCommand(lstrSql, scConnection)
+                Using sqlCommand As New SqlCommand(strSql, scConnection)
                     sqlCommand.CommandTimeout = 15
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
                         Dim dt As New clsDtDepartment
@@ -417,7 +417,7 @@ Partial Friend NotInheritable Class clsDbDepartment
             Try
                 ' Build WHERE clause.
                 Dim lstrWhere As New List(Of String)
-                Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+                Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
                 For Each sParam As SqlParameter In aspParams
                     If Not sParam.ParameterName.StartsWith("@") Then
                         Throw New ApplicationException("Parameter name missing leading '@'. " & _
@@ -427,10 +427,10 @@ Partial Friend NotInheritable Class clsDbDepartment
                      sParam.ParameterName)
                 Next
                 If lstrWhere.Count > 0 Then
-                    lstrSql = lstrSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
+                    strSql = strSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
                 End If
 
-                Using sqlCommand As New SqlCommand(lstrSql, scConnection)
+                Using sqlCommand As New SqlCommand(strSql, scConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class clsDbDepartment
             Try
                 ' Build WHERE clause.
                 Dim lstrWhere As New List(Of String)
-                Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
+                Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
                 For Each sParam As SqlParameter In aspParams
                     If Not sParam.ParameterName.StartsWith("@") Then
                         Throw New ApplicationException("Parameter name missing leading '@'. " & _
@@ -482,10 +482,10 @@ Partial Friend NotInheritable Class clsDbDepartment
                     End If
                 Next
                 If lstrWhere.Count > 0 Then
-                    lstrSql = lstrSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
+                    strSql = strSql & " WHERE " & Join(lstrWhere.ToArray, " AND ")
                 End If
 
-                Using sqlCommand As New SqlCommand(lstrSql, scConnection)
+                Using sqlCommand As New SqlCommand(strSql, scConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddRange(aspParams)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
@@ -519,9 +519,9 @@ Partial Friend NotInheritable Class clsDbDepartment
             Dim drReturn As clsDrDepartment = Nothing
             Try
                 ' Filters on ID only. Nothing is returned when no row has this ID.
-                Dim lstrSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID"
+                Dim strSql As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department] WHERE [ID] = @ID"
 
-                Using sqlCommand As New SqlCommand(lstrSql, scConnection)
+                Using sqlCommand As New SqlCommand(strSql, scConnection)
                     sqlCommand.CommandTimeout = 15
                     sqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using sqlDataAdapter As New SqlClient.SqlDataAdapter(sqlCommand)
