@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             Dim astrWhere As New List(Of String)
 
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             For Each oParam As SqlParameter In aspParams
 
@@ -71,15 +71,15 @@ Partial Friend NotInheritable Class clsDbCategory
             If astrWhere.Count > 0 Then
                 ' Conditions are only ever joined with AND. For example, "@Name" = "Bev%" and
                 ' "@DepartmentID" = 3 give "[Name] LIKE @Name AND [DepartmentID] = @DepartmentID".
-                sbCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
+                strCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
 
             ' ORDER BY cannot take a parameter, so the sort expression is checked and then
             ' concatenated. An invalid one throws before any query runs, and the catch below wraps
             ' that exception.
-            sbCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection)
                 ' The timeout is 15 seconds, which is half the SqlCommand default of 30.
                 cmdTemp.CommandTimeout = 15
                 ' The caller's SqlParameter objects are added directly rather than copied. A
@@ -113,9 +113,9 @@ Partial Friend NotInheritable Class clsDbCategory
     ''' <returns>A DataSet object.</returns>
     Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsCategory
         Try
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID"
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection)
                 cmdTemp.CommandTimeout = 15
 
                 ' AddWithValue infers the SQL type from the Integer, so @ID is sent as int.
@@ -147,9 +147,9 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             ' The sort expression is checked while the command text is built. An invalid one
             ' therefore throws even when no row has this ID, and the catch below wraps it.
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID ORDER BY " & CheckOrderBy(strOrderBy)
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID ORDER BY " & CheckOrderBy(strOrderBy)
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection)
                 cmdTemp.CommandTimeout = 15
 
                 cmdTemp.Parameters.AddWithValue("@ID", intID)
@@ -174,9 +174,9 @@ Partial Friend NotInheritable Class clsDbCategory
     ''' </summary>
     Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDsCategory
         Try
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID"
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection)
                 cmdTemp.CommandTimeout = 15
 
                 cmdTemp.Parameters.AddWithValue("@ID", intID)
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             Dim astrWhere As New List(Of String)
 
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             For Each oParam As SqlParameter In aspParams
 
@@ -220,10 +220,10 @@ Partial Friend NotInheritable Class clsDbCategory
 
 
             If astrWhere.Count > 0 Then
-                sbCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
+                strCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection)
                 cmdTemp.CommandTimeout = 15
                 cmdTemp.Parameters.AddRange(aspParams)
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             Dim astrWhere As New List(Of String)
 
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             For Each oParam As SqlParameter In aspParams
 
@@ -273,10 +273,10 @@ Partial Friend NotInheritable Class clsDbCategory
 
 
             If astrWhere.Count > 0 Then
-                sbCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
+                strCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection)
                 cmdTemp.CommandTimeout = 15
                 cmdTemp.Parameters.AddRange(aspParams)
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -302,11 +302,11 @@ Partial Friend NotInheritable Class clsDbCategory
         Dim drReturn As clsDrCategory = Nothing
 
         Try
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             ' The transaction must be passed when the connection has one pending. Nothing is
             ' accepted when it does not.
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
 
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             Dim astrWhere As New List(Of String)
 
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             For Each oParam As SqlParameter In aspParams
 
@@ -355,10 +355,10 @@ Partial Friend NotInheritable Class clsDbCategory
 
 
             If astrWhere.Count > 0 Then
-                sbCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
+                strCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
                 cmdTemp.Parameters.AddRange(aspParams)
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             Dim astrWhere As New List(Of String)
 
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             For Each oParam As SqlParameter In aspParams
 
@@ -418,10 +418,10 @@ Partial Friend NotInheritable Class clsDbCategory
 
 
             If astrWhere.Count > 0 Then
-                sbCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
+                strCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
                 cmdTemp.Parameters.AddRange(aspParams)
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -453,9 +453,9 @@ Partial Friend NotInheritable Class clsDbCategory
         Dim drReturn As clsDrCategory = Nothing
 
         Try
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] WHERE [ID] = @ID"
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
 
                 cmdTemp.Parameters.AddWithValue("@ID", intID)
@@ -485,9 +485,9 @@ Partial Friend NotInheritable Class clsDbCategory
     ''' </summary>
     Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtCategory
         Try
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
 
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -511,9 +511,9 @@ Partial Friend NotInheritable Class clsDbCategory
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDtCategory
         Try
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] ORDER BY " & CheckOrderBy(strOrderBy)
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category] ORDER BY " & CheckOrderBy(strOrderBy)
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
 
                 Using daTemp As New SqlDataAdapter(cmdTemp)
@@ -539,7 +539,7 @@ Partial Friend NotInheritable Class clsDbCategory
         Try
             Dim astrWhere As New List(Of String)
 
-            Dim sbCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
+            Dim strCommand As String = "SELECT [HQID], [ID], [DepartmentID], [Name], [Code], [DBTimeStamp] FROM [Category]"
 
             For Each oParam As SqlParameter In aspParams
 
@@ -552,10 +552,10 @@ Partial Friend NotInheritable Class clsDbCategory
 
 
             If astrWhere.Count > 0 Then
-                sbCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
+                strCommand &= " WHERE " & Join(astrWhere.ToArray, " AND ")
             End If
 
-            Using cmdTemp As New SqlCommand(sbCommand, scConnection, stTransaction)
+            Using cmdTemp As New SqlCommand(strCommand, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
                 cmdTemp.Parameters.AddRange(aspParams)
                 Using daTemp As New SqlDataAdapter(cmdTemp)
