@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbAccountType
         Try
             Dim strFields As New List(Of String)
 
-            Dim asbSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
+            Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
 
             For Each aspParam As SqlParameter In aspParams
@@ -151,10 +151,10 @@ Partial Friend NotInheritable Class clsDbAccountType
 
             ' With no parameters the WHERE clause is left out entirely, not written empty.
             If strFields.Count > 0 Then
-                asbSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
+                strSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
             End If
 
-            Using aCommand As New SqlClient.SqlCommand(asbSqlStatement, scConnection, stTransaction)
+            Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
                 aCommand.CommandTimeout = 15
                 ' These are the caller's own SqlParameter objects. Once they belong to this
                 ' command's collection, they cannot be added to another command's collection.
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class clsDbAccountType
         Try
             Dim strFields As New List(Of String)
 
-            Dim asbSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
+            Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
 
             For Each aspParam As SqlParameter In aspParams
@@ -190,13 +190,13 @@ Partial Friend NotInheritable Class clsDbAccountType
             Next
 
             If strFields.Count > 0 Then
-                asbSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
+                strSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
             End If
 
             ' ORDER BY must come after the WHERE clause, so it is appended last.
-            asbSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
-            Using aCommand As New SqlClient.SqlCommand(asbSqlStatement, scConnection, stTransaction)
+            Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
                 aCommand.CommandTimeout = 15
                 aCommand.Parameters.AddRange(aspParams)
 
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbAccountType
         Try
             Dim strFields As New List(Of String)
 
-            Dim asbSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
+            Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
 
             For Each aspParam As SqlParameter In aspParams
@@ -233,10 +233,10 @@ Partial Friend NotInheritable Class clsDbAccountType
             Next
 
             If strFields.Count > 0 Then
-                asbSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
+                strSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
             End If
 
-            Using aCommand As New SqlClient.SqlCommand(asbSqlStatement, scConnection, stTransaction)
+            Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
                 aCommand.CommandTimeout = 15
                 aCommand.Parameters.AddRange(aspParams)
 
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class clsDbAccountType
         Try
             Dim strFields As New List(Of String)
 
-            Dim asbSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
+            Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
 
             For Each aspParam As SqlParameter In aspParams
@@ -274,12 +274,12 @@ Partial Friend NotInheritable Class clsDbAccountType
             Next
 
             If strFields.Count > 0 Then
-                asbSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
+                strSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
             End If
 
-            asbSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
-            Using aCommand As New SqlClient.SqlCommand(asbSqlStatement, scConnection, stTransaction)
+            Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
                 aCommand.CommandTimeout = 15
                 aCommand.Parameters.AddRange(aspParams)
 
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class clsDbAccountType
         Try
             Dim strFields As New List(Of String)
 
-            Dim asbSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
+            Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
 
             For Each aspParam As SqlParameter In aspParams
@@ -371,10 +371,10 @@ Partial Friend NotInheritable Class clsDbAccountType
             Next
 
             If strFields.Count > 0 Then
-                asbSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
+                strSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
             End If
 
-            Using aCommand As New SqlClient.SqlCommand(asbSqlStatement, scConnection, stTransaction)
+            Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
                 aCommand.CommandTimeout = 15
                 aCommand.Parameters.AddRange(aspParams)
 
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class clsDbAccountType
         Try
             Dim strFields As New List(Of String)
 
-            Dim asbSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
+            Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
 
             For Each aspParam As SqlParameter In aspParams
@@ -413,10 +413,10 @@ Partial Friend NotInheritable Class clsDbAccountType
             Next
 
             If strFields.Count > 0 Then
-                asbSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
+                strSqlStatement &= " WHERE " & Join(strFields.ToArray, " AND ")
             End If
 
-            Using aCommand As New SqlClient.SqlCommand(asbSqlStatement, scConnection, stTransaction)
+            Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
                 aCommand.CommandTimeout = 15
                 aCommand.Parameters.AddRange(aspParams)
 
