@@ -50,7 +50,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -77,15 +77,15 @@ Partial Friend NotInheritable Class clsDbDailySales
                 ' DBNull included, uses "=". Under SQL Server's default ANSI_NULLS setting, an "=
                 ' NULL" test matches no rows.
                 If TypeOf spParam.Value Is String Then
-                    sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdRecord As New SqlCommand(sSQL, scConnection)
 
@@ -296,7 +296,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -312,12 +312,12 @@ Partial Friend NotInheritable Class clsDbDailySales
 
                 ' This is the exact-match variant: strings also use "=", so "%" and "_" in them
                 ' are matched literally.
-                sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdRecord As New SqlCommand(sSQL, scConnection)
 
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -377,12 +377,12 @@ Partial Friend NotInheritable Class clsDbDailySales
 
                 ' This is the exact-match variant: strings also use "=", so "%" and "_" in them
                 ' are matched literally.
-                sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' ORDER BY must follow the WHERE clause. An invalid sort text throws here, before any
             ' query is sent.
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -458,15 +458,15 @@ Partial Friend NotInheritable Class clsDbDailySales
                 ' Same rule as the single-row LIKE lookup: string values use LIKE with wildcards,
                 ' and all other values use "=".
                 If TypeOf spParam.Value Is String Then
-                    sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdRecord As New SqlCommand(sSQL, scConnection)
 
@@ -510,7 +510,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -527,15 +527,15 @@ Partial Friend NotInheritable Class clsDbDailySales
                 ' Same rule as the single-row LIKE lookup: string values use LIKE with wildcards,
                 ' and all other values use "=".
                 If TypeOf spParam.Value Is String Then
-                    sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' ORDER BY must follow the WHERE clause. An invalid sort text throws here, before any
             ' query is sent.
@@ -759,7 +759,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -775,12 +775,12 @@ Partial Friend NotInheritable Class clsDbDailySales
 
                 ' This is the exact-match variant: strings also use "=", so "%" and "_" in them
                 ' are matched literally.
-                sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdRecord As New SqlCommand(sSQL, scConnection)
 
@@ -825,7 +825,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             ' Build the WHERE clause
-            Dim sbWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim sSQL As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
 
@@ -839,12 +839,12 @@ Partial Friend NotInheritable Class clsDbDailySales
                     Throw New ApplicationException("Invalid parameter name. Parameter: " & spParam.ParameterName)
                 End If
 
-                sbWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add the WHERE clause to the SQL
-            If sbWhere.Count > 0 Then sSQL &= " WHERE " & Join(sbWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then sSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' ORDER BY must follow the WHERE clause. An invalid sort text throws here, before any
             ' query is sent.
