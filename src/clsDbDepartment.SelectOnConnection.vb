@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' ApplicationException that keeps the cause as its inner exception.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -41,12 +41,12 @@ Partial Friend NotInheritable Class clsDbDepartment
                     ' "@Name" becomes "[Name] = @Name". Each parameter name must therefore match a
                     ' Department column. Criteria are joined with AND; with no parameters there is
                     ' no WHERE clause and every row is returned.
-                    strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
 
             'Fill a table.
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' rejects the query.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -117,12 +117,12 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' Same '@'-trimmed column mapping as GetDataTable: "@HQID" becomes "[HQID] =
                     ' @HQID".
-                    strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
 
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Built like GetDataTable, except that string values are compared with LIKE instead of =.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -189,16 +189,16 @@ Partial Friend NotInheritable Class clsDbDepartment
                     If TypeOf (.Value) Is String Then
                         ' Wildcards come from the caller's value: "Deli%" matches both "Deli" and
                         ' "Delicatessen". A value without '%' or '_' matches only the whole text.
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
                         ' Numbers, dates and other non-string values are compared exactly.
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
 
             'Fill a table.
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' and strOrderBy follows the same rules.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -261,15 +261,15 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' String values get LIKE, everything else gets =, as in GetDataTableLike.
                     If TypeOf (.Value) Is String Then
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
 
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
@@ -519,7 +519,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' parameters it returns every row, the same result as GetDataSet(connection).
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -531,12 +531,12 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' "@code" becomes "[code] = @code"; the trimmed name must be a Department
                     ' column.
-                    strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
 
             'Fill the dataset
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' GetDataTableSort.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -599,12 +599,12 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' Criteria are joined with AND; an empty parameter list leaves only the ORDER
                     ' BY.
-                    strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -655,7 +655,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Built like GetDataSet, except that string values are compared with LIKE.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -670,15 +670,15 @@ Partial Friend NotInheritable Class clsDbDepartment
                     If TypeOf (.Value) Is String Then
                         ' The caller supplies any wildcards in the value; without them LIKE
                         ' matches the whole text only.
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
 
             'Fill the dataset
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -729,7 +729,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' GetDataTableSort.
         Try
             'Construct the WHERE clause
-            Dim strWhereCriteria As New List(Of String)
+            Dim lststrWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -741,15 +741,15 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' String values get LIKE, everything else gets =, as in GetDataTableLike.
                     If TypeOf (.Value) Is String Then
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
-                        strWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If strWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(strWhereCriteria.ToArray, " AND ")
+            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
 
