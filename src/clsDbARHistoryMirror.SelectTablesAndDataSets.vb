@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
         Try
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror] ORDER BY " & CheckOrderBy(strOrderBy)
 
             'open connection
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                 oConn.Open()
 
                 'set up command and parameters
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
 
                     'set up adaptor and fill data table
@@ -112,18 +112,18 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
             ' Conditions are joined with AND, so a row must match every parameter. Example:
             ' @StoreID = 1 and @IsProcessed = False give "WHERE [StoreID] = @StoreID AND
             ' [IsProcessed] = @IsProcessed".
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     ' ADO.NET lets a SqlParameter belong to only one parameter collection, so
                     ' passing the same parameter objects to a second call fails.
@@ -167,17 +167,17 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
             ' ORDER BY is appended after WHERE, the order SQL requires.
-            cstrSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     oCmd.Parameters.AddRange(aspParams)
 
@@ -226,15 +226,15 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     oCmd.Parameters.AddRange(aspParams)
 
@@ -278,16 +278,16 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
-            cstrSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     oCmd.Parameters.AddRange(aspParams)
 
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
         Try
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror] ORDER BY " & CheckOrderBy(strOrderBy)
 
             'open connection
@@ -371,7 +371,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
                 oConn.Open()
 
                 'set up command and parameters
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
 
                     'set up adaptor and fill data set
@@ -411,15 +411,15 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     oCmd.Parameters.AddRange(aspParams)
 
@@ -458,16 +458,16 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
-            cstrSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     oCmd.Parameters.AddRange(aspParams)
 
@@ -510,15 +510,15 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             'set up SQL statement
-            Dim cstrSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
+            Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType]" & _
              ", [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
-            If oParams.Count > 0 Then cstrSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
+            If oParams.Count > 0 Then strSQL &= " WHERE " & Join(oParams.ToArray, " AND ")
 
             'OK, do it
             Using oConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 oConn.Open()
 
-                Using oCmd As New SqlClient.SqlCommand(cstrSQL, oConn)
+                Using oCmd As New SqlClient.SqlCommand(strSQL, oConn)
                     oCmd.CommandTimeout = 15
                     oCmd.Parameters.AddRange(aspParams)
 
