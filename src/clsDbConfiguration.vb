@@ -248,9 +248,9 @@ Partial Friend NotInheritable Class clsDbConfiguration
             ' the session for any table. If no identity was generated, ExecuteScalar yields DBNull
             ' and the Integer cast throws, which the general Catch below wraps.
             Const CONFIG_STORE_ID_QUERY As String = "SELECT @@Identity"
-            ' mintStoreID stays 0 until the identity query succeeds. The identity query is the
+            ' intNewStoreID stays 0 until the identity query succeeds. The identity query is the
             ' only place it is set, so a returned value always comes from that query.
-            Dim mintStoreID As Integer
+            Dim intNewStoreID As Integer
 
             'Create connection and command objects
             'Open a sql connection
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
                     SqlCommandObj.CommandTimeout = 15
 
                     'Retrieve new insert store ID
-                    mintStoreID = CType(SqlCommandObj.ExecuteScalar(), Integer)
+                    intNewStoreID = CType(SqlCommandObj.ExecuteScalar(), Integer)
                 End Using
 
                 'Close the connection
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
             End Using
 
             'Return the inserted store id
-            Return mintStoreID
+            Return intNewStoreID
         Catch exp As ThreadAbortException
             ' A ThreadAbortException is rethrown unchanged so that it is not wrapped as an
             ' ApplicationException by the catch below. The runtime raises it again at the end of
