@@ -262,11 +262,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         End Sub
 
         Public Overloads Function AddDORREZO_ItemRow(ByVal ID As Integer, ByVal ItemLookupCode As String, ByVal Description As String, ByVal DepartmentID As Integer, ByVal CategoryID As Integer, ByVal SubDescription1 As String, ByVal SubDescription2 As String, ByVal SubDescription3 As String, ByVal Weight As Double, ByVal BinLocation As String, ByVal ExtendedDescription As String, ByVal Notes As String, ByVal Price As Decimal, ByVal PriceA As Decimal, ByVal PriceB As Decimal, ByVal PriceC As Decimal, ByVal Cost As Decimal, ByVal ReplacementCost As Decimal, ByVal TaxID As Integer, ByVal ItemType As Short, ByVal SupplierID As Integer, ByVal SupplierCost As Decimal, ByVal ReorderNumber As String, ByVal MasterPackQuantity As Integer, ByVal BarcodeFormat As Short, ByVal PictureName As String, ByVal TagAlongItem As Integer, ByVal TagAlongQuantity As Double, ByVal ParentItem As Integer, ByVal ParentQuantity As Double, ByVal ItemClassID As Integer, ByVal ItemClassDetail1 As String, ByVal ItemClassDetail2 As String, ByVal ItemClassDetail3 As String, ByVal AttributeID As Integer, ByVal Attribute0 As String, ByVal Attribute1 As String, ByVal Attribute2 As String, ByVal Attribute3 As String, ByVal UserFieldID As Integer, ByVal UserField1 As String, ByVal UserField2 As String, ByVal UserField3 As String, ByVal UserField4 As String, ByVal UserField5 As String, ByVal Include As Boolean, ByVal Existed As Integer, ByVal SequenceNo As Integer, ByVal [Alias] As String, ByVal ReorderPoint As Double, ByVal RestockLevel As Double, ByVal Inactive As Boolean, ByVal TaxRate As Double, ByVal ItemNotDiscountable As Boolean) As clsDrDORREZO_Item
-            Dim rowclsDtDORREZO_Item As clsDrDORREZO_Item = CType(Me.NewRow, clsDrDORREZO_Item)
+            Dim rowclsDrDORREZO_Item As clsDrDORREZO_Item = CType(Me.NewRow, clsDrDORREZO_Item)
             Dim columnValuesArray() As Object = New Object() {ID, ItemLookupCode, Description, DepartmentID, CategoryID, SubDescription1, SubDescription2, SubDescription3, Weight, BinLocation, ExtendedDescription, Notes, Price, PriceA, PriceB, PriceC, Cost, ReplacementCost, TaxID, ItemType, SupplierID, SupplierCost, ReorderNumber, MasterPackQuantity, BarcodeFormat, PictureName, TagAlongItem, TagAlongQuantity, ParentItem, ParentQuantity, ItemClassID, ItemClassDetail1, ItemClassDetail2, ItemClassDetail3, AttributeID, Attribute0, Attribute1, Attribute2, Attribute3, UserFieldID, UserField1, UserField2, UserField3, UserField4, UserField5, Include, Existed, SequenceNo, [Alias], ReorderPoint, RestockLevel, Inactive, TaxRate, ItemNotDiscountable}
-            rowclsDtDORREZO_Item.ItemArray = columnValuesArray
-            Me.Rows.Add(rowclsDtDORREZO_Item)
-            Return rowclsDtDORREZO_Item
+            rowclsDrDORREZO_Item.ItemArray = columnValuesArray
+            Me.Rows.Add(rowclsDrDORREZO_Item)
+            Return rowclsDrDORREZO_Item
         End Function
 
         Public Overrides Function Clone() As DataTable
