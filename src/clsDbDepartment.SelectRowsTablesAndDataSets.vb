@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class clsDbDepartment
 
         ' This is built outside the Try. If strOrderBy is Nothing, the concatenation simply leaves
         ' a trailing "ORDER BY ", and the check inside the Try rejects it before anything runs.
-        Dim txtCmdText As String = _
+        Dim strCmdText As String = _
             "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp]" & _
             " FROM [Department]" & _
             " ORDER BY " & strOrderBy
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                 cn.Open()
 
-                Using cm As New SqlCommand(txtCmdText, cn)
+                Using cm As New SqlCommand(strCmdText, cn)
 
                     cm.CommandTimeout = 15
 
@@ -890,7 +890,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' through a catch.
         Dim dtResult As clsDtDepartment
 
-        Dim txtCmdText As String = _
+        Dim strCmdText As String = _
             "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp]" & _
             " FROM [Department]" & _
             " WHERE [ID] = @ID ORDER BY " & strOrderBy
@@ -903,7 +903,7 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                 cn.Open()
 
-                Using cm As New SqlCommand(txtCmdText, cn)
+                Using cm As New SqlCommand(strCmdText, cn)
 
                     cm.CommandTimeout = 15
                     cm.Parameters.AddWithValue("@ID", intID)
