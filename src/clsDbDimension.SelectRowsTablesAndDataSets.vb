@@ -25,11 +25,11 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddWithValue("@Id", intId)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						Using tblItem As New clsDtDimension
-							adpComm.Fill(tblItem)
+						Using dtDimension As New clsDtDimension
+							adpComm.Fill(dtDimension)
 							' When no row has this Id, Nothing is returned instead of throwing.
-							If tblItem.Rows.Count > 0 Then
-								drItem = DirectCast(tblItem.Rows(0), clsDrDimension)
+							If dtDimension.Rows.Count > 0 Then
+								drItem = DirectCast(dtDimension.Rows(0), clsDrDimension)
 							End If
 						End Using
 					End Using
@@ -57,7 +57,7 @@ Partial Friend NotInheritable Class clsDbDimension
 	Friend Shared Function GetDataTable() As clsDtDimension
 		' This is assigned only inside the Try. Any failure throws, so the Return is reached only
 		' after Fill has run.
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Const strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
@@ -66,8 +66,8 @@ Partial Friend NotInheritable Class clsDbDimension
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -80,14 +80,14 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
 	''' Returns every row, ordered by a caller-supplied ORDER BY expression.
 	''' </summary>
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
@@ -102,8 +102,8 @@ Partial Friend NotInheritable Class clsDbDimension
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbDimension
 	''' named after it.
 	''' </summary>
 	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Dim asWhere As New List(Of String)
@@ -150,8 +150,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					' parameter objects cannot be passed to a second call.
 					sqlComm.Parameters.AddRange(aspParams)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class clsDbDimension
 	''' ORDER BY is appended after the WHERE clause.
 	''' </summary>
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Dim asWhere As New List(Of String)
@@ -193,8 +193,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -207,14 +207,14 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
 	''' Returns filtered rows like GetDataTable, but string parameters use pattern matching.
 	''' </summary>
 	Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlParameter) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Dim asWhere As New List(Of String)
@@ -238,8 +238,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -252,14 +252,14 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
 	''' Returns the same rows as GetDataTableLike, ordered by the given expression.
 	''' </summary>
 	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Dim asWhere As New List(Of String)
@@ -282,8 +282,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -296,14 +296,14 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
 	''' Returns a table instead of a single row, and the table is empty when nothing matches.
 	''' </summary>
 	Friend Shared Function GetDataTable(ByVal intId As Integer) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			Const strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id"
@@ -313,8 +313,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddWithValue("@Id", intId)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -327,11 +327,11 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal intId As Integer) As clsDtDimension
-		Dim tblItem As clsDtDimension
+		Dim dtDimension As clsDtDimension
 
 		Try
 			' The WHERE clause comes before the appended ORDER BY, so the Id filter stays in
@@ -345,8 +345,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddWithValue("@Id", intId)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						tblItem = New clsDtDimension
-						adpComm.Fill(tblItem)
+						dtDimension = New clsDtDimension
+						adpComm.Fill(dtDimension)
 					End Using
 				End Using
 				sqlConn.Close()
@@ -359,14 +359,14 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataTable: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return tblItem
+		Return dtDimension
 	End Function
 
 	''' <summary>
 	''' Returns every row in a dataset instead of a table.
 	''' </summary>
 	Friend Shared Function GetDataSet() As clsDsDimension
-		Dim objItem As clsDsDimension
+		Dim dsDimension As clsDsDimension
 
 		Try
 			Const strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
@@ -375,10 +375,10 @@ Partial Friend NotInheritable Class clsDbDimension
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						objItem = New clsDsDimension
+						dsDimension = New clsDsDimension
 						' Rows are filled into the dataset table named "Dimension", or into a new
 						' table of that name if the dataset has none.
-						adpComm.Fill(objItem, "Dimension")
+						adpComm.Fill(dsDimension, "Dimension")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -391,11 +391,11 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataSet: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return objItem
+		Return dsDimension
 	End Function
 
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String) As clsDsDimension
-		Dim objItem As clsDsDimension
+		Dim dsDimension As clsDsDimension
 
 		Try
 			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
@@ -406,8 +406,8 @@ Partial Friend NotInheritable Class clsDbDimension
 				Using sqlComm As New SqlCommand(strSql, sqlConn)
 					sqlComm.CommandTimeout = 15
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						objItem = New clsDsDimension
-						adpComm.Fill(objItem, "Dimension")
+						dsDimension = New clsDsDimension
+						adpComm.Fill(dsDimension, "Dimension")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataSet: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return objItem
+		Return dsDimension
 	End Function
 
 	''' <summary>
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbDimension
 	''' filtered GetDataTable.
 	''' </summary>
 	Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlParameter) As clsDsDimension
-		Dim objItem As clsDsDimension
+		Dim dsDimension As clsDsDimension
 
 		Try
 			Dim asWhere As New List(Of String)
@@ -445,8 +445,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						objItem = New clsDsDimension
-						adpComm.Fill(objItem, "Dimension")
+						dsDimension = New clsDsDimension
+						adpComm.Fill(dsDimension, "Dimension")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -459,7 +459,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataSet: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return objItem
+		Return dsDimension
 	End Function
 
 	''' <summary>
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class clsDbDimension
 	''' the WHERE clause.
 	''' </summary>
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsDimension
-		Dim objItem As clsDsDimension
+		Dim dsDimension As clsDsDimension
 
 		Try
 			Dim asWhere As New List(Of String)
@@ -486,8 +486,8 @@ Partial Friend NotInheritable Class clsDbDimension
 					sqlComm.CommandTimeout = 15
 					sqlComm.Parameters.AddRange(aspParams)
 					Using adpComm As New SqlDataAdapter(sqlComm)
-						objItem = New clsDsDimension
-						adpComm.Fill(objItem, "Dimension")
+						dsDimension = New clsDsDimension
+						adpComm.Fill(dsDimension, "Dimension")
 					End Using
 				End Using
 				sqlConn.Close()
@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			Throw New ApplicationException("clsDbDimension.GetDataSet: Error retrieving data from table ""Dimension"": " & ex.Message, ex)
 		End Try
 
-		Return objItem
+		Return dsDimension
 	End Function
 
 #End Region
