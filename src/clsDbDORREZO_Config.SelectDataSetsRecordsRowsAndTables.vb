@@ -423,7 +423,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
                                 dtDataTable.Rows(0), clsDrDORREZO_Config)
                     Finally
                         If Not dtDataTable Is Nothing Then _
-                            CType(dtDataTable, IDisposable).Dispose()
+                            dtDataTable.Dispose()
                     End Try
                 End Using
             End Using
@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
                                 dtDataTable.Rows(0), clsDrDORREZO_Config)
                     Finally
                         If Not dtDataTable Is Nothing Then _
-                            CType(dtDataTable, IDisposable).Dispose()
+                            dtDataTable.Dispose()
                     End Try
                 End Using
             End Using
@@ -583,7 +583,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
                                 dtDataTable.Rows(0), clsDrDORREZO_Config)
                     Finally
                         If Not dtDataTable Is Nothing Then _
-                            CType(dtDataTable, IDisposable).Dispose()
+                            dtDataTable.Dispose()
                     End Try
                 End Using
             End Using
@@ -639,7 +639,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Config
                                 dtDataTable.Rows(0), clsDrDORREZO_Config)
                     Finally
                         If Not dtDataTable Is Nothing Then _
-                            CType(dtDataTable, IDisposable).Dispose()
+                            dtDataTable.Dispose()
                     End Try
                 End Using
             End Using
