@@ -412,7 +412,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ''' <returns>Returns the row, or nothing if none exists.</returns>
     Friend Shared Function GetDataRow() As clsDrDORREZO_Item
         ' This stays Nothing when the table is empty, which the caller receives as "no row".
-        Dim r As clsDrDORREZO_Item = Nothing
+        Dim drReturn As clsDrDORREZO_Item = Nothing
 
         ' This method opens its own connection from
         ' modDeclarations.Settings.RmsConnectionString rather than taking the caller's, so it
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
                                 ' The cast holds only if clsDtDORREZO_Item creates rows of type
                                 ' clsDrDORREZO_Item. Otherwise it throws InvalidCastException,
                                 ' which is wrapped below.
-                                r = CType(dt.Rows(0), clsDrDORREZO_Item)
+                                drReturn = CType(dt.Rows(0), clsDrDORREZO_Item)
                             End If
                         End Using
                     End Using
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 
         ' The result is Nothing when no row was read. Any failure has already been thrown, so
         ' this line is reached only after a successful read.
-        Return r
+        Return drReturn
     End Function
 
 End Class
