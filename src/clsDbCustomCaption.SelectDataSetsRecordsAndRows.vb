@@ -34,9 +34,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 			' a bare "ORDER BY " and the query fails.
 			strSQL += " ORDER BY " & strOrderBy
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					' Fifteen seconds, half the ADO.NET default of 30.
 					cmd.CommandTimeout = 15
 					' The caller's parameter objects join this command's collection and stay
@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetDataSetSort, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			' Rethrown as is, so a thread abort is not wrapped in ApplicationException.
@@ -93,9 +93,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 				strSQL += " WHERE " + Join(alParams.ToArray, " AND ")
 			End If
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddRange(aspParams)
 					Using dad As New SqlDataAdapter(cmd)
@@ -103,7 +103,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetDataSetLike, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
@@ -142,9 +142,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 
 			strSQL += " ORDER BY " & strOrderBy
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddRange(aspParams)
 					Using dad As New SqlDataAdapter(cmd)
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetDataSetLikeSort, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
@@ -180,9 +180,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 			 + "FROM [CustomCaption] WHERE" _
 			 + " [ID] = @ID"
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddWithValue("@ID", intID)
 					Using dad As New SqlDataAdapter(cmd)
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetDataSet, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
@@ -221,9 +221,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 
 			strSQL += " ORDER BY " & strOrderBy
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddWithValue("@ID", intID)
 					Using dad As New SqlDataAdapter(cmd)
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetDataSetSort, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
@@ -260,10 +260,10 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 			 + "FROM [CustomCaption] WHERE" _
 			 + " [ID] = @ID"
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
 
-				Using cmd As New SqlCommand(strSQL, cnt)
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddWithValue("@ID", intID)
 					Using dad As New SqlDataAdapter(cmd)
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetRecord, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
@@ -304,9 +304,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 				strSQL += " WHERE " + Join(alParams.ToArray, " AND ")
 			End If
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddRange(aspParams)
 					Using dad As New SqlDataAdapter(cmd)
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetRecord, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
@@ -350,9 +350,9 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 				strSQL += " WHERE " + Join(alParams.ToArray, " AND ")
 			End If
 
-			Using cnt As New SqlConnection(Settings.RmsConnectionString)
-				cnt.Open()
-				Using cmd As New SqlCommand(strSQL, cnt)
+			Using cn As New SqlConnection(Settings.RmsConnectionString)
+				cn.Open()
+				Using cmd As New SqlCommand(strSQL, cn)
 					cmd.CommandTimeout = 15
 					cmd.Parameters.AddRange(aspParams)
 					Using dad As New SqlDataAdapter(cmd)
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
 						dad.Fill(GetRecordLike, "CustomCaption")
 					End Using
 				End Using
-				cnt.Close()
+				cn.Close()
 			End Using
 		Catch exp As System.Threading.ThreadAbortException
 			Throw
