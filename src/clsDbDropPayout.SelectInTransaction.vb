@@ -131,9 +131,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			 "FROM [DropPayout]"
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -171,9 +171,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			 "ORDER BY " & strOrderBy
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -218,9 +218,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddRange(aspParams)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -267,9 +267,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddRange(aspParams)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -315,9 +315,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddRange(aspParams)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -366,9 +366,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddRange(aspParams)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -404,9 +404,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddWithValue("@ID", intID)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -454,9 +454,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
 				cmdSelect.Parameters.AddWithValue("@ID", intID)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dtReturn = New clsDtDropPayout
-					dtAdapter.Fill(dtReturn)
+					daAdapter.Fill(dtReturn)
 				End Using
 			End Using
 
@@ -489,12 +489,12 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			 "FROM [DropPayout]"
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dsReturn = New clsDsDropPayout
 					' Rows go into the data set's table named "DropPayout". If the data set has no
 					' table of that name, Fill creates one, and rows would then not be in a typed
 					' table under another name.
-					dtAdapter.Fill(dsReturn, "DropPayout")
+					daAdapter.Fill(dsReturn, "DropPayout")
 				End Using
 			End Using
 
@@ -536,9 +536,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 			 "ORDER BY " & strOrderBy
 			Using cmdSelect As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dsReturn = New clsDsDropPayout
-					dtAdapter.Fill(dsReturn, "DropPayout")
+					daAdapter.Fill(dsReturn, "DropPayout")
 				End Using
 			End Using
 
@@ -585,9 +585,9 @@ Partial Friend NotInheritable Class clsDbDropPayout
 				' As above, these parameter objects now belong to this command's collection. Pass
 				' new instances on each call.
 				cmdSelect.Parameters.AddRange(aspParams)
-				Using dtAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
+				Using daAdapter As New SqlClient.SqlDataAdapter(cmdSelect)
 					dsReturn = New clsDsDropPayout
-					dtAdapter.Fill(dsReturn, "DropPayout")
+					daAdapter.Fill(dsReturn, "DropPayout")
 				End Using
 			End Using
 
