@@ -137,9 +137,9 @@ Partial Friend NotInheritable Class clsDbAccountType
 			' connection and closes it again, but leaves an already open connection open.
 			Using scSelect As New SqlCommand(strSQL, scConnection)
 				scSelect.CommandTimeout = 15
-				Using dsAdapter As New SqlDataAdapter(scSelect)
+				Using sdaAdapter As New SqlDataAdapter(scSelect)
 					Using dtResult As New clsDtAccountType
-						dsAdapter.Fill(dtResult)
+						sdaAdapter.Fill(dtResult)
 						' Without ORDER BY the server picks the row order, so the row returned is
 						' not fixed from one call to the next. Nothing is returned when the table
 						' is empty.
