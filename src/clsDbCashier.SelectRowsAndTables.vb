@@ -31,19 +31,19 @@ Partial Friend NotInheritable Class clsDbCashier
 			' the query reads the whole table.
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
 					' Measured in seconds. A query that takes longer is cancelled and surfaces
 					' through the catch below.
-					dcCommand.CommandTimeout = 15
+					scCommand.CommandTimeout = 15
 					' The caller's own SqlParameter objects are attached to this command. A
 					' SqlParameter can belong to only one command's collection, so callers should
 					' build new parameters for each call.
-					dcCommand.Parameters.AddRange(aspParams)
+					scCommand.Parameters.AddRange(aspParams)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						Using dtTable As New clsDtCashier
 							daAdapter.Fill(dtTable)
 							' Only the first row is kept. With no ORDER BY, which row comes first
@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class clsDbCashier
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			' This catch must stay ahead of the general one, so a thread abort passes through
@@ -101,14 +101,14 @@ Partial Friend NotInheritable Class clsDbCashier
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
-					dcCommand.Parameters.AddRange(aspParams)
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						Using dtTable As New clsDtCashier
 							daAdapter.Fill(dtTable)
 							If dtTable.Rows.Count > 0 Then drData = DirectCast(dtTable.Rows(0), clsDrCashier)
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbCashier
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -144,16 +144,16 @@ Partial Friend NotInheritable Class clsDbCashier
 		Try
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier] WHERE [ID] = @ID"
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
 					' AddWithValue infers the SQL type from the Integer argument, so @ID is sent
 					' as int.
-					dcCommand.Parameters.AddWithValue("@ID", intID)
+					scCommand.Parameters.AddWithValue("@ID", intID)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						Using dtTable As New clsDtCashier
 							daAdapter.Fill(dtTable)
 							' Returns Nothing when the ID is not present. If more than one row
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbCashier
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -188,13 +188,13 @@ Partial Friend NotInheritable Class clsDbCashier
 		Try
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						' The table is created here and handed to the caller undisposed. The
 						' caller owns it from this point.
 						dtData = New clsDtCashier
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbCashier
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -230,19 +230,19 @@ Partial Friend NotInheritable Class clsDbCashier
 			' BY" and the query fails.
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier] ORDER BY " & strOrderBy
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtData = New clsDtCashier
 						daAdapter.Fill(dtData)
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -276,16 +276,16 @@ Partial Friend NotInheritable Class clsDbCashier
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
 					' Two parameters with the same name would declare the same variable twice and
 					' make the query fail. Filter each column at most once.
-					dcCommand.Parameters.AddRange(aspParams)
+					scCommand.Parameters.AddRange(aspParams)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtData = New clsDtCashier
 						' The table is empty when nothing matches. It is never Nothing on a normal
 						' return.
@@ -293,7 +293,7 @@ Partial Friend NotInheritable Class clsDbCashier
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -329,20 +329,20 @@ Partial Friend NotInheritable Class clsDbCashier
 			' ORDER BY must follow WHERE, so it is appended only after the filter has been built.
 			strSql += " ORDER BY " & strOrderBy
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
-					dcCommand.Parameters.AddRange(aspParams)
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtData = New clsDtCashier
 						daAdapter.Fill(dtData)
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -380,20 +380,20 @@ Partial Friend NotInheritable Class clsDbCashier
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
-					dcCommand.Parameters.AddRange(aspParams)
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtData = New clsDtCashier
 						daAdapter.Fill(dtData)
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -434,20 +434,20 @@ Partial Friend NotInheritable Class clsDbCashier
 			' same raw-text rule as in GetDataTableSort.
 			strSql += " ORDER BY " & strOrderBy
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
-					dcCommand.Parameters.AddRange(aspParams)
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtData = New clsDtCashier
 						daAdapter.Fill(dtData)
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
@@ -475,22 +475,22 @@ Partial Friend NotInheritable Class clsDbCashier
 			' so callers check Rows.Count.
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier] WHERE [ID] = @ID"
 
-			Using dcConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				dcConnection.Open()
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
 
-				Using dcCommand As New SqlClient.SqlCommand(strSql, dcConnection)
-					dcCommand.CommandTimeout = 15
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
 					' The name must match "@ID" in the SQL text exactly, or SQL Server reports an
 					' undeclared variable.
-					dcCommand.Parameters.AddWithValue("@ID", intID)
+					scCommand.Parameters.AddWithValue("@ID", intID)
 
-					Using daAdapter As New SqlClient.SqlDataAdapter(dcCommand)
+					Using daAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtData = New clsDtCashier
 						daAdapter.Fill(dtData)
 					End Using
 				End Using
 
-				dcConnection.Close()
+				scConnection.Close()
 			End Using
 		Catch exThreadAbort As System.Threading.ThreadAbortException
 			Throw
