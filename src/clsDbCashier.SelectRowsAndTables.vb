@@ -18,14 +18,14 @@ Partial Friend NotInheritable Class clsDbCashier
 			Dim slstWhereParts As New List(Of String)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			For Each _Param As SqlClient.SqlParameter In aspParams
+			For Each spParam As SqlClient.SqlParameter In aspParams
 				' The parameter name is also the column name. "@Name" becomes "[Name] = @Name", so
 				' every name must start with "@" and name a real Cashier column. An unknown column
 				' fails in SQL Server and arrives as the wrapped ApplicationException below.
-				If Not _Param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _Param.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Trim removes "@" from both ends of the name, but only the leading one is checked
 				' above.
-				slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] = " & _Param.ParameterName)
+				slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			' Conditions are joined with AND. An empty parameter array adds no WHERE clause, so
 			' the query reads the whole table.
@@ -86,17 +86,17 @@ Partial Friend NotInheritable Class clsDbCashier
 			Dim slstWhereParts As New List(Of String)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			For Each _Param As SqlClient.SqlParameter In aspParams
-				If Not _Param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _Param.ParameterName)
+			For Each spParam As SqlClient.SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' LIKE is used only for String values. Non-string values, including DBNull, fall
 				' back to equality. The caller supplies any wildcards: "Jo%" matches names
 				' starting with "Jo", and a value without wildcards matches like an equality test.
-				If TypeOf _Param.Value Is String Then
+				If TypeOf spParam.Value Is String Then
 					' Example: @Name = "Jo%" and @StoreID = 3 give "WHERE [Name] LIKE @Name AND
 					' [StoreID] = @StoreID".
-					slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] LIKE " & _Param.ParameterName)
+					slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] = " & _Param.ParameterName)
+					slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
@@ -268,11 +268,11 @@ Partial Friend NotInheritable Class clsDbCashier
 			Dim slstWhereParts As New List(Of String)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			For Each _Param As SqlClient.SqlParameter In aspParams
+			For Each spParam As SqlClient.SqlParameter In aspParams
 				' The same rules apply as for the single-row lookup. Conditions are combined with
 				' AND, and an empty array returns every row.
-				If Not _Param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _Param.ParameterName)
-				slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] = " & _Param.ParameterName)
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
 
@@ -321,9 +321,9 @@ Partial Friend NotInheritable Class clsDbCashier
 			Dim slstWhereParts As New List(Of String)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			For Each _Param As SqlClient.SqlParameter In aspParams
-				If Not _Param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _Param.ParameterName)
-				slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] = " & _Param.ParameterName)
+			For Each spParam As SqlClient.SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
 			' ORDER BY must follow WHERE, so it is appended only after the filter has been built.
@@ -368,14 +368,14 @@ Partial Friend NotInheritable Class clsDbCashier
 			Dim slstWhereParts As New List(Of String)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			For Each _Param As SqlClient.SqlParameter In aspParams
-				If Not _Param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _Param.ParameterName)
+			For Each spParam As SqlClient.SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' String values use LIKE, so the caller must escape any literal "%", "_" or "[" in
 				' the value. Other types compare with "=".
-				If TypeOf _Param.Value Is String Then
-					slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] LIKE " & _Param.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] = " & _Param.ParameterName)
+					slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
@@ -421,12 +421,12 @@ Partial Friend NotInheritable Class clsDbCashier
 			Dim slstWhereParts As New List(Of String)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [Password], [FloorLimit], [ReturnLimit], [CashDrawerNumber], [SecurityLevel], [Privileges], [EmailAddress], [FailedLogonAttempts], [DBTimeStamp], [MaxOverShortAmount], [MaxOverShortPercent], [OverShortLimitType], [Telephone], [PasswordChangedDate], [PasswordResetFlag], [Inactive], [POSTaskpad] FROM [Cashier]"
 
-			For Each _Param As SqlClient.SqlParameter In aspParams
-				If Not _Param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _Param.ParameterName)
-				If TypeOf _Param.Value Is String Then
-					slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] LIKE " & _Param.ParameterName)
+			For Each spParam As SqlClient.SqlParameter In aspParams
+				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
+				If TypeOf spParam.Value Is String Then
+					slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					slstWhereParts.Add("[" & _Param.ParameterName.Trim("@"c) & "] = " & _Param.ParameterName)
+					slstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			If slstWhereParts.Count > 0 Then strSql += " WHERE " & Join(slstWhereParts.ToArray(), " AND ")
