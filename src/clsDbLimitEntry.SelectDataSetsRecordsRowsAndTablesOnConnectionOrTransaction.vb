@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDsLimitEntry
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -97,10 +97,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                                                    prmParam.ParameterName)
                 End If
                 ' Trim removes '@' from both ends of the name, not only the leading one.
-                strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 With cmdCommand
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDsLimitEntry
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -146,13 +146,13 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                 ' DBNull.Value is not a String and gets "=". With ANSI_NULLS on, "= NULL" matches
                 ' no row.
                 If TypeOf prmParam.Value Is String Then
-                    strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
+                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
                 Else
-                    strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
                 End If
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 With cmdCommand
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
         Dim drReturn As clsDrLimitEntry = Nothing
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -241,10 +241,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                                                    prmParam.ParameterName)
                 End If
-                strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
         Dim drReturn As clsDrLimitEntry = Nothing
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -293,13 +293,13 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                                                    prmParam.ParameterName)
                 End If
                 If TypeOf prmParam.Value Is String Then
-                    strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
+                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
                 Else
-                    strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
                 End If
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDtLimitEntry
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -444,10 +444,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                                                    prmParam.ParameterName)
                 End If
-                strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDtLimitEntry
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -489,10 +489,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                                                    prmParam.ParameterName)
                 End If
-                strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filters.
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDtLimitEntry
 
         Try
-            Dim strWhere As New List(Of String)
+            Dim lststrWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -536,13 +536,13 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                                                    prmParam.ParameterName)
                 End If
                 If TypeOf prmParam.Value Is String Then
-                    strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
+                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
                 Else
-                    strWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
                 End If
             Next
 
-            If strWhere.Count > 0 Then strSQL &= " WHERE " & Join(strWhere.ToArray, " AND ")
+            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
