@@ -9,23 +9,23 @@ Partial Friend NotInheritable Class clsDbBatch
             ' stay in step with clsDsBatch and with the other queries in this class. A column not
             ' in the typed table is added as an untyped column.
             Const strSql As String = "SELECT [CustomerDepositMade], [CustomerDepositRedeemed], [LastUpdated], [StoreID], [BatchNumber], [Status], [RegisterID], [OpeningTime], [ClosingTime], [OpeningTotal], [ClosingTotal], [Sales], [Returns], [Tax], [SalesPlusTax], [Commission], [PaidOut], [Dropped], [PaidOnAccount], [PaidToAccount], [CustomerCount], [NoSalesCount], [AbortedTransCount], [TotalTendered], [TotalChange], [Discounts], [CostOfGoods], [LayawayPaid], [LayawayClosed], [Shipping], [DBTimeStamp], [TenderRoundingError], [DebitSurcharge], [CashBackSurcharge], [Vouchers] FROM [Batch]"
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 ' The connection is opened here, so Fill leaves it open afterwards. The Using
                 ' block is what closes it, including when Fill throws.
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                     ' The limit is 15 seconds, half the SqlCommand default. A slow query fails
                     ' here, and the error surfaces wrapped below.
-                    cmdValnevik.CommandTimeout = 15
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+                    scCommand.CommandTimeout = 15
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSet = New clsDsBatch
                         ' The rows go into the typed table only because the source table name
                         ' "Batch" matches the dataset's table. Any other name would create a
                         ' separate untyped table.
-                        daValnevik.Fill(GetDataSet, "Batch")
+                        sdaAdapter.Fill(GetDataSet, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -44,16 +44,16 @@ Partial Friend NotInheritable Class clsDbBatch
             ' [BatchNumber]". An empty or blank string leaves a bare ORDER BY and fails as a
             ' syntax error.
             Dim strSql As String = "SELECT [CustomerDepositMade], [CustomerDepositRedeemed], [LastUpdated], [StoreID], [BatchNumber], [Status], [RegisterID], [OpeningTime], [ClosingTime], [OpeningTotal], [ClosingTotal], [Sales], [Returns], [Tax], [SalesPlusTax], [Commission], [PaidOut], [Dropped], [PaidOnAccount], [PaidToAccount], [CustomerCount], [NoSalesCount], [AbortedTransCount], [TotalTendered], [TotalChange], [Discounts], [CostOfGoods], [LayawayPaid], [LayawayClosed], [Shipping], [DBTimeStamp], [TenderRoundingError], [DebitSurcharge], [CashBackSurcharge], [Vouchers] FROM [Batch] ORDER BY " & strOrderBy
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSetSort = New clsDsBatch
-                        daValnevik.Fill(GetDataSetSort, "Batch")
+                        sdaAdapter.Fill(GetDataSetSort, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -83,20 +83,20 @@ Partial Friend NotInheritable Class clsDbBatch
             ' For "@StoreID" and "@RegisterID" this gives " WHERE [StoreID] = @StoreID AND
             ' [RegisterID] = @RegisterID". All conditions must hold.
             If astrWhere.Count > 0 Then strSql &= " WHERE " & String.Join(" AND ", astrWhere.ToArray)
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
                     ' The caller's own SqlParameter objects are attached to this command, not
                     ' copies. A SqlParameter can belong to only one parameter collection, so the
                     ' same instances should not be passed to a second call.
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+                    scCommand.Parameters.AddRange(aspParams)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSet = New clsDsBatch
-                        daValnevik.Fill(GetDataSet, "Batch")
+                        sdaAdapter.Fill(GetDataSet, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -123,19 +123,19 @@ Partial Friend NotInheritable Class clsDbBatch
             ' This is appended after the WHERE clause. The same verbatim rule as the unfiltered
             ' sort applies.
             strSql &= " ORDER BY " & strOrderBy
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
                     ' The parameter instances become part of this command. Build new ones for each
                     ' call.
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+                    scCommand.Parameters.AddRange(aspParams)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSetSort = New clsDsBatch
-                        daValnevik.Fill(GetDataSetSort, "Batch")
+                        sdaAdapter.Fill(GetDataSetSort, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -164,17 +164,17 @@ Partial Friend NotInheritable Class clsDbBatch
                 End If
             Next spParam
             If astrWhere.Count > 0 Then strSql &= " WHERE " & String.Join(" AND ", astrWhere.ToArray)
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddRange(aspParams)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSetLike = New clsDsBatch
-                        daValnevik.Fill(GetDataSetLike, "Batch")
+                        sdaAdapter.Fill(GetDataSetLike, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -205,19 +205,19 @@ Partial Friend NotInheritable Class clsDbBatch
             ' Sorting follows the LIKE and = filters. The text is inserted verbatim and must be a
             ' valid ORDER BY list.
             strSql &= " ORDER BY " & strOrderBy
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
                     ' The parameter instances are attached to this command. Do not reuse them in
                     ' another call.
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+                    scCommand.Parameters.AddRange(aspParams)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSetLikeSort = New clsDsBatch
-                        daValnevik.Fill(GetDataSetLikeSort, "Batch")
+                        sdaAdapter.Fill(GetDataSetLikeSort, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -233,19 +233,19 @@ Partial Friend NotInheritable Class clsDbBatch
             ' The number is always sent as a parameter, never as text. An unknown number gives an
             ' empty table, not an error.
             Const strSql As String = "SELECT [CustomerDepositMade], [CustomerDepositRedeemed], [LastUpdated], [StoreID], [BatchNumber], [Status], [RegisterID], [OpeningTime], [ClosingTime], [OpeningTotal], [ClosingTotal], [Sales], [Returns], [Tax], [SalesPlusTax], [Commission], [PaidOut], [Dropped], [PaidOnAccount], [PaidToAccount], [CustomerCount], [NoSalesCount], [AbortedTransCount], [TotalTendered], [TotalChange], [Discounts], [CostOfGoods], [LayawayPaid], [LayawayClosed], [Shipping], [DBTimeStamp], [TenderRoundingError], [DebitSurcharge], [CashBackSurcharge], [Vouchers] FROM [Batch] WHERE [BatchNumber] = @BatchNumber"
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
                     ' AddWithValue infers the parameter type from the Integer argument, so it is
                     ' sent as an int.
-                    cmdValnevik.Parameters.AddWithValue("@BatchNumber", intBatchNumber)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+                    scCommand.Parameters.AddWithValue("@BatchNumber", intBatchNumber)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSet = New clsDsBatch
-                        daValnevik.Fill(GetDataSet, "Batch")
+                        sdaAdapter.Fill(GetDataSet, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -262,17 +262,17 @@ Partial Friend NotInheritable Class clsDbBatch
             ' Only the sort order comes from the caller, and it goes in verbatim. The batch number
             ' stays a parameter.
             Dim strSql As String = "SELECT [CustomerDepositMade], [CustomerDepositRedeemed], [LastUpdated], [StoreID], [BatchNumber], [Status], [RegisterID], [OpeningTime], [ClosingTime], [OpeningTotal], [ClosingTotal], [Sales], [Returns], [Tax], [SalesPlusTax], [Commission], [PaidOut], [Dropped], [PaidOnAccount], [PaidToAccount], [CustomerCount], [NoSalesCount], [AbortedTransCount], [TotalTendered], [TotalChange], [Discounts], [CostOfGoods], [LayawayPaid], [LayawayClosed], [Shipping], [DBTimeStamp], [TenderRoundingError], [DebitSurcharge], [CashBackSurcharge], [Vouchers] FROM [Batch] WHERE [BatchNumber] = @BatchNumber ORDER BY " & strOrderBy
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
-                    cmdValnevik.Parameters.AddWithValue("@BatchNumber", intBatchNumber)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddWithValue("@BatchNumber", intBatchNumber)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetDataSetSort = New clsDsBatch
-                        daValnevik.Fill(GetDataSetSort, "Batch")
+                        sdaAdapter.Fill(GetDataSetSort, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -289,19 +289,19 @@ Partial Friend NotInheritable Class clsDbBatch
             ' This returns a dataset, not a row. Callers take the first row of the "Batch" table
             ' and must handle the case of no rows.
             Const strSql As String = "SELECT [CustomerDepositMade], [CustomerDepositRedeemed], [LastUpdated], [StoreID], [BatchNumber], [Status], [RegisterID], [OpeningTime], [ClosingTime], [OpeningTotal], [ClosingTotal], [Sales], [Returns], [Tax], [SalesPlusTax], [Commission], [PaidOut], [Dropped], [PaidOnAccount], [PaidToAccount], [CustomerCount], [NoSalesCount], [AbortedTransCount], [TotalTendered], [TotalChange], [Discounts], [CostOfGoods], [LayawayPaid], [LayawayClosed], [Shipping], [DBTimeStamp], [TenderRoundingError], [DebitSurcharge], [CashBackSurcharge], [Vouchers] FROM [Batch] WHERE [BatchNumber] = @BatchNumber"
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
-                    cmdValnevik.Parameters.AddWithValue("@BatchNumber", intBatchNumber)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
+                    scCommand.Parameters.AddWithValue("@BatchNumber", intBatchNumber)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         ' The result is assigned inside the Using blocks. On any failure the
                         ' exception propagates, so callers never receive a partly built result.
                         GetRecord = New clsDsBatch
-                        daValnevik.Fill(GetRecord, "Batch")
+                        sdaAdapter.Fill(GetRecord, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS
@@ -327,19 +327,19 @@ Partial Friend NotInheritable Class clsDbBatch
                 astrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next spParam
             If astrWhere.Count > 0 Then strSql &= " WHERE " & String.Join(" AND ", astrWhere.ToArray)
-            Using cnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-                cnValnevik.Open()
-                Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnValnevik)
-                    cmdValnevik.CommandTimeout = 15
+            Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+                scConnection.Open()
+                Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+                    scCommand.CommandTimeout = 15
                     ' The caller's SqlParameter objects are added directly to this command. Supply
                     ' fresh instances for each call.
-                    cmdValnevik.Parameters.AddRange(aspParams)
-                    Using daValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+                    scCommand.Parameters.AddRange(aspParams)
+                    Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
                         GetRecord = New clsDsBatch
-                        daValnevik.Fill(GetRecord, "Batch")
+                        sdaAdapter.Fill(GetRecord, "Batch")
                     End Using ' SqlClient.SqlDataAdapter
                 End Using ' cmd As SqlClient.SqlCommand
-                cnValnevik.Close()
+                scConnection.Close()
             End Using 'cn As New SqlClient.SqlConnection
         Catch ex As System.Threading.ThreadAbortException
             Throw ' IGNORE THIS

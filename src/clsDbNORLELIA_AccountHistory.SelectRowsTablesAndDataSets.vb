@@ -58,22 +58,22 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             End If
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Add parameters
-                    cmdRmsValnevik.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         Using dtNORLELIA_AccountHistory As New clsDtNORLELIA_AccountHistory
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
         Catch eThreadAbort As Threading.ThreadAbortException
@@ -155,22 +155,22 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             End If
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Add parameters
-                    cmdRmsValnevik.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         Using dtNORLELIA_AccountHistory As New clsDtNORLELIA_AccountHistory
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
         Catch eThreadAbort As Threading.ThreadAbortException
@@ -230,19 +230,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             strSQL = "SELECT [ID], [CashierID], [CustomerID], [TransactionNumber], [TransactionType], [Time], [AccountNumber], [ExpiryDate], [Amount], [Gratuity], [CashBack], [Street], [Zip], [ResultCode], [AVSResultCode], [CVVResultCode], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory]"
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         dtNORLELIA_AccountHistory = New clsDtNORLELIA_AccountHistory
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 
@@ -297,19 +297,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             strSQL = "SELECT [ID], [CashierID], [CustomerID], [TransactionNumber], [TransactionType], [Time], [AccountNumber], [ExpiryDate], [Amount], [Gratuity], [CashBack], [Street], [Zip], [ResultCode], [AVSResultCode], [CVVResultCode], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory] ORDER BY " & strOrderBy
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         dtNORLELIA_AccountHistory = New clsDtNORLELIA_AccountHistory
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 
@@ -382,22 +382,22 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             End If
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Add parameters
-                    cmdRmsValnevik.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         dtNORLELIA_AccountHistory = New clsDtNORLELIA_AccountHistory
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 
@@ -477,22 +477,22 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             strSQL &= String.Concat(" ORDER BY ", strOrderBy)
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Add parameters
-                    cmdRmsValnevik.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         dtNORLELIA_AccountHistory = New clsDtNORLELIA_AccountHistory
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 
@@ -564,22 +564,22 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             End If
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Add parameters
-                    cmdRmsValnevik.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         dtNORLELIA_AccountHistory = New clsDtNORLELIA_AccountHistory
@@ -590,7 +590,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 
@@ -657,22 +657,22 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             strSQL &= String.Concat(" ORDER BY ", strOrderBy)
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Add parameters
-                    cmdRmsValnevik.Parameters.AddRange(aspParams)
+                    scCommand.Parameters.AddRange(aspParams)
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data table
                         dtNORLELIA_AccountHistory = New clsDtNORLELIA_AccountHistory
@@ -683,7 +683,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 
@@ -724,19 +724,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
             strSQL = "SELECT [ID], [CashierID], [CustomerID], [TransactionNumber], [TransactionType], [Time], [AccountNumber], [ExpiryDate], [Amount], [Gratuity], [CashBack], [Street], [Zip], [ResultCode], [AVSResultCode], [CVVResultCode], [CustomText1], [CustomText2], [CustomText3], [CustomText4], [CustomText5], [CustomNumber1], [CustomNumber2], [CustomNumber3], [CustomNumber4], [CustomNumber5], [CustomStatus], [Signature], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_AccountHistory]"
 
             ' Initialize connection
-            Using conRmsValnevik As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
+            Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 
                 ' Open connection
-                conRmsValnevik.Open()
+                scConnection.Open()
 
                 ' Initialize command
-                Using cmdRmsValnevik As SqlCommand = New SqlCommand(strSQL, conRmsValnevik)
+                Using scCommand As SqlCommand = New SqlCommand(strSQL, scConnection)
 
                     ' Set command timeout to 15 seconds
-                    cmdRmsValnevik.CommandTimeout = 15
+                    scCommand.CommandTimeout = 15
 
                     ' Initialize DataAdapter
-                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(cmdRmsValnevik)
+                    Using sdaNORLELIA_AccountHistory As New SqlDataAdapter(scCommand)
 
                         ' Fill data set
                         dsNORLELIA_AccountHistory = New clsDsNORLELIA_AccountHistory
@@ -751,7 +751,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 End Using
 
                 ' Close connection
-                conRmsValnevik.Close()
+                scConnection.Close()
 
             End Using
 

@@ -24,27 +24,27 @@ Partial Friend NotInheritable Class clsDbTaskpad
 				' A row must satisfy every parameter; duplicate conditions are not merged.
 				strSql &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
 					' The timeout is in seconds. A query that runs past it fails, and the caller
 					' receives the failure as the wrapped ApplicationException.
-					cmdValnevik.CommandTimeout = 15
+					scCommand.CommandTimeout = 15
 					' A SqlParameter can belong to only one command's collection. Callers must
 					' pass new parameter objects on every call and not reuse ones from an earlier
 					' call.
-					cmdValnevik.Parameters.AddRange(aspParams)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
-						Using dtbValnevik As New clsDtTaskpad
-							dadValnevik.Fill(dtbValnevik)
-							If dtbValnevik.Rows.Count > 0 Then
-								drReturn = CType(dtbValnevik.Rows(0), clsDrTaskpad)
+					scCommand.Parameters.AddRange(aspParams)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
+						Using dtTaskpad As New clsDtTaskpad
+							sdaAdapter.Fill(dtTaskpad)
+							If dtTaskpad.Rows.Count > 0 Then
+								drReturn = CType(dtTaskpad.Rows(0), clsDrTaskpad)
 							End If
-						End Using ' dtbValnevik
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						End Using ' dtTaskpad
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			' Thread aborts are rethrown unwrapped. Every other failure, including a bad parameter
 			' name or sort order, is wrapped in an ApplicationException with the original as the
@@ -93,22 +93,22 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			If lstConditions.Count > 0 Then
 				strSql &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddRange(aspParams)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
-						Using dtbValnevik As New clsDtTaskpad
-							dadValnevik.Fill(dtbValnevik)
-							If dtbValnevik.Rows.Count > 0 Then
-								drReturn = CType(dtbValnevik.Rows(0), clsDrTaskpad)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
+						Using dtTaskpad As New clsDtTaskpad
+							sdaAdapter.Fill(dtTaskpad)
+							If dtTaskpad.Rows.Count > 0 Then
+								drReturn = CType(dtTaskpad.Rows(0), clsDrTaskpad)
 							End If
-						End Using ' dtbValnevik
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						End Using ' dtTaskpad
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -129,22 +129,22 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			Dim strSql As String = "SELECT [ID], [TaskpadName], " & _
 				"[Layout], [HQID], [DBTimeStamp] " & _
 				"FROM [Taskpad] WHERE [ID] = @ID"
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddWithValue("@ID", intID)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
-						Using dtbValnevik As New clsDtTaskpad
-							dadValnevik.Fill(dtbValnevik)
-							If dtbValnevik.Rows.Count > 0 Then
-								drReturn = CType(dtbValnevik.Rows(0), clsDrTaskpad)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddWithValue("@ID", intID)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
+						Using dtTaskpad As New clsDtTaskpad
+							sdaAdapter.Fill(dtTaskpad)
+							If dtTaskpad.Rows.Count > 0 Then
+								drReturn = CType(dtTaskpad.Rows(0), clsDrTaskpad)
 							End If
-						End Using ' dtbValnevik
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						End Using ' dtTaskpad
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -167,17 +167,17 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			Dim strSql As String = "SELECT [ID], [TaskpadName], " & _
 				"[Layout], [HQID], [DBTimeStamp] " & _
 				"FROM [Taskpad]"
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -200,17 +200,17 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			Dim strSql As String = "SELECT [ID], [TaskpadName], " & _
 				"[Layout], [HQID], [DBTimeStamp] " & _
 				"FROM [Taskpad] ORDER BY " & CheckOrderBy(strOrderBy)
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -247,18 +247,18 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			If lstConditions.Count > 0 Then
 				strSql &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddRange(aspParams)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -296,18 +296,18 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			' ORDER BY must follow the WHERE clause, so it is appended only after the conditions
 			' have been added.
 			strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddRange(aspParams)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -349,18 +349,18 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			If lstConditions.Count > 0 Then
 				strSql &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddRange(aspParams)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -403,18 +403,18 @@ Partial Friend NotInheritable Class clsDbTaskpad
 				strSql &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
 			strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddRange(aspParams)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddRange(aspParams)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -432,18 +432,18 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			Dim strSql As String = "SELECT [ID], [TaskpadName], " & _
 				"[Layout], [HQID], [DBTimeStamp] " & _
 				"FROM [Taskpad] WHERE [ID] = @ID"
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddWithValue("@ID", intID)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddWithValue("@ID", intID)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -462,18 +462,18 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			Dim strSql As String = "SELECT [ID], [TaskpadName], " & _
 				"[Layout], [HQID], [DBTimeStamp] " & _
 				"FROM [Taskpad] WHERE [ID] = @ID ORDER BY " & CheckOrderBy(strOrderBy)
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					cmdValnevik.Parameters.AddWithValue("@ID", intID)
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					scCommand.Parameters.AddWithValue("@ID", intID)
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dtbReturn = New clsDtTaskpad
-						dadValnevik.Fill(dtbReturn)
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dtbReturn)
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
@@ -492,19 +492,19 @@ Partial Friend NotInheritable Class clsDbTaskpad
 			Dim strSql As String = "SELECT [ID], [TaskpadName], " & _
 				"[Layout], [HQID], [DBTimeStamp] " & _
 				"FROM [Taskpad]"
-			Using cnnValnevik As New SqlClient.SqlConnection(Settings.RmsConnectionString)
-				cnnValnevik.Open()
-				Using cmdValnevik As New SqlClient.SqlCommand(strSql, cnnValnevik)
-					cmdValnevik.CommandTimeout = 15
-					Using dadValnevik As New SqlClient.SqlDataAdapter(cmdValnevik)
+			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
+				scConnection.Open()
+				Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
+					scCommand.CommandTimeout = 15
+					Using sdaAdapter As New SqlClient.SqlDataAdapter(scCommand)
 						dstReturn = New clsDsTaskpad
 						' The rows go into the data set's table named "Taskpad". A different name
 						' would make Fill add a separate table instead.
-						dadValnevik.Fill(dstReturn, "Taskpad")
-					End Using ' dadValnevik
-				End Using ' cmdValnevik
-				cnnValnevik.Close()
-			End Using ' cnnValnevik
+						sdaAdapter.Fill(dstReturn, "Taskpad")
+					End Using ' sdaAdapter
+				End Using ' scCommand
+				scConnection.Close()
+			End Using ' scConnection
 		Catch Ex As System.Threading.ThreadAbortException
 			Throw
 		Catch Ex As Exception
