@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' parameter, never spliced into the text.
     ''' </summary>
     Friend Shared Function GetDataTable(intID As Int32) As clsDtPIC_OrderDetail
-        Dim clsDtPIC_OrderDetail As clsDtPIC_OrderDetail
+        Dim dtData As clsDtPIC_OrderDetail
         Try
             Const strSql As String = "SELECT [ID], " & _
                                            "[OrderID], " & _
@@ -61,10 +61,10 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDtPIC_OrderDetail = New clsDtPIC_OrderDetail()
+                        dtData = New clsDtPIC_OrderDetail()
                         ' When no row has this ID, Fill leaves the table empty rather than
                         ' returning Nothing.
-                        SqlDataAdapter.Fill(clsDtPIC_OrderDetail)
+                        SqlDataAdapter.Fill(dtData)
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         End Try
         ' Reached only after Fill has completed, because every failure path throws, so the
         ' returned reference is always assigned.
-        Return clsDtPIC_OrderDetail
+        Return dtData
     End Function
 
     ''' <summary>
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
     ''' expression throws just like an invalid one.
     ''' </summary>
     Friend Shared Function GetDataTableSort(strOrderBy As String, intID As Int32) As clsDtPIC_OrderDetail
-        Dim clsDtPIC_OrderDetail As clsDtPIC_OrderDetail
+        Dim dtData As clsDtPIC_OrderDetail
         Try
             ' CheckOrderBy runs while this string is built, so a bad sort expression fails before
             ' a connection is opened.
@@ -111,8 +111,8 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                     SqlCommand.CommandTimeout = 15
                     SqlCommand.Parameters.AddWithValue("@ID", intID)
                     Using SqlDataAdapter As New SqlDataAdapter(SqlCommand)
-                        clsDtPIC_OrderDetail = New clsDtPIC_OrderDetail()
-                        SqlDataAdapter.Fill(clsDtPIC_OrderDetail)
+                        dtData = New clsDtPIC_OrderDetail()
+                        SqlDataAdapter.Fill(dtData)
                     End Using
                 End Using
                 SqlConnection.Close()
@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Catch ex As Exception
             Throw New ApplicationException("clsDbPIC_OrderDetail.GetDataTable: Error retrieving data from table ""PIC_OrderDetail"": " & ex.Message, ex)
         End Try
-        Return clsDtPIC_OrderDetail
+        Return dtData
     End Function
 
     ''' <summary>
