@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 
 		Try
 
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
@@ -28,12 +28,12 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 
 				' Trim removes "@" from both ends of the name. Several parameters are joined with
 				' AND, so a row must match all of them.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			' With no parameters there is no WHERE clause and the whole table is read.
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 
 		Try
 
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
@@ -94,14 +94,14 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 				' including DBNull.Value, use "=". Under default ANSI_NULLS, "= NULL" never
 				' matches a row.
 				If TypeOf (spParam.Value) Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -200,18 +200,18 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -241,18 +241,18 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' The sort text is checked before any SQL runs. ORDER BY must come after the WHERE
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
@@ -298,14 +298,14 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 
 				' String values become LIKE patterns. Other types, and DBNull.Value, use "=".
 				If TypeOf (spParam.Value) Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 		Dim dtData As clsDtARHistoryMirror
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
@@ -345,14 +345,14 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 				' Only string values get LIKE. To match a string column exactly, pass a value with
 				' no wildcards.
 				If TypeOf (spParam.Value) Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' Same rule as above: only word characters, brackets, whitespace, commas and dots.
@@ -446,18 +446,18 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 		Dim dsData As clsDsARHistoryMirror
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [StoreID], [LocalARHistoryType], [RemoteStoreID], [RemoteARID], [RemotePaymentID], [Payment], [IsProcessed], [DBTimeStamp] FROM [ARHistoryMirror]"
 
 			'Construct where clause
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Strings.Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Strings.Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmSelect As New SqlCommand(strSQL, scConnection, stTransaction)

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 ' The name serves twice: with the '@' it is the placeholder, and without it it is
                 ' the column. For example, "@CustomerID" gives "[CustomerID] = @CustomerID". This
@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 End If
 
                 ' Add the where condition
-                lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
             Next
 
             ' Create the select command, a where clause is inserted if needed
@@ -37,8 +37,8 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 "e]"
             ' Without a condition the statement has no WHERE clause, so an empty parameter list
             ' selects the whole table.
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Create the select command
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             ' String values get LIKE, so the caller must include any wildcards, for example "%123"
             ' for a trailing match. A string with no wildcard behaves like equality. Values of any
             ' other type, including DBNull, get "="; under default ANSI_NULLS, "= NULL" matches no
@@ -95,11 +95,11 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 If (TypeOf pParam.Value Is String) Then
 
                     ' Add a LIKE condition
-                    lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] LIKE " + pParam.ParameterName))))
+                    lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] LIKE " + pParam.ParameterName))))
                 Else
 
                     ' Add an equality condition
-                    lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                    lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
                 End If
 
             Next
@@ -108,8 +108,8 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
             Dim strSelect As String = "SELECT [ID], [StoreID], [CustomerID], [Date], [DueDate], [OriginalAmount], " & _
                 "[TransactionNumber], [Type], [Balance], [DBTimeStamp], [ValneVikInvoiceNumber] FROM [AccountReceivabl" & _
                 "e]"
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Create the select command
@@ -190,22 +190,22 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException(("Parameter name missing leading '@'. Parameter: " + pParam.ParameterName)) ' Enforce best practice
                 End If
 
                 ' Add the where condition
-                lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
             Next
 
             ' Create the select command, a where clause is inserted if needed
             Dim strSelect As String = "SELECT [ID], [StoreID], [CustomerID], [Date], [DueDate], [OriginalAmount], " & _
                 "[TransactionNumber], [Type], [Balance], [DBTimeStamp], [ValneVikInvoiceNumber] FROM [AccountReceivabl" & _
                 "e]"
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Define the command
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException(("Parameter name missing leading '@'. Parameter: " + pParam.ParameterName)) ' Enforce best practice
@@ -253,11 +253,11 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 If (TypeOf pParam.Value Is String) Then
 
                     ' Add a LIKE condition
-                    lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] LIKE " + pParam.ParameterName))))
+                    lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] LIKE " + pParam.ParameterName))))
                 Else
 
                     ' Add an equality condition
-                    lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                    lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
                 End If
 
             Next
@@ -266,8 +266,8 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
             Dim strSelect As String = "SELECT [ID], [StoreID], [CustomerID], [Date], [DueDate], [OriginalAmount], " & _
                 "[TransactionNumber], [Type], [Balance], [DBTimeStamp], [ValneVikInvoiceNumber] FROM [AccountReceivabl" & _
                 "e]"
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Define the command
@@ -404,22 +404,22 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException(("Parameter name missing leading '@'. Parameter: " + pParam.ParameterName)) ' Enforce best practice
                 End If
 
                 ' Add the where condition
-                lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
             Next
 
             ' Create the select command, a where clause is inserted if needed
             Dim strSelect As String = "SELECT [ID], [StoreID], [CustomerID], [Date], [DueDate], [OriginalAmount], " & _
                 "[TransactionNumber], [Type], [Balance], [DBTimeStamp], [ValneVikInvoiceNumber] FROM [AccountReceivabl" & _
                 "e]"
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Define the Select command.
@@ -449,22 +449,22 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException(("Parameter name missing leading '@'. Parameter: " + pParam.ParameterName)) ' Enforce best practice
                 End If
 
                 ' Add the where condition
-                lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
             Next
 
             ' Create the select command, a where clause is inserted if needed
             Dim strSelect As String = "SELECT [ID], [StoreID], [CustomerID], [Date], [DueDate], [OriginalAmount], " & _
                 "[TransactionNumber], [Type], [Balance], [DBTimeStamp], [ValneVikInvoiceNumber] FROM [AccountReceivabl" & _
                 "e]"
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Add the order by
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
         Try
 
             ' Define the where clause
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 If Not pParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException(("Parameter name missing leading '@'. Parameter: " + pParam.ParameterName)) ' Enforce best practice
@@ -507,11 +507,11 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
                 If (TypeOf pParam.Value Is String) Then
 
                     ' Add a LIKE condition
-                    lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] LIKE " + pParam.ParameterName))))
+                    lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] LIKE " + pParam.ParameterName))))
                 Else
 
                     ' Add an equality condition
-                    lststrWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
+                    lstWhere.Add(("[" + (pParam.ParameterName.Trim("@"c) + ("] = " + pParam.ParameterName))))
                 End If
 
             Next
@@ -520,8 +520,8 @@ Partial Friend NotInheritable Class clsDbAccountReceivable
             Dim strSelect As String = "SELECT [ID], [StoreID], [CustomerID], [Date], [DueDate], [OriginalAmount], " & _
                 "[TransactionNumber], [Type], [Balance], [DBTimeStamp], [ValneVikInvoiceNumber] FROM [AccountReceivabl" & _
                 "e]"
-            If (lststrWhere.Count > 0) Then
-                strSelect += " WHERE " + Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then
+                strSelect += " WHERE " + Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Define the Select command.

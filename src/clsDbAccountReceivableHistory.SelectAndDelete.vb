@@ -23,10 +23,10 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivableHistory
 
-		Dim lststrWhere As List(Of String)
+		Dim lstWhere As List(Of String)
 		Dim strSQL As String
 		Try
-			lststrWhere = new List(Of string)()
+			lstWhere = new List(Of string)()
 			strSQL = "SELECT [ID], [StoreID], [AccountReceivableID], [BatchNumber], [Amount], [PaymentID], [Comment], [CashierID], [Date], [DBTimeStamp], [HistoryType], [TransferArID], [ReasonCodeID], [RemoteStoreID], [RemotePaymentID], [MRSUploaded] FROM [AccountReceivableHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -35,13 +35,13 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 				' String values are compared with LIKE, so the caller can put % and _ wildcards in
 				' the value. All other types use =.
 				If TypeOf spParam.Value Is string Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL += " WHERE " + Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			'Only column names, brackets, commas and sort directions are allowed in the sort clause
@@ -140,19 +140,19 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivableHistory
 
-		Dim lststrWhere As List(Of String)
+		Dim lstWhere As List(Of String)
 		Dim strSQL As String
 		Try
-			lststrWhere = new List(Of string)()
+			lstWhere = new List(Of string)()
 			strSQL = "SELECT [ID], [StoreID], [AccountReceivableID], [BatchNumber], [Amount], [PaymentID], [Comment], [CashierID], [Date], [DBTimeStamp], [HistoryType], [TransferArID], [ReasonCodeID], [RemoteStoreID], [RemotePaymentID], [MRSUploaded] FROM [AccountReceivableHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL += " WHERE " + Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -183,23 +183,23 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 	 ByVal stTransaction As SqlTransaction, _
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountReceivableHistory
 
-		Dim lststrWhere As List(Of String)
+		Dim lstWhere As List(Of String)
 		Dim strSQL As String
 		Try
-			lststrWhere = new List(Of string)()
+			lstWhere = new List(Of string)()
 			strSQL = "SELECT [ID], [StoreID], [AccountReceivableID], [BatchNumber], [Amount], [PaymentID], [Comment], [CashierID], [Date], [DBTimeStamp], [HistoryType], [TransferArID], [ReasonCodeID], [RemoteStoreID], [RemotePaymentID], [MRSUploaded] FROM [AccountReceivableHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is string Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL += " WHERE " + Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 	''' expression rather than bound.
 	''' </summary>
 	Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDtAccountReceivableHistory, ByVal ParamArray aspParams() As SqlParameter) As clsDrAccountReceivableHistory
-		Dim lststrWhere As List(Of String) = new List(Of String)()
+		Dim lstWhere As List(Of String) = new List(Of String)()
 		Try
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
@@ -303,16 +303,16 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 				End If
 				If TypeOf spParam.Value Is String Then
 					'Ok, need to escape any literals and wrap values with quotes to prevent SQL injection
-					lststrWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
+					lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					' A Boolean is written as quoted True or False.
-					lststrWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
+					lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					lststrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' The invariant culture keeps '.' as the decimal point on every machine: 12.5
 					' gives "Amount = 12.5", never "Amount = 12,5".
-					lststrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
 				Else
 					' Values of any other type, DBNull included, cannot be filtered on and raise
 					' an error.
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 
 			' With no parameters the filter is empty, and Select then returns every row in the
 			' table.
-			Dim dtrResults As clsDrAccountReceivableHistory() = CType(dtTable.Select(String.Join(" AND ", lststrWhere.ToArray())), clsDrAccountReceivableHistory())
+			Dim dtrResults As clsDrAccountReceivableHistory() = CType(dtTable.Select(String.Join(" AND ", lstWhere.ToArray())), clsDrAccountReceivableHistory())
 
 			' Returns Nothing when no row matches.
 			If dtrResults Is Nothing OrElse dtrResults.Length = 0 Then Return Nothing
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 	''' unchanged. When nothing matches, the returned table is empty rather than Nothing.
 	''' </summary>
 	Friend Shared Function LookupDataTableFromTable(ByVal dtTable As clsDtAccountReceivableHistory, ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivableHistory
-		Dim lststrWhere As New List(Of String)
+		Dim lstWhere As New List(Of String)
 		Try
 
 			Dim dtNewTable As New clsDtAccountReceivableHistory()
@@ -353,19 +353,19 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 				End If
 				If TypeOf spParam.Value Is String Then
 					'Ok, need to escape any literals and wrap values with quotes to prevent SQL injection
-					lststrWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
+					lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
 				ElseIf TypeOf spParam.Value Is Boolean Then
-					lststrWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
+					lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
 				ElseIf TypeOf spParam.Value Is DateTime Then
-					lststrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) + " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
-					lststrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
+					lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) + " = {0}", spParam.Value))
 				Else
 					Throw New ApplicationException("Cannot select by data type '" & spParam.Value.GetType().ToString() & "' on field [" & spParam.ParameterName.Substring(1) & "]")
 				End If
 			Next
 
-			Dim dtrResults As clsDrAccountReceivableHistory() = CType(dtTable.Select(String.Join(" AND ", lststrWhere.ToArray())), clsDrAccountReceivableHistory())
+			Dim dtrResults As clsDrAccountReceivableHistory() = CType(dtTable.Select(String.Join(" AND ", lstWhere.ToArray())), clsDrAccountReceivableHistory())
 
 			If Not dtrResults Is Nothing Then
 				For Each drToCopy As clsDrAccountReceivableHistory In dtrResults
@@ -396,19 +396,19 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 	Friend Shared Function GetAccountReceivableHis( _
 	ByVal ParamArray aspParams() As SqlParameter) As clsDtAccountReceivableHistory
 
-		Dim lststrWhere As List(Of String)
+		Dim lstWhere As List(Of String)
 		Dim strSQL As String
 		Try
-			lststrWhere = new List(Of string)()
+			lstWhere = new List(Of string)()
 			strSQL = "SELECT [ID], [StoreID], [AccountReceivableID], [BatchNumber], [Amount], [PaymentID], [Comment], [CashierID], [Date], [DBTimeStamp], [HistoryType], [TransferArID], [ReasonCodeID], [RemoteStoreID], [RemotePaymentID], [MRSUploaded] FROM [AccountReceivableHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " + spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL += " WHERE " + Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL += " WHERE " + Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			strSQL += " ORDER BY [Date] desc"

@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
     Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountType
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
 
             Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
@@ -146,12 +146,12 @@ Partial Friend NotInheritable Class clsDbAccountType
                 ' name that is not a column throws before any query runs.
                 If Not IsAccountTypeColumn(aspParam.ParameterName.Trim("@"c)) Then Throw New ApplicationException("Parameter name is not a column. Parameter: " & aspParam.ParameterName)
                 ' Trim removes "@" from both ends, so "@Code" becomes the column [Code].
-                lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
             Next
 
             ' With no parameters the WHERE clause is left out entirely, not written empty.
-            If lststrFields.Count > 0 Then
-                strSqlStatement &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSqlStatement &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class clsDbAccountType
     ''' </summary>
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountType
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
 
             Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
@@ -186,11 +186,11 @@ Partial Friend NotInheritable Class clsDbAccountType
             For Each aspParam As SqlParameter In aspParams
                 If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
                 If Not IsAccountTypeColumn(aspParam.ParameterName.Trim("@"c)) Then Throw New ApplicationException("Parameter name is not a column. Parameter: " & aspParam.ParameterName)
-                lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
             Next
 
-            If lststrFields.Count > 0 Then
-                strSqlStatement &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSqlStatement &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             ' ORDER BY must come after the WHERE clause, so it is appended last.
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
     Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountType
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
 
             Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
@@ -226,14 +226,14 @@ Partial Friend NotInheritable Class clsDbAccountType
                 ' The test is on the runtime type of Value. Nothing or DBNull is not a String, so
                 ' it gets "=". Under standard null comparison, "= NULL" matches no rows.
                 If TypeOf (aspParam.Value) Is String Then
-                    lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                    lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
                 End If
             Next
 
-            If lststrFields.Count > 0 Then
-                strSqlStatement &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSqlStatement &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
@@ -258,7 +258,7 @@ Partial Friend NotInheritable Class clsDbAccountType
     ''' </summary>
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountType
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
 
             Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
@@ -267,14 +267,14 @@ Partial Friend NotInheritable Class clsDbAccountType
                 If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
                 If Not IsAccountTypeColumn(aspParam.ParameterName.Trim("@"c)) Then Throw New ApplicationException("Parameter name is not a column. Parameter: " & aspParam.ParameterName)
                 If TypeOf (aspParam.Value) Is String Then
-                    lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                    lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
                 End If
             Next
 
-            If lststrFields.Count > 0 Then
-                strSqlStatement &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSqlStatement &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             strSqlStatement &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class clsDbAccountType
     ''' </summary>
     Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountType
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
 
             Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
@@ -367,11 +367,11 @@ Partial Friend NotInheritable Class clsDbAccountType
             For Each aspParam As SqlParameter In aspParams
                 If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
                 If Not IsAccountTypeColumn(aspParam.ParameterName.Trim("@"c)) Then Throw New ApplicationException("Parameter name is not a column. Parameter: " & aspParam.ParameterName)
-                lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
             Next
 
-            If lststrFields.Count > 0 Then
-                strSqlStatement &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSqlStatement &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class clsDbAccountType
     ''' </summary>
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsAccountType
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
 
             Dim strSqlStatement As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] " & _
                 "FROM [AccountType]"
@@ -406,14 +406,14 @@ Partial Friend NotInheritable Class clsDbAccountType
                 If Not aspParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName)
                 If Not IsAccountTypeColumn(aspParam.ParameterName.Trim("@"c)) Then Throw New ApplicationException("Parameter name is not a column. Parameter: " & aspParam.ParameterName)
                 If TypeOf (aspParam.Value) Is String Then
-                    lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
+                    lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] LIKE " & aspParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
+                    lstFields.Add("[" & aspParam.ParameterName.Trim("@"c) & "] = " & aspParam.ParameterName)
                 End If
             Next
 
-            If lststrFields.Count > 0 Then
-                strSqlStatement &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSqlStatement &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             Using aCommand As New SqlClient.SqlCommand(strSqlStatement, scConnection, stTransaction)

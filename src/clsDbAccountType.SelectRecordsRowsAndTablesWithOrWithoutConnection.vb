@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
@@ -27,11 +27,11 @@ Partial Friend NotInheritable Class clsDbAccountType
 				' The parameter name serves as both the placeholder and the column name, so
 				' "@Code" yields "[Code] = @Code". The name after '@' must therefore be a column
 				' of AccountType, or the query fails when it runs.
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters there is no WHERE clause and every row is returned. Each extra
 			' parameter narrows the result, because all conditions must hold.
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			' GetRecord opens and disposes its own connection from the settings. The other methods
 			' use the connection the caller passes in.
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
@@ -88,12 +88,12 @@ Partial Friend NotInheritable Class clsDbAccountType
 				' Nothing value is not a String and gets "=", and under the default ANSI_NULLS
 				' setting a comparison with NULL matches no rows.
 				If TypeOf (spParam.Value) Is String Then
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
@@ -169,16 +169,16 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
 			' Build the Where clause, if required, and specify the column names
 			For Each spParam In aspParams
 				If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using scSelect As New SqlCommand(strSQL, scConnection)
 				scSelect.CommandTimeout = 15
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
@@ -224,12 +224,12 @@ Partial Friend NotInheritable Class clsDbAccountType
 				' String values use LIKE and other values use "=". A DBNull value therefore
 				' becomes "= @name", which matches no rows under the default ANSI_NULLS setting.
 				If TypeOf (spParam.Value) Is String Then
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using scSelect As New SqlCommand(strSQL, scConnection)
 				scSelect.CommandTimeout = 15
@@ -374,16 +374,16 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
 			' Build the Where clause, if required, and specify the column names
 			For Each spParam In aspParams
 				If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using scSelect As New SqlCommand(strSQL, scConnection)
 				scSelect.CommandTimeout = 15
@@ -417,17 +417,17 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
 			' Build the Where clause, if required, and specify the column names
 			For Each spParam In aspParams
 				If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 			Next
 			' The WHERE clause has to be appended before ORDER BY, or the SQL is invalid.
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			' The same character rule as the unfiltered sort applies. The check runs after the
 			' WHERE clause is built, so a bad parameter name is reported before a bad sort order.
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 		Try
 
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType]"
 			Dim spParam As SqlParameter
 
@@ -471,12 +471,12 @@ Partial Friend NotInheritable Class clsDbAccountType
 			For Each spParam In aspParams
 				If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf (spParam.Value) Is String Then
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If (lststrParams.Count > 0) Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using scSelect As New SqlCommand(strSQL, scConnection)
 				scSelect.CommandTimeout = 15

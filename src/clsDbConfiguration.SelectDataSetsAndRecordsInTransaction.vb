@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String =
                     "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate]" &
                     ", [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase]" &
@@ -131,16 +131,16 @@ Partial Friend NotInheritable Class clsDbConfiguration
                 ' name that is not exactly a Configuration column makes the statement fail
                 ' when it runs. Trim removes every leading and trailing '@', so "@@StoreCity"
                 ' names the same column.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' With no parameters there is no WHERE clause and every row of Configuration is
             ' returned.
-            If lststrWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' Conditions are joined with AND, so a row must satisfy every parameter.
                 ' "@StoreID" and "@StoreCity" give " WHERE [StoreID] = @StoreID AND
                 ' [StoreCity] = @StoreCity".
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Build new SqlParameter objects for each call. A parameter already held by
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String =
                     "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate]" &
                     ", [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase]" &
@@ -216,11 +216,11 @@ Partial Friend NotInheritable Class clsDbConfiguration
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' For example, "@StoreID" becomes "[StoreID] = @StoreID"; a name that is not a
                 ' Configuration column fails when the command runs.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' This is the same sort check as the unfiltered overload. It runs after the WHERE
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String =
                     "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate]" &
                     ", [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase]" &
@@ -299,16 +299,16 @@ Partial Friend NotInheritable Class clsDbConfiguration
                     ' plays no part. No wildcards are added here. A value of "Main" matches
                     ' only that text, while "%Main%" matches any value containing it. A Char,
                     ' Guid or DBNull value takes the '=' branch below.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
             ' With no parameters there is no WHERE clause and every row is returned; with
             ' several, all must match.
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdSq As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String =
                     "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate]" &
                     ", [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase]" &
@@ -381,14 +381,14 @@ Partial Friend NotInheritable Class clsDbConfiguration
                 If TypeOf spParam.Value Is String Then
                     ' This is the same LIKE-or-equals choice as GetDataSetLike, so a String
                     ' value must carry its own wildcards.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' As in GetDataSetSort, the sort text is checked only once the WHERE clause is in

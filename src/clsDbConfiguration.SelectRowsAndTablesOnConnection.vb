@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 		Dim drData As clsDrConfiguration = Nothing
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSELECT As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate], [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase], [LimitTimeFrame], [LimitType], [SerialNumber], [StoreCountry], [StoreID], [StoreState], [SyncID], [TaxSystem], [VATRegistrationNumber], [ID], [StoreName], [StoreAddress1], [StoreAddress2], [StoreCity], [StoreZip], [StorePhone], [StoreFax], [QuoteExpirationDays], [BackOrderExpirationDays], [LayawayExpirationDays], [WorkOrderDueDays], [LayawayFee], [ReceiptCount], [ReceiptCount2], [EDCTimeout], [WorkOrderDeposit], [PriceCalculationRule], [Options], [StoreEmail], [TaxBasis], [TaxField], [ItemTaxID], [DBTimeStamp], [DefaultTenderID], [Options2], [VoucherExpirationDays], [EnableGlobalCustomers], [DefaultGlobalCustomer], [SoftwareValidation1], [SoftwareValidation2], [SoftwareValidation3], [SoftwareValidation4], [SoftwareValidation5], [VATDetailID], [Options3], [Options4], [NextAutoAccountNumber], [AccountingInterface], [BillPostingAccount], [AccountingFilename], [AccountingCompany], [PasswordExpireCheck], [PasswordWillExpire], [ReminderPeriod], [KeepPasswordHistory], [AccountLockedCheck], [LockOutAttempts], [LockOutPeriod], [ComplexityRequired], [PasswordLength], [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], [DefaultDistributionMethod], [UseLandedCost], [BackorderDeposit], [NumberFormat], [NextNumber], [useAutonumberConfig] FROM [Configuration]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -82,16 +82,16 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
 				' Each parameter adds one equality filter, so passing two parameters with the same
 				' name produces a duplicate filter and a duplicate parameter.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next spParam
 
 			' An empty ParamArray adds no WHERE clause. The query then reads the whole table, just
 			' like the overload without parameters.
-			If lststrWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 
 				' Every filter is joined with AND, so a row must satisfy all of them.
-				strSELECT &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+				strSELECT &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			End If
 
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 		Dim drData As clsDrConfiguration = Nothing
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSELECT As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate], [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase], [LimitTimeFrame], [LimitType], [SerialNumber], [StoreCountry], [StoreID], [StoreState], [SyncID], [TaxSystem], [VATRegistrationNumber], [ID], [StoreName], [StoreAddress1], [StoreAddress2], [StoreCity], [StoreZip], [StorePhone], [StoreFax], [QuoteExpirationDays], [BackOrderExpirationDays], [LayawayExpirationDays], [WorkOrderDueDays], [LayawayFee], [ReceiptCount], [ReceiptCount2], [EDCTimeout], [WorkOrderDeposit], [PriceCalculationRule], [Options], [StoreEmail], [TaxBasis], [TaxField], [ItemTaxID], [DBTimeStamp], [DefaultTenderID], [Options2], [VoucherExpirationDays], [EnableGlobalCustomers], [DefaultGlobalCustomer], [SoftwareValidation1], [SoftwareValidation2], [SoftwareValidation3], [SoftwareValidation4], [SoftwareValidation5], [VATDetailID], [Options3], [Options4], [NextAutoAccountNumber], [AccountingInterface], [BillPostingAccount], [AccountingFilename], [AccountingCompany], [PasswordExpireCheck], [PasswordWillExpire], [ReminderPeriod], [KeepPasswordHistory], [AccountLockedCheck], [LockOutAttempts], [LockOutPeriod], [ComplexityRequired], [PasswordLength], [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], [DefaultDistributionMethod], [UseLandedCost], [BackorderDeposit], [NumberFormat], [NextNumber], [useAutonumberConfig] FROM [Configuration]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -151,16 +151,16 @@ Partial Friend NotInheritable Class clsDbConfiguration
 				' wildcards in the value itself. A string without wildcards matches like equality.
 				' DBNull and all other types take the "=" branch.
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 
 			Next spParam
 
-			If lststrWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 
-				strSELECT &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+				strSELECT &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			End If
 
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
 		Dim dtData As clsDtConfiguration
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSELECT As String = "SELECT [AccountDefaultID], [AccountMonthlyClosingDay], [CostUpdateMethod], [HQCreationDate], [LastBackupMessage], [LastUpdated], [LayawayDeposit], [LimitItem], [LimitPurchase], [LimitTimeFrame], [LimitType], [SerialNumber], [StoreCountry], [StoreID], [StoreState], [SyncID], [TaxSystem], [VATRegistrationNumber], [ID], [StoreName], [StoreAddress1], [StoreAddress2], [StoreCity], [StoreZip], [StorePhone], [StoreFax], [QuoteExpirationDays], [BackOrderExpirationDays], [LayawayExpirationDays], [WorkOrderDueDays], [LayawayFee], [ReceiptCount], [ReceiptCount2], [EDCTimeout], [WorkOrderDeposit], [PriceCalculationRule], [Options], [StoreEmail], [TaxBasis], [TaxField], [ItemTaxID], [DBTimeStamp], [DefaultTenderID], [Options2], [VoucherExpirationDays], [EnableGlobalCustomers], [DefaultGlobalCustomer], [SoftwareValidation1], [SoftwareValidation2], [SoftwareValidation3], [SoftwareValidation4], [SoftwareValidation5], [VATDetailID], [Options3], [Options4], [NextAutoAccountNumber], [AccountingInterface], [BillPostingAccount], [AccountingFilename], [AccountingCompany], [PasswordExpireCheck], [PasswordWillExpire], [ReminderPeriod], [KeepPasswordHistory], [AccountLockedCheck], [LockOutAttempts], [LockOutPeriod], [ComplexityRequired], [PasswordLength], [NoOfUpperCase], [NoOfNumeric], [NoOfSpecialChar], [DefaultDistributionMethod], [UseLandedCost], [BackorderDeposit], [NumberFormat], [NextNumber], [useAutonumberConfig] FROM [Configuration]"
 
 			For Each spParam As SqlParameter In aspParams
@@ -340,13 +340,13 @@ Partial Friend NotInheritable Class clsDbConfiguration
 
 				' The column name is derived from the parameter name, the same way as in
 				' GetDataRow.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 			Next spParam
 
-			If lststrWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 
-				strSELECT &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+				strSELECT &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
 			End If
 

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim drReturn As clsDrCurrency = Nothing
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				' The parameter name does two jobs. With the "@" trimmed it becomes the column
@@ -35,17 +35,17 @@ Partial Friend NotInheritable Class clsDbCurrency
 				' starts with U.
 				If TypeOf spParam.Value Is String Then
 					' Looks like we doing a like clause
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' With no parameters no WHERE clause is added and the whole table is read. Here that
 			' means the first row the server happens to return, since there is no ORDER BY.
-			If lststrWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 				' The conditions are joined with AND, so every parameter must match. "@Code" and
 				' "@LocaleID" together give "WHERE [Code] LIKE @Code AND [LocaleID] = @LocaleID".
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdCommand As New SqlCommand(strSQL, scConnection)
 				' The value is in seconds. A query that runs longer raises a SqlException, which
@@ -213,18 +213,18 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Unlike the Like variants, every parameter here is compared with "=". A String
 				' containing "%" therefore matches only that literal text.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters the whole table is returned, the same as the parameterless
 			' overload.
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdCommand As New SqlCommand(strSQL, scConnection)
 				cmdCommand.CommandTimeout = 15
@@ -262,14 +262,14 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' ORDER BY must come after the WHERE clause, so it is appended only once the
 			' conditions are in place. strOrderBy follows the same rule as in the overload without
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -319,13 +319,13 @@ Partial Friend NotInheritable Class clsDbCurrency
 				' "=". Here every matching row is returned, not just the first.
 				If TypeOf spParam.Value Is String Then
 					' Looks like we doing a like clause
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdCommand As New SqlCommand(strSQL, scConnection)
 				cmdCommand.CommandTimeout = 15
@@ -365,19 +365,19 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dtReturn As clsDtCurrency
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
 					' Looks like we doing a like clause
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' The sort is appended after the WHERE clause. An empty strOrderBy leaves "ORDER BY"
 			' with nothing after it, and the statement fails.
@@ -572,16 +572,16 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dsReturn As clsDsCurrency
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Exact "=" comparison for every value. String patterns are not treated as
 				' wildcards in the data set overloads.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdCommand As New SqlCommand(strSQL, scConnection)
 				cmdCommand.CommandTimeout = 15
@@ -621,14 +621,14 @@ Partial Friend NotInheritable Class clsDbCurrency
 		Dim dsReturn As clsDsCurrency
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ExchangeRate], [Description], [Code], [LocaleID], [DBTimeStamp] FROM [Currency]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' The sort goes after the conditions. strOrderBy is inserted as written and must be a
 			' valid ORDER BY list.

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
         Try
 
             ' Holds one condition per parameter. An empty ParamArray leaves the list empty.
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             Dim strCommand As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
             For Each param As SqlClient.SqlParameter In aspParams
                 ' The "@" is required because the name is used both as the placeholder and, with
@@ -16,12 +16,12 @@ Partial Friend NotInheritable Class clsDbCustomButtons
                 ' The parameter name doubles as the column name, so "@Caption" becomes "[Caption]
                 ' = @Caption". A caller must name each parameter exactly after a column of
                 ' CustomButtons. Several parameters are joined with AND.
-                lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
             ' With no parameters there is no WHERE clause and the whole table is read. This method
             ' then returns whichever row the server sends first, since the query has no ORDER BY.
-            If lststrParams.Count > 0 Then strCommand &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strCommand &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             Using cmdCommand As New SqlClient.SqlCommand(strCommand, scConnection, stTransaction)
                 ' The timeout is in seconds. A slower query raises a SqlException, which the Catch
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
         Try
 
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             Dim strCommand As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
             For Each param As SqlClient.SqlParameter In aspParams
                 If Not param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
@@ -68,17 +68,17 @@ Partial Friend NotInheritable Class clsDbCustomButtons
                 ' wildcards inside the value. A string without wildcards behaves like an exact
                 ' match.
                 If TypeOf param.Value Is String Then
-                    lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
                     ' Other types, including Nothing and DBNull, use "=". Comparing with a NULL
                     ' this way matches no rows under the default ANSI_NULLS setting.
-                    lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next
 
             ' Rows matched by several parameters must satisfy all of them, mixing LIKE and "=" as
             ' decided per value.
-            If lststrParams.Count > 0 Then strCommand &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strCommand &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             Using cmdCommand As New SqlClient.SqlCommand(strCommand, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 15
@@ -187,14 +187,14 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
         Try
 
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             Dim strCommand As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
             For Each param As SqlClient.SqlParameter In aspParams
                 If Not param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
-                lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
-            If lststrParams.Count > 0 Then strCommand &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strCommand &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             Using cmdCommand As New SqlClient.SqlCommand(strCommand, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 15
@@ -219,14 +219,14 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
         Try
 
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             Dim strCommand As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
             For Each param As SqlClient.SqlParameter In aspParams
                 If Not param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
-                lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
-            If lststrParams.Count > 0 Then strCommand &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strCommand &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             ' ORDER BY must follow WHERE, so the sort clause is validated and appended only after
             ' the filter has been built.
@@ -257,18 +257,18 @@ Partial Friend NotInheritable Class clsDbCustomButtons
         ' returned rather than just the first.
         Try
 
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             Dim strCommand As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
             For Each param As SqlClient.SqlParameter In aspParams
                 If Not param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 If TypeOf param.Value Is String Then
-                    lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next
 
-            If lststrParams.Count > 0 Then strCommand &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strCommand &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             Using cmdCommand As New SqlClient.SqlCommand(strCommand, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 15
@@ -296,18 +296,18 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
         Try
 
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             Dim strCommand As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], [DBTimeStamp], [HQID], [MaskColor], [UseMask] FROM [CustomButtons]"
             For Each param As SqlClient.SqlParameter In aspParams
                 If Not param.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 If TypeOf param.Value Is String Then
-                    lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstParams.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next
 
-            If lststrParams.Count > 0 Then strCommand &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strCommand &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             If Not IsValidOrderBy(strOrderBy) Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strCommand &= " ORDER BY " & strOrderBy

@@ -216,7 +216,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
 		Try
 			' Build the WHERE parameters based on the provided parameter collection
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], " & _
 				"[DBTimeStamp], [HQID], [MaskColor], [UseMask] " & _
 				"FROM [CustomButtons]"
@@ -233,12 +233,12 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 				' The column name is taken from the parameter name with the '@' trimmed, so each
 				' parameter must be named after a CustomButtons column. For example "@Caption"
 				' becomes "[Caption] = @Caption".
-				lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+				lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
 			Next
 			' With no parameters there is no WHERE clause and every row is returned. With two
 			' parameters the clause reads "[Number] = @Number AND [Style] = @Style"; the
 			' conditions are only ever combined with AND.
-			If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
 		Try
 			' Build the WHERE parameters based on the provided parameter collection
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], " & _
 				"[DBTimeStamp], [HQID], [MaskColor], [UseMask] " & _
 				"FROM [CustomButtons]"
@@ -293,9 +293,9 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 					Throw New ApplicationException("Parameter name missing leading '@'. " & _
 						"Parameter: " & sqlParam.ParameterName)
 				End If
-				lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+				lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
 			Next
-			If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			' ORDER BY must come after the optional WHERE clause, so this line has to stay after
 			' the parameter loop.
 			strSql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -340,7 +340,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
 		Try
 			' Build the WHERE parameters based on the provided parameter collection
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], " & _
 				"[DBTimeStamp], [HQID], [MaskColor], [UseMask] " & _
 				"FROM [CustomButtons]"
@@ -354,14 +354,14 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 				' example "Sale%" matches every caption starting with "Sale", while a value
 				' without '%' or '_' behaves like an equality test.
 				If TypeOf sqlParam.Value Is String Then
-					lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+					lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
 				Else
 					' A DBNull value is not a String, so it lands here as "= @Name". Under the
 					' default ANSI_NULLS setting that comparison matches no rows.
-					lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+					lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
 				End If
 			Next
-			If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
 		Try
 			' Build the WHERE parameters based on the provided parameter collection
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], " & _
 				"[DBTimeStamp], [HQID], [MaskColor], [UseMask] " & _
 				"FROM [CustomButtons]"
@@ -414,12 +414,12 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 						"Parameter: " & sqlParam.ParameterName)
 				End If
 				If TypeOf sqlParam.Value Is String Then
-					lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+					lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
 				Else
-					lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+					lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
 				End If
 			Next
-			If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			' ORDER BY must come after the optional WHERE clause, so this line has to stay after
 			' the parameter loop.
 			strSql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -608,7 +608,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
 		Try
 			' Build the WHERE parameters based on the provided parameter collection
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Number], [Caption], [Command], [Description], [Picture], [Style], " & _
 				"[DBTimeStamp], [HQID], [MaskColor], [UseMask] " & _
 				"FROM [CustomButtons]"
@@ -618,9 +618,9 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 					Throw New ApplicationException("Parameter name missing leading '@'. " & _
 						"Parameter: " & sqlParam.ParameterName)
 				End If
-				lststrParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+				lstParams.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
 			Next
-			If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 

@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
     ' original error as InnerException.
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       ' Append WHERE clause SQL to select statement (Basic - just search for everything that matches)
@@ -38,12 +38,12 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
         ' The parameter name is also the column name, so "@Code" becomes "[Code] = @Code". Each
         ' name must therefore be spelled like a column of DORREZO_DimDetail. Trim removes '@' from
         ' both ends of the name. A DBNull value never matches under "=" while ANSI_NULLS is on.
-        lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+        lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
       Next
-      If lststrParamCols.Count > 0 Then
+      If lstParamCols.Count > 0 Then
         ' With no parameters, the WHERE is left off and every row of the table is returned.
         ' Conditions are joined with AND, so each added parameter narrows the match.
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
       ' Open command
       Using cmdToExecute As SqlCommand = _
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
     ' Builds the same filter as GetDataSet, then appends the caller's sort list.
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       ' Append WHERE clause SQL to select statement (Basic - just search for everything that matches)
@@ -103,11 +103,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+        lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
       Next
       ' Without parameters, the WHERE is omitted and the sort applies to all rows.
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
       ' The sort text is concatenated into the SQL rather than bound as a parameter, so it goes
       ' through ValidateOrderBy first. A throw from there is wrapped again by the catch below.
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
     ' Builds the same query as GetDataSet, except that String values are compared with LIKE.
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       ' Append WHERE clause SQL to select statement (Basic - just search for everything that matches)
@@ -161,15 +161,15 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
           ' Only String values switch to LIKE, and the caller supplies any wildcards. "AB%"
           ' matches "AB1" and "ABC", while "AB" with no wildcard acts as an exact match. Numbers,
           ' dates and DBNull keep "=".
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
         Else
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
         End If
       Next
       ' Parameters are all joined with AND, so a LIKE condition and an exact condition must both
       ' hold for a row to match.
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
       ' Open command
       Using cmdToExecute As SqlCommand = _
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
     ' Combines the LIKE filter of GetDataSetLike with the checked ORDER BY of GetDataSetSort.
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       ' Append WHERE clause SQL to select statement (Basic - just search for everything that matches)
@@ -219,13 +219,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         If TypeOf spParam.Value Is String Then
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
         Else
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
       ' Same rule as the exact-match sort: the ORDER BY text is checked here, and the WHERE values
       ' stay bound parameters.
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
       As clsDsDORREZO_DimDetail
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       ' Append WHERE clause SQL to select statement (Basic - just search for everything that matches)
@@ -456,11 +456,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
         End If
         ' Builds the same exact-match filter as GetDataSet. Every matching row comes back, and
         ' nothing limits the result to one.
-        lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+        lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
       Next
       ' No parameters means no WHERE, so every row of the table is loaded into the dataset.
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
       ' Open command
       Using cmdToExecute As SqlCommand = _
@@ -498,7 +498,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
       As clsDsDORREZO_DimDetail
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       ' Append WHERE clause SQL to select statement (Basic - just search for everything that matches)
@@ -509,13 +509,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
         ' String values use LIKE and other values use "=", as in GetDataSetLike. Wildcards in a
         ' value can widen the result to many rows.
         If TypeOf spParam.Value Is String Then
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
         Else
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
       ' Open command
       Using cmdToExecute As SqlCommand = _
@@ -614,7 +614,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
     GetDataRow = Nothing
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       Dim dtDataTable As clsDbDORREZO_DimDetail.clsDtDORREZO_DimDetail
@@ -626,11 +626,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
         End If
         ' Same name-to-column rule as GetDataSet: "@DimID" filters on [DimID]. With no parameters
         ' this reads the first row of the whole table.
-        lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+        lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
       Next
       ' An empty parameter list makes this overload behave like the one without parameters.
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
 
       ' Open command
@@ -681,7 +681,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
     GetDataRowLike = Nothing
     Try
       ' Dynamic construction of query string
-      Dim lststrParamCols As New Collections.Generic.List(Of String)
+      Dim lstParamCols As New Collections.Generic.List(Of String)
       Dim strSelectSQL As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
       Dim spParam As SqlParameter
       Dim dtDataTable As clsDbDORREZO_DimDetail.clsDtDORREZO_DimDetail
@@ -694,13 +694,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
         ' LIKE applies only to String values, and the caller adds any wildcards. Other types keep
         ' "=".
         If TypeOf spParam.Value Is String Then
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
         Else
-          lststrParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+          lstParamCols.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrParamCols.Count > 0 Then
-        strSelectSQL &= " WHERE " & Join(lststrParamCols.ToArray, " AND ")
+      If lstParamCols.Count > 0 Then
+        strSelectSQL &= " WHERE " & Join(lstParamCols.ToArray, " AND ")
       End If
 
       ' Open command

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 Friend Shared Function GetDataRow(ParamArray aspParams As SqlClient.SqlParameter()) As clsDrDORREZO_DimDetail
 		  Dim drData As clsDrDORREZO_DimDetail = Nothing
 		  Try
-				Dim lststrParamLines As New List(Of String)
+				Dim lstParamLines As New List(Of String)
 				Dim strSql As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
 				For Each pmLoop As SqlClient.SqlParameter In aspParams
 					 ' The name is both the placeholder in the SQL text and the source of the
@@ -20,12 +20,12 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 					 ' The parameter name, without its '@', becomes the column name, so "@DimID"
 					 ' yields "[DimID] = @DimID". Names must therefore match DORREZO_DimDetail
 					 ' columns. Trim strips '@' from both ends of the name.
-					 lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
+					 lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
 				Next
-				If lststrParamLines.Count > 0 Then
+				If lstParamLines.Count > 0 Then
 					 ' Conditions are joined with AND, so a row must match every parameter. With
 					 ' no parameters there is no WHERE clause and the whole table is read.
-					 strSql &= " WHERE " & Join(lststrParamLines.ToArray, " AND ")
+					 strSql &= " WHERE " & Join(lstParamLines.ToArray, " AND ")
 				End If
 				Using dbConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
 					 dbConn.Open()
@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 Friend Shared Function GetDataRowLike(ParamArray aspParams As SqlClient.SqlParameter()) As clsDrDORREZO_DimDetail
 		  Dim drData As clsDrDORREZO_DimDetail = Nothing
 		  Try
-				Dim lststrParamLines As New List(Of String)
+				Dim lstParamLines As New List(Of String)
 				Dim strSql As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
 				For Each pmLoop As SqlClient.SqlParameter In aspParams
 					 If pmLoop.ParameterName.StartsWith("@") = False Then
@@ -81,13 +81,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 					 ' '[' as pattern characters. Values of any other type, DBNull included, use
 					 ' "=".
 					 If TypeOf pmLoop.Value Is String Then
-						  lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] LIKE " & pmLoop.ParameterName)
+						  lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] LIKE " & pmLoop.ParameterName)
 					 Else
-						  lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
+						  lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
 					 End If
 				Next
-				If lststrParamLines.Count > 0 Then
-					 strSql &= " WHERE " & Join(lststrParamLines.ToArray, " AND ")
+				If lstParamLines.Count > 0 Then
+					 strSql &= " WHERE " & Join(lstParamLines.ToArray, " AND ")
 				End If
 				Using dbConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
 					 dbConn.Open()
@@ -215,16 +215,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 Friend Shared Function GetDataTable(ParamArray aspParams As SqlClient.SqlParameter()) As clsDtDORREZO_DimDetail
 		  Dim dtData As clsDtDORREZO_DimDetail
 		  Try
-				Dim lststrParamLines As New List(Of String)
+				Dim lstParamLines As New List(Of String)
 				Dim strSql As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
 				For Each pmLoop As SqlClient.SqlParameter In aspParams
 					 If pmLoop.ParameterName.StartsWith("@") = False Then
 						  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pmLoop.ParameterName)
 					 End If
-					 lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
+					 lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
 				Next
-				If lststrParamLines.Count > 0 Then
-					 strSql &= " WHERE " & Join(lststrParamLines.ToArray, " AND ")
+				If lstParamLines.Count > 0 Then
+					 strSql &= " WHERE " & Join(lstParamLines.ToArray, " AND ")
 				End If
 				Using dbConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
 					 dbConn.Open()
@@ -254,16 +254,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ParamArray aspParams As SqlClient.SqlParameter()) As clsDtDORREZO_DimDetail
 		  Dim dtData As clsDtDORREZO_DimDetail
 		  Try
-				Dim lststrParamLines As New List(Of String)
+				Dim lstParamLines As New List(Of String)
 				Dim strSql As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
 				For Each pmLoop As SqlClient.SqlParameter In aspParams
 					 If pmLoop.ParameterName.StartsWith("@") = False Then
 						  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pmLoop.ParameterName)
 					 End If
-					 lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
+					 lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
 				Next
-				If lststrParamLines.Count > 0 Then
-					 strSql &= " WHERE " & Join(lststrParamLines.ToArray, " AND ")
+				If lstParamLines.Count > 0 Then
+					 strSql &= " WHERE " & Join(lstParamLines.ToArray, " AND ")
 				End If
 				' ORDER BY must follow WHERE in T-SQL, so it is appended after the filter.
 				strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 Friend Shared Function GetDataTableLike(ParamArray aspParams As SqlClient.SqlParameter()) As clsDtDORREZO_DimDetail
 		  Dim dtData As clsDtDORREZO_DimDetail
 		  Try
-				Dim lststrParamLines As New List(Of String)
+				Dim lstParamLines As New List(Of String)
 				Dim strSql As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
 				For Each pmLoop As SqlClient.SqlParameter In aspParams
 					 If pmLoop.ParameterName.StartsWith("@") = False Then
@@ -303,13 +303,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 					 If TypeOf pmLoop.Value Is String Then
 						  ' String values become LIKE patterns and all other values exact matches,
 						  ' as in GetDataRowLike.
-						  lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] LIKE " & pmLoop.ParameterName)
+						  lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] LIKE " & pmLoop.ParameterName)
 					 Else
-						  lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
+						  lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
 					 End If
 				Next
-				If lststrParamLines.Count > 0 Then
-					 strSql &= " WHERE " & Join(lststrParamLines.ToArray, " AND ")
+				If lstParamLines.Count > 0 Then
+					 strSql &= " WHERE " & Join(lstParamLines.ToArray, " AND ")
 				End If
 				Using dbConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
 					 dbConn.Open()
@@ -338,20 +338,20 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	 Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ParamArray aspParams As SqlClient.SqlParameter()) As clsDtDORREZO_DimDetail
 		  Dim dtData As clsDtDORREZO_DimDetail
 		  Try
-				Dim lststrParamLines As New List(Of String)
+				Dim lstParamLines As New List(Of String)
 				Dim strSql As String = "SELECT [ID], [DimID], [Code], [Detail], [Sequence], [HQID], [Description] FROM [DORREZO_DimDetail]"
 				For Each pmLoop As SqlClient.SqlParameter In aspParams
 					 If pmLoop.ParameterName.StartsWith("@") = False Then
 						  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pmLoop.ParameterName)
 					 End If
 					 If TypeOf pmLoop.Value Is String Then
-						  lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] LIKE " & pmLoop.ParameterName)
+						  lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] LIKE " & pmLoop.ParameterName)
 					 Else
-						  lststrParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
+						  lstParamLines.Add("[" & pmLoop.ParameterName.Trim("@"c) & "] = " & pmLoop.ParameterName)
 					 End If
 				Next
-				If lststrParamLines.Count > 0 Then
-					 strSql &= " WHERE " & Join(lststrParamLines.ToArray, " AND ")
+				If lstParamLines.Count > 0 Then
+					 strSql &= " WHERE " & Join(lstParamLines.ToArray, " AND ")
 				End If
 				' Appended after the WHERE clause; an invalid expression throws here, before any
 				' connection is opened.

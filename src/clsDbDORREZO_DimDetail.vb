@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	''' </summary>
 	Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 
 		Try
 
@@ -329,13 +329,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 				' Each parameter name becomes its column name, so "@Code" yields "[Code] = @Code".
 				' The name must match a column of DORREZO_DimDetail exactly apart from the leading
 				' "@".
-				lststrParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			' The SET list is built from the parameters, so two parameters give "SET [Code] =
 			' @Code, [Detail] = @Detail WHERE [ID] = @ID". With no parameters the SET list is
 			' empty and the statement fails when run, surfacing as the ApplicationException below.
-			Dim strSQL As String = "UPDATE [DORREZO_DimDetail] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			Dim strSQL As String = "UPDATE [DORREZO_DimDetail] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -409,16 +409,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	''' </summary>
 	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 
 		Try
 
 			For Each spParam As SqlParameter In aspParams
 				If (Not spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			Dim strSQL As String = "UPDATE [DORREZO_DimDetail] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			Dim strSQL As String = "UPDATE [DORREZO_DimDetail] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 
 			Using scCommand As New SqlCommand(strSQL, scConnection)
 				scCommand.CommandTimeout = 15
@@ -482,16 +482,16 @@ Partial Friend NotInheritable Class clsDbDORREZO_DimDetail
 	''' </summary>
 	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 
 		Try
 
 			For Each spParam As SqlParameter In aspParams
 				If (Not spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			Dim strSQL As String = "UPDATE [DORREZO_DimDetail] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			Dim strSQL As String = "UPDATE [DORREZO_DimDetail] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 
 			Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15

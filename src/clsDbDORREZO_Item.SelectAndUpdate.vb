@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ''' <exclude />
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ParamArray aspParams() As SqlClient.SqlParameter)
         ' Holds one "[Column] = @Column" clause per parameter, in the order given.
-        Dim lststrUpdates As New List(Of String)
+        Dim lstUpdates As New List(Of String)
         ' Only the columns named in aspParams change, and all others keep their values. As
         ' with the full update, a missing ID changes nothing and raises no error.
         Try
@@ -174,12 +174,12 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
                 ' named after an DORREZO_Item column with a leading '@'. For example "@Price"
                 ' becomes "[Price] = @Price". The name goes into the SQL text itself, while
                 ' only the value is sent as a parameter.
-                lststrUpdates.Add("[" & spSqlParam.ParameterName.TrimStart("@"c) & "] = " & spSqlParam.ParameterName)
+                lstUpdates.Add("[" & spSqlParam.ParameterName.TrimStart("@"c) & "] = " & spSqlParam.ParameterName)
             Next
             ' With "@Price" and "@Cost" this yields "UPDATE [DORREZO_Item] SET [Price] = @Price,
             ' [Cost] = @Cost WHERE [ID] = @ID". With no parameters the SET list is empty, the
             ' statement is invalid, and the server error is wrapped below.
-            Dim strSQL As String = "UPDATE [DORREZO_Item] SET " & String.Join(", ", lststrUpdates.ToArray) & " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [DORREZO_Item] SET " & String.Join(", ", lstUpdates.ToArray) & " WHERE [ID] = @ID"
 
             'Create the database command.
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ''' <exclude />
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer, ParamArray aspParams() As SqlClient.SqlParameter)
         ' Holds one "[Column] = @Column" clause per parameter, in the order given.
-        Dim lststrUpdates As New List(Of String)
+        Dim lstUpdates As New List(Of String)
         ' Bound to stTransaction for the same reason as the full transactional update. Only
         ' the columns named in aspParams change, and a rollback by the caller undoes them.
         Try
@@ -376,11 +376,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
                 ' The column name is taken from the parameter name, so each parameter must be
                 ' named after an DORREZO_Item column with a leading '@'. For example "@Cost"
                 ' becomes "[Cost] = @Cost".
-                lststrUpdates.Add("[" & spSqlParam.ParameterName.TrimStart("@"c) & "] = " & spSqlParam.ParameterName)
+                lstUpdates.Add("[" & spSqlParam.ParameterName.TrimStart("@"c) & "] = " & spSqlParam.ParameterName)
             Next
             ' Same shape as the overload without a transaction. With no parameters the SET
             ' list is empty, the statement is invalid, and the error is wrapped below.
-            Dim strSQL As String = "UPDATE [DORREZO_Item] SET " & String.Join(", ", lststrUpdates.ToArray) & " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [DORREZO_Item] SET " & String.Join(", ", lstUpdates.ToArray) & " WHERE [ID] = @ID"
 
             'Create the database command.
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)

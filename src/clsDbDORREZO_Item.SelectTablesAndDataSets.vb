@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ' Builds one condition per parameter, joins them with AND and appends the sort, then fills a
     ' typed table. With no parameters it returns every row, sorted.
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]"
       For Each objParameter As SqlClient.SqlParameter In aspParams
@@ -31,17 +31,17 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         ' A string value uses LIKE so callers can pass '%'. Note that '_' and '[' are also LIKE
         ' wildcards. A string with no wildcard matches as equality does.
         If TypeOf objParameter.Value Is String Then
-          lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] LIKE " & objParameter.ParameterName)
+          lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] LIKE " & objParameter.ParameterName)
         Else ' Assume equality if not a string.
           ' Every non-string value uses '=', and that includes DBNull. With ANSI_NULLS on, "=
           ' NULL" matches no row, so a null filter returns an empty table.
-          lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
+          lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then
+      If lstWhere.Count > 0 Then
         ' All conditions must hold. With an empty list the WHERE is left out and the whole table
         ' is read.
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
       ' The ORDER BY must come after the WHERE. strOrderBy goes in as SQL text, not as a
       ' parameter, so it must be a valid sort list such as "[Description], [ID]". An empty value
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ' Exact-match filter. Every parameter becomes "[Column] = @Column" whatever its type, and the
     ' conditions are joined with AND.
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]"
       For Each objParameter As SqlClient.SqlParameter In aspParams
@@ -268,11 +268,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParameter.ParameterName)
         End If
         ' Always equality.
-        lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
+        lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
       Next
       ' With no parameters no WHERE is added and every row is returned.
-      If lststrWhere.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
   ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsDORREZO_Item
     ' Exact-match filter as in GetDataSet, with strOrderBy appended after the WHERE.
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]"
       For Each objParameter As SqlClient.SqlParameter In aspParams
@@ -324,10 +324,10 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParameter.ParameterName)
         End If
         ' Always equality.
-        lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
+        lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
       Next
-      If lststrWhere.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
       ' ORDER BY is added only after the WHERE, whether or not any condition was built.
       strSQL &= " ORDER BY " & strOrderBy
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ' Wildcard filter into the typed DataSet. Strings use LIKE and other values use '='. Nothing
     ' is sorted.
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]"
       For Each objParameter As SqlClient.SqlParameter In aspParams
@@ -384,15 +384,15 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         ' Only values of type String get LIKE. A value typed otherwise, such as a number, is
         ' compared with '=' even when its column holds text.
         If TypeOf objParameter.Value Is String Then
-          lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] LIKE " & objParameter.ParameterName)
+          lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] LIKE " & objParameter.ParameterName)
         Else ' Assume equality if not a string.
           ' DBNull takes this branch, and "= NULL" matches no row under ANSI_NULLS.
-          lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
+          lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
         End If
       Next
       ' Without parameters the whole table is returned.
-      If lststrWhere.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using cn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
     ) As clsDsDORREZO_Item
     ' Wildcard filter as in GetDataSetLike, with the sort appended last.
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = _
  "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item]"
       For Each objParameter As SqlClient.SqlParameter In aspParams
@@ -445,15 +445,15 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         End If
         ' Strings use LIKE, so '%', '_' and '[' in a value act as pattern characters.
         If TypeOf objParameter.Value Is String Then
-          lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] LIKE " & objParameter.ParameterName)
+          lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] LIKE " & objParameter.ParameterName)
         Else ' Assume equality if not a string.
           ' Every non-string value, DBNull included, is compared with '='.
-          lststrWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
+          lstWhere.Add("[" & objParameter.ParameterName.Trim("@"c) & "] = " & objParameter.ParameterName)
         End If
       Next
       ' All conditions must hold. With no parameters the WHERE is left out.
-      If lststrWhere.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
       ' ORDER BY has to follow the WHERE. strOrderBy must be valid sort text and not empty.
       strSQL &= " ORDER BY " & strOrderBy

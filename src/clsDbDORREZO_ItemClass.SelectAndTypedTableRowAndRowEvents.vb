@@ -14,7 +14,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
 
         Dim adrRows() As clsDrDORREZO_ItemClass
 
-        Dim lststrFilterParts As New List(Of String)
+        Dim lstFilterParts As New List(Of String)
 
         Try
 
@@ -34,17 +34,17 @@ Partial Friend Class clsDbDORREZO_ItemClass
                     ' Single quotes are doubled because that is how a quote is written inside
                     ' a DataTable expression literal. For example, O'Neil becomes
                     ' ItemLookupCode = 'O''Neil'.
-                    lststrFilterParts.Add( _
+                    lstFilterParts.Add( _
                      sprParam.ParameterName.Substring(1) + " = '" + _
                      CType(sprParam.Value, String).Replace("'", "''") + "'")
                 ElseIf TypeOf sprParam.Value Is Boolean Then
                     ' CStr gives "True" or "False", so the term reads UseComponentPrice =
                     ' 'True'.
-                    lststrFilterParts.Add( _
+                    lstFilterParts.Add( _
                      sprParam.ParameterName.Substring(1) + " = '" + _
                      CStr(CType(sprParam.Value, Boolean)) + "'")
                 ElseIf TypeOf sprParam.Value Is Date Then
-                    lststrFilterParts.Add(String.Format( _
+                    lstFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                      sprParam.ParameterName.Substring(1) + " = #{0}#", sprParam.Value))
                 ElseIf IsNumeric(sprParam.Value) Then
@@ -52,7 +52,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
                     ' machine locale is. For example, Short 2 becomes Dimensions = 2. Strings
                     ' that look numeric never reach this branch because they are handled as
                     ' text above.
-                    lststrFilterParts.Add(String.Format( _
+                    lstFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                      sprParam.ParameterName.Substring(1) + " = {0}", sprParam.Value))
                 Else
@@ -67,7 +67,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
             ' All terms must hold together. For example, two parameters give "ItemLookupCode =
             ' 'A1' AND Dimensions = 2". The cast relies on GetRowType below, which makes
             ' Select build its result array with the typed row class.
-            adrRows = CType(dtTable.Select(String.Join(" AND ", lststrFilterParts.ToArray())), clsDrDORREZO_ItemClass())
+            adrRows = CType(dtTable.Select(String.Join(" AND ", lstFilterParts.ToArray())), clsDrDORREZO_ItemClass())
 
             ' FAIL: no row returned.
             If adrRows Is Nothing OrElse adrRows.Length = 0 Then
@@ -109,7 +109,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
 
         Dim adrRows() As clsDrDORREZO_ItemClass
 
-        Dim lststrFilterParts As New List(Of String)
+        Dim lstFilterParts As New List(Of String)
 
         Try
             dtResults = New clsDtDORREZO_ItemClass()
@@ -122,19 +122,19 @@ Partial Friend Class clsDbDORREZO_ItemClass
                      "Parameter name missing leading '@'. Parameter: " & sprParam.ParameterName)
                 End If
                 If TypeOf sprParam.Value Is String Then
-                    lststrFilterParts.Add( _
+                    lstFilterParts.Add( _
                      sprParam.ParameterName.Substring(1) + " = '" + _
                      CType(sprParam.Value, String).Replace("'", "''") + "'")
                 ElseIf TypeOf sprParam.Value Is Boolean Then
-                    lststrFilterParts.Add( _
+                    lstFilterParts.Add( _
                      sprParam.ParameterName.Substring(1) + " = '" + _
                      CStr(CType(sprParam.Value, Boolean)) + "'")
                 ElseIf TypeOf sprParam.Value Is Date Then
-                    lststrFilterParts.Add(String.Format( _
+                    lstFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                      sprParam.ParameterName.Substring(1) + " = #{0}#", sprParam.Value))
                 ElseIf IsNumeric(sprParam.Value) Then
-                    lststrFilterParts.Add(String.Format( _
+                    lstFilterParts.Add(String.Format( _
                      System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                      sprParam.ParameterName.Substring(1) + " = {0}", sprParam.Value))
                 Else
@@ -144,7 +144,7 @@ Partial Friend Class clsDbDORREZO_ItemClass
                 End If
 
             Next
-            adrRows = CType(dtTable.Select(String.Join(" AND ", lststrFilterParts.ToArray())), clsDrDORREZO_ItemClass())
+            adrRows = CType(dtTable.Select(String.Join(" AND ", lstFilterParts.ToArray())), clsDrDORREZO_ItemClass())
 
             If Not adrRows Is Nothing Then
                 For Each drRow As clsDrDORREZO_ItemClass In adrRows

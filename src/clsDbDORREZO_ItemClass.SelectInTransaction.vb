@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 
         ' Ensure that we can Release the Connection when we're done
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim Param As System.Data.SqlClient.SqlParameter
 
             ' stTransaction may be Nothing. When a local transaction is pending on scConnection it
@@ -121,13 +121,13 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
                 ' Trim strips "@" from both ends of the name, so "@Title1" gives "[Title1] =
                 ' @Title1". The conditions are joined with AND, so a row must satisfy every
                 ' parameter to be returned.
-                lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
             Next
 
             ' With no parameters, the WHERE clause is left off and the query reads the whole
             ' table.
-            If (lststrWhere.Count > 0) Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create the Command and Data Adapter
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -208,7 +208,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 
         ' Ensure that we can Release the Connection when we're done
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim Param As System.Data.SqlClient.SqlParameter
 
             ' This is the same query as the exact-match version. Only the comparison chosen for
@@ -229,15 +229,15 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
                     ' The wildcards come from the caller's value. "@Description" holding "Shirt%"
                     ' matches every description starting with "Shirt", while a value with no % or
                     ' _ behaves like an exact match.
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
                 End If
             Next
 
             ' An empty parameter list returns the first row of the whole table.
-            If (lststrWhere.Count > 0) Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create the Command and Data Adapter
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 
         ' Ensure that we can Release the Connection when we're done
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim Param As System.Data.SqlClient.SqlParameter
 
             Dim strSQL As String = "" _
@@ -525,12 +525,12 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
                 ' As in GetDataRow, each parameter name must be "@" plus a column name.
                 If (Not Param.ParameterName.StartsWith("@")) Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
-                lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
             Next
 
             ' With no parameters, the full table is returned.
-            If (lststrWhere.Count > 0) Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create the Command and Data Adapter
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -597,7 +597,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 
         ' Ensure that we can Release the Connection when we're done
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim Param As System.Data.SqlClient.SqlParameter
 
             Dim strSQL As String = "" _
@@ -608,11 +608,11 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
             For Each Param In aspParams
                 If (Not Param.ParameterName.StartsWith("@")) Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
-                lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
             Next
 
-            If (lststrWhere.Count > 0) Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY must follow the WHERE clause, so it is appended only after the filters.
             ' strOrderBy has the same rules as in the unfiltered GetDataTableSort.
             strSQL &= " ORDER BY " & strOrderBy
@@ -679,7 +679,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 
         ' Ensure that we can Release the Connection when we're done
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim Param As System.Data.SqlClient.SqlParameter
 
             Dim strSQL As String = "" _
@@ -692,15 +692,15 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
                 ' String values use LIKE with the caller's wildcards; every other value, including
                 ' a null, uses "=".
                 If (TypeOf Param.Value Is String) Then
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
                 End If
             Next
 
             ' With no parameters, the whole table is returned unfiltered.
-            If (lststrWhere.Count > 0) Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create the Command and Data Adapter
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -767,7 +767,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
 
         ' Ensure that we can Release the Connection when we're done
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim Param As System.Data.SqlClient.SqlParameter
 
             Dim strSQL As String = "" _
@@ -779,14 +779,14 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
                      Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
                 ' This is the same LIKE-or-equals choice as in GetDataTableLike.
                 If (TypeOf Param.Value Is String) Then
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
                 End If
             Next
 
-            If (lststrWhere.Count > 0) Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If (lstWhere.Count > 0) Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' The ORDER BY text is appended after the WHERE clause and must be valid column
             ' ordering text; an empty value makes SQL Server reject the statement.
             strSQL &= " ORDER BY " & strOrderBy

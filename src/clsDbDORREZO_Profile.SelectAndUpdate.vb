@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
 	 ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 		Dim strSql As String
 		Try
 			' The parameter name, minus its "@", is used as the column name. Example: @Code and
@@ -17,9 +17,9 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 				If (Not p.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
 				End If
-				lststrParams.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstParams.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
-			strSql = "UPDATE [DORREZO_Profile] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			strSql = "UPDATE [DORREZO_Profile] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 			Using cmdUpdate As New SqlClient.SqlCommand(strSql, scConnection)
 				cmdUpdate.CommandTimeout = 15
 				cmdUpdate.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 	 ByVal stTransaction As SqlClient.SqlTransaction, _
 	 ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 		Dim strSql As String
 		Try
 			' The parameter name, minus its "@", is used as the column name, just as in the
@@ -131,9 +131,9 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 				If (Not p.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
 				End If
-				lststrParams.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstParams.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
-			strSql = "UPDATE [DORREZO_Profile] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			strSql = "UPDATE [DORREZO_Profile] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 			Using cmdUpdate As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
 				cmdUpdate.CommandTimeout = 15
 				cmdUpdate.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 		Dim drData As clsDrDORREZO_Profile = Nothing
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Code], [Description], [SeqNoInMatrix], [UseAttributes], [UserFields], [CreateMode], [CreateQty], [MatrixTitleID1], [MatrixTitleID2], [MatrixTitleID3], [ItemLookupCodeMask], [DescriptionMask], [ExtendedDescriptionMask], [BinLocationMask], [SubDescription1Mask], [SubDescription2Mask], [SubDescription3Mask], [LinkedLookupCodeMask], [LinkedDescriptionMask], [FormulaOrder], [CostFormula], [ReplacementCostFormula], [PriceFormula], [PriceAFormula], [PriceBFormula], [PriceCFormula], [ItemTaxID], [ItemBarcodeFormat], [SupplierTaxRate] FROM [DORREZO_Profile]"
 			' Each parameter name, minus its "@", is used as the column name. Conditions are
 			' joined with AND. Example: @Code gives "WHERE [Code] = @Code". With no parameters
@@ -198,9 +198,9 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 				If (Not p.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
 				End If
-				lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+				lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
 			Next
-			If (lststrParams.Count > 0) Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using cnDatabase As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnDatabase.Open()
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 		Dim drData As clsDrDORREZO_Profile = Nothing
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [Code], [Description], [SeqNoInMatrix], [UseAttributes], [UserFields], [CreateMode], [CreateQty], [MatrixTitleID1], [MatrixTitleID2], [MatrixTitleID3], [ItemLookupCodeMask], [DescriptionMask], [ExtendedDescriptionMask], [BinLocationMask], [SubDescription1Mask], [SubDescription2Mask], [SubDescription3Mask], [LinkedLookupCodeMask], [LinkedDescriptionMask], [FormulaOrder], [CostFormula], [ReplacementCostFormula], [PriceFormula], [PriceAFormula], [PriceBFormula], [PriceCFormula], [ItemTaxID], [ItemBarcodeFormat], [SupplierTaxRate] FROM [DORREZO_Profile]"
 			' A String value becomes a LIKE test, so the caller supplies any % or _ wildcards.
 			' Other types become an equality test. Example: @Code = "AB%" and @ItemTaxID = 3 give
@@ -240,12 +240,12 @@ Partial Friend NotInheritable Class clsDbDORREZO_Profile
 				If (Not p.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
 				ElseIf (TypeOf p.Value Is String) Then
-					lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+					lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
 				Else
-					lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+					lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
 				End If
 			Next
-			If (lststrParams.Count > 0) Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If (lstParams.Count > 0) Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using cnDatabase As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnDatabase.Open()

@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Build the select SQL.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
             ' Each parameter name is both the column name and the placeholder. For example,
             ' "@StoreID" with value 5 becomes "[StoreID] = @StoreID". With no parameters there is
@@ -47,16 +47,16 @@ Partial Friend NotInheritable Class clsDbDailySales
                     ' The caller supplies any wildcards in the value. "@Type" with "Sales%" gives
                     ' "[Type] LIKE @Type" and matches values starting with "Sales". Without a
                     ' wildcard it acts as an equality test.
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
                 Else
                     'Non-string conditions.
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
                 End If
             Next
             'Append the Where clause.
-            If lststrWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' Conditions are joined with AND, so a row must satisfy every parameter.
-                strSql &= " WHERE " & String.Join(" AND ", lststrWhere.ToArray)
+                strSql &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             End If
 
             'Get the Data Row.
@@ -208,7 +208,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Build the select SQL.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
             For Each Param As SqlParameter In aspParams
                 'Check for the leading @ in the parameter name.
@@ -217,10 +217,10 @@ Partial Friend NotInheritable Class clsDbDailySales
                 End If
                 ' Unlike the Like variants, string values are compared with = here as well, so
                 ' "Sales%" only matches that literal text.
-                lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & String.Join(" AND ", lststrWhere.ToArray)
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             End If
 
             'Fill the Data.
@@ -253,17 +253,17 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Build the select SQL.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
             For Each Param As SqlParameter In aspParams
                 'Check for the leading @ in the parameter name.
                 If Not Param.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
                 End If
-                lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & String.Join(" AND ", lststrWhere.ToArray)
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             End If
             ' ORDER BY must follow the WHERE clause, so this append stays after the filter is
             ' built.
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Build the select SQL.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
             For Each Param As SqlParameter In aspParams
                 'Check for the leading @ in the parameter name.
@@ -310,14 +310,14 @@ Partial Friend NotInheritable Class clsDbDailySales
                 If TypeOf Param.Value Is String Then
                     ' Same rule as GetDataRowLike, but every matching row is returned rather than
                     ' the first.
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
                 Else
                     'Non-string conditions.
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & String.Join(" AND ", lststrWhere.ToArray)
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             End If
 
             'Fill the Data.
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Build the select SQL.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [ID], [Date], [Type], [TypeID], [Total], [DBTimeStamp], [StoreID] FROM [DailySales]"
             For Each Param As SqlParameter In aspParams
                 'Check for the leading @ in the parameter name.
@@ -360,14 +360,14 @@ Partial Friend NotInheritable Class clsDbDailySales
                 End If
                 'If this is a string parameter, then concatenate it using LIKE.
                 If TypeOf Param.Value Is String Then
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
                 Else
                     'Non-string conditions.
-                    lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+                    lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & String.Join(" AND ", lststrWhere.ToArray)
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & String.Join(" AND ", lstWhere.ToArray)
             End If
             strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
 

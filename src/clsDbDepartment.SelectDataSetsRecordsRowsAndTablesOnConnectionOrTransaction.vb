@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ByVal ParamArray aspParams() As SqlParameter) As clsDsDepartment
 
         ' Declare
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         ' Exact-match lookup on any combination of columns, joined with AND. With no parameters
         ' there is no WHERE clause, and every department is returned.
         Dim scParam As SqlParameter
@@ -179,11 +179,11 @@ Partial Friend NotInheritable Class clsDbDepartment
                 ' name must match a Department column. For example, "@Name" becomes "[Name] =
                 ' @Name", and the parameters "@Name" and "@code" give " WHERE [Name] = @Name AND
                 ' [code] = @code".
-                lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Create Sql command
             scmCommand = New SqlCommand(strSqlString, scConnection)
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ByVal ParamArray aspParams() As SqlParameter) As clsDsDepartment
 
         ' Declare
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         ' Same as the exact-match GetRecord, except that string values are compared with LIKE.
         Dim scParam As SqlParameter
         Dim strSqlString As String
@@ -261,16 +261,16 @@ Partial Friend NotInheritable Class clsDbDepartment
                     ' String values are compared with LIKE, so the caller supplies any wildcards.
                     ' For example, "@Name" with the value "Bev%" matches every name starting with
                     ' "Bev". Characters such as %, _ and [ in the value act as pattern characters.
-                    lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
                     ' Any non-string value, such as an Integer ID, keeps an exact = comparison
                     ' even in the Like variants.
-                    lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Create Sql command
             scmCommand = New SqlCommand(strSqlString, scConnection)
@@ -401,7 +401,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Returns the first row that matches all parameters by equality. When several rows match,
         ' which one comes first is not fixed, because there is no ORDER BY. With no parameters
         ' this behaves like the parameterless overload.
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         Dim scParam As SqlParameter
         Dim strSqlString As String
         Dim scmCommand As SqlCommand
@@ -416,11 +416,11 @@ Partial Friend NotInheritable Class clsDbDepartment
             ' Add arguments
             For Each scParam In aspParams
                 If Not scParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
-                lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Create Sql command
             scmCommand = New SqlCommand(strSqlString, scConnection, stTransaction)
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Declare
         Dim drDataRow As clsDrDepartment = Nothing
         ' A pattern such as "A%" can match many rows, and only the first is returned.
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         Dim scParam As SqlParameter
         Dim strSqlString As String
         Dim scmCommand As SqlCommand
@@ -499,14 +499,14 @@ Partial Friend NotInheritable Class clsDbDepartment
             For Each scParam In aspParams
                 If Not scParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
                 If TypeOf scParam.Value Is String Then
-                    lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
-                    lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Create Sql command
             scmCommand = New SqlCommand(strSqlString, scConnection, stTransaction)
@@ -757,7 +757,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDtDepartment
 
         ' Declare
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         ' All parameters must match by equality. An empty ParamArray returns every row.
         Dim scParam As SqlParameter
         Dim strSqlString As String
@@ -772,11 +772,11 @@ Partial Friend NotInheritable Class clsDbDepartment
             ' Add arguments
             For Each scParam In aspParams
                 If Not scParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
-                lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Create Sql command
             scmCommand = New SqlCommand(strSqlString, scConnection, stTransaction)
@@ -830,7 +830,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDtDepartment
 
         ' Declare
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         ' This builds the same AND conditions as GetDataTable and then appends ORDER BY, which has
         ' to follow the WHERE clause for the SQL to parse. strOrderBy goes into the text exactly
         ' as written, for example "[Name], [ID] DESC". An empty value leaves a bare ORDER BY, and
@@ -848,11 +848,11 @@ Partial Friend NotInheritable Class clsDbDepartment
             ' Add arguments
             For Each scParam In aspParams
                 If Not scParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
-                lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Add Sort
             strSqlString = strSqlString & " ORDER BY " & strOrderBy
@@ -907,7 +907,7 @@ Partial Friend NotInheritable Class clsDbDepartment
     ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbDepartment.clsDtDepartment
 
         ' Declare
-        Dim lststrSqlConditions As New List(Of String)
+        Dim lstSqlConditions As New List(Of String)
         ' Table form of the Like lookup: strings are matched with LIKE, other values with =, and
         ' the conditions are joined with AND.
         Dim scParam As SqlParameter
@@ -924,14 +924,14 @@ Partial Friend NotInheritable Class clsDbDepartment
             For Each scParam In aspParams
                 If Not scParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
                 If TypeOf scParam.Value Is String Then
-                    lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
-                    lststrSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstSqlConditions.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             ' Add Conditions, if any
-            If lststrSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lststrSqlConditions.ToArray, " AND ")
+            If lstSqlConditions.Count > 0 Then strSqlString &= " WHERE " & Join(lstSqlConditions.ToArray, " AND ")
 
             ' Create Sql command
             scmCommand = New SqlCommand(strSqlString, scConnection, stTransaction)

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' ApplicationException that keeps the cause as its inner exception.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -41,12 +41,12 @@ Partial Friend NotInheritable Class clsDbDepartment
                     ' "@Name" becomes "[Name] = @Name". Each parameter name must therefore match a
                     ' Department column. Criteria are joined with AND; with no parameters there is
                     ' no WHERE clause and every row is returned.
-                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
 
             'Fill a table.
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' rejects the query.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -117,12 +117,12 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' Same '@'-trimmed column mapping as GetDataTable: "@HQID" becomes "[HQID] =
                     ' @HQID".
-                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
 
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Built like GetDataTable, except that string values are compared with LIKE instead of =.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -189,16 +189,16 @@ Partial Friend NotInheritable Class clsDbDepartment
                     If TypeOf (.Value) Is String Then
                         ' Wildcards come from the caller's value: "Deli%" matches both "Deli" and
                         ' "Delicatessen". A value without '%' or '_' matches only the whole text.
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
                         ' Numbers, dates and other non-string values are compared exactly.
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
 
             'Fill a table.
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' and strOrderBy follows the same rules.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -261,15 +261,15 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' String values get LIKE, everything else gets =, as in GetDataTableLike.
                     If TypeOf (.Value) Is String Then
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
 
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
@@ -519,7 +519,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' parameters it returns every row, the same result as GetDataSet(connection).
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -531,12 +531,12 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' "@code" becomes "[code] = @code"; the trimmed name must be a Department
                     ' column.
-                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
 
             'Fill the dataset
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' GetDataTableSort.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -599,12 +599,12 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' Criteria are joined with AND; an empty parameter list leaves only the ORDER
                     ' BY.
-                    lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                    lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -655,7 +655,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Built like GetDataSet, except that string values are compared with LIKE.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -670,15 +670,15 @@ Partial Friend NotInheritable Class clsDbDepartment
                     If TypeOf (.Value) Is String Then
                         ' The caller supplies any wildcards in the value; without them LIKE
                         ' matches the whole text only.
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
 
             'Fill the dataset
             Using cmdTmp As New SqlCommand(strSQL, scConnection)
@@ -729,7 +729,7 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' GetDataTableSort.
         Try
             'Construct the WHERE clause
-            Dim lststrWhereCriteria As New List(Of String)
+            Dim lstWhereCriteria As New List(Of String)
             'Construct the SQL command
             Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] FROM [Department]"
 
@@ -741,15 +741,15 @@ Partial Friend NotInheritable Class clsDbDepartment
 
                     ' String values get LIKE, everything else gets =, as in GetDataTableLike.
                     If TypeOf (.Value) Is String Then
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & .ParameterName)
                     Else
-                        lststrWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
+                        lstWhereCriteria.Add("[" & .ParameterName.Trim(New Char() {"@"c}) & "] = " & .ParameterName)
                     End If
                 End With
             Next
 
             'Add WHERE clause
-            If lststrWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereCriteria.ToArray, " AND ")
+            If lstWhereCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereCriteria.ToArray, " AND ")
             'Add ORDER BY
             strSQL &= " ORDER BY " & strOrderBy
 

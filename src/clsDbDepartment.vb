@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbDepartment
   End Sub
 
   Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams As SqlClient.SqlParameter())
-    Dim lststrParamNames As New List(Of String)
+    Dim lstParamNames As New List(Of String)
     Try
       For Each par As SqlClient.SqlParameter In aspParams
         If Not par.ParameterName.StartsWith("@") Then _
@@ -214,12 +214,12 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Each parameter name also becomes the column name, so "@Name" yields "[Name] = @Name".
         ' The names must match Department columns exactly. Do not pass "@ID" here because it is
         ' added separately as the WHERE key.
-        lststrParamNames.Add("[" & par.ParameterName.TrimStart("@"c) & "] = " & par.ParameterName)
+        lstParamNames.Add("[" & par.ParameterName.TrimStart("@"c) & "] = " & par.ParameterName)
       Next
       ' With no parameters the SET list is empty, the SQL is invalid, and the failure surfaces as
       ' an ApplicationException. Two parameters give "UPDATE [Department] SET [Name] = @Name,
       ' [code] = @code WHERE [ID] = @ID".
-      Dim strSQL As String = "UPDATE [Department] SET " & String.Join(", ", lststrParamNames.ToArray) & " WHERE [ID] = @ID"
+      Dim strSQL As String = "UPDATE [Department] SET " & String.Join(", ", lstParamNames.ToArray) & " WHERE [ID] = @ID"
 
       Using dbConnection As New SqlConnection(Settings.RmsConnectionString)
         dbConnection.Open()
@@ -270,14 +270,14 @@ Partial Friend NotInheritable Class clsDbDepartment
   ''' caller's open connection, which stays open.
   ''' </summary>
   Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams As SqlClient.SqlParameter())
-    Dim lststrParamNames As New List(Of String)
+    Dim lstParamNames As New List(Of String)
     Try
       For Each par As SqlClient.SqlParameter In aspParams
         If Not par.ParameterName.StartsWith("@") Then _
             Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & par.ParameterName)
-        lststrParamNames.Add("[" & par.ParameterName.TrimStart("@"c) & "] = " & par.ParameterName)
+        lstParamNames.Add("[" & par.ParameterName.TrimStart("@"c) & "] = " & par.ParameterName)
       Next
-      Dim strSQL As String = "UPDATE [Department] SET " & String.Join(", ", lststrParamNames.ToArray) & " WHERE [ID] = @ID"
+      Dim strSQL As String = "UPDATE [Department] SET " & String.Join(", ", lstParamNames.ToArray) & " WHERE [ID] = @ID"
 
       Using dbCommand As New SqlCommand(strSQL, scConnection)
         dbCommand.CommandTimeout = 15
@@ -318,15 +318,15 @@ Partial Friend NotInheritable Class clsDbDepartment
   End Sub
 
   Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams As SqlClient.SqlParameter())
-    Dim lststrParamNames As New List(Of String)
+    Dim lstParamNames As New List(Of String)
     Try
       For Each par As SqlClient.SqlParameter In aspParams
         ' The name check runs before any SQL is built, so a bad name fails without touching the
         ' database.
         If Not par.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & par.ParameterName)
-        lststrParamNames.Add("[" & par.ParameterName.TrimStart("@"c) & "] = " & par.ParameterName)
+        lstParamNames.Add("[" & par.ParameterName.TrimStart("@"c) & "] = " & par.ParameterName)
       Next
-      Dim strSQL As String = "UPDATE [Department] SET " & String.Join(", ", lststrParamNames.ToArray) & " WHERE [ID] = @ID"
+      Dim strSQL As String = "UPDATE [Department] SET " & String.Join(", ", lstParamNames.ToArray) & " WHERE [ID] = @ID"
 
       Using dbCommand As New SqlCommand(strSQL, scConnection, stTransaction)
         dbCommand.CommandTimeout = 15
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class clsDbDepartment
   Friend Shared Function GetDataRow(ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDrDepartment
     Dim drTmp As clsDrDepartment = Nothing
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] " & _
           "FROM [Department]"
       For Each par As SqlClient.SqlParameter In aspParams
@@ -391,12 +391,12 @@ Partial Friend NotInheritable Class clsDbDepartment
             Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & par.ParameterName)
         ' Each "@Col" becomes "[Col] = @Col", and the conditions are joined with AND, so every
         ' parameter must match.
-        lststrWhere.Add("[" & par.ParameterName.Trim("@"c) & "] = " & par.ParameterName)
+        lstWhere.Add("[" & par.ParameterName.Trim("@"c) & "] = " & par.ParameterName)
       Next
       ' With no parameters there is no WHERE clause, and the first row of the whole table is
       ' returned. With no ORDER BY, which row that is is not fixed.
-      If lststrWhere.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using dbConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -433,7 +433,7 @@ Partial Friend NotInheritable Class clsDbDepartment
   Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDrDepartment
     Dim drTmp As clsDrDepartment = Nothing
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim strSQL As String = "SELECT [HQID], [ID], [Name], [code], [DBTimeStamp] " & _
           "FROM [Department]"
       For Each par As SqlClient.SqlParameter In aspParams
@@ -443,13 +443,13 @@ Partial Friend NotInheritable Class clsDbDepartment
         ' Values of any other type are compared with =. With "@Name" = "Bak%" and "@HQID" = 3 the
         ' filter is "[Name] LIKE @Name AND [HQID] = @HQID".
         If TypeOf (par.Value) Is String Then
-          lststrWhere.Add("[" & par.ParameterName.Trim("@"c) & "] LIKE " & par.ParameterName)
+          lstWhere.Add("[" & par.ParameterName.Trim("@"c) & "] LIKE " & par.ParameterName)
         Else
-          lststrWhere.Add("[" & par.ParameterName.Trim("@"c) & "] = " & par.ParameterName)
+          lstWhere.Add("[" & par.ParameterName.Trim("@"c) & "] = " & par.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using dbConnection As New SqlConnection(Settings.RmsConnectionString)

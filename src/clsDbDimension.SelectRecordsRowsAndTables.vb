@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim dsDimension As clsDsDimension
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
@@ -93,12 +93,12 @@ Partial Friend NotInheritable Class clsDbDimension
                 ' [Dimension] once the "@" is removed, and Trim removes "@" from both ends. Naming
                 ' the same column twice declares the same parameter twice, and SQL Server rejects
                 ' the batch.
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
             ' With no parameters the WHERE clause is omitted and every record is returned.
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdTmp As New SqlCommand(strSql, scConnection)
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim dsDimension As clsDsDimension
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
@@ -152,16 +152,16 @@ Partial Friend NotInheritable Class clsDbDimension
                     ' value itself. For example, "Sales%" matches names starting with Sales, while
                     ' "Sales" matches exactly. Non-string values, including Nothing and
                     ' DBNull.Value, fall back to "=".
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
                     ' With DBNull.Value this gives "[col] = @col", which never matches a NULL
                     ' under SQL Server's default ANSI_NULLS setting, so no rows come back.
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdTmp As New SqlCommand(strSql, scConnection)
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim drDimension As clsDbDimension.clsDrDimension = Nothing
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
@@ -265,11 +265,11 @@ Partial Friend NotInheritable Class clsDbDimension
                         "Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 ' This follows the same naming rule as GetRecord: each parameter name minus "@"
                 ' must be a column, used once.
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdTmp As New SqlCommand(strSql, scConnection, stTransaction)
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim drDimension As clsDbDimension.clsDrDimension = Nothing
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
@@ -325,14 +325,14 @@ Partial Friend NotInheritable Class clsDbDimension
                 ' As in GetRecordLike, only String values use LIKE, and the wildcards must already
                 ' be in the value.
                 If TypeOf param.Value Is String Then
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdTmp As New SqlCommand(strSql, scConnection, stTransaction)
@@ -501,18 +501,18 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim dtDimension As clsDbDimension.clsDtDimension
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
             For Each param As SqlParameter In aspParams
                 If Not param.ParameterName.StartsWith("@") Then Throw New ApplicationException(
                         "Parameter name missing leading '@'. Parameter: " & param.ParameterName)
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdTmp As New SqlCommand(strSql, scConnection, stTransaction)
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim dtDimension As clsDbDimension.clsDtDimension
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
@@ -560,11 +560,11 @@ Partial Friend NotInheritable Class clsDbDimension
                         "Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 ' Parameters become "[column] = @column" conditions, as in GetDataTable; an empty
                 ' array leaves the table unfiltered but still sorted.
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' ORDER BY has to follow WHERE, so it is appended after the optional filter.
             strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -604,7 +604,7 @@ Partial Friend NotInheritable Class clsDbDimension
         Dim dtDimension As clsDbDimension.clsDtDimension
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] " & _
                     "FROM [Dimension]"
 
@@ -614,14 +614,14 @@ Partial Friend NotInheritable Class clsDbDimension
 
                 ' LIKE applies only to String values. Numbers, Nothing and DBNull.Value use "=".
                 If TypeOf param.Value Is String Then
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using cmdTmp As New SqlCommand(strSql, scConnection, stTransaction)
@@ -649,7 +649,7 @@ Partial Friend NotInheritable Class clsDbDimension
         ' This list must match the columns selected by the queries above. A new sortable column
         ' has to be added here as well.
         Dim astrColumns As String() = {"Id", "DimensionName", "Description", "DBTimeStamp"}
-        Dim lststrItems As New List(Of String)
+        Dim lstItems As New List(Of String)
 
         ' Each comma-separated item must be "column" or "column direction". For example,
         ' "dimensionname desc, [Id]" becomes "[dimensionname] DESC, [Id]"; the column keeps the
@@ -680,10 +680,10 @@ Partial Friend NotInheritable Class clsDbDimension
                         "Invalid ORDER BY direction: " & astrWords(1))
                 strItemSql &= " " & strDirection
             End If
-            lststrItems.Add(strItemSql)
+            lstItems.Add(strItemSql)
         Next
 
-        Return Join(lststrItems.ToArray, ", ")
+        Return Join(lstItems.ToArray, ", ")
     End Function
 
 #End Region

@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
         End Try
     End Sub
     Friend Shared Overloads Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlClient.SqlParameter())
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Try
             For Each p As SqlClient.SqlParameter In aspParams
                 ' The column name is taken by stripping the '@', so a name without it would not
@@ -52,10 +52,10 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
                 If Not p.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
-                lststrParams.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+                lstParams.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
             Next
 
-            Dim ssqlUpdate As String = "UPDATE [GlobalRequestlog] SET " & String.Join(", ", lststrParams.ToArray()) & ""
+            Dim ssqlUpdate As String = "UPDATE [GlobalRequestlog] SET " & String.Join(", ", lstParams.ToArray()) & ""
             Using cmdUpdate As New SqlClient.SqlCommand(ssqlUpdate, scConnection, stTransaction)
                 cmdUpdate.CommandTimeout = 15
                 cmdUpdate.Parameters.AddRange(aspParams)
@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDrGlobalRequestlog
         Dim drData As clsDrGlobalRequestlog = Nothing
         Try
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             ' A parameter whose value is DBNull produces "= NULL", which matches no row under SQL
             ' Server's default ANSI_NULLS setting.
             For Each p As SqlClient.SqlParameter In aspParams
@@ -119,11 +119,11 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
                 ' Trim removes '@' from both ends of the name, not just the start.
-                lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
             Next
 
             Dim sSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp] FROM [GlobalRequestlog]"
-            If lststrParams.Count > 0 Then sSQL += " WHERE " & Join(lststrParams.ToArray(), " AND ")
+            If lstParams.Count > 0 Then sSQL += " WHERE " & Join(lstParams.ToArray(), " AND ")
 
             Using cnSQLConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDrGlobalRequestlog
         Dim drData As clsDrGlobalRequestlog = Nothing
         Try
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             For Each p As SqlClient.SqlParameter In aspParams
                 If Not p.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
@@ -171,14 +171,14 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
                 ' The choice depends on the runtime type of Value, not on the parameter's
                 ' SqlDbType.
                 If TypeOf p.Value Is String Then
-                    lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+                    lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
                 Else
-                    lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                    lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
                 End If
             Next
 
             Dim sSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp] FROM [GlobalRequestlog]"
-            If lststrParams.Count > 0 Then sSQL += " WHERE " & Join(lststrParams.ToArray(), " AND ")
+            If lstParams.Count > 0 Then sSQL += " WHERE " & Join(lstParams.ToArray(), " AND ")
 
             Using cnSQLConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -281,16 +281,16 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Friend Shared Function GetDataTable(ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDtGlobalRequestlog
         Dim dtData As clsDtGlobalRequestlog
         Try
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             For Each p As SqlClient.SqlParameter In aspParams
                 If Not p.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
-                lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
             Next
 
             Dim sSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp] FROM [GlobalRequestlog]"
-            If lststrParams.Count > 0 Then sSQL += " WHERE " & Join(lststrParams.ToArray(), " AND ")
+            If lstParams.Count > 0 Then sSQL += " WHERE " & Join(lstParams.ToArray(), " AND ")
 
             Using cnSQLConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -324,16 +324,16 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDtGlobalRequestlog
         Dim dtData As clsDtGlobalRequestlog
         Try
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             For Each p As SqlClient.SqlParameter In aspParams
                 If Not p.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
-                lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
             Next
 
             Dim sSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp] FROM [GlobalRequestlog]"
-            If lststrParams.Count > 0 Then sSQL += " WHERE " & Join(lststrParams.ToArray(), " AND ")
+            If lstParams.Count > 0 Then sSQL += " WHERE " & Join(lstParams.ToArray(), " AND ")
             ' ORDER BY must follow the WHERE clause, so it is appended last.
             sSQL += " ORDER BY " & ValidateOrderBy(strOrderBy)
 
@@ -369,20 +369,20 @@ Partial Friend NotInheritable Class clsDbGlobalRequestlog
     Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams As SqlClient.SqlParameter()) As clsDtGlobalRequestlog
         Dim dtData As clsDtGlobalRequestlog
         Try
-            Dim lststrParams As New List(Of String)
+            Dim lstParams As New List(Of String)
             For Each p As SqlClient.SqlParameter In aspParams
                 If Not p.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
                 If TypeOf p.Value Is String Then
-                    lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+                    lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
                 Else
-                    lststrParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                    lstParams.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
                 End If
             Next
 
             Dim sSQL As String = "SELECT [RequestID], [RequestType], [VoucherOnlineID], [Register], [StoreID], [Amount], [Balance], [ErrorCode], [ItemHQID], [SerialNumber], [LastUpdated], [DBtimeStamp] FROM [GlobalRequestlog]"
-            If lststrParams.Count > 0 Then sSQL += " WHERE " & Join(lststrParams.ToArray(), " AND ")
+            If lstParams.Count > 0 Then sSQL += " WHERE " & Join(lstParams.ToArray(), " AND ")
 
             Using cnSQLConnection As New SqlConnection(Settings.RmsConnectionString)
 

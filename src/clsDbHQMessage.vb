@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     Friend Overloads Shared Sub Update(ByVal ParamArray aspParams() As SqlParameter)
         ' Each entry becomes one "[Column] = @Column" assignment, built only from parameter names;
         ' values travel only as parameters.
-        Dim lststrSetList As New List(Of String) ' Parameters/values to alter.
+        Dim lstSetList As New List(Of String) ' Parameters/values to alter.
         Dim strSqlUpdate As String ' Text of UPDATE command.
 
         Try
@@ -263,11 +263,11 @@ Partial Friend NotInheritable Class clsDbHQMessage
                 ' Make sure parameter name is correct.
                 If Not spCurrent.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrent.ParameterName)
                 ' Add field/parameter/value to SET list.
-                lststrSetList.Add("[" & spCurrent.ParameterName.TrimStart("@"c) & "] = " & spCurrent.ParameterName)
+                lstSetList.Add("[" & spCurrent.ParameterName.TrimStart("@"c) & "] = " & spCurrent.ParameterName)
             Next ' spCurrent [aspParams]
 
             ' Construct UPDATE command.
-            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lststrSetList.ToArray) & ""
+            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & ""
 
             ' Open connection to database.
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     ''' <param name="aspParams">Array of Parameters which specify the row to update.</param>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter)
         ' Each entry becomes one "[Column] = @Column" assignment taken from a parameter name.
-        Dim lststrSetList As New List(Of String) ' Parameters/values to alter.
+        Dim lstSetList As New List(Of String) ' Parameters/values to alter.
         Dim strSqlUpdate As String ' Text of UPDATE command.
 
         Try
@@ -369,11 +369,11 @@ Partial Friend NotInheritable Class clsDbHQMessage
                 ' Make sure parameter name is correct.
                 If Not spCurrent.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrent.ParameterName)
                 ' Add field/parameter/value to SET list.
-                lststrSetList.Add("[" & spCurrent.ParameterName.TrimStart("@"c) & "] = " & spCurrent.ParameterName)
+                lstSetList.Add("[" & spCurrent.ParameterName.TrimStart("@"c) & "] = " & spCurrent.ParameterName)
             Next ' spCurrent [aspParams]
 
             ' Construct UPDATE command.
-            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lststrSetList.ToArray) & ""
+            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & ""
 
             ' Define UPDATE command.
             Using scCommand As New SqlCommand(strSqlUpdate, scConnection)
@@ -457,7 +457,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter)
         ' Each entry becomes one "[Column] = @Column" assignment; the command runs inside the
         ' caller's transaction.
-        Dim lststrSetList As New List(Of String) ' Parameters/values to alter.
+        Dim lstSetList As New List(Of String) ' Parameters/values to alter.
         Dim strSqlUpdate As String ' Text of UPDATE command.
 
         Try
@@ -466,11 +466,11 @@ Partial Friend NotInheritable Class clsDbHQMessage
                 ' Make sure parameter name is correct.
                 If Not spCurrent.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrent.ParameterName)
                 ' Add field/parameter/value to SET list.
-                lststrSetList.Add("[" & spCurrent.ParameterName.TrimStart("@"c) & "] = " & spCurrent.ParameterName)
+                lstSetList.Add("[" & spCurrent.ParameterName.TrimStart("@"c) & "] = " & spCurrent.ParameterName)
             Next ' spCurrent [aspParams]
 
             ' Construct UPDATE command.
-            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lststrSetList.ToArray) & ""
+            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & ""
 
             ' Define UPDATE command.
             Using scCommand As New SqlCommand(strSqlUpdate, scConnection, stTransaction)
@@ -554,7 +554,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
     Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrHQMessage
         ' The result stays Nothing unless at least one row matches.
         Dim drHQMessage As clsDrHQMessage = Nothing ' Table row (LINQ pre-compilation syntax) being returned.
-        Dim lststrWhere As New List(Of String) ' WHERE clause parameter-value expressions.
+        Dim lstWhere As New List(Of String) ' WHERE clause parameter-value expressions.
 
         Try
             ' Construct WHERE clause.
@@ -563,7 +563,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
                 If Not spCurrent.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrent.ParameterName)
 
                 ' Add field/parameter to WHERE clause.
-                lststrWhere.Add("[" & spCurrent.ParameterName.Trim("@"c) & "] = " & spCurrent.ParameterName)
+                lstWhere.Add("[" & spCurrent.ParameterName.Trim("@"c) & "] = " & spCurrent.ParameterName)
             Next ' spCurrent [aspParams]
 
             ' Define SELECT command.
@@ -571,7 +571,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
             ' Conditions are joined with AND, so a row must match every parameter. For example,
             ' "@FromStoreID" and "@Status" give "WHERE [FromStoreID] = @FromStoreID AND [Status] =
             ' @Status". With no parameters no WHERE is added and the whole table is read.
-            If lststrWhere.Count > 0 Then strSqlSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSqlSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Open connection to database.
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' This builds an equality filter from the parameter names and values.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -37,13 +37,13 @@ Partial Friend NotInheritable Class clsDbImport
                 ' "[Filename] = @Filename". Each name therefore has to match a column of Import.
                 ' Trim strips '@' from both ends of the name. Several parameters are joined with
                 ' AND below, so a row must satisfy all of them.
-                lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
 
             Next
 
             ' With no parameters there is no WHERE clause, and every row of Import is returned.
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using comm As New System.Data.SqlClient.SqlCommand(strSQL, scConnection)
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' This is the same query as GetDataTable with a validated ORDER BY appended.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -107,12 +107,12 @@ Partial Friend NotInheritable Class clsDbImport
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
                 End If
 
-                lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' This runs after the WHERE loop, so a bad parameter name is reported before a bad
@@ -155,7 +155,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' This is the same as GetDataTable, except that String parameters are compared with LIKE.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -177,15 +177,15 @@ Partial Friend NotInheritable Class clsDbImport
                 ' and a value with no wildcard characters matches like an exact value. Numbers,
                 ' dates and DBNull are not String and fall through to "=".
                 If TypeOf (objParam.Value) Is String Then
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using comm As New System.Data.SqlClient.SqlCommand(strSQL, scConnection)
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' WHERE clause.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -240,15 +240,15 @@ Partial Friend NotInheritable Class clsDbImport
 
                 ' String values use LIKE with caller-supplied wildcards, and all others use "=".
                 If TypeOf (objParam.Value) Is String Then
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' This is checked after the parameter names, so a name without '@' is reported first.
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' WHERE clause the same way, and the rows land in the "Import" table of a clsDsImport.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -479,12 +479,12 @@ Partial Friend NotInheritable Class clsDbImport
                 End If
 
                 ' "@Type" becomes "[Type] = @Type", and conditions are joined with AND below.
-                lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using comm As New System.Data.SqlClient.SqlCommand(strSQL, scConnection)
@@ -519,7 +519,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' This is the data set form of GetDataTableSort: an equality filter, then ORDER BY.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -536,12 +536,12 @@ Partial Friend NotInheritable Class clsDbImport
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
                 End If
 
-                lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' The parameter names are checked before the sort clause.
@@ -579,7 +579,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' This is the data set form of GetDataTableLike.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -598,15 +598,15 @@ Partial Friend NotInheritable Class clsDbImport
 
                 ' Only String values get LIKE, so wildcards must be in the value itself.
                 If TypeOf (objParam.Value) Is String Then
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using comm As New System.Data.SqlClient.SqlCommand(strSQL, scConnection)
@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' This is the data set form of GetDataTableLikeSort.
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
                 "SELECT " & _
@@ -660,15 +660,15 @@ Partial Friend NotInheritable Class clsDbImport
 
                 ' Non-string values, including DBNull, are compared with "=".
                 If TypeOf (objParam.Value) Is String Then
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & objParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & objParam.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Nothing or "" passes here but leaves ORDER BY without a column.

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 		Dim drReturn As clsDrImportEntry = Nothing
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT " & _
 			 "[ID], " & _
 			 "[ImportID], " & _
@@ -32,12 +32,12 @@ Partial Friend NotInheritable Class clsDbImportEntry
 				' because the same name is also the SQL placeholder.
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Trim drops "@" from both ends, e.g. "@ItemID" gives "[ItemID] = @ItemID".
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			' With no parameters there is no WHERE and every row is read; several parameters must
 			' all match, because they are joined with AND.
-			If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 		Dim drReturn As clsDrImportEntry = Nothing
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT " & _
 			 "[ID], " & _
 			 "[ImportID], " & _
@@ -100,13 +100,13 @@ Partial Friend NotInheritable Class clsDbImportEntry
 				' a string without wildcards behaves like equality, and non-string values, Nothing
 				' included, keep "=".
 				If TypeOf (spParam.Value) Is String Then
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -276,7 +276,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 		Dim dt As clsDtImportEntry
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT " & _
 			 "[ID], " & _
 			 "[ImportID], " & _
@@ -289,10 +289,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
 			 "FROM [ImportEntry]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 		Dim dt As clsDtImportEntry
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT " & _
 			 "[ID], " & _
 			 "[ImportID], " & _
@@ -339,10 +339,10 @@ Partial Friend NotInheritable Class clsDbImportEntry
 			 "FROM [ImportEntry]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			' The check runs inside the Try before the connection opens, so a refused clause
 			' causes no database call and arrives wrapped in the ApplicationException below.
 			CheckOrderByClause(strOrderBy)
@@ -380,7 +380,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 		Dim dt As clsDtImportEntry
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT " & _
 			 "[ID], " & _
 			 "[ImportID], " & _
@@ -394,13 +394,13 @@ Partial Friend NotInheritable Class clsDbImportEntry
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf (spParam.Value) Is String Then
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 			Using sqlConn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
 		Dim dt As clsDtImportEntry
 
 		Try
-			Dim lststrParams As New List(Of String)
+			Dim lstParams As New List(Of String)
 			Dim strSQL As String = "SELECT " & _
 			 "[ID], " & _
 			 "[ImportID], " & _
@@ -448,13 +448,13 @@ Partial Friend NotInheritable Class clsDbImportEntry
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf (spParam.Value) Is String Then
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+			If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 			CheckOrderByClause(strOrderBy)
 			strSQL &= " ORDER BY " & strOrderBy
 

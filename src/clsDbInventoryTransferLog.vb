@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
 
     Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
-        Dim lststrSetClauses As New List(Of String)
+        Dim lstSetClauses As New List(Of String)
         Dim strQuery As String
         Try
             ' Build a list of SET statements from the names of parameters passed in
@@ -358,14 +358,14 @@ Partial Friend NotInheritable Class clsDbInventoryTransferLog
                 End If
                 ' The brackets keep column names that are reserved words, such as Type, valid in
                 ' the SET clause.
-                lststrSetClauses.Add("[" & spParameter.ParameterName.TrimStart("@"c) & "] = " & spParameter.ParameterName)
+                lstSetClauses.Add("[" & spParameter.ParameterName.TrimStart("@"c) & "] = " & spParameter.ParameterName)
             Next
 
             ' With no parameters passed, the SET list is empty and the statement fails to parse.
             ' That SqlException reaches the caller as the ApplicationException below. A caller
             ' parameter named "@ID", or two parameters with the same name, declares the same
             ' variable twice and fails the same way.
-            strQuery = "UPDATE [InventoryTransferLog] SET " & String.Join(", ", lststrSetClauses.ToArray) & " WHERE [ID] = @ID"
+            strQuery = "UPDATE [InventoryTransferLog] SET " & String.Join(", ", lstSetClauses.ToArray) & " WHERE [ID] = @ID"
 
             Using scConnection = New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbItem
 		) As clsDsItem
 
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSql As String = _
 				"SELECT " & _
 					"[BinLocation], [BuydownPrice], [BuydownQuantity], [CommissionAmount], " & _
@@ -47,15 +47,15 @@ Partial Friend NotInheritable Class clsDbItem
 				' wildcards in the value. Every other type, such as numbers, dates or booleans, is
 				' compared with =.
 				If TypeOf spParam.Value Is String Then
-					lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' With no parameters there is no WHERE clause and every row of [Item] is returned.
 			' Several parameters are joined with AND, so a row must match all of them.
-			If lststrColumnValuePairs.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then
+				strSql &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			End If
 
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class clsDbItem
 		) As clsDsItem
 
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSql As String = _
 				"SELECT " & _
 					"[BinLocation], [BuydownPrice], [BuydownQuantity], [CommissionAmount], " & _
@@ -136,13 +136,13 @@ Partial Friend NotInheritable Class clsDbItem
 				If TypeOf spParam.Value Is String Then
 					' Same filter rule as GetDataSetLike: a string value gives LIKE and any other
 					' value gives =.
-					lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrColumnValuePairs.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then
+				strSql &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			End If
 			' strOrderBy is appended as SQL text, not as a parameter, so it must be a valid ORDER
@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class clsDbItem
 		) As clsDsItem
 
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSql As String = _
 				"SELECT " & _
 					"[BinLocation], [BuydownPrice], [BuydownQuantity], [CommissionAmount], " & _
@@ -342,10 +342,10 @@ Partial Friend NotInheritable Class clsDbItem
 				' This overload always uses =, even for string values, so wildcard characters in a
 				' value are matched literally. GetRecordLike is the overload that uses LIKE for
 				' strings.
-				lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrColumnValuePairs.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then
+				strSql &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			End If
 
@@ -389,7 +389,7 @@ Partial Friend NotInheritable Class clsDbItem
 		) As clsDsItem
 
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSql As String = _
 				"SELECT " & _
 					"[BinLocation], [BuydownPrice], [BuydownQuantity], [CommissionAmount], " & _
@@ -419,13 +419,13 @@ Partial Friend NotInheritable Class clsDbItem
 				' A string value gives LIKE and any other value gives =, the same as
 				' GetDataSetLike, so both return the same rows for the same parameters.
 				If TypeOf spParam.Value Is String Then
-					lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrColumnValuePairs.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then
+				strSql &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			End If
 
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbItem
 		ByVal ParamArray aspParams() As SqlParameter _
 		) As clsDrItem
 		Dim adrFound() As clsDrItem
-		Dim lststrWhereParts As New List(Of String)
+		Dim lstWhereParts As New List(Of String)
 
 		Try
 			' Check for any field to filter by
@@ -581,17 +581,17 @@ Partial Friend NotInheritable Class clsDbItem
 				If TypeOf spParam.Value Is String Then
 					' Strings are matched exactly, not with LIKE, inside single quotes. Doubling
 					' each quote keeps a value such as O'Brien from ending the literal early.
-					lststrWhereParts.Add("" & spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
+					lstWhereParts.Add("" & spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
 				ElseIf TypeOf spParam.Value Is Boolean Then
 					' CStr turns a boolean into "True" or "False", and the filter compares that
 					' quoted text with the boolean column.
-					lststrWhereParts.Add("" & spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
+					lstWhereParts.Add("" & spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
 				ElseIf TypeOf spParam.Value Is Date Then
-					lststrWhereParts.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, "" & spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+					lstWhereParts.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, "" & spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' The invariant culture always writes a decimal point, so 12.5 becomes "Price
 					' = 12.5" whatever the machine's regional settings are.
-					lststrWhereParts.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, "" & spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+					lstWhereParts.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, "" & spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
 				Else
 					' Any other value type cannot be written into the filter, so it is rejected
 					' here and not skipped.
@@ -600,7 +600,7 @@ Partial Friend NotInheritable Class clsDbItem
 			Next
 
 			' Find the selected rows
-			adrFound = DirectCast(dtTable.Select(String.Join(" AND ", lststrWhereParts.ToArray)), clsDbItem.clsDrItem())
+			adrFound = DirectCast(dtTable.Select(String.Join(" AND ", lstWhereParts.ToArray)), clsDbItem.clsDrItem())
 
 			' Was the row found?
 			If adrFound Is Nothing OrElse adrFound.Length = 0 Then

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbItem
         Dim drData As clsDrItem = Nothing
 
         Try
-            Dim lststrWhereList As New List(Of String)
+            Dim lstWhereList As New List(Of String)
             Dim strSelectCmd As String = _
                 "SELECT " & _
                     "[BinLocation], " & _
@@ -121,15 +121,15 @@ Partial Friend NotInheritable Class clsDbItem
                     ' Description. String values are compared with LIKE, so "%", "_" and "[" in
                     ' the value act as pattern characters. A value with none of them matches only
                     ' that text.
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
             ' Conditions are joined with AND, so a row must satisfy every parameter. With no
             ' parameters no WHERE clause is added and the whole table is read. There is no ORDER
             ' BY, so which row comes first is left to the server.
-            If lststrWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lststrWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
 
 
             ' Each call opens its own connection from Settings.RmsConnectionString. The Using
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class clsDbItem
         Dim dtData As clsDtItem
 
         Try
-            Dim lststrWhereList As New List(Of String)
+            Dim lstWhereList As New List(Of String)
             Dim strSelectCmd As String = _
                 "SELECT " & _
                     "[BinLocation], " & _
@@ -661,12 +661,12 @@ Partial Friend NotInheritable Class clsDbItem
                 End If
                 ' Unlike the Like variants, strings here are compared with "=". A "%" in the value
                 ' is therefore matched as a literal character, not as a wildcard.
-                lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
             ' A call written as GetDataTable() with no arguments binds to the parameterless
             ' overload, because Visual Basic prefers it over an empty ParamArray. Passing an empty
             ' array explicitly lands here and also reads the whole table.
-            If lststrWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lststrWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
 
 
             Using cnSQL As New SqlConnection(Settings.RmsConnectionString)
@@ -706,7 +706,7 @@ Partial Friend NotInheritable Class clsDbItem
         Dim dtData As clsDtItem
 
         Try
-            Dim lststrWhereList As New List(Of String)
+            Dim lstWhereList As New List(Of String)
             Dim strSelectCmd As String = _
                 "SELECT " & _
                     "[BinLocation], " & _
@@ -799,9 +799,9 @@ Partial Friend NotInheritable Class clsDbItem
                 If Not sp.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
-                lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lststrWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the conditions
             ' are joined. strOrderBy goes in as SQL text under the same rules as
             ' GetDataTableSort(strOrderBy). With no parameters the whole table is returned,
@@ -845,7 +845,7 @@ Partial Friend NotInheritable Class clsDbItem
         Dim dtData As clsDtItem
 
         Try
-            Dim lststrWhereList As New List(Of String)
+            Dim lstWhereList As New List(Of String)
             Dim strSelectCmd As String = _
                 "SELECT " & _
                     "[BinLocation], " & _
@@ -941,13 +941,13 @@ Partial Friend NotInheritable Class clsDbItem
                 If TypeOf sp.Value Is String Then
                     ' For example, "@Description" with value "Blue%" keeps every row whose
                     ' Description starts with "Blue".
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
             ' With no parameters the whole table is read, in whatever order the server returns it.
-            If lststrWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lststrWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then strSelectCmd &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
 
             Using cnSQL As New SqlConnection(Settings.RmsConnectionString)
                 cnSQL.Open()

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         Dim drRow As clsDrItemClass = Nothing
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             ' Columns are mapped onto the typed table by name. This list is repeated in every
             ' method here and has to be changed in all of them together.
             Dim strSQL As String = "SELECT [ID], [Description], [Dimensions], [Title1], [Title2], [Title3], [ClassType], [DBTimeStamp], [UseComponentPrice], [HQID], [ItemLookupCode], [Notes], [DepartmentID], [CategoryID], [Price], [Cost], [SupplierID], [BarcodeFormat], [SubDescription1], [SubDescription2], [SubDescription3], [TaxID] FROM [ItemClass]"
@@ -28,19 +28,19 @@ Partial Friend NotInheritable Class clsDbItemClass
                     ' wildcards. Without them the whole value must match. For example,
                     ' @Description = "Shoe%" gives "[Description] LIKE @Description", which
                     ' matches "Shoes" and "Shoe rack".
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
                     strParam = "[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName
-                    lststrParamList.Add(strParam)
+                    lstParamList.Add(strParam)
                 End If
             Next
 
             ' With no parameters there is no WHERE clause and every row of the table is read.
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
                 ' Conditions are joined with AND, so a row must satisfy every parameter. Two
                 ' parameters give " WHERE [Description] LIKE @Description AND [DepartmentID] =
                 ' @DepartmentID".
-                strSQL &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstParamList.ToArray, " AND ")
             End If
 
             ' The command runs inside stTransaction, which must be Nothing or a transaction on
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         Dim dt As clsDtItemClass
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [Description], [Dimensions], [Title1], [Title2], [Title3], [ClassType], [DBTimeStamp], [UseComponentPrice], [HQID], [ItemLookupCode], [Notes], [DepartmentID], [CategoryID], [Price], [Cost], [SupplierID], [BarcodeFormat], [SubDescription1], [SubDescription2], [SubDescription3], [TaxID] FROM [ItemClass]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
@@ -197,12 +197,12 @@ Partial Friend NotInheritable Class clsDbItemClass
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     strParam = "[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName
-                    lststrParamList.Add(strParam)
+                    lstParamList.Add(strParam)
                 End If
             Next
 
-            If lststrParamList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstParamList.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         Dim dt As clsDtItemClass
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [Description], [Dimensions], [Title1], [Title2], [Title3], [ClassType], [DBTimeStamp], [UseComponentPrice], [HQID], [ItemLookupCode], [Notes], [DepartmentID], [CategoryID], [Price], [Cost], [SupplierID], [BarcodeFormat], [SubDescription1], [SubDescription2], [SubDescription3], [TaxID] FROM [ItemClass]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
@@ -244,12 +244,12 @@ Partial Friend NotInheritable Class clsDbItemClass
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     strParam = "[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName
-                    lststrParamList.Add(strParam)
+                    lstParamList.Add(strParam)
                 End If
             Next
 
-            If lststrParamList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstParamList.ToArray, " AND ")
             End If
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the
             ' conditions.
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         Dim dt As clsDtItemClass
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [Description], [Dimensions], [Title1], [Title2], [Title3], [ClassType], [DBTimeStamp], [UseComponentPrice], [HQID], [ItemLookupCode], [Notes], [DepartmentID], [CategoryID], [Price], [Cost], [SupplierID], [BarcodeFormat], [SubDescription1], [SubDescription2], [SubDescription3], [TaxID] FROM [ItemClass]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
@@ -293,15 +293,15 @@ Partial Friend NotInheritable Class clsDbItemClass
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ElseIf TypeOf (spParam.Value) Is String Then
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
                     strParam = "[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName
-                    lststrParamList.Add(strParam)
+                    lstParamList.Add(strParam)
                 End If
             Next
 
-            If lststrParamList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstParamList.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class clsDbItemClass
         Dim dt As clsDtItemClass
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [Description], [Dimensions], [Title1], [Title2], [Title3], [ClassType], [DBTimeStamp], [UseComponentPrice], [HQID], [ItemLookupCode], [Notes], [DepartmentID], [CategoryID], [Price], [Cost], [SupplierID], [BarcodeFormat], [SubDescription1], [SubDescription2], [SubDescription3], [TaxID] FROM [ItemClass]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
@@ -341,15 +341,15 @@ Partial Friend NotInheritable Class clsDbItemClass
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ElseIf TypeOf (spParam.Value) Is String Then
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
                 Else
                     strParam = "[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName
-                    lststrParamList.Add(strParam)
+                    lstParamList.Add(strParam)
                 End If
             Next
 
-            If lststrParamList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstParamList.ToArray, " AND ")
             End If
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the
             ' conditions.

@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
 		' Filters with "=" on every parameter and sorts by strOrderBy. With no parameters, every
 		' row of ItemMessage is returned in that order.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
@@ -23,11 +23,11 @@ Partial Friend NotInheritable Class clsDbItemMessage
 				' The parameter name without its '@' is used as the column name, so each name must
 				' match an ItemMessage column. For example, "@AgeLimit" gives "[AgeLimit] =
 				' @AgeLimit". Trim removes '@' from both ends of the name.
-				lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+				lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 			Next
 			' With two parameters, "@Title" and "@AgeLimit", this appends " WHERE [Title] = @Title
 			' AND [AgeLimit] = @AgeLimit". Every condition must hold for a row to match.
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			' strOrderBy is appended as raw SQL text, so it must be a non-empty ORDER BY list such
 			' as "[Title], [ID] DESC". An empty string leaves a bare ORDER BY, and the query fails
@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
 	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsItemMessage
 		' String-valued parameters match with LIKE and all others with "=". No order is applied.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
@@ -82,13 +82,13 @@ Partial Friend NotInheritable Class clsDbItemMessage
 					' A String value is matched with LIKE, so the caller puts any % or _ wildcards
 					' in the value itself. For example, "@Title" with "Sale%" matches titles that
 					' start with "Sale".
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
 				Else
 					' Values that are not Strings, including DBNull, take this "=" branch.
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 				End If
 			Next
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			' Get a data adapter and the database table '
 			Using scmdADO As New SqlCommand(strSQLQuery, scConnection)
@@ -119,19 +119,19 @@ Partial Friend NotInheritable Class clsDbItemMessage
 		' This works like GetDataSetLike, with the rows then sorted by strOrderBy. The same
 		' non-empty rule applies to strOrderBy.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
 			For Each spCurrentParam As SqlParameter In aspParams
 				If Not spCurrentParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrentParam.ParameterName)
 				If TypeOf spCurrentParam.Value Is String Then
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
 				Else
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 				End If
 			Next
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 			strSQLQuery &= " ORDER BY " & strOrderBy
 
 			' Get a data adapter and the database table '
@@ -255,15 +255,15 @@ Partial Friend NotInheritable Class clsDbItemMessage
 		' Every row that matches is returned, not just one. With no parameters, the whole table is
 		' returned.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
 			For Each spCurrentParam As SqlParameter In aspParams
 				If Not spCurrentParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrentParam.ParameterName)
-				lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+				lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 			Next
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			' Get a data adapter and the database table '
 			Using scmdADO As New SqlCommand(strSQLQuery, scConnection)
@@ -292,19 +292,19 @@ Partial Friend NotInheritable Class clsDbItemMessage
 	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsItemMessage
 		' String-valued parameters match with LIKE, so several rows may come back.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
 			For Each spCurrentParam As SqlParameter In aspParams
 				If Not spCurrentParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrentParam.ParameterName)
 				If TypeOf spCurrentParam.Value Is String Then
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
 				Else
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 				End If
 			Next
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			' Get a data adapter and the database table '
 			Using scmdADO As New SqlCommand(strSQLQuery, scConnection)
@@ -373,15 +373,15 @@ Partial Friend NotInheritable Class clsDbItemMessage
 		' Filters with "=" on every parameter and returns the first match. With no parameters,
 		' this is the first row of the whole table.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
 			For Each spCurrentParam As SqlParameter In aspParams
 				If Not spCurrentParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrentParam.ParameterName)
-				lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+				lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 			Next
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			' Get a data adapter and the database table '
 			Using scmdADO As New SqlCommand(strSQLQuery, scConnection, stTransaction)
@@ -416,19 +416,19 @@ Partial Friend NotInheritable Class clsDbItemMessage
 		' String-valued parameters match with LIKE. A wildcard pattern can match many rows, and
 		' only the first is returned.
 		Try
-			Dim lststrColumnValuePairs As New List(Of String)
+			Dim lstColumnValuePairs As New List(Of String)
 			Dim strSQLQuery As String = "SELECT [HQID], [ID], [Title], [AgeLimit], [Message], [DBTimeStamp] FROM [ItemMessage]"
 
 			' Loop through parameters, validating & constructing. Also, parameters may be optional. '
 			For Each spCurrentParam As SqlParameter In aspParams
 				If Not spCurrentParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurrentParam.ParameterName)
 				If TypeOf spCurrentParam.Value Is String Then
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] LIKE " & spCurrentParam.ParameterName)
 				Else
-					lststrColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
+					lstColumnValuePairs.Add("[" & spCurrentParam.ParameterName.Trim("@"c) & "] = " & spCurrentParam.ParameterName)
 				End If
 			Next
-			If lststrColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lststrColumnValuePairs.ToArray, " AND ")
+			If lstColumnValuePairs.Count > 0 Then strSQLQuery &= " WHERE " & Join(lstColumnValuePairs.ToArray, " AND ")
 
 			' Get a data adapter and the database table '
 			Using scmdADO As New SqlCommand(strSQLQuery, scConnection, stTransaction)

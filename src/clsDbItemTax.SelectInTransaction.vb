@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbItemTax
     ) As clsDtItemTax
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             ' This column list is repeated in every method here and fills the typed ItemTax table;
             ' change all copies together when the table changes.
@@ -38,11 +38,11 @@ Partial Friend NotInheritable Class clsDbItemTax
                 ' The parameter name doubles as the column name, so "@Code" becomes "[Code] =
                 ' @Code". Trim strips '@' from both ends, so the remaining name must match an
                 ' ItemTax column exactly.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' With no parameters the list stays empty, no WHERE clause is added and every row is
             ' returned. Several parameters are combined with AND, so a row must match all of them.
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' strOrderBy is appended verbatim after the WHERE clause, so it must be a complete
             ' ORDER BY list such as "[Code], [ID] DESC". An empty string leaves a bare " ORDER BY
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbItemTax
     ) As clsDtItemTax
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
              "SELECT [HQID], [ID], [Description], [Options], [TaxID01], [ShowOnReceipt01], [TaxID02], [ShowOnReceipt02], " & _
@@ -112,12 +112,12 @@ Partial Friend NotInheritable Class clsDbItemTax
                     ' wildcards in the value itself; a string without wildcards matches like an
                     ' exact comparison. Non-string values, including DBNull.Value, take the
                     ' equality branch. The test reads Value, so it must be set before the call.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create command
             Using cmdTemp As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -153,7 +153,7 @@ Partial Friend NotInheritable Class clsDbItemTax
     ) As clsDtItemTax
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
              "SELECT [HQID], [ID], [Description], [Options], [TaxID01], [ShowOnReceipt01], [TaxID02], [ShowOnReceipt02], " & _
@@ -166,12 +166,12 @@ Partial Friend NotInheritable Class clsDbItemTax
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf (spParam.Value) Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class clsDbItemTax
     ) As clsDsItemTax
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
              "SELECT [HQID], [ID], [Description], [Options], [TaxID01], [ShowOnReceipt01], [TaxID02], [ShowOnReceipt02], " & _
@@ -377,9 +377,9 @@ Partial Friend NotInheritable Class clsDbItemTax
 
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create command
             Using cmdTemp As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbItemTax
     ) As clsDsItemTax
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
              "SELECT [HQID], [ID], [Description], [Options], [TaxID01], [ShowOnReceipt01], [TaxID02], [ShowOnReceipt02], " & _
@@ -427,9 +427,9 @@ Partial Friend NotInheritable Class clsDbItemTax
 
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -465,7 +465,7 @@ Partial Friend NotInheritable Class clsDbItemTax
     ) As clsDsItemTax
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
 
             Dim strSQL As String = _
              "SELECT [HQID], [ID], [Description], [Options], [TaxID01], [ShowOnReceipt01], [TaxID02], [ShowOnReceipt02], " & _
@@ -478,12 +478,12 @@ Partial Friend NotInheritable Class clsDbItemTax
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf (spParam.Value) Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create command
             Using cmdTemp As New SqlCommand(strSQL, scConnection, stTransaction)

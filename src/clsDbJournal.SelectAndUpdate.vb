@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbJournal
     ''' </summary>
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-        Dim lststrParamList As New List(Of String)
+        Dim lstParamList As New List(Of String)
         Try
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
@@ -17,10 +17,10 @@ Partial Friend NotInheritable Class clsDbJournal
                     ' "[BatchNumber] = @BatchNumber". @ID is reserved for the WHERE clause. At
                     ' least one parameter is needed; with none there is nothing after SET and the
                     ' server rejects the statement.
-                    lststrParamList.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            Dim strSql As String = "UPDATE [Journal] SET " & String.Join(", ", lststrParamList.ToArray()) & " WHERE [ID] = @ID"
+            Dim strSql As String = "UPDATE [Journal] SET " & String.Join(", ", lstParamList.ToArray()) & " WHERE [ID] = @ID"
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15 '// seconds
                 scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -87,16 +87,16 @@ Partial Friend NotInheritable Class clsDbJournal
     ''' </summary>
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-        Dim lststrParamList As New List(Of String)
+        Dim lstParamList As New List(Of String)
         Try
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            Dim strSql As String = "UPDATE [Journal] SET " & String.Join(", ", lststrParamList.ToArray()) & " WHERE [ID] = @ID"
+            Dim strSql As String = "UPDATE [Journal] SET " & String.Join(", ", lstParamList.ToArray()) & " WHERE [ID] = @ID"
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15 '// seconds
                 scCommand.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -155,17 +155,17 @@ Partial Friend NotInheritable Class clsDbJournal
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrJournal
         Dim drJournal As clsDrJournal = Nothing
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
                     ' Trim also strips a trailing "@", unlike the TrimStart used by Update.
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrParamList.ToArray(), " AND ")
+            If lstParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lstParamList.ToArray(), " AND ")
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class clsDbJournal
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrJournal
         Dim drJournal As clsDrJournal = Nothing
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
@@ -206,12 +206,12 @@ Partial Friend NotInheritable Class clsDbJournal
                     ' String values use LIKE, so callers put % or _ wildcards in the value itself;
                     ' without them the pattern must match the whole column. Other types, DBNull
                     ' included, use "=", and "= NULL" matches no row under default ANSI_NULLS.
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrParamList.ToArray(), " AND ")
+            If lstParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lstParamList.ToArray(), " AND ")
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -331,16 +331,16 @@ Partial Friend NotInheritable Class clsDbJournal
     Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtJournal
         Dim dtJournal As clsDtJournal
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrParamList.ToArray(), " AND ")
+            If lstParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lstParamList.ToArray(), " AND ")
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scConnection.Open()
                 Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -369,16 +369,16 @@ Partial Friend NotInheritable Class clsDbJournal
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtJournal
         Dim dtJournal As clsDtJournal
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrParamList.ToArray(), " AND ")
+            If lstParamList.Count > 0 Then strSql = strSql & " WHERE " & Join(lstParamList.ToArray(), " AND ")
             ' Same whitelist as the unfiltered sort. It runs before any connection is opened, so a
             ' bad sort order costs no round trip.
             If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^\s*\[?(ID|StoreID|Time|TransactionType|ReferenceID|CashierID|CustomerID|OrderHistoryID|BatchNumber|ReceiptText|DBTimeStamp|Compressed|ReceiptCompressed)\]?(\s+(ASC|DESC))?\s*(,\s*\[?(ID|StoreID|Time|TransactionType|ReferenceID|CashierID|CustomerID|OrderHistoryID|BatchNumber|ReceiptText|DBTimeStamp|Compressed|ReceiptCompressed)\]?(\s+(ASC|DESC))?\s*)*$", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then

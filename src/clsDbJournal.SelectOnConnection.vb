@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbJournal
 	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtJournal
 
 		Try
-			Dim lststrWhere As New Generic.List(Of String)
+			Dim lstWhere As New Generic.List(Of String)
 			Dim spParam As SqlParameter
 			Dim strSql As String
 			strSql = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
@@ -30,17 +30,17 @@ Partial Friend NotInheritable Class clsDbJournal
 					' wildcards. For example, "@ReceiptText" holding "%VOID%" becomes
 					' "[ReceiptText] LIKE @ReceiptText" and matches any receipt containing
 					' VOID. A value with no %, _ or [ acts as an exact match.
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
 					' Any non-string value, including DBNull.Value, is compared with "=".
 					' Under SQL Server's default ANSI_NULLS setting, "= NULL" matches no rows.
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' With no parameters, no WHERE clause is added and every Journal row is returned.
-			If lststrWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 				' Filters are joined with AND, so each extra parameter narrows the result.
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' strOrderBy is appended as written, so it must be a valid ORDER BY list such as
 			' "[Time] DESC, [ID]". An empty string leaves a bare ORDER BY, and the query
@@ -246,7 +246,7 @@ Partial Friend NotInheritable Class clsDbJournal
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsJournal
 
 		Try
-			Dim lststrWhere As New Generic.List(Of String)
+			Dim lstWhere As New Generic.List(Of String)
 			Dim spParam As SqlParameter
 			Dim strSql As String
 			strSql = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
@@ -258,10 +258,10 @@ Partial Friend NotInheritable Class clsDbJournal
 				End If
 				' String values are compared with "=" here as well, so %, _ and [ are matched
 				' literally.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmdSql As New SqlCommand(strSql, scConnection)
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbJournal
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsJournal
 
 		Try
-			Dim lststrWhere As New Generic.List(Of String)
+			Dim lstWhere As New Generic.List(Of String)
 			Dim spParam As SqlParameter
 			Dim strSql As String
 			strSql = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
@@ -309,10 +309,10 @@ Partial Friend NotInheritable Class clsDbJournal
 						"missing leading '@'. Parameter: " & spParam.ParameterName _
 					)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			strSql &= " ORDER BY " & strOrderBy
 
@@ -352,7 +352,7 @@ Partial Friend NotInheritable Class clsDbJournal
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsJournal
 
 		Try
-			Dim lststrWhere As New Generic.List(Of String)
+			Dim lstWhere As New Generic.List(Of String)
 			Dim spParam As SqlParameter
 			Dim strSql As String
 			strSql = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
@@ -363,13 +363,13 @@ Partial Friend NotInheritable Class clsDbJournal
 					)
 				End If
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmdSql As New SqlCommand(strSql, scConnection)
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbJournal
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsJournal
 
 		Try
-			Dim lststrWhere As New Generic.List(Of String)
+			Dim lstWhere As New Generic.List(Of String)
 			Dim spParam As SqlParameter
 			Dim strSql As String
 			strSql = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
@@ -419,13 +419,13 @@ Partial Friend NotInheritable Class clsDbJournal
 					)
 				End If
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			strSql &= " ORDER BY " & strOrderBy
 
@@ -576,7 +576,7 @@ Partial Friend NotInheritable Class clsDbJournal
 	 ByVal ParamArray aspParams() As SqlParameter) As clsDsJournal
 
 		Try
-			Dim lststrWhere As New Generic.List(Of String)
+			Dim lstWhere As New Generic.List(Of String)
 			Dim spParam As SqlParameter
 			Dim strSql As String
 			strSql = "SELECT [ID], [StoreID], [Time], [TransactionType], [ReferenceID], [CashierID], [CustomerID], [OrderHistoryID], [BatchNumber], [ReceiptText], [DBTimeStamp], [Compressed], [ReceiptCompressed] FROM [Journal]"
@@ -586,10 +586,10 @@ Partial Friend NotInheritable Class clsDbJournal
 						"missing leading '@'. Parameter: " & spParam.ParameterName _
 					)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using cmdSql As New SqlCommand(strSql, scConnection)

@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class clsDbKit
         Dim dtData As clsDtKit
 
         Try
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
             Dim strSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]"
             For Each spParam As SqlParameter In aspParams
                 ' Each parameter name serves as both the column name and the placeholder, so
@@ -116,12 +116,12 @@ Partial Friend NotInheritable Class clsDbKit
                 ' clause would compare the column with itself and match every non-null row, so
                 ' such names are refused.
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' With no parameters there is no WHERE clause and the whole table is returned. Several
             ' parameters are combined with AND, so a row must match all of them.
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             Using cnData As SqlConnection = New SqlConnection(Settings.RmsConnectionString)
                 cnData.Open()
@@ -152,14 +152,14 @@ Partial Friend NotInheritable Class clsDbKit
         Dim dtData As clsDtKit
 
         Try
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
             Dim strSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]"
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' The sort text is checked after the WHERE text is built but before connecting. A
             ' rejected expression throws before any database work is done.
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbKit
         Dim dtData As clsDtKit
 
         Try
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
             Dim strSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]"
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -199,13 +199,13 @@ Partial Friend NotInheritable Class clsDbKit
                 ' wildcards; without them the value must match exactly. Values of any other type,
                 ' including DBNull, are compared with "=".
                 If TypeOf (spParam.Value) Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             Using cnData As SqlConnection = New SqlConnection(Settings.RmsConnectionString)
                 cnData.Open()
@@ -233,19 +233,19 @@ Partial Friend NotInheritable Class clsDbKit
         Dim dtData As clsDtKit
 
         Try
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
             Dim strSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]"
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Uses the same LIKE and "=" split and the same name rule as GetDataTableLike.
                 If TypeOf (spParam.Value) Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' As in GetDataTableSort, an empty or Nothing sort text passes the check but leaves a
             ' bare ORDER BY that the server rejects.
@@ -394,16 +394,16 @@ Partial Friend NotInheritable Class clsDbKit
         Dim dsData As clsDsKit
 
         Try
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
             Dim strSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]"
             For Each spParam As SqlParameter In aspParams
                 ' Uses the same name rule and AND combination as GetDataTable. Passing no
                 ' parameters returns every row.
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             Using cnData As SqlConnection = New SqlConnection(Settings.RmsConnectionString)
                 cnData.Open()
@@ -430,14 +430,14 @@ Partial Friend NotInheritable Class clsDbKit
         Dim dsData As clsDsKit
 
         Try
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
             Dim strSQL As String = "SELECT [ID], [KitItemID], [ComponentItemID], [Quantity], [DBTimeStamp] FROM [Kit]"
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' The sort text is checked before connecting, and an empty or Nothing expression still
             ' ends in a server error.

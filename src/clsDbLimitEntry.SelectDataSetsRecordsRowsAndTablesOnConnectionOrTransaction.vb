@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDsLimitEntry
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -97,10 +97,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                                                    prmParam.ParameterName)
                 End If
                 ' Trim removes '@' from both ends of the name, not only the leading one.
-                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 With cmdCommand
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDsLimitEntry
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -146,13 +146,13 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                 ' DBNull.Value is not a String and gets "=". With ANSI_NULLS on, "= NULL" matches
                 ' no row.
                 If TypeOf prmParam.Value Is String Then
-                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
+                    lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                    lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection)
                 With cmdCommand
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
         Dim drReturn As clsDrLimitEntry = Nothing
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -241,10 +241,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                                                    prmParam.ParameterName)
                 End If
-                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
         Dim drReturn As clsDrLimitEntry = Nothing
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -293,13 +293,13 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                                                    prmParam.ParameterName)
                 End If
                 If TypeOf prmParam.Value Is String Then
-                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
+                    lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                    lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
@@ -434,7 +434,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDtLimitEntry
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -444,10 +444,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                                                    prmParam.ParameterName)
                 End If
-                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDtLimitEntry
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -489,10 +489,10 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                                                    prmParam.ParameterName)
                 End If
-                lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filters.
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbLimitEntry
       ByVal ParamArray aspParams() As SqlParameter) As clsDtLimitEntry
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
               "SELECT [ID], [ItemID], [Units], [DBTimeStamp] " & _
               "FROM [LimitEntry]"
@@ -536,13 +536,13 @@ Partial Friend NotInheritable Class clsDbLimitEntry
                                                    prmParam.ParameterName)
                 End If
                 If TypeOf prmParam.Value Is String Then
-                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
+                    lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] LIKE " & prmParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
+                    lstWhere.Add("[" & prmParam.ParameterName.Trim("@"c) & "] = " & prmParam.ParameterName)
                 End If
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 With cmdCommand

@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
   Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Config
     Try
       ' build WHERE clause
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim spParam As SqlParameter
 
       Dim strSQL As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -90,12 +90,12 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         End If
         ' Each parameter name, minus its leading and trailing '@', becomes the column name, and
         ' the same name is the placeholder. For example, "@Property" gives [Property] = @Property.
-        lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
       ' With no parameters there is no WHERE clause and every row is returned. Several parameters
       ' are combined with AND.
-      If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+      If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
       Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
         scCommand.CommandTimeout = 15
         ' A SqlParameter can belong to only one command's parameter collection. Each call
@@ -127,7 +127,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' build WHERE clause
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim spParam As SqlParameter
 
       Dim strSQL As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -136,10 +136,10 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
-      If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+      If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
       ' ORDER BY has to follow the WHERE clause, so it is appended only after the filters.
       strSQL &= " ORDER BY " & strOrderBy
       Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
   Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Config
     Try
       ' build WHERE clause
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim spParam As SqlParameter
 
       Dim strSQL As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -180,13 +180,13 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         ' string without wildcards matches much like equality. Values of other types are compared
         ' with =.
         If TypeOf (spParam.Value) Is String Then
-          lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+      If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
       Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
         scCommand.CommandTimeout = 15
         scCommand.Parameters.AddRange(aspParams)
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' build WHERE clause
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim spParam As SqlParameter
 
       Dim strSQL As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -225,13 +225,13 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         If TypeOf (spParam.Value) Is String Then
-          lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+      If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
       ' As above, the sort is appended last so it follows any WHERE clause.
       strSQL &= " ORDER BY " & strOrderBy
       Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
   Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Config
     Try
       ' build WHERE clause
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim spParam As SqlParameter
 
       Dim strSQL As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -324,10 +324,10 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         ' Filters here are always equality, regardless of value type.
-        lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
       Next
 
-      If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+      If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
       Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
         scCommand.CommandTimeout = 15
         scCommand.Parameters.AddRange(aspParams)
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
   Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Config
     Try
       ' build WHERE clause
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
       Dim spParam As SqlParameter
 
       Dim strSQL As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -365,13 +365,13 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         ' String values use LIKE and other types use =, as in GetDataSetLike, so the caller
         ' controls the wildcards.
         If TypeOf (spParam.Value) Is String Then
-          lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
         End If
       Next
 
-      If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+      If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
       Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
         scCommand.CommandTimeout = 15
         scCommand.Parameters.AddRange(aspParams)
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
       ByVal ParamArray aspParams() As SqlParameter _
     ) As clsDrMRS_Config
     ' build WHERE clause
-    Dim lststrWhere As New List(Of String)
+    Dim lstWhere As New List(Of String)
     Dim spParam As SqlParameter
     Dim adrDataRows() As clsDrMRS_Config
     Try
@@ -495,19 +495,19 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         If TypeOf (spParam.Value) Is String Then
           ' String values are quoted for the filter expression, with embedded quotes doubled. For
           ' example, O'Brien becomes Property = 'O''Brien'.
-          lststrWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
+          lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
         ElseIf TypeOf (spParam.Value) Is Boolean Then
           ' Concatenating a Boolean gives "True" or "False", so the condition reads like Flag =
           ' 'True'.
-          lststrWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
+          lstWhere.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, Boolean) & "'")
         ElseIf TypeOf (spParam.Value) Is Date Then
           ' The date is formatted with the invariant culture, so the filter text does not change
           ' with the user's regional settings.
-          lststrWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0:MM/dd/yyyy HH:mm:ss.fffffff}#", spParam.Value))
+          lstWhere.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0:MM/dd/yyyy HH:mm:ss.fffffff}#", spParam.Value))
         ElseIf IsNumeric(spParam.Value) Then
           ' Numbers use the invariant culture so the decimal separator is always a dot. For
           ' example, 1.5 gives Qty = 1.5, never Qty = 1,5.
-          lststrWhere.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+          lstWhere.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
         Else
           ' Any other value type cannot be written into the filter, so it is rejected rather than
           ' silently ignored.
@@ -517,7 +517,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 
       ' DataTable.Select gets the conditions joined with AND. With no parameters the filter is an
       ' empty string, which selects every row, so the first row of the table comes back.
-      adrDataRows = dtTable.Select(String.Join(" AND ", lststrWhere.ToArray))
+      adrDataRows = dtTable.Select(String.Join(" AND ", lstWhere.ToArray))
 
       ' No match returns Nothing instead of throwing, so callers must test for Nothing. When
       ' several rows match, only the first row Select returns is used.

@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     Try
 
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrParamList As New List(Of String)
+      Dim lstParamList As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -38,15 +38,15 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         End If
 
         ' Add fragments for this parameter.
-        lststrParamList.Add( _
+        lstParamList.Add( _
           "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
       Next
 
       ' Were there any parameterized columns?
-      If lststrParamList.Count > 0 Then
+      If lstParamList.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstParamList.ToArray, " AND ")
       End If
 
       ' Each call opens its own connection from Settings.RmsConnectionString and disposes of it
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     ' is wrapped like any other failure.
     Try
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrFragments As New List(Of String)
+      Dim lstFragments As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -123,15 +123,15 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         End If
 
         ' Add fragments for this parameter.
-        lststrFragments.Add( _
+        lstFragments.Add( _
           "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
       Next
 
       ' Were there any parameterized columns?
-      If lststrFragments.Count > 0 Then
+      If lstFragments.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrFragments.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstFragments.ToArray, " AND ")
       End If
 
       ' Add the ORDER BY clause to the SELECT statement.
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     Try
 
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrParamList As New List(Of String)
+      Dim lstParamList As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -204,19 +204,19 @@ Partial Friend NotInheritable Class clsDbMRS_Config
           ' Only String values get LIKE, so the caller puts the wildcards in the value; "Sync%"
           ' matches every property starting with Sync. A string with no wildcard behaves like
           ' equality. Nothing, DBNull and values of other types take the = branch below.
-          lststrParamList.Add( _
+          lstParamList.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] LIKE " & spLoop.ParameterName)
         Else
-          lststrParamList.Add( _
+          lstParamList.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
         End If
       Next
 
       ' Were there any parameterized columns?
-      If lststrParamList.Count > 0 Then
+      If lstParamList.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstParamList.ToArray, " AND ")
       End If
 
       Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     ' GetDataTableSort.
     Try
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrFragments As New List(Of String)
+      Dim lstFragments As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -284,19 +284,19 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         ' Add fragments for this parameter.
         If TypeOf spLoop.Value Is String Then
           ' String values are patterns, and the caller supplies the wildcards.
-          lststrFragments.Add( _
+          lstFragments.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] LIKE " & spLoop.ParameterName)
         Else
-          lststrFragments.Add( _
+          lstFragments.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
         End If
       Next
 
       ' Were there any parameterized columns?
-      If lststrFragments.Count > 0 Then
+      If lstFragments.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrFragments.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstFragments.ToArray, " AND ")
       End If
 
       ' Add the ORDER BY clause to the SELECT statement.
@@ -555,7 +555,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     Try
 
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrParamList As New List(Of String)
+      Dim lstParamList As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -569,15 +569,15 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         End If
 
         ' Add fragments for this parameter.
-        lststrParamList.Add( _
+        lstParamList.Add( _
           "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
       Next
 
       ' Were there any parameterized columns?
-      If lststrParamList.Count > 0 Then
+      If lstParamList.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstParamList.ToArray, " AND ")
       End If
 
       Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
@@ -629,7 +629,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     ' same.
     Try
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrFragments As New List(Of String)
+      Dim lstFragments As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -643,15 +643,15 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         End If
 
         ' Add fragments for this parameter.
-        lststrFragments.Add( _
+        lstFragments.Add( _
           "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
       Next
 
       ' Were there any parameterized columns?
-      If lststrFragments.Count > 0 Then
+      If lstFragments.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrFragments.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstFragments.ToArray, " AND ")
       End If
 
       ' Add the ORDER BY clause to the SELECT statement.
@@ -706,7 +706,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     Try
 
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrParamList As New List(Of String)
+      Dim lstParamList As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -722,19 +722,19 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         ' Add fragments for this parameter.
         If TypeOf spLoop.Value Is String Then
           ' String values are patterns, and the caller supplies the wildcards.
-          lststrParamList.Add( _
+          lstParamList.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] LIKE " & spLoop.ParameterName)
         Else
-          lststrParamList.Add( _
+          lstParamList.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
         End If
       Next
 
       ' Were there any parameterized columns?
-      If lststrParamList.Count > 0 Then
+      If lstParamList.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstParamList.ToArray, " AND ")
       End If
 
       Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
@@ -785,7 +785,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     ' This is the DataSet form of GetDataTableLikeSort.
     Try
       ' Declare and instantiate the SQL Fragments object.
-      Dim lststrFragments As New List(Of String)
+      Dim lstFragments As New List(Of String)
 
       ' Declare the SQL SELECT statement.
       Dim strSelect As String = "SELECT [Property], [Value] FROM [MRS_Config]"
@@ -801,19 +801,19 @@ Partial Friend NotInheritable Class clsDbMRS_Config
         ' Add fragments for this parameter.
         If TypeOf spLoop.Value Is String Then
           ' String values are patterns, and the caller supplies the wildcards.
-          lststrFragments.Add( _
+          lstFragments.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] LIKE " & spLoop.ParameterName)
         Else
-          lststrFragments.Add( _
+          lstFragments.Add( _
             "[" & spLoop.ParameterName.Trim("@") & "] = " & spLoop.ParameterName)
         End If
       Next
 
       ' Were there any parameterized columns?
-      If lststrFragments.Count > 0 Then
+      If lstFragments.Count > 0 Then
 
         ' Add the WHERE clause to the SELECT statement.
-        strSelect &= " WHERE " & Join(lststrFragments.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstFragments.ToArray, " AND ")
       End If
 
       ' Add the ORDER BY clause to the SELECT statement.

@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 		Try
 			Dim dsT As clsDsMRS_Sync
 			' Holds one condition per parameter, in parameter order.
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -24,12 +24,12 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				If Not spT.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spT.ParameterName)
 				End If
-				lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+				lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 			Next
 			' With no parameters there is no WHERE clause and every row in the table is read.
 			' Several parameters are combined with AND, so a row must satisfy all of them.
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' SafeOrderBy throws before any command is created if the sort text names anything
 			' other than a table column.
@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 		Try
 			Dim dsT As clsDsMRS_Sync
 			' Holds one condition per parameter, in parameter order.
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -85,13 +85,13 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				' value itself. A string without wildcards matches the whole field. Other values,
 				' including DBNull, use equality.
 				If TypeOf (spT.Value) Is String Then
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
 				Else
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdT As New SqlCommand(strSql, scConnection)
 				cmdT.CommandTimeout = 15
@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 
 		Try
 			Dim dsT As clsDsMRS_Sync
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -134,13 +134,13 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				' Only a String value is compared with LIKE, and it must carry its own wildcards.
 				' All other values use equality.
 				If TypeOf (spT.Value) Is String Then
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
 				Else
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' The sort is appended after the WHERE clause. SafeOrderBy throws before any command
 			' is created if the text names anything other than a table column.
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 
 		Try
 			Dim dsT As clsDsMRS_Sync
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -278,10 +278,10 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				If Not spT.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spT.ParameterName)
 				End If
-				lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+				lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' No row limit is applied. Every matching row is filled, so a search that hits several
 			' rows returns them all in the data set.
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 
 		Try
 			Dim dsT As clsDsMRS_Sync
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -326,13 +326,13 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				' Only a String value is compared with LIKE, and it must carry its own wildcards.
 				' All other values use equality.
 				If TypeOf (spT.Value) Is String Then
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
 				Else
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' No row limit is applied. Every matching row is filled, so a search that hits several
 			' rows returns them all in the data set.
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 		GetDataRow = Nothing
 		Try
 			Dim drT As clsDrMRS_Sync = Nothing
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -407,10 +407,10 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				If Not spT.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spT.ParameterName)
 				End If
-				lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+				lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdT As New SqlCommand(strSql, scConnection, stTransaction)
 				cmdT.CommandTimeout = 15
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 		GetDataRowLike = Nothing
 		Try
 			Dim drT As clsDrMRS_Sync = Nothing
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = ("SELECT [SyncID], [MachineName], [Timestamp], [Operation] FROM [MRS_Sync]")
 			Dim spT As SqlParameter
 
@@ -458,13 +458,13 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				' Only a String value is compared with LIKE, and it must carry its own wildcards.
 				' All other values use equality.
 				If TypeOf (spT.Value) Is String Then
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] LIKE " & spT.ParameterName)
 				Else
-					lststrWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
+					lstWhere.Add("[" & spT.ParameterName.Trim("@"c) & "] = " & spT.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			Using cmdT As New SqlCommand(strSql, scConnection, stTransaction)
 				cmdT.CommandTimeout = 15

@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' </summary>
 	Friend Shared Sub Update(ByVal intSyncID As Integer, _
 		ByVal ParamArray aspParams() As SqlParameter)
-		Dim lststrUpdateFields As New List(Of String)
+		Dim lstUpdateFields As New List(Of String)
 		Dim strSQL As String
 		Dim scConnection As SqlConnection
 
@@ -303,11 +303,11 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				End If		'If Not spParam.ParameterName.StartsWith("@")
 
 				' For example, "@Operation" gives "[Operation] = @Operation".
-				lststrUpdateFields.Add("[" & spParam.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstUpdateFields.Add("[" & spParam.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next spParam		'For Each spParam As SqlParameter In aspParams
 
 			'generate full SQL
-			strSQL = "UPDATE [MRS_Sync] SET " & String.Join(", ", lststrUpdateFields.ToArray) & " WHERE [SyncID] = @SyncID"
+			strSQL = "UPDATE [MRS_Sync] SET " & String.Join(", ", lstUpdateFields.ToArray) & " WHERE [SyncID] = @SyncID"
 
 			'insert new row
 			scConnection = New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -378,7 +378,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' </summary>
 	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal intSyncID As Integer, _
 		ByVal ParamArray aspParams() As SqlParameter)
-		Dim lststrUpdateFields As New List(Of String)
+		Dim lstUpdateFields As New List(Of String)
 		Dim strSQL As String
 		Dim scCommand As SqlCommand
 
@@ -389,11 +389,11 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If		'If Not spParam.ParameterName.StartsWith("@")
 
-				lststrUpdateFields.Add("[" & spParam.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstUpdateFields.Add("[" & spParam.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next spParam		'For Each spParam As SqlParameter In aspParams
 
 			'generate full SQL
-			strSQL = "UPDATE [MRS_Sync] SET " & String.Join(", ", lststrUpdateFields.ToArray) & " WHERE [SyncID] = @SyncID"
+			strSQL = "UPDATE [MRS_Sync] SET " & String.Join(", ", lstUpdateFields.ToArray) & " WHERE [SyncID] = @SyncID"
 
 			'update any modified fields
 			scCommand = New SqlCommand(strSQL, scConnection)
@@ -456,7 +456,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' </summary>
 	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
 		ByVal intSyncID As Integer, ByVal ParamArray aspParams() As SqlParameter)
-		Dim lststrUpdateFields As New List(Of String)
+		Dim lstUpdateFields As New List(Of String)
 		Dim strSQL As String
 		Dim scCommand As SqlCommand
 
@@ -467,11 +467,11 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If		'If Not spParam.ParameterName.StartsWith("@")
 
-				lststrUpdateFields.Add("[" & spParam.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstUpdateFields.Add("[" & spParam.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next spParam		'For Each spParam As SqlParameter In aspParams
 
 			'generate full SQL
-			strSQL = "UPDATE [MRS_Sync] SET " & String.Join(", ", lststrUpdateFields.ToArray) & " WHERE [SyncID] = @SyncID"
+			strSQL = "UPDATE [MRS_Sync] SET " & String.Join(", ", lstUpdateFields.ToArray) & " WHERE [SyncID] = @SyncID"
 
 			'update any modified fields
 			scCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -545,7 +545,7 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 	''' </summary>
 	Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrMRS_Sync
 		Dim drReturnValue As clsDrMRS_Sync = Nothing
-		Dim lststrSelectFields As New List(Of String)
+		Dim lstSelectFields As New List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -560,13 +560,13 @@ Partial Friend NotInheritable Class clsDbMRS_Sync
 				' Trim strips '@' from both ends, where Update uses TrimStart. For example,
 				' "@MachineName" and "@Operation" give "WHERE [MachineName] = @MachineName AND
 				' [Operation] = @Operation".
-				lststrSelectFields.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
+				lstSelectFields.Add("[" & spParam.ParameterName.Trim(New Char() {"@"c}) & "] = " & spParam.ParameterName)
 			Next spParam		'For Each spParam As SqlParameter In aspParams
 
 			'generate full SQL
-			If (lststrSelectFields.Count > 0) Then
-				strSQL &= " WHERE " & Join(lststrSelectFields.ToArray, " AND ")
-			End If		'If (lststrSelectFields.Count > 0)
+			If (lstSelectFields.Count > 0) Then
+				strSQL &= " WHERE " & Join(lstSelectFields.ToArray, " AND ")
+			End If		'If (lstSelectFields.Count > 0)
 
 			'retreive row from database
 			Using scConnection As SqlConnection = New SqlConnection(modDeclarations.Settings.RmsConnectionString)

@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -159,16 +159,16 @@ Partial Friend NotInheritable Class clsDbMacro
 
                 ' Trim strips '@' from both ends of the name, so each parameter must be named
                 ' exactly after a Macro column.
-                lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
                 ' Conditions are joined with AND, so a row must match every parameter. With no
                 ' parameters there is no WHERE and every row in Macro is returned.
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -243,24 +243,24 @@ Partial Friend NotInheritable Class clsDbMacro
                 ' or _, bracket it, as in "10[%]".
                 If TypeOf (spParam.Value) Is String Then
 
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
                 Else
 
                     ' Every non-string value, numbers included, is compared with = and needs an
                     ' exact match.
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
                 End If
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
                 ' For example, @RegisterID = 3 and @Caption = "Sale%" give "WHERE [RegisterID] =
                 ' @RegisterID AND [Caption] LIKE @Caption".
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -398,14 +398,14 @@ Partial Friend NotInheritable Class clsDbMacro
 
                 ' The same name rule as GetRecord applies: the trimmed name is the column, the
                 ' full name is the placeholder.
-                lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 
@@ -468,7 +468,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -489,20 +489,20 @@ Partial Friend NotInheritable Class clsDbMacro
                 ' values use =.
                 If TypeOf (spParam.Value) Is String Then
 
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
                 Else
 
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
                 End If
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 
@@ -722,7 +722,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -742,14 +742,14 @@ Partial Friend NotInheritable Class clsDbMacro
 
                 ' Each parameter becomes an exact-match condition on the column named by its
                 ' trimmed name.
-                lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 
@@ -798,7 +798,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -816,14 +816,14 @@ Partial Friend NotInheritable Class clsDbMacro
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 
@@ -882,7 +882,7 @@ Partial Friend NotInheritable Class clsDbMacro
         Try
 
             ' Build list of parameters
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
 
             ' SQL Statement
             Dim strSql As String = "SELECT [ID], " & _
@@ -904,23 +904,23 @@ Partial Friend NotInheritable Class clsDbMacro
                 ' neither behaves like an exact match.
                 If TypeOf (spParam.Value) Is String Then
 
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 
                 Else
 
                     ' Non-string values are compared with = and must match exactly.
-                    lststrParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParamList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
                 End If
 
             Next
 
             ' Add parameters to SQL statement
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
 
                 ' Conditions are joined with AND, and with no parameters the whole table is
                 ' returned unfiltered.
-                strSql += " WHERE " & Join(lststrParamList.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstParamList.ToArray, " AND ")
 
             End If
 

@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 
 	Friend Shared Function GetDataSet(ParamArray ByVal aspParams() As SqlParameter) As clsDsMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		Dim strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
@@ -63,12 +63,12 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				' The parameter name doubles as the column name: "@MacroID" gives "[MacroID] =
 				' @MacroID". Names are not checked against the column list, so an unknown one
 				' fails at the server and comes back as the wrapped exception.
-				lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+				lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 			Next
 			' With no parameters there is no WHERE clause, and every row of MacroEvent is
 			' returned.
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -94,7 +94,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 
 	Friend Overloads Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		Dim strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
@@ -107,10 +107,10 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				If Not Param.ParameterName.StartsWith("@"c) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
 				End If
-				lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+				lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' ORDER BY must follow the WHERE clause; strOrderBy was validated at the start of the
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' </summary>
 	Friend Overloads Shared Function GetDataSetLike(ParamArray ByVal aspParams() As SqlParameter) As clsDsMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		Dim strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
@@ -156,13 +156,13 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				' String values are compared with LIKE, so callers supply their own % or _
 				' wildcards. Any other value, including DBNull, is compared with "=".
 				If TypeOf Param.Value Is String Then
-					lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+					lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
 				Else
-					lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+					lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' </summary>
 	Friend Overloads Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		Dim strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
@@ -203,13 +203,13 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
 				End If
 				If TypeOf Param.Value Is String Then
-					lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+					lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
 				Else
-					lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+					lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			strSQL &= " ORDER BY " & strOrderBy
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' </summary>
 	Friend Overloads Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		Dim strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
@@ -356,10 +356,10 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				If Not Param.ParameterName.StartsWith("@"c) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
 				End If
-				lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+				lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' </summary>
 	Friend Overloads Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		Dim strSQL As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp]" &
@@ -398,13 +398,13 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
 				End If
 				If TypeOf Param.Value Is String Then
-					lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
+					lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] LIKE " & Param.ParameterName)
 				Else
-					lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+					lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 
 	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDbMacroEvent.clsDrMacroEvent
 
-		Dim lststrWhere As List(Of String) = New List(Of String)
+		Dim lstWhere As List(Of String) = New List(Of String)
 		Dim Param As SqlParameter
 
 		GetDataRow = Nothing
@@ -477,10 +477,10 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				If Not Param.ParameterName.StartsWith("@"c) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
 				End If
-				lststrWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
+				lstWhere.Add("[" & Param.ParameterName.Trim("@"c) & "] = " & Param.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlCommand(strSQL, scConnection)

@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		Try
 
 			' Init List and create parameter strings
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			' Fill matches these columns to the columns of clsDtMacroEvent by name, so this list
 			' and the typed table must change together.
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent]"
@@ -34,11 +34,11 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				' Trim removes every leading and trailing '@', so "@MacroID" gives "[MacroID] =
 				' @MacroID". Passing the same name twice declares the variable twice, and the
 				' server rejects the batch.
-				lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
+				lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
 			Next spNext
 			' With no parameters there is no WHERE clause, so this returns the first row of the
 			' whole table.
-			If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			'' Open DbConnection
 			Using dbCon As New SqlConnection(Settings.RmsConnectionString)
@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		Try
 
 			' Init List and create parameter strings
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent]"
 			' The rules on parameter names, duplicate names and parameter reuse from GetDataRow
 			' apply here too.
@@ -126,16 +126,16 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 					' under the column's collation, while "%Abc%" matches any value containing it.
 					' The choice depends on the type of Value, so a number held in a string also
 					' gets LIKE.
-					lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] LIKE " & spNext.ParameterName)
+					lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] LIKE " & spNext.ParameterName)
 				Else
 					' A DBNull value yields "= NULL", which matches no row under ANSI null
 					' handling.
-					lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
+					lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
 				End If
 			Next spNext
 			' With no parameters there is no WHERE clause, so this returns the first row of the
 			' whole table.
-			If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			'' Open DbConnection
 			Using dbCon As New SqlConnection(Settings.RmsConnectionString)
@@ -374,14 +374,14 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		Try
 
 			' Init List and create parameter strings
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent]"
 			For Each spNext As SqlParameter In aspParams
 				'' Throw if the parameter is missing leading '@' character
 				If Not spNext.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spNext.ParameterName)
-				lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
+				lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
 			Next spNext
-			If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			'' Open DbConnection
 			Using dbCon As New SqlConnection(Settings.RmsConnectionString)
@@ -438,14 +438,14 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		Try
 
 			' Init List and create parameter strings
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent]"
 			For Each spNext As SqlParameter In aspParams
 				'' Throw if the parameter is missing leading '@' character
 				If Not spNext.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spNext.ParameterName)
-				lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
+				lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
 			Next spNext
-			If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' Validation runs before the connection opens, so a rejected sort clause never reaches
 			' the database.
 			ValidateOrderBy(strOrderBy)
@@ -506,7 +506,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		Try
 
 			' Init List and create parameter strings
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent]"
 			' Strings use LIKE with caller-supplied wildcards, and everything else uses "=". With
 			' no parameters, every row is returned.
@@ -515,12 +515,12 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 				If Not spNext.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spNext.ParameterName)
 				'' Use = for any numeric, otherwise use LIKE for string 
 				If TypeOf spNext.Value Is String Then
-					lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] LIKE " & spNext.ParameterName)
+					lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] LIKE " & spNext.ParameterName)
 				Else
-					lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
+					lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
 				End If
 			Next spNext
-			If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			'' Open DbConnection
 			Using dbCon As New SqlConnection(Settings.RmsConnectionString)
@@ -578,19 +578,19 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 		Try
 
 			' Init List and create parameter strings
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSql As String = "SELECT [ID], [MacroID], [Message], [ParamL], [ParamH], [Time], [hWnd], [DBTimeStamp] FROM [MacroEvent]"
 			For Each spNext As SqlParameter In aspParams
 				'' Throw if the parameter is missing leading '@' character
 				If Not spNext.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spNext.ParameterName)
 				'' Use = for any numeric, otherwise use LIKE for string 
 				If TypeOf spNext.Value Is String Then
-					lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] LIKE " & spNext.ParameterName)
+					lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] LIKE " & spNext.ParameterName)
 				Else
-					lststrWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
+					lstWhere.Add("[" & spNext.ParameterName.Trim("@"c) & "] = " & spNext.ParameterName)
 				End If
 			Next spNext
-			If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' Validation runs before the connection opens, so a rejected sort clause never reaches
 			' the database.
 			ValidateOrderBy(strOrderBy)

@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' Only the columns named by the passed parameters are set; every other column keeps its
         ' value.
-        Dim lststrUpdateStatementParams As New List(Of String)
+        Dim lstUpdateStatementParams As New List(Of String)
         Try
             For Each spParam As SqlClient.SqlParameter In aspParams
                 ' This check runs before any SQL is built, so a bad name stops the whole update.
@@ -238,12 +238,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 ' must match a column exactly. For example, "@Amount" gives "[Amount] = @Amount".
                 ' Two parameters with the same name put one column twice in the SET list, and the
                 ' server rejects the statement.
-                lststrUpdateStatementParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                lstUpdateStatementParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' If aspParams is empty, the statement ends at "SET " and fails on the server. That
             ' error comes back wrapped in the ApplicationException below.
-            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lststrUpdateStatementParams.ToArray) & ""
+            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lstUpdateStatementParams.ToArray) & ""
 
             ' scConnection belongs to the caller and must already be open. This method neither
             ' opens nor closes it.
@@ -490,7 +490,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' Only the columns named by the passed parameters are set; every other column keeps its
         ' value.
-        Dim lststrUpdateStatementParams As New List(Of String)
+        Dim lstUpdateStatementParams As New List(Of String)
         Try
             For Each spParam As SqlClient.SqlParameter In aspParams
                 ' This check runs before any SQL is built, so a bad name stops the whole update.
@@ -503,12 +503,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
                 ' must match a column exactly. For example, "@CustomStatus" gives "[CustomStatus]
                 ' = @CustomStatus". Two parameters with the same name put one column twice in the
                 ' SET list, and the server rejects the statement.
-                lststrUpdateStatementParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                lstUpdateStatementParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' If aspParams is empty, the statement ends at "SET " and fails on the server. That
             ' error comes back wrapped in the ApplicationException below.
-            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lststrUpdateStatementParams.ToArray) & ""
+            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lstUpdateStatementParams.ToArray) & ""
 
             ' While the connection has a pending transaction, a command without that transaction
             ' throws on execute. stTransaction must therefore be the transaction open on

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 ' Each parameter name doubles as the column name. Without the '@' the name would
@@ -20,11 +20,11 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                 ' Trim removes '@' from both ends of the name, so "@BGID" becomes "[BGID] =
                 ' @BGID". A DBNull value gives "= @x", which never matches NULL under standard SQL
                 ' comparison rules.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' With an empty parameter array there is no WHERE clause, so every row is selected.
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' strOrderBy is added to the SQL as given. It must be a complete sort list such as
             ' "[BGID], [BudgetPeriod] DESC". An empty string leaves a bare ORDER BY, which fails
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
@@ -75,15 +75,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                 ' The caller supplies any wildcards in the value. For example, "2%" matches every
                 ' value starting with 2, while a value with no wildcard behaves like equality.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' Values that are not strings, including numbers, dates and DBNull, keep an
                     ' exact "=" comparison.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -110,19 +110,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -201,15 +201,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -235,15 +235,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -270,19 +270,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -308,19 +308,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             strSQL &= " ORDER BY " & strOrderBy
 
@@ -372,15 +372,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
     ''' </summary>
     Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_BudgetPeriod
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [EFTType], [BGID], [BudgetPeriod], [LastUpdated], [DBTimeStamp] FROM [NORLELIA_BudgetPeriod]"
             For Each spParam As SqlParameter In aspParams
                 If spParam.ParameterName.StartsWith("@") = False Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlCommand(strSQL, scConnection)

@@ -63,13 +63,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
   Friend Shared Function GetDataSet( _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDsNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       ' Each parameter becomes an equality test on the column of the same name. For example,
@@ -87,14 +87,14 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         End If
 
         ' Add the parameter to the SQL statement.
-        lststrWhereParams.Add( _
+        lstWhereParams.Add( _
          "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
          spParam.ParameterName)
       Next
 
       ' With no parameters there is no WHERE clause, and every row of the table is returned.
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -140,13 +140,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    ByVal strOrderBy As String, _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDsNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       For i = 0 To aspParams.Length - 1
@@ -159,13 +159,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         End If
 
         ' Add the parameter to the SQL statement.
-        lststrWhereParams.Add( _
+        lstWhereParams.Add( _
          "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
          spParam.ParameterName)
       Next
 
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
@@ -213,13 +213,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
   Friend Shared Function GetDataSetLike( _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDsNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       ' String values are compared with LIKE, so the caller supplies any wildcards. For example,
@@ -236,19 +236,19 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
 
         ' Add the parameter to the SQL statement.
         If TypeOf spParam.Value Is String Then
-          lststrWhereParams.Add( _
+          lstWhereParams.Add( _
            "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] LIKE " + _
            spParam.ParameterName)
         Else
           ' A DBNull value here produces "= NULL", which matches no row while ANSI_NULLS is on.
-          lststrWhereParams.Add( _
+          lstWhereParams.Add( _
            "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
            spParam.ParameterName)
         End If
       Next
 
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -291,13 +291,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    ByVal strOrderBy As String, _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDsNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       ' String parameters use LIKE and all others use "=", as in GetDataSetLike. The resulting
@@ -313,18 +313,18 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
 
         ' Add the parameter to the SQL statement.
         If TypeOf spParam.Value Is String Then
-          lststrWhereParams.Add( _
+          lstWhereParams.Add( _
            "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] LIKE " + _
            spParam.ParameterName)
         Else
-          lststrWhereParams.Add( _
+          lstWhereParams.Add( _
            "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
            spParam.ParameterName)
         End If
       Next
 
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       ' strOrderBy is appended after the WHERE clause and unchanged, so it must be a complete
@@ -413,13 +413,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
   Friend Shared Function GetRecord( _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDsNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       ' This is the same filter as GetDataSet: each named parameter is an equality test on its
@@ -434,13 +434,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         End If
 
         ' Add the parameter to the SQL statement.
-        lststrWhereParams.Add( _
+        lstWhereParams.Add( _
          "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
          spParam.ParameterName)
       Next
 
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -482,13 +482,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
   Friend Shared Function GetRecordLike( _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDsNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       ' String values use LIKE with caller-supplied wildcards, and other values use "=".
@@ -503,18 +503,18 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
 
         ' Add the parameter to the SQL statement.
         If TypeOf spParam.Value Is String Then
-          lststrWhereParams.Add( _
+          lstWhereParams.Add( _
            "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] LIKE " + _
            spParam.ParameterName)
         Else
-          lststrWhereParams.Add( _
+          lstWhereParams.Add( _
            "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
            spParam.ParameterName)
         End If
       Next
 
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -606,7 +606,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    ByVal scConnection As SqlConnection, _
    ByVal ParamArray aspParams() As SqlParameter) _
    As clsDbNORLELIA_DCCTable.clsDrNORLELIA_DCCTable
-    Dim lststrWhereParams As List(Of String)
+    Dim lstWhereParams As List(Of String)
     Dim spParam As SqlParameter
     Dim strSql As String
     Dim i As Integer
@@ -615,7 +615,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
     GetDataRow = Nothing
 
     Try
-      lststrWhereParams = New List(Of String)()
+      lstWhereParams = New List(Of String)()
       strSql = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
       ' Each parameter is an equality test on the column of the same name. With no parameters,
@@ -630,13 +630,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         End If
 
         ' Add the parameter to the SQL statement.
-        lststrWhereParams.Add( _
+        lstWhereParams.Add( _
          "[" + spParam.ParameterName.Trim(New Char() {"@"c}) + "] = " + _
          spParam.ParameterName)
       Next
 
-      If (lststrWhereParams.Count > 0) Then
-        strSql += " WHERE " + Join(lststrWhereParams.ToArray(), " AND ")
+      If (lstWhereParams.Count > 0) Then
+        strSql += " WHERE " + Join(lstWhereParams.ToArray(), " AND ")
       End If
 
       ' Create the command.

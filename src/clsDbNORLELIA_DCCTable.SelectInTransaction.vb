@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
@@ -22,12 +22,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
             ' "@StoreID" becomes "[StoreID] = @StoreID". Trim strips '@' from both ends, so what
             ' remains must match a column name exactly.
-            lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          ' One condition per parameter, joined with AND. With no parameters there is no WHERE
          ' clause and every row is returned.
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          ' strOrderBy goes in as raw SQL text, for example "[TxnDate] DESC, [TransactionNo]",
@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
@@ -85,13 +85,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
             If TypeOf spParam.Value Is String Then
                ' Under SQL LIKE, '_' and '%' inside the value act as wildcards. A literal
                ' underscore must be escaped by the caller, for example "[_]".
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
 
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
@@ -128,13 +128,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
             If TypeOf spParam.Value Is String Then
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          strCols &= " ORDER BY " & strOrderBy
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
@@ -232,10 +232,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
             ' Exact "=" comparison even for String values. Wildcard characters in the value are
             ' matched literally here.
-            lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          scCommand = New SqlCommand(strCols, scConnection, stTransaction)
@@ -263,17 +263,17 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
          strCols = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-            lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          strCols &= " ORDER BY " & strOrderBy
@@ -303,7 +303,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
@@ -311,13 +311,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
             If TypeOf spParam.Value Is String Then
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          scCommand = New SqlCommand(strCols, scConnection, stTransaction)
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
@@ -353,13 +353,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
             If TypeOf spParam.Value Is String Then
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
-               lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+               lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          strCols &= " ORDER BY " & strOrderBy
@@ -417,18 +417,18 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
    Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_DCCTable
 
       Try
-         Dim lststrWhereConditions As New List(Of String)
+         Dim lstWhereConditions As New List(Of String)
          Dim strCols As String
          Dim scCommand As SqlCommand
          Dim daAdapter As SqlDataAdapter
          strCols = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-            lststrWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhereConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          ' With no parameters this returns the whole table, like the overload above.
-         If lststrWhereConditions.Count > 0 Then
-            strCols &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+         If lstWhereConditions.Count > 0 Then
+            strCols &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
          End If
 
          scCommand = New SqlCommand(strCols, scConnection, stTransaction)

@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim odrData As clsDrNORLELIA_DCCTable = Nothing
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
             ' Compile the WHERE statement based on provided parameters
@@ -30,14 +30,14 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
                 If TypeOf spParam.Value Is String Then
                     ' Trim strips '@' from both ends of the name, leaving the bare column name
                     ' inside the brackets.
-                    Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' When no parameters are given, no WHERE clause is added and every row is read.
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
 
             Using objCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim otbData As clsDtNORLELIA_DCCTable
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
             ' Compile the WHERE statement based on provided parameters
@@ -141,10 +141,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
                 End If
                 ' Unlike the Like variants, every value here, strings included, is compared
                 ' with =, so % and _ are matched literally.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
 
             Using objCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim otbData As clsDtNORLELIA_DCCTable
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
             ' Compile the WHERE statement based on provided parameters
@@ -179,10 +179,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
             ' The check runs after the WHERE clause is built and before ORDER BY is appended,
             ' because ORDER BY must follow WHERE in the statement.
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim otbData As clsDtNORLELIA_DCCTable
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
             ' Compile the WHERE statement based on provided parameters
@@ -223,13 +223,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 If TypeOf spParam.Value Is String Then
-                    Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
 
             Using objCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim otbData As clsDtNORLELIA_DCCTable
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
             ' Compile the WHERE statement based on provided parameters
@@ -265,13 +265,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 If TypeOf spParam.Value Is String Then
-                    Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
             CheckOrderBy(strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim odsData As clsDsNORLELIA_DCCTable
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
 
             ' Compile the WHERE statement based on provided parameters
@@ -363,10 +363,10 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 ' Exact match only; string values are not treated as patterns here.
-                Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
 
             Using objCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -392,17 +392,17 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
         Dim odsData As clsDsNORLELIA_DCCTable
 
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable]"
             ' Compile the WHERE statement based on provided parameters
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                Call lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                Call lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
             End If
             ' The ORDER BY text is checked before it is appended after the WHERE clause.
             CheckOrderBy(strOrderBy)

@@ -129,16 +129,16 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 		Dim tblMyData As clsDtNORLELIA_ProjectConfiguration
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration]"
 			For Each spParam As SqlParameter In aspParams
 				' Each parameter name is also used as its column name, so "@ProviderID" becomes
 				' "[ProviderID] = @ProviderID". A name without the leading "@" is rejected before
 				' any SQL is built.
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			Using cnMyData As New SqlConnection(Settings.RmsConnectionString)
 				cnMyData.Open()
@@ -172,13 +172,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 		Dim tblMyData As clsDtNORLELIA_ProjectConfiguration
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' The sort must come after the WHERE clause, because SQL requires ORDER BY to follow
 			' it.
 			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 		Dim tblMyData As clsDtNORLELIA_ProjectConfiguration
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -222,12 +222,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 				' "=". For example, "@Options" = "abc%" yields "[Options] LIKE @Options", while
 				' "@ProviderID" = 3 yields "[ProviderID] = @ProviderID".
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			Using cnMyData As New SqlConnection(Settings.RmsConnectionString)
 				cnMyData.Open()
@@ -259,17 +259,17 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 		Dim tblMyData As clsDtNORLELIA_ProjectConfiguration
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' The sort is appended last so that it follows any WHERE clause.
 			strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
@@ -429,13 +429,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 		Dim dsMyData As clsDsNORLELIA_ProjectConfiguration
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim strSQL As String = "SELECT [ID], [ProviderID], [Options], [DBTimeStamp] FROM [NORLELIA_ProjectConfiguration]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim(CChar("@")) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			Using cnMyData As New SqlConnection(Settings.RmsConnectionString)
 				cnMyData.Open()

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             'LIKE parameters
@@ -22,15 +22,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
                 ' value, including DBNull, uses '='. Under the default ANSI_NULLS setting, '=
                 ' NULL' matches no row.
                 If TypeOf sp.Value Is String Then
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
                 End If
             Next
             ' With no parameters there is no WHERE clause, and every row of the table is
             ' returned. Several parameters are always combined with AND.
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scCmd As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scCmd.Open()
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             'LIKE parameters
@@ -81,13 +81,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
                 If Not sp.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 If TypeOf sp.Value Is String Then
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter
             ' is built.
@@ -153,16 +153,16 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             For Each sp As SqlClient.SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-                lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scCmd As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scCmd.Open()
@@ -193,20 +193,20 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             For Each sp As SqlClient.SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 If TypeOf sp.Value Is String Then
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scCmd As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 scCmd.Open()
@@ -273,16 +273,16 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
         GetDataRow = Nothing
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             For Each sp As SqlClient.SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-                lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdTemp.CommandTimeout = 15
@@ -316,20 +316,20 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
         GetDataRowLike = Nothing
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             For Each sp As SqlClient.SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 If TypeOf sp.Value Is String Then
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                    lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdTemp.CommandTimeout = 15
@@ -416,16 +416,16 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag] FROM [NORLELIA_ProvencoTrans]"
 
             For Each sp As SqlClient.SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-                lststrWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
+                lstWhere.Add("[" + sp.ParameterName.Trim("@"c) + "] = " & sp.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdTemp As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmdTemp.CommandTimeout = 15

@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
   ''' </summary>
   Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsNORLELIA_ProvencoTrans
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
@@ -29,15 +29,15 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
           ' without them matches the whole value just as equality would. Any other type,
           ' DBNull.Value included, is compared with "=", and "= NULL" matches no rows while
           ' ANSI_NULLS is on.
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
       ' With no parameters the WHERE clause is left out and every row is returned.
-      If lststrConditions.Count > 0 Then
+      If lstConditions.Count > 0 Then
         ' The conditions are joined with AND, so a row must satisfy every parameter.
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
 
       Using cmSelect As New SqlCommand(strSql, scConnection)
@@ -103,17 +103,17 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
    ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrNORLELIA_ProvencoTrans
     Dim drResult As clsDrNORLELIA_ProvencoTrans = Nothing
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then _
          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " &
          spParam.ParameterName)
-        lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrConditions.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+      If lstConditions.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
 
       Using cmSelect As New SqlCommand(strSql, scConnection, stTransaction)
@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
    ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrNORLELIA_ProvencoTrans
     Dim drResult As clsDrNORLELIA_ProvencoTrans = Nothing
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
@@ -151,13 +151,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " &
          spParam.ParameterName)
         If TypeOf spParam.Value Is String Then
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrConditions.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+      If lstConditions.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
 
       Using cmSelect As New SqlCommand(strSql, scConnection, stTransaction)
@@ -239,17 +239,17 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
   Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection,
    ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_ProvencoTrans
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then _
          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " &
          spParam.ParameterName)
-        lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrConditions.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+      If lstConditions.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
 
       Using cmSelect As New SqlCommand(strSql, scConnection, stTransaction)
@@ -275,17 +275,17 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
   Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
    ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_ProvencoTrans
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then _
          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " &
          spParam.ParameterName)
-        lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrConditions.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+      If lstConditions.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
       ' Checked only after the filter is built, so a bad parameter name is reported before a bad
       ' sort expression.
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
   Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection,
    ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_ProvencoTrans
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
@@ -324,13 +324,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " &
          spParam.ParameterName)
         If TypeOf spParam.Value Is String Then
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrConditions.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+      If lstConditions.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
 
       Using cmSelect As New SqlCommand(strSql, scConnection, stTransaction)
@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
   Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection,
    ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtNORLELIA_ProvencoTrans
     Try
-      Dim lststrConditions As New List(Of String)()
+      Dim lstConditions As New List(Of String)()
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
       For Each spParam As SqlParameter In aspParams
@@ -363,13 +363,13 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
          Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " &
          spParam.ParameterName)
         If TypeOf spParam.Value Is String Then
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrConditions.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+      If lstConditions.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
       If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then _
        Throw New ApplicationException("Invalid sort expression: " & strOrderBy)

@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                            ByVal ParamArray aspParams() As SqlClient.SqlParameter)
     ' This overload sets only the columns named by the supplied parameters and leaves every other
     ' column as it is. As above, no WHERE clause is used, so every row is updated.
-    Dim lststrColNameValuePairs As List(Of String) = New List(Of String)
+    Dim lstColNameValuePairs As List(Of String) = New List(Of String)
 
     Try
       ' Iterate through the supplied parameters and create list of column name-value pairs
@@ -215,12 +215,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
           ' The column name is taken from the parameter name. For example, "@FooterLine1" becomes
           ' "[FooterLine1] = @FooterLine1", so each parameter name must equal a column name apart
           ' from the '@'. TrimStart removes every leading '@', not just one.
-          lststrColNameValuePairs.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+          lstColNameValuePairs.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
 
       ' Prepare an SQL statement.
-      Dim strSQL As String = "UPDATE [NORLELIA_Settings] SET " & String.Join(", ", lststrColNameValuePairs.ToArray) & ""
+      Dim strSQL As String = "UPDATE [NORLELIA_Settings] SET " & String.Join(", ", lstColNameValuePairs.ToArray) & ""
 
       ' With no parameters, the SET list is empty and the server rejects the statement. That error
       ' reaches the caller as an ApplicationException from the catch below.
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                            ByVal ParamArray aspParams() As SqlClient.SqlParameter)
     ' This overload builds the SET list from the parameter names, as in the overload without a
     ' transaction, but runs inside stTransaction.
-    Dim lststrColNameValuePairs As List(Of String) = New List(Of String)
+    Dim lstColNameValuePairs As List(Of String) = New List(Of String)
 
     Try
       ' Iterate through the supplied parameters and create list of column name-value pairs
@@ -454,12 +454,12 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
         Else
           ' Each parameter name, minus its leading '@' characters, must match a column name.
           ' "@ReceiptName" yields "[ReceiptName] = @ReceiptName".
-          lststrColNameValuePairs.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+          lstColNameValuePairs.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
 
       ' Prepare an SQL statement.
-      Dim strSQL As String = "UPDATE [NORLELIA_Settings] SET " & String.Join(", ", lststrColNameValuePairs.ToArray) & ""
+      Dim strSQL As String = "UPDATE [NORLELIA_Settings] SET " & String.Join(", ", lstColNameValuePairs.ToArray) & ""
 
       ' An empty parameter list leaves the SET list empty, so the statement fails on the server.
       ' stTransaction must belong to scConnection.

@@ -662,7 +662,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 		Try
 
 			' Build the clsDtNonTenderTransaction filter
-			Dim lststrFilters As New List(Of String)
+			Dim lstFilters As New List(Of String)
 			' With no parameters the filter is an empty string, and DataTable.Select returns every
 			' row, so the first row of the table is returned.
 			For Each spParam As SqlParameter In aspParams
@@ -675,22 +675,22 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 					' The text after "@" is used unbracketed as a column name in a
 					' DataTable.Select expression, so it must be a column of dtTable. String
 					' values are quoted and inner quotes doubled, so O'Brien becomes 'O''Brien'.
-					lststrFilters.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CStr(spParam.Value).Replace("'", "''") & "'")
+					lstFilters.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CStr(spParam.Value).Replace("'", "''") & "'")
 					' Add boolean values as True or False, in single quotes
 				ElseIf TypeOf (spParam.Value) Is Boolean Then
-					lststrFilters.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CStr(CBool(spParam.Value)) & "'")
+					lstFilters.Add(spParam.ParameterName.Substring(1) & " = " & "'" & CStr(CBool(spParam.Value)) & "'")
 					' Add date values in invariant format, between # signs
 				ElseIf TypeOf (spParam.Value) Is Date Then
 					' DataTable expressions read dates between # signs in invariant month/day/year
 					' order, so the invariant format is used here regardless of the machine's
 					' regional settings.
-					lststrFilters.Add(spParam.ParameterName.Substring(1) & " = " & String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, "#{0}#", spParam.Value))
+					lstFilters.Add(spParam.ParameterName.Substring(1) & " = " & String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, "#{0}#", spParam.Value))
 				ElseIf IsNumeric(spParam.Value) Then
 					' Invariant formatting keeps "." as the decimal separator, so 12.5 is written
 					' as 12.5 and never 12,5 under a comma culture. A numeric string such as "42"
 					' never reaches this branch because the String test comes first, so it is
 					' compared as the quoted text '42'.
-					lststrFilters.Add(spParam.ParameterName.Substring(1) & " = " & String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, "{0}", spParam.Value))
+					lstFilters.Add(spParam.ParameterName.Substring(1) & " = " & String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, "{0}", spParam.Value))
 				Else
 					' DBNull and any other unsupported value type ends here. The exception is then
 					' wrapped again by the general Catch below.
@@ -699,7 +699,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 			Next
 
 			' Use filter to find the specified DataRow
-			Dim drarData() As clsDbNonTenderTransaction.clsDrNonTenderTransaction = CType(dtTable.Select(String.Join(" AND ", lststrFilters.ToArray)), clsDbNonTenderTransaction.clsDrNonTenderTransaction())
+			Dim drarData() As clsDbNonTenderTransaction.clsDrNonTenderTransaction = CType(dtTable.Select(String.Join(" AND ", lstFilters.ToArray)), clsDbNonTenderTransaction.clsDrNonTenderTransaction())
 			' Select returns an empty array when nothing matches, so the Length test is what
 			' produces the Nothing result.
 			If drarData Is Nothing OrElse drarData.Length = 0 Then

@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 
         Try
             ' Prepare list of parameters:
-            Dim lststrParameterList As New List(Of String)
+            Dim lstParameterList As New List(Of String)
             ' Each parameter name doubles as the column name, so "@StoreID" produces
             ' "[StoreID] = @StoreID". The text after the "@" goes into the query as written,
             ' so it must be a column of the table or SQL Server rejects the statement.
@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
                      & "Parameter: " & spAddPar.ParameterName)
                 Else
                     ' Trim removes every leading and trailing "@", not just the first one.
-                    lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                    lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                      & "] = " & spAddPar.ParameterName)
                 End If
             Next
@@ -145,8 +145,8 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 
             ' With no parameters there is no WHERE clause, and every row is returned.
             ' Conditions are joined with AND, so a row must match all of them.
-            If lststrParameterList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParameterList.ToArray(), " AND ")
+            If lstParameterList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParameterList.ToArray(), " AND ")
             End If
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -197,13 +197,13 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 
         Try
             ' Prepare list of parameters:
-            Dim lststrParameterList As New List(Of String)
+            Dim lstParameterList As New List(Of String)
             For Each spAddPar As SqlParameter In aspParams
                 If Not spAddPar.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. " _
                      & "Parameter: " & spAddPar.ParameterName)
                 Else
-                    lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                    lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                      & "] = " & spAddPar.ParameterName)
                 End If
             Next
@@ -213,8 +213,8 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
              & "[Comment], [DBTimeStamp], [ReasonCodeID] " _
              & "FROM [NonTenderTransaction]"
 
-            If lststrParameterList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParameterList.ToArray(), " AND ")
+            If lstParameterList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParameterList.ToArray(), " AND ")
             End If
 
             ' ORDER BY has to follow the WHERE clause. The sort expression is checked before
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 
         Try
             ' Prepare list of parameters:
-            Dim lststrParameterList As New List(Of String)
+            Dim lstParameterList As New List(Of String)
             For Each spAddPar As SqlParameter In aspParams
                 If Not spAddPar.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. " _
@@ -274,10 +274,10 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
                     ' matches only "abc". Numbers, dates, Nothing and DBNull values still use
                     ' =.
                     If TypeOf (spAddPar.Value) Is String Then
-                        lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                        lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                          & "] LIKE " & spAddPar.ParameterName)
                     Else
-                        lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                        lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                          & "] = " & spAddPar.ParameterName)
                     End If
                 End If
@@ -288,8 +288,8 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
              & "[Comment], [DBTimeStamp], [ReasonCodeID] " _
              & "FROM [NonTenderTransaction]"
 
-            If lststrParameterList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParameterList.ToArray(), " AND ")
+            If lstParameterList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParameterList.ToArray(), " AND ")
             End If
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
 
         Try
             ' Prepare list of parameters:
-            Dim lststrParameterList As New List(Of String)
+            Dim lstParameterList As New List(Of String)
             For Each spAddPar As SqlParameter In aspParams
                 If Not spAddPar.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. " _
@@ -346,10 +346,10 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
                     ' Same rule as GetDataSetLike: String values use LIKE with caller-supplied
                     ' wildcards, and all other values use =.
                     If TypeOf (spAddPar.Value) Is String Then
-                        lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                        lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                          & "] LIKE " & spAddPar.ParameterName)
                     Else
-                        lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                        lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                          & "] = " & spAddPar.ParameterName)
                     End If
                 End If
@@ -360,8 +360,8 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
              & "[Comment], [DBTimeStamp], [ReasonCodeID] " _
              & "FROM [NonTenderTransaction]"
 
-            If lststrParameterList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParameterList.ToArray(), " AND ")
+            If lstParameterList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParameterList.ToArray(), " AND ")
             End If
 
             ' ORDER BY has to follow the WHERE clause. The check runs before the connection
@@ -562,13 +562,13 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
         ' the result to a single record.
         Try
             ' Prepare list of parameters:
-            Dim lststrParameterList As New List(Of String)
+            Dim lstParameterList As New List(Of String)
             For Each spAddPar As SqlParameter In aspParams
                 If Not spAddPar.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. " _
                      & "Parameter: " & spAddPar.ParameterName)
                 Else
-                    lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                    lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                      & "] = " & spAddPar.ParameterName)
                 End If
             Next
@@ -578,8 +578,8 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
              & "[Comment], [DBTimeStamp], [ReasonCodeID] " _
              & "FROM [NonTenderTransaction]"
 
-            If lststrParameterList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParameterList.ToArray(), " AND ")
+            If lstParameterList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParameterList.ToArray(), " AND ")
             End If
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
         ' LIKE.
         Try
             ' Prepare list of parameters:
-            Dim lststrParameterList As New List(Of String)
+            Dim lstParameterList As New List(Of String)
             For Each spAddPar As SqlParameter In aspParams
                 If Not spAddPar.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. " _
@@ -633,10 +633,10 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
                     ' Same rule as GetDataSetLike: String values use LIKE, and all other
                     ' values use =.
                     If TypeOf (spAddPar.Value) Is String Then
-                        lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                        lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                          & "] LIKE " & spAddPar.ParameterName)
                     Else
-                        lststrParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
+                        lstParameterList.Add("[" & spAddPar.ParameterName.Trim(New Char() {"@"c}) _
                          & "] = " & spAddPar.ParameterName)
                     End If
                 End If
@@ -647,8 +647,8 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
              & "[Comment], [DBTimeStamp], [ReasonCodeID] " _
              & "FROM [NonTenderTransaction]"
 
-            If lststrParameterList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParameterList.ToArray(), " AND ")
+            If lstParameterList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParameterList.ToArray(), " AND ")
             End If
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)

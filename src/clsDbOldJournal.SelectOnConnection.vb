@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
         Try
 
             ' Populate a 'where' list and 'where clause' based on parameters passed
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim sqlParam As SqlParameter
             Dim strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal]"
 
@@ -38,15 +38,15 @@ Partial Friend NotInheritable Class clsDbOldJournal
                     ' both ends, so "@StoreID" becomes "[StoreID] LIKE @StoreID". The name must
                     ' therefore match a column of OldJournal, or the query fails and the error is
                     ' wrapped below.
-                    lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                    lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+                    lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
 
             Next
 
             ' With no parameters no WHERE clause is added, so every row of OldJournal matches.
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using oleConn As New SqlCommand(strSQL, scConnection)
 
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
         Try
 
             ' Populate a 'where' list and 'where clause' based on parameters passed
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim sqlParam As SqlParameter
             Dim strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal]"
 
@@ -216,13 +216,13 @@ Partial Friend NotInheritable Class clsDbOldJournal
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
                 ' Unlike the Like variants, every parameter here is matched with "=", strings
                 ' included, so wildcard characters are compared literally.
-                lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+                lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
 
             Next
 
             ' Conditions are joined with AND, so a row must satisfy every parameter. Two
             ' parameters give "WHERE [StoreID] = @StoreID AND [BatchNumber] = @BatchNumber".
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using oleConn As New SqlCommand(strSQL, scConnection)
 
@@ -253,16 +253,16 @@ Partial Friend NotInheritable Class clsDbOldJournal
         Try
 
             ' Populate a 'where' list and 'where clause' based on parameters passed
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim sqlParam As SqlParameter
             Dim strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal]"
 
             For Each sqlParam In aspParams
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
-                lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+                lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter has
             ' been built.
             strSQL &= " ORDER BY " & strOrderBy
@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
         Try
 
             ' Populate a 'where' list and 'where clause' based on parameters passed
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim sqlParam As SqlParameter
             Dim strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal]"
 
@@ -307,14 +307,14 @@ Partial Friend NotInheritable Class clsDbOldJournal
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
 
                 If TypeOf sqlParam.Value Is String Then
-                    lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                    lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+                    lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using oleConn As New SqlCommand(strSQL, scConnection)
 
@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbOldJournal
         Try
 
             ' Populate a 'where' list and 'where clause' based on parameters passed
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim sqlParam As SqlParameter
             Dim strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal]"
 
@@ -356,14 +356,14 @@ Partial Friend NotInheritable Class clsDbOldJournal
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
 
                 If TypeOf sqlParam.Value Is String Then
-                    lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
+                    lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] LIKE " & sqlParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+                    lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter has
             ' been built.
             strSQL &= " ORDER BY " & strOrderBy
@@ -526,16 +526,16 @@ Partial Friend NotInheritable Class clsDbOldJournal
         Try
 
             ' Populate a 'where' list and 'where clause' based on parameters passed
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim sqlParam As SqlParameter
             Dim strSQL As String = "SELECT [ID], [StoreID], [BatchNumber], [ClosingTime], [Journal], [DBTimeStamp] FROM [OldJournal]"
 
             For Each sqlParam In aspParams
                 If Not sqlParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqlParam.ParameterName)
-                lststrWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
+                lstWhere.Add("[" & sqlParam.ParameterName.Trim("@"c) & "] = " & sqlParam.ParameterName)
             Next
 
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using oleConn As New SqlCommand(strSQL, scConnection)
 

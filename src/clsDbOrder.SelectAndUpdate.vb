@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbOrder
                              ByVal stTransaction As SqlTransaction, _
                              ByVal intID As Integer, _
                              ByVal ParamArray aspParams() As SqlParameter)
-        Dim lststrFields As New List(Of String)
+        Dim lstFields As New List(Of String)
         Dim strSQL As String
 
         Try
@@ -150,9 +150,9 @@ Partial Friend NotInheritable Class clsDbOrder
                 ' TrimStart strips every leading "@", so "@@Total" becomes "[Total] = @@Total".
                 ' The column name comes straight from the parameter name and is not checked
                 ' against the table.
-                lststrFields.Add("[" & spTemp.ParameterName.TrimStart("@"c) & "] = " & spTemp.ParameterName)
+                lstFields.Add("[" & spTemp.ParameterName.TrimStart("@"c) & "] = " & spTemp.ParameterName)
             Next
-            strSQL = "UPDATE [Order] SET " & String.Join(", ", lststrFields.ToArray) & " WHERE [ID] = @ID"
+            strSQL = "UPDATE [Order] SET " & String.Join(", ", lstFields.ToArray) & " WHERE [ID] = @ID"
             Using cmdTemp As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdTemp.CommandTimeout = 15
                 cmdTemp.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' <returns>A DataRow containing the requested data</returns>
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As clsDrOrder
         Dim drTemp As clsDrOrder = Nothing
-        Dim lststrWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
         Dim strSQL As String = _
          "SELECT " & _
              "[StoreID], " & _
@@ -304,10 +304,10 @@ Partial Friend NotInheritable Class clsDbOrder
                 ' @Closed". A DBNull value yields "= NULL", which matches no row under standard
                 ' NULL comparison. With no parameters there is no WHERE, and the first row of the
                 ' whole table is returned.
-                lststrWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] = " & spTemp.ParameterName)
+                lstWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] = " & spTemp.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             Using cnTemp As New SqlConnection(Settings.RmsConnectionString)
                 cnTemp.Open()
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' <returns>A DataRow containing the requested data</returns>
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlParameter) As clsDrOrder
         Dim drTemp As clsDrOrder = Nothing
-        Dim lststrWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
         Dim strSQL As String = _
          "SELECT " & _
              "[StoreID], " & _
@@ -391,13 +391,13 @@ Partial Friend NotInheritable Class clsDbOrder
                 ' value without wildcard characters acts as an exact match. Numbers, dates and
                 ' booleans still use "=".
                 If TypeOf spTemp.Value Is String Then
-                    lststrWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] LIKE " & spTemp.ParameterName)
+                    lstWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] LIKE " & spTemp.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] = " & spTemp.ParameterName)
+                    lstWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] = " & spTemp.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             Using cnTemp As New SqlConnection(Settings.RmsConnectionString)
                 cnTemp.Open()
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class clsDbOrder
     ''' <param name="aspParams">Zero or more parameters to filter the search (e.g. intID, intStoreID)</param>
     Friend Shared Overloads Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As clsDtOrder
         Dim dtTemp As clsDtOrder
-        Dim lststrWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
         Dim strSQL As String = _
          "SELECT " & _
              "[StoreID], " & _
@@ -683,10 +683,10 @@ Partial Friend NotInheritable Class clsDbOrder
                 End If
                 ' Conditions are built as in GetDataRow and joined with AND. With no parameters
                 ' the whole table is returned.
-                lststrWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] = " & spTemp.ParameterName)
+                lstWhere.Add("[" & spTemp.ParameterName.Trim("@"c) & "] = " & spTemp.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             Using cnTemp As New SqlConnection(Settings.RmsConnectionString)
                 cnTemp.Open()

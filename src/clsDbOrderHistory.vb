@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 	 )
 		' Only the columns named by aspParams are changed. The SET list is built from their names,
 		' so the statement text varies with each call.
-		Dim lststrUpdateCols As New Generic.List(Of String)
+		Dim lstUpdateCols As New Generic.List(Of String)
 
 		Try
 			For Each p As SqlClient.SqlParameter In aspParams
@@ -441,9 +441,9 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 				' "@Comment" becomes "[Comment] = @Comment", so each parameter name must match an
 				' OrderHistory column exactly. With no parameters the text becomes "SET  WHERE",
 				' which the server rejects.
-				lststrUpdateCols.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstUpdateCols.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
-			Dim strSql As String = "UPDATE [OrderHistory] SET " & String.Join(", ", lststrUpdateCols.ToArray()) & _
+			Dim strSql As String = "UPDATE [OrderHistory] SET " & String.Join(", ", lstUpdateCols.ToArray()) & _
 			 " WHERE [ID] = @ID"
 
 			Using scDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -533,7 +533,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 	 )
 		' Same rules as the own-connection version, but on the caller's open connection, which
 		' must have no pending local transaction.
-		Dim lststrUpdateCols As New Generic.List(Of String)
+		Dim lstUpdateCols As New Generic.List(Of String)
 
 		Try
 			For Each p As SqlClient.SqlParameter In aspParams
@@ -541,9 +541,9 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
 				End If
 
-				lststrUpdateCols.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstUpdateCols.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
-			Dim strSql As String = "UPDATE [OrderHistory] SET " & String.Join(", ", lststrUpdateCols.ToArray()) & _
+			Dim strSql As String = "UPDATE [OrderHistory] SET " & String.Join(", ", lstUpdateCols.ToArray()) & _
 			 " WHERE [ID] = @ID"
 
 			Using scCmd As New SqlClient.SqlCommand(strSql, scConnection)
@@ -630,7 +630,7 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 	 )
 		' Same rules for building the column list as the overloads above, run inside stTransaction
 		' on scConnection.
-		Dim lststrUpdateCols As New Generic.List(Of String)
+		Dim lstUpdateCols As New Generic.List(Of String)
 
 		Try
 			For Each p As SqlClient.SqlParameter In aspParams
@@ -638,9 +638,9 @@ Partial Friend NotInheritable Class clsDbOrderHistory
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
 				End If
 
-				lststrUpdateCols.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstUpdateCols.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
-			Dim strSql As String = "UPDATE [OrderHistory] SET " & String.Join(", ", lststrUpdateCols.ToArray()) & _
+			Dim strSql As String = "UPDATE [OrderHistory] SET " & String.Join(", ", lstUpdateCols.ToArray()) & _
 			 " WHERE [ID] = @ID"
 
 			Using scCmd As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 	''' </summary>
 	Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDtPIC_OrderDetail, ByVal ParamArray aspParams() As SqlParameter) As clsDrPIC_OrderDetail
 		Try
-			Dim lststrsFilter As New List(Of String)
+			Dim lstsFilter As New List(Of String)
 			For Each sp As SqlParameter In aspParams
 				' The leading '@' is removed with Substring(1), so any other name would lose a
 				' real character of the column name.
@@ -22,20 +22,20 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 				End If
 				If TypeOf sp.Value Is String Then
 					' Quotes are doubled so the value stays one literal: O'Neil becomes 'O''Neil'.
-					lststrsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CStr(sp.Value).Replace("'", "''") & "'")
+					lstsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CStr(sp.Value).Replace("'", "''") & "'")
 				ElseIf TypeOf sp.Value Is Boolean Then
 					' This writes 'True' or 'False' as a quoted string. The filter compares it
 					' with the column's value.
-					lststrsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CBool(sp.Value) & "'")
+					lstsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CBool(sp.Value) & "'")
 				ElseIf TypeOf sp.Value Is Date Then
 					' The invariant culture gives a month/day/year form with a '.'-free time,
 					' which is what the filter parser expects between '#' marks. The current
 					' culture could put the day first.
-					lststrsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
+					lstsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
 				ElseIf IsNumeric(sp.Value) Then
 					' The invariant number format keeps '.' as the decimal mark, so 1.5 is written
 					' as 1.5 and not "1,5".
-					lststrsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
+					lstsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
 				Else
 					' Any other value type is refused here rather than being turned into text with
 					' ToString.
@@ -46,7 +46,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 			' The cast holds because Select builds its array through GetRowType, so the array is
 			' typed as clsDrPIC_OrderDetail. With no parameters the filter is empty and Select
 			' returns every row.
-			Dim drs() As clsDrPIC_OrderDetail = DirectCast(dtTable.Select(String.Join(" AND ", lststrsFilter.ToArray)), clsDrPIC_OrderDetail())
+			Dim drs() As clsDrPIC_OrderDetail = DirectCast(dtTable.Select(String.Join(" AND ", lstsFilter.ToArray)), clsDrPIC_OrderDetail())
 			If (drs Is Nothing) OrElse (drs.Length = 0) Then Return Nothing
 
 			' When several rows match, only the first one in the returned array is used.
@@ -73,25 +73,25 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 			' The parameterless constructor creates the columns that ImportRow needs in order to
 			' receive values.
 			Dim dt As New clsDtPIC_OrderDetail
-			Dim lststrsFilter As New List(Of String)
+			Dim lstsFilter As New List(Of String)
 			For Each sp As SqlParameter In aspParams
 				If Not sp.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
 				End If
 				If TypeOf sp.Value Is String Then
-					lststrsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CStr(sp.Value).Replace("'", "''") & "'")
+					lstsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CStr(sp.Value).Replace("'", "''") & "'")
 				ElseIf TypeOf sp.Value Is Boolean Then
-					lststrsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CBool(sp.Value) & "'")
+					lstsFilter.Add(sp.ParameterName.Substring(1) & " = '" & CBool(sp.Value) & "'")
 				ElseIf TypeOf sp.Value Is Date Then
-					lststrsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
+					lstsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
 				ElseIf IsNumeric(sp.Value) Then
-					lststrsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
+					lstsFilter.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, sp.ParameterName.Substring(1) & " = {0}", sp.Value))
 				Else
 					Throw New ApplicationException(String.Concat("Cannot select by data type '", sp.Value.GetType.ToString(), "' on field [", sp.ParameterName.Substring(1), "]"))
 				End If
 			Next
 
-			Dim drs() As clsDrPIC_OrderDetail = DirectCast(dtTable.Select(String.Join(" AND ", lststrsFilter.ToArray)), clsDrPIC_OrderDetail())
+			Dim drs() As clsDrPIC_OrderDetail = DirectCast(dtTable.Select(String.Join(" AND ", lstsFilter.ToArray)), clsDrPIC_OrderDetail())
 
 			If drs Is Nothing = False Then
 				For Each dr As clsDrPIC_OrderDetail In drs

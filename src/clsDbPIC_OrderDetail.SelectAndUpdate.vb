@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
         ' Each entry becomes one SET assignment. With no parameters the SET list is empty, the
         ' server rejects the statement and the failure comes back as ApplicationException.
-        Dim lststrFieldsBuffer As New List(Of String)
+        Dim lstFieldsBuffer As New List(Of String)
 
         Dim strQuery As String
 
@@ -44,12 +44,12 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
                 ' For example "@Status" gives "[Status] = @Status". Do not pass "@ID"; that name
                 ' is bound to intID below as the row key.
-                lststrFieldsBuffer.Add("[" & pParam.ParameterName.TrimStart("@"c) & "] = " & pParam.ParameterName)
+                lstFieldsBuffer.Add("[" & pParam.ParameterName.TrimStart("@"c) & "] = " & pParam.ParameterName)
             Next
 
             ' Build query
             strQuery = "UPDATE [PIC_OrderDetail] SET " & _
-                String.Join(", ", lststrFieldsBuffer.ToArray()) & _
+                String.Join(", ", lstFieldsBuffer.ToArray()) & _
                 " WHERE [ID] = @ID"
 
             ' Runs on the caller's connection and transaction. This method neither opens nor
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Dim drReturn As clsDrPIC_OrderDetail = Nothing
 
         Try
-            Dim lststrFieldsBuffer As New List(Of String)
+            Dim lstFieldsBuffer As New List(Of String)
 
             Const SELECT_QUERY As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
             Dim strQuery As String = SELECT_QUERY
@@ -170,12 +170,12 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 
                 ' For example "@OrderID" gives "[OrderID] = @OrderID". Criteria are joined with
                 ' AND, so a row must match all of them.
-                lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
             ' With no parameters there is no WHERE clause, and the first row of the whole table is
             ' returned.
-            If lststrFieldsBuffer.Count > 0 _
-                Then strQuery &= " WHERE " & Join(lststrFieldsBuffer.ToArray(), " AND ")
+            If lstFieldsBuffer.Count > 0 _
+                Then strQuery &= " WHERE " & Join(lstFieldsBuffer.ToArray(), " AND ")
 
             Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Dim drReturn As clsDrPIC_OrderDetail = Nothing
 
         Try
-            Dim lststrFieldsBuffer As New List(Of String)
+            Dim lstFieldsBuffer As New List(Of String)
 
             Const SELECT_QUERY As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
             Dim strQuery As String = SELECT_QUERY
@@ -237,11 +237,11 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 ' Nothing falls to "=". For example @SerialNumber1 holding "AB%" gives
                 ' "[SerialNumber1] LIKE @SerialNumber1" and matches any value starting with AB.
                 If TypeOf pParam.Value Is String _
-                    Then lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName) _
-                    Else lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                    Then lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName) _
+                    Else lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If lststrFieldsBuffer.Count > 0 _
-                Then strQuery &= " WHERE " & Join(lststrFieldsBuffer.ToArray(), " AND ")
+            If lstFieldsBuffer.Count > 0 _
+                Then strQuery &= " WHERE " & Join(lstFieldsBuffer.ToArray(), " AND ")
 
             Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
@@ -424,7 +424,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Dim dtReturn As clsDtPIC_OrderDetail
 
         Try
-            Dim lststrFieldsBuffer As New List(Of String)
+            Dim lstFieldsBuffer As New List(Of String)
 
             Const SELECT_QUERY As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
             Dim strQuery As String = SELECT_QUERY
@@ -434,10 +434,10 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
 
-                lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If lststrFieldsBuffer.Count > 0 _
-                Then strQuery &= " WHERE " & Join(lststrFieldsBuffer.ToArray(), " AND ")
+            If lstFieldsBuffer.Count > 0 _
+                Then strQuery &= " WHERE " & Join(lstFieldsBuffer.ToArray(), " AND ")
 
             Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
@@ -477,7 +477,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Dim dtReturn As clsDtPIC_OrderDetail
 
         Try
-            Dim lststrFieldsBuffer As New List(Of String)
+            Dim lstFieldsBuffer As New List(Of String)
 
             Const SELECT_QUERY As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
 
@@ -488,10 +488,10 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
 
-                lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If lststrFieldsBuffer.Count > 0 _
-                Then strQuery &= " WHERE " & Join(lststrFieldsBuffer.ToArray(), " AND ")
+            If lstFieldsBuffer.Count > 0 _
+                Then strQuery &= " WHERE " & Join(lstFieldsBuffer.ToArray(), " AND ")
             ' Must come after the WHERE clause, because SQL requires ORDER BY after WHERE.
             strQuery &= " ORDER BY " & strOrderBy
 
@@ -532,7 +532,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Dim dtReturn As clsDtPIC_OrderDetail
 
         Try
-            Dim lststrFieldsBuffer As New List(Of String)
+            Dim lstFieldsBuffer As New List(Of String)
 
             Const SELECT_QUERY As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
             Dim strQuery As String = SELECT_QUERY
@@ -542,11 +542,11 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
 
                 If TypeOf pParam.Value Is String _
-                    Then lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName) _
-                    Else lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                    Then lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName) _
+                    Else lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If lststrFieldsBuffer.Count > 0 _
-                Then strQuery &= " WHERE " & Join(lststrFieldsBuffer.ToArray(), " AND ")
+            If lstFieldsBuffer.Count > 0 _
+                Then strQuery &= " WHERE " & Join(lstFieldsBuffer.ToArray(), " AND ")
 
             Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
@@ -585,7 +585,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
         Dim dtReturn As clsDtPIC_OrderDetail
 
         Try
-            Dim lststrFieldsBuffer As New List(Of String)
+            Dim lstFieldsBuffer As New List(Of String)
 
             Const SELECT_QUERY As String = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [SerialID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [Status] FROM [PIC_OrderDetail]"
             Dim strQuery As String = SELECT_QUERY
@@ -595,11 +595,11 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
                 If Not pParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
 
                 If TypeOf pParam.Value Is String _
-                    Then lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName) _
-                    Else lststrFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
+                    Then lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] LIKE " & pParam.ParameterName) _
+                    Else lstFieldsBuffer.Add("[" & pParam.ParameterName.Trim("@"c) & "] = " & pParam.ParameterName)
             Next
-            If lststrFieldsBuffer.Count > 0 _
-                Then strQuery &= " WHERE " & Join(lststrFieldsBuffer.ToArray(), " AND ")
+            If lstFieldsBuffer.Count > 0 _
+                Then strQuery &= " WHERE " & Join(lstFieldsBuffer.ToArray(), " AND ")
             ' Appended after the WHERE clause, as SQL requires.
             strQuery &= " ORDER BY " & strOrderBy
 

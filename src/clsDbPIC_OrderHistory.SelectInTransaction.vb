@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	Friend Overloads Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrPIC_OrderHistory
 		Dim drData As clsDrPIC_OrderHistory = Nothing
 		Try
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 			Dim strCmdText As String
 			strCmdText = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] FROM [PIC_OrderHistory]"
 			For Each spParam As SqlParameter In aspParams
@@ -27,14 +27,14 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 					' String values are tested with LIKE, so any wildcard such as % must already
 					' be in the value; without one the test behaves as an equality match. Values
 					' of any other type use =.
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' Conditions are joined with AND, so a row must satisfy every parameter. When there
 			' are none the WHERE is left out entirely and every row qualifies.
-			If lststrConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+			If lstConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
 
 			Using cmd As New SqlCommand(strCmdText, scConnection, stTransaction)
 				' Value is in seconds; a query still running after 15 seconds fails and is wrapped
@@ -169,16 +169,16 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	  ByVal ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 			Dim strCmdText As String
 			strCmdText = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] FROM [PIC_OrderHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Trim("@"c) removes "@" from both ends of the name. The StartsWith check above
 				' has already ensured there is a leading "@".
-				lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+			If lstConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
 
 			Using cmd As New SqlCommand(strCmdText, scConnection, stTransaction)
 				cmd.CommandTimeout = 15
@@ -204,14 +204,14 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	  ByVal ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 			Dim strCmdText As String
 			strCmdText = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] FROM [PIC_OrderHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+			If lstConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
 			' ORDER BY has to come after the WHERE clause, so it is appended only once all
 			' conditions are in place.
 			strCmdText &= " ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -243,18 +243,18 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	  ByVal ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 			Dim strCmdText As String
 			strCmdText = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] FROM [PIC_OrderHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+			If lstConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
 
 			Using cmd As New SqlCommand(strCmdText, scConnection, stTransaction)
 				cmd.CommandTimeout = 15
@@ -280,18 +280,18 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 	  ByVal ParamArray aspParams() As SqlParameter) As clsDtPIC_OrderHistory
 		Dim dtData As clsDtPIC_OrderHistory
 		Try
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 			Dim strCmdText As String
 			strCmdText = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] FROM [PIC_OrderHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+			If lstConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
 			strCmdText &= " ORDER BY " & ValidateOrderBy(strOrderBy)
 
 			Using cmd As New SqlCommand(strCmdText, scConnection, stTransaction)
@@ -435,16 +435,16 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
 		Dim dsData As clsDsPIC_OrderHistory
 		Try
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 			Dim strCmdText As String
 			strCmdText = "SELECT [ID], [OrderID], [ItemID], [DateOut], [UserID], [Quantity], [Added], [Completed], [Status] FROM [PIC_OrderHistory]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' This data set overload uses only exact matches; it has no LIKE handling for
 				' string values.
-				lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lststrConditions.ToArray(), " AND ")
+			If lstConditions.Count > 0 Then strCmdText &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
 
 			Using cmd As New SqlCommand(strCmdText, scConnection, stTransaction)
 				cmd.CommandTimeout = 15

@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
       ' Retrieve records from database as a dataset - appropriate fields only
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
@@ -30,11 +30,11 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
         ' The column name comes from the parameter name with its '@' trimmed, and the same name is
         ' the placeholder. So "@Code" becomes "[Code] = @Code". Each parameter adds one condition,
         ' and they are joined with AND.
-        lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
       ' An empty parameter array adds no WHERE clause, so every row in the table is returned.
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
 
       ' Setup the connection and dataadapter
@@ -74,17 +74,17 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
       ' Retrieve records from database as a dataset - appropriate fields only
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
       ' strOrderBy is appended exactly as given. It must be valid ORDER BY text such as "[Code]
       ' DESC". An empty string leaves a bare ORDER BY, which the server rejects.
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
       ' Retrieve records from database as a dataset - appropriate fields only
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
@@ -128,13 +128,13 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
           ' LIKE is used only when the value is a String, and the caller supplies any wildcards.
           ' For example, "@Name" with "A%" becomes "[Name] LIKE @Name". Other types, including
           ' Nothing, fall through to an equality test.
-          lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
 
       ' Setup the connection and dataadapter
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
       ' Retrieve records from database as a dataset - appropriate fields only
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
@@ -172,13 +172,13 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         If TypeOf spParam.Value Is String Then
-          lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
       strSql &= " ORDER BY " & strOrderBy
 
@@ -282,17 +282,17 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
       ' Retrieve records from database as a dataset
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
 
       ' Setup the connection and dataadapter
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
       ' Retrieve records from database as a dataset
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
@@ -330,13 +330,13 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         If TypeOf spParam.Value Is String Then
-          lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
 
       ' Setup the connection and dataadapter
@@ -403,17 +403,17 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
     Try
 
       ' Build condition from parameter array
-      Dim lststrConditionList As New List(Of String)
+      Dim lstConditionList As New List(Of String)
       Dim strSql As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch]"
 
       For Each spParam As SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstConditionList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrConditionList.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrConditionList.ToArray, " AND ")
+      If lstConditionList.Count > 0 Then
+        strSql &= " WHERE " & Join(lstConditionList.ToArray, " AND ")
       End If
 
       ' Setup the command and dataadapter

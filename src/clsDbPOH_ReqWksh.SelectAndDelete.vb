@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     ''' </summary>
     Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strataSQL As String = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
             Dim spParam As SqlClient.SqlParameter
             For Each spParam In aspParams
@@ -18,9 +18,9 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 ' Each parameter name doubles as the column name. For example, "@BatchID" becomes
                 ' "[BatchID] = @BatchID", so the name after '@' must match a column exactly. With
                 ' no parameters there is no WHERE clause and the whole table is read.
-                lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrFields.Count > 0 Then strataSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strataSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             Using strataCommand As New SqlClient.SqlCommand(strataSQL, scConnection, stTransaction)
                 ' Queries that run longer than 15 seconds fail with a timeout. The timeout
                 ' surfaces as the wrapped ApplicationException below.
@@ -44,16 +44,16 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     End Function
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strataSQL As String = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
             Dim spParam As SqlClient.SqlParameter
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrFields.Count > 0 Then strataSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strataSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             ' strOrderBy is appended to the SQL text as written and is not a parameter. It must be
             ' a complete sort list such as "[ID] DESC", and an empty string leaves a dangling
             ' ORDER BY that fails at the server.
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
 
     Friend Shared Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strataSQL As String = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
             Dim spParam As SqlClient.SqlParameter
             For Each spParam In aspParams
@@ -87,12 +87,12 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 If TypeOf spParam.Value Is String Then
                     ' String values are matched with LIKE, so '%' and '_' inside the value act as
                     ' wildcards. Values of any other type still compare with '='.
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrFields.Count > 0 Then strataSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strataSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             Using strataCommand As New SqlClient.SqlCommand(strataSQL, scConnection, stTransaction)
                 strataCommand.CommandTimeout = 15
                 strataCommand.Parameters.AddRange(aspParams)
@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     ''' </summary>
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strataSQL As String = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
             Dim spParam As SqlClient.SqlParameter
             For Each spParam In aspParams
@@ -122,12 +122,12 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 End If
                 'Support 'like' operator
                 If TypeOf spParam.Value Is String Then
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrFields.Count > 0 Then strataSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strataSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             strataSQL &= " ORDER BY " & strOrderBy
             Using strataCommand As New SqlClient.SqlCommand(strataSQL, scConnection, stTransaction)
                 strataCommand.CommandTimeout = 15
@@ -188,16 +188,16 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     ''' </summary>
     Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strataSQL As String = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
             Dim spParam As SqlClient.SqlParameter
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrFields.Count > 0 Then strataSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strataSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             Using strataCommand As New SqlClient.SqlCommand(strataSQL, scConnection, stTransaction)
                 strataCommand.CommandTimeout = 15
                 strataCommand.Parameters.AddRange(aspParams)
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     ''' </summary>
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strataSQL As String = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
             Dim spParam As SqlClient.SqlParameter
             For Each spParam In aspParams
@@ -226,12 +226,12 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 End If
                 'Support 'like' operator
                 If TypeOf spParam.Value Is String Then
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrFields.Count > 0 Then strataSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strataSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             Using strataCommand As New SqlClient.SqlCommand(strataSQL, scConnection, stTransaction)
                 strataCommand.CommandTimeout = 15
                 strataCommand.Parameters.AddRange(aspParams)
@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
     End Sub
     ' HELPERS
     Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDbPOH_ReqWksh.clsDtPOH_ReqWksh, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbPOH_ReqWksh.clsDrPOH_ReqWksh
-        Dim lststrFilter As New List(Of String)
+        Dim lstFilter As New List(Of String)
         Dim spParam As SqlClient.SqlParameter
         Dim dmFound As clsDbPOH_ReqWksh.clsDrPOH_ReqWksh()
         Try
@@ -321,20 +321,20 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                     ' Single quotes are doubled so a value like O'Neil stays inside the quoted
                     ' filter literal. The column name is left unbracketed, so it must be a plain
                     ' identifier.
-                    lststrFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
+                    lstFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CType(spParam.Value, String).Replace("'", "''") & "'")
                 ElseIf TypeOf spParam.Value Is Boolean Then
                     ' VB turns the Boolean into "True" or "False", which the filter compares
                     ' against the column's value.
-                    lststrFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
+                    lstFilter.Add(spParam.ParameterName.Substring(1) & " = '" & CBool(spParam.Value) & "'")
                 ElseIf TypeOf spParam.Value Is Date Then
                     ' Formats the date with the invariant culture so the result does not depend on
                     ' regional settings.
-                    lststrFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+                    lstFilter.Add(String.Format(CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
                 ElseIf IsNumeric(spParam.Value) Then
                     ' The invariant culture keeps '.' as the decimal point whatever the machine's
                     ' regional settings are. For example, 12.5 becomes "Quantity = 12.5", never
                     ' "12,5".
-                    lststrFilter.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+                    lstFilter.Add(String.Format(CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
                 Else
                     ' Null and DBNull values are not numeric and end up here or in a null
                     ' reference, and either way the caller gets an ApplicationException. A lookup
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
             ' An empty filter list gives an empty expression, which DataTable.Select treats as no
             ' filter, so any row in the table is returned. Only the first match is used and any
             ' further matches are ignored.
-            dmFound = CType(dtTable.Select(String.Join(" AND ", lststrFilter.ToArray)), clsDbPOH_ReqWksh.clsDrPOH_ReqWksh())
+            dmFound = CType(dtTable.Select(String.Join(" AND ", lstFilter.ToArray)), clsDbPOH_ReqWksh.clsDrPOH_ReqWksh())
             ' Returns Nothing when no row matches instead of throwing, so callers must test the
             ' result.
             If dmFound Is Nothing OrElse dmFound.Length = 0 Then Return Nothing

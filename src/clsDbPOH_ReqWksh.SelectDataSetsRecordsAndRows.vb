@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -80,15 +80,15 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 ' The column name is taken from the parameter name, so each name must be "@" plus
                 ' a column of POH_ReqWksh. For example, "@BatchID" gives "[BatchID] = @BatchID".
                 ' Trim removes every leading and trailing "@".
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
                 ' Conditions are ANDed. For example, @BatchID and @DocType give "WHERE [BatchID] =
                 ' @BatchID AND [DocType] = @DocType". With no parameters there is no WHERE, and
                 ' every row is returned.
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -122,12 +122,12 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 If Not spParameter.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 End If  'Not spParameter.ParameterName.StartsWith("@")
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+            If lstParamList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
             ' The sort text is checked after the WHERE clause is built but before the command
             ' exists, so an invalid sort never reaches the server.
             CheckOrderBy(strOrderBy)
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -168,15 +168,15 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 ' @ItemID = "AB%" gives "[ItemID] LIKE @ItemID". A string with no wildcard matches
                 ' like equality. Numbers, dates and DBNull use "=".
                 If TypeOf (spParameter.Value) Is String Then
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
                 End If  'TypeOf(spParameter.Value) Is String
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+            If lstParamList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -208,15 +208,15 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 End If  'Not spParameter.ParameterName.StartsWith("@")
                 If TypeOf (spParameter.Value) Is String Then
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
                 End If  'TypeOf(spParameter.Value) Is String
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+            If lstParamList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
             CheckOrderBy(strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -331,12 +331,12 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 If Not spParameter.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 End If  'Not spParameter.ParameterName.StartsWith("@")
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+            If lstParamList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsPOH_ReqWksh
 
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -367,15 +367,15 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 End If  'Not spParameter.ParameterName.StartsWith("@")
                 If TypeOf (spParameter.Value) Is String Then
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
                 End If  'TypeOf(spParameter.Value) Is String
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+            If lstParamList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
 
         GetDataRow = Nothing
         Try
-            Dim lststrParamList As New List(Of String)
+            Dim lstParamList As New List(Of String)
             Dim strSql As String
             strSql = "SELECT [ID], [BatchID], [ItemID], [DocType], [PartnerID], [Quantity], [Detail], [UserID], [LastUpdated] FROM [POH_ReqWksh]"
 
@@ -449,12 +449,12 @@ Partial Friend NotInheritable Class clsDbPOH_ReqWksh
                 If Not spParameter.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 End If  'Not spParameter.ParameterName.StartsWith("@")
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next 'spParameter
 
-            If lststrParamList.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrParamList.ToArray, " AND ")
-            End If  'lststrParamList.Count > 0
+            If lstParamList.Count > 0 Then
+                strSql &= " WHERE " & Join(lstParamList.ToArray, " AND ")
+            End If  'lstParamList.Count > 0
 
             ' Runs inside the caller's transaction, so rows written earlier in that transaction
             ' and not yet committed are visible to this query.

@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
             ' **********************************************************************************
             ' Generate the SQL string and append each where field.
             ' **********************************************************************************
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -101,12 +101,12 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' trimmed, so each name must spell a column of the table. For example, "@UserID"
                 ' gives "[UserID] = @UserID". Only the value is sent as a parameter; the name
                 ' becomes part of the SQL text.
-                lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereFields.Count > 0 Then
+            If lstWhereFields.Count > 0 Then
                 ' Filters are joined with AND, so a row must satisfy every parameter. With no
                 ' parameters, no WHERE is added and every row is returned.
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
 
             ' **********************************************************************************
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
             ' **********************************************************************************
             ' Generate the SQL string and append each where field.
             ' **********************************************************************************
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -179,13 +179,13 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' wildcards; a string without them must match the whole column value. Values of
                 ' any other type, including Nothing and DBNull, use "=".
                 If TypeOf sp.Value Is String Then
-                    lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhereFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+            If lstWhereFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
 
             ' **********************************************************************************
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         Dim drReturn As clsDrPOP_AdvItemUpdateLayout = Nothing
         Try
             ' Generate the SQL string and append each where field.
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -284,10 +284,10 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 If sp.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
-                lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+            If lstWhereFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
 
             ' Connection and Command Objects
@@ -329,7 +329,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         Dim drReturn As clsDrPOP_AdvItemUpdateLayout = Nothing
         Try
             ' Generate the SQL string and append each where field.
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -340,13 +340,13 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' Wildcards come only from the caller's value; a string with none must match the
                 ' whole column value.
                 If TypeOf sp.Value Is String Then
-                    lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhereFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+            If lstWhereFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
 
             ' Connection and Command Objects
@@ -496,7 +496,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
             ' **********************************************************************************
             ' Generate the SQL string and append each where field.
             ' **********************************************************************************
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -506,10 +506,10 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 If sp.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
-                lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+            If lstWhereFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
 
             ' **********************************************************************************
@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
             ' **********************************************************************************
             ' Generate the SQL string and append each where field.
             ' **********************************************************************************
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -567,10 +567,10 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 If sp.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
-                lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+            If lstWhereFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
             ' ORDER BY must come after the WHERE clause, so it is appended only once the filters
             ' are in place.
@@ -624,7 +624,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
             ' **********************************************************************************
             ' Generate the SQL string and append each where field.
             ' **********************************************************************************
-            Dim lststrWhereFields As New List(Of String)
+            Dim lstWhereFields As New List(Of String)
 
             Dim strSql As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
 
@@ -634,13 +634,13 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 End If
                 ' A Nothing value is not a String, so it falls to "=" and matches no row.
                 If TypeOf sp.Value Is String Then
-                    lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereFields.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhereFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrWhereFields.ToArray(), " AND ")
+            If lstWhereFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstWhereFields.ToArray(), " AND ")
             End If
 
             ' **********************************************************************************

@@ -158,16 +158,16 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
     Friend Shared Sub Update(ParamArray aspParams() As SqlClient.SqlParameter)
         Try
             ' Verify parameter names and setup column list (verifies names before doing the database connection).
-            Dim lststrFields As New Generic.List(Of String)
+            Dim lstFields As New Generic.List(Of String)
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Each parameter name also becomes the column name, so "@UserID" yields "[UserID]
                 ' = @UserID". The name must match a column exactly apart from the leading '@'.
                 ' With no parameters the SET list is empty, so at least one parameter must be
                 ' supplied.
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lststrFields.ToArray) & ""
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & ""
 
             Using scConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -229,14 +229,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
     Friend Shared Sub Update(scConnection As SqlClient.SqlConnection, ParamArray aspParams() As SqlClient.SqlParameter)
         Try
             ' Verify parameter names and setup column list (verifies names before doing the database connection).
-            Dim lststrFields As New Generic.List(Of String)
+            Dim lstFields As New Generic.List(Of String)
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Same name-to-column mapping as the overload without a connection; at least one
                 ' parameter must be supplied.
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lststrFields.ToArray) & ""
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & ""
             ' The connection must already be open and stays open afterwards. It must not carry a
             ' pending local transaction.
             Using scCmd As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -297,14 +297,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
     Friend Shared Sub Update(scConnection As SqlClient.SqlConnection, stTransaction As SqlClient.SqlTransaction, ParamArray aspParams() As SqlClient.SqlParameter)
         Try
             ' Verify parameter names and setup column list (verifies names before doing the database connection).
-            Dim lststrFields As New Generic.List(Of String)
+            Dim lstFields As New Generic.List(Of String)
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Same name-to-column mapping as above; the parameters are added to the command
                 ' below, so they cannot be reused in a later call.
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lststrFields.ToArray) & ""
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & ""
             ' When given, stTransaction must belong to scConnection. Commit or rollback stays with
             ' the caller.
             Using scCmd As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -371,15 +371,15 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         Dim drRow As clsDrPOP_AdvItemUpdateLayout = Nothing
         Try
             ' Verify parameter names and setup the where clause (verifies names before doing the database connection).
-            Dim lststrWhere As New Generic.List(Of String)
+            Dim lstWhere As New Generic.List(Of String)
             Dim strSQL As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' With no parameters there is no WHERE clause, and the first row of the whole table is
             ' returned. Trim removes '@' from both ends, so "@UserID" gives "[UserID] = @UserID".
-            If lststrWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
         Dim drRow As clsDrPOP_AdvItemUpdateLayout = Nothing
         Try
             ' Verify parameter names and setup the where clause (verifies names before doing the database connection).
-            Dim lststrWhere As New Generic.List(Of String)
+            Dim lstWhere As New Generic.List(Of String)
             Dim strSQL As String = "SELECT [ID], [UserID], [LayoutField], [LastUpdated], [DBTimeStamp] FROM [POP_AdvItemUpdateLayout]"
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -421,14 +421,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' matches any value starting with Price. Nothing or DBNull.Value take the =
                 ' branch, and = NULL matches no row under the default ANSI_NULLS setting.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' With no parameters there is no WHERE clause, and the first row of the whole table is
             ' returned.
-            If lststrWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()

@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         'Returns the records from the PhysicalInventory table. 
         'Initialises, fills and returns a PhysicalInventory dataset
 
-        Dim lststrParams As List(Of String)
+        Dim lstParams As List(Of String)
         ' With no parameters no WHERE clause is added and the whole table comes back. With several
         ' parameters they are joined with AND, so every condition must hold.
         Dim strSQL As String
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ' throws before the query runs.
         Try
             'build the WHERE clause using the parameters given
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
 
             ' prepare the base SQL statement
             strSQL = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
@@ -228,13 +228,13 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
                 'add column match statement to where clause
-                lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' if parameters have been supplied then add the WHERE clause
-            If lststrParams.Count > 0 Then _
-                strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then _
+                strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 
             ' create command and dataset
@@ -281,7 +281,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         'Returns the records from the PhysicalInventory table. 
         'Initialises, fills and returns a PhysicalInventory dataset
 
-        Dim lststrParams As List(Of String)
+        Dim lstParams As List(Of String)
         Dim strSQL As String
         Dim dsPhysicalInventory As clsDsPhysicalInventory
 
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ' that order. The parameter names are checked before the sort order.
         Try
             'build the WHERE clause using the parameters given
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
 
             ' prepare the base SQL statement
             strSQL = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
@@ -302,13 +302,13 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
                 'add column match statement to where clause
-                lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' if parameters have been supplied then add the WHERE clause
-            If lststrParams.Count > 0 Then _
-                strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then _
+                strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             'add sort order
             strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         'Returns the records from the PhysicalInventory table. 
         'Initialises, fills and returns a PhysicalInventory dataset for records matching the given parameters
 
-        Dim lststrParams As List(Of String)
+        Dim lstParams As List(Of String)
         Dim strSQL As String
         Dim dsPhysicalInventory As clsDsPhysicalInventory
 
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ' LIKE.
         Try
             'build the WHERE clause using the parameters given
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
 
             ' prepare the base SQL statement
             strSQL = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
@@ -379,18 +379,18 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                     ' wildcards apply. For example, @Description set to "Count%" builds
                     ' "[Description] LIKE @Description", and a string without wildcards matches
                     ' like equality.
-                    lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' Numbers, dates, Nothing and DBNull values use =. The choice depends on the
                     ' value's type, not on the parameter's SqlDbType.
-                    lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
 
             Next
 
             ' if parameters have been supplied then add the WHERE clause
-            If lststrParams.Count > 0 Then _
-                strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then _
+                strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 
             ' create command and dataset
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         'Returns the records from the PhysicalInventory table. 
         'Initialises, fills and returns a PhysicalInventory dataset for records matching the given parameters
 
-        Dim lststrParams As List(Of String)
+        Dim lstParams As List(Of String)
         Dim strSQL As String
         Dim dsPhysicalInventory As clsDsPhysicalInventory
 
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ' clause.
         Try
             'build the WHERE clause using the parameters given
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
 
             ' prepare the base SQL statement
             strSQL = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
@@ -457,16 +457,16 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
                 'add column match statement to where clause
                 If TypeOf spParam.Value Is String Then
-                    lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
 
             Next
 
             ' if parameters have been supplied then add the WHERE clause
-            If lststrParams.Count > 0 Then _
-                strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then _
+                strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
             'add sort order
             strSQL &= " ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -607,7 +607,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         'Returns the records from the PhysicalInventory table. 
         'Initialises, fills and returns a PhysicalInventory dataset
 
-        Dim lststrParams As List(Of String)
+        Dim lstParams As List(Of String)
         Dim strSQL As String
         Dim dsPhysicalInventory As clsDsPhysicalInventory
 
@@ -615,7 +615,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ' or checks how many came back.
         Try
             'build the WHERE clause using the parameters given
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
 
             ' prepare the base SQL statement
             strSQL = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
@@ -628,13 +628,13 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 
                 'add column match statement to where clause
-                lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
             Next
 
             ' if parameters have been supplied then add the WHERE clause
-            If lststrParams.Count > 0 Then _
-                strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then _
+                strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 
             ' create command and dataset
@@ -678,7 +678,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         'Returns the records from the PhysicalInventory table. 
         'Initialises, fills and returns a PhysicalInventory dataset
 
-        Dim lststrParams As List(Of String)
+        Dim lstParams As List(Of String)
         Dim strSQL As String
         Dim dsPhysicalInventory As clsDsPhysicalInventory
 
@@ -686,7 +686,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
         ' returned.
         Try
             'build the WHERE clause using the parameters given
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
 
             ' prepare the base SQL statement
             strSQL = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], [Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
@@ -702,16 +702,16 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                 If TypeOf spParam.Value Is String Then
                     ' A value such as "A%" matches every row whose column starts with A, not a
                     ' single record.
-                    lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstParams.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
 
             Next
 
             ' if parameters have been supplied then add the WHERE clause
-            If lststrParams.Count > 0 Then _
-                strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then _
+                strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
 
 
             ' create command and dataset

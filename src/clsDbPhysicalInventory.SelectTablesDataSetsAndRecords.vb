@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             ' Fill maps columns by name onto the typed table, so this fixed column list has to
             ' stay in step with clsDtPhysicalInventory and clsDsPhysicalInventory.
             Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], " & _
@@ -36,20 +36,20 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                 ' with no wildcard still matches like equality, e.g. @Code = "A1" gives [Code]
                 ' LIKE @Code.
                 If (TypeOf prm.Value Is String) Then
-                    lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] LIKE " & prm.ParameterName)
+                    lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] LIKE " & prm.ParameterName)
                 Else
                     ' Under the default ANSI_NULLS setting, a DBNull.Value filter gives "= NULL",
                     ' which matches no rows.
-                    lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
+                    lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
                 End If
 
             Next
 
             ' With no parameters there is no WHERE clause, and every row of the table is returned.
-            If lststrWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' Conditions are joined with AND, so a row must meet every filter; e.g. @StoreID =
                 ' 3 and @Code = "A%" give "WHERE [StoreID] = @StoreID AND [Code] LIKE @Code".
-                strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+                strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' ORDER BY comes after the optional WHERE. strOrderBy goes into the SQL text as given
@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], " & _
              "[Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
 
@@ -286,12 +286,12 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
                 ' Unlike the Like variants, strings are compared with equality here, so a % in the
                 ' value is matched literally.
-                lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
+                lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using RmsCn As New SqlConnection(Settings.RmsConnectionString)
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], " & _
              "[Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
 
@@ -342,12 +342,12 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
                 ' Equality only, as in GetDataSet with parameters; a % in a string value is not a
                 ' wildcard here.
-                lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
+                lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' Same ORDER BY rule as above: strOrderBy must be a non-empty valid expression.
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], " & _
              "[Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
 
@@ -401,15 +401,15 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                 ' Same LIKE/equality split as GetDataTableLikeSort: strings use LIKE, all other
                 ' values use equality.
                 If (TypeOf prm.Value Is String) Then
-                    lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] LIKE " & prm.ParameterName)
+                    lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] LIKE " & prm.ParameterName)
                 Else
-                    lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
+                    lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using RmsCn As New SqlConnection(Settings.RmsConnectionString)
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
 
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [OpenTime], [CloseTime], " & _
              "[Status], [LastRefresh], [Description], [Code], [DBTimeStamp] FROM [PhysicalInventory]"
 
@@ -461,15 +461,15 @@ Partial Friend NotInheritable Class clsDbPhysicalInventory
                 ' Same LIKE/equality split as GetDataTableLikeSort; a DBNull.Value filter matches
                 ' no rows.
                 If (TypeOf prm.Value Is String) Then
-                    lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] LIKE " & prm.ParameterName)
+                    lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] LIKE " & prm.ParameterName)
                 Else
-                    lststrWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
+                    lstWhere.Add("[" & prm.ParameterName.Trim("@"c) & "] = " & prm.ParameterName)
                 End If
 
             Next
 
-            If lststrWhere.Count > 0 Then
-                strSQL = strSQL & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSQL = strSQL & " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             ' The sort is applied after the optional WHERE, so it works the same with or without

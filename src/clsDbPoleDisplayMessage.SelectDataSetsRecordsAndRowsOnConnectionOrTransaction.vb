@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     Try
       ' Exact-match search with a caller-chosen sort. With no parameters there is no WHERE clause,
       ' and every row is returned in strOrderBy order.
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -52,14 +52,14 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
           ' The column name is the parameter name with the "@" trimmed, so each name must equal a
           ' column of PoleDisplayMessage. For example "@StoreID" adds "[StoreID] = @StoreID".
           ' Several parts are joined with AND, so a row must match every argument.
-          lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+          lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
            " = " & spParam.ParameterName)
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Add the ORDER BY clause.
       If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -152,18 +152,18 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
             ' "Sale%" matches values starting with "Sale", and a value without wildcards behaves
             ' much like an exact match. Values that are not a String, including Nothing and
             ' DBNull, take the = branch.
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " LIKE " & spParam.ParameterName)
           Else
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(strCmd, scConnection)
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -231,18 +231,18 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Else
           ' All should be "LIKE" except for non-string values
           If TypeOf (spParam.Value) Is String Then
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " LIKE " & spParam.ParameterName)
           Else
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Add the ORDER BY clause.
       If Not Regex.IsMatch(If(strOrderBy, ""), "^\s*((\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*(,\s*(\[[\w\s]+\]|\w+)(\.(\[[\w\s]+\]|\w+))*(\s+(ASC|DESC))?\s*)*)?$", RegexOptions.IgnoreCase) Then _
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     Try
       ' With no parameters this returns every row. A caller wanting a single record must pass
       ' arguments that identify one.
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -482,14 +482,14 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
            "Parameter: " & spParam.ParameterName)
         Else
-          lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+          lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
            " = " & spParam.ParameterName)
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(strCmd, scConnection)
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' On Error throws ApplicationException containing the error message.
 
     Try
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -553,18 +553,18 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Else
           ' All should be "LIKE" except for non-string values
           If TypeOf (spParam.Value) Is String Then
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " LIKE " & spParam.ParameterName)
           Else
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(strCmd, scConnection)
@@ -668,7 +668,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     ' This uses the same equality WHERE as GetRecord, but runs inside stTransaction and returns
     ' only the first row, or Nothing when no row matches.
     Try
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -698,14 +698,14 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
           Throw New ApplicationException("Parameter name missing leading '@'. " & _
            "Parameter: " & spParam.ParameterName)
         Else
-          lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+          lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
            " = " & spParam.ParameterName)
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(strCmd, scConnection, stTransaction)
@@ -749,7 +749,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
     GetDataRowLike = Nothing
 
     Try
-      Dim lststrWhereParts As New List(Of String)
+      Dim lstWhereParts As New List(Of String)
       Dim strCmd As String
       Dim spParam As SqlParameter
 
@@ -781,18 +781,18 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Else
           ' All should be "LIKE" except for non-string values
           If TypeOf (spParam.Value) Is String Then
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " LIKE " & spParam.ParameterName)
           Else
-            lststrWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+            lstWhereParts.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
              " = " & spParam.ParameterName)
           End If
         End If
       Next
 
       ' Append the WHERE parts
-      If lststrWhereParts.Count > 0 Then _
-       strCmd &= (" WHERE " & Join(lststrWhereParts.ToArray, " AND "))
+      If lstWhereParts.Count > 0 Then _
+       strCmd &= (" WHERE " & Join(lstWhereParts.ToArray, " AND "))
 
       ' Retrieve all rows
       Using cmdTemp As New SqlCommand(strCmd, scConnection, stTransaction)

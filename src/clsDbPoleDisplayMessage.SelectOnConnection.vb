@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
         Try
 
-            Dim lststrWhereClause As New List(Of String)
+            Dim lstWhereClause As New List(Of String)
 
             ' Build WHERE clause from parameter list.
             strSQL = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1]," & _
@@ -225,14 +225,14 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                 ' The column name is the parameter name with '@' trimmed from both ends, so
                 ' "@StoreID" yields "[StoreID] = @StoreID". Parameter names must therefore spell
                 ' columns of PoleDisplayMessage, or the query fails at Fill.
-                lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                  "] = " & spParam.ParameterName)
             Next
             ' With no parameters the ParamArray is empty and no WHERE clause is added, so every
             ' row is returned. With @StoreID = 3 and @ID = 7 the text becomes "WHERE [StoreID] =
             ' @StoreID AND [ID] = @ID".
-            If (lststrWhereClause.Count > 0) Then
-                strSQL &= " WHERE " & Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then
+                strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
             End If
 
             scCommand = New SqlClient.SqlCommand(strSQL, scConnection)
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
         Dim sdaAdapter As SqlClient.SqlDataAdapter
         Try
 
-            Dim lststrWhereClause As New List(Of String)
+            Dim lstWhereClause As New List(Of String)
 
             strSQL = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1]," & _
              " [DateAndTimeLine1], [ScrollChangeSizeLine1], [MessageLine2], [EffectLine2]," & _
@@ -305,11 +305,11 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                      spParam.ParameterName)
                 End If
                 ValidateParameterName(spParam.ParameterName)
-                lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                  "] = " & spParam.ParameterName)
             Next
-            If (lststrWhereClause.Count > 0) Then
-                strSQL &= " WHERE " & Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then
+                strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
             End If
             ' Validated after the WHERE clause is built but still before the command is created.
             ' ORDER BY has to come last in the statement.
@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
         Try
 
-            Dim lststrWhereClause As New List(Of String)
+            Dim lstWhereClause As New List(Of String)
 
             ' Build WHERE clause from parameter list.
             strSQL = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1]," & _
@@ -387,16 +387,16 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                 ' or '_' in the value itself, e.g. "Sale%". A string without wildcards acts as an
                 ' exact match. Non-string values, including DBNull, use =.
                 If TypeOf (spParam.Value) Is String Then
-                    lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                      "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                      "] = " & spParam.ParameterName)
                 End If
 
             Next
-            If (lststrWhereClause.Count > 0) Then
-                strSQL &= " WHERE " & Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then
+                strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
             End If
 
             scCommand = New SqlClient.SqlCommand(strSQL, scConnection)
@@ -455,7 +455,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
         Try
 
-            Dim lststrWhereClause As New List(Of String)
+            Dim lstWhereClause As New List(Of String)
 
             ' Build WHERE clause from parameter list.
             strSQL = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1]," & _
@@ -472,16 +472,16 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                 ' As in GetDataTableLike, LIKE is used only when Value is a String, and any
                 ' wildcards must already be in the value.
                 If TypeOf (spParam.Value) Is String Then
-                    lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                      "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                    lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                      "] = " & spParam.ParameterName)
                 End If
 
             Next
-            If (lststrWhereClause.Count > 0) Then
-                strSQL &= " WHERE " & Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then
+                strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
             End If
             ' Checked only after the WHERE clause is built, but still before any command is
             ' created.
@@ -762,7 +762,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
         Try
 
-            Dim lststrWhereClause As New List(Of String)
+            Dim lstWhereClause As New List(Of String)
 
             ' Build WHERE clause from parameter list.
             strSQL = "SELECT [ID], [Description], [MessageLine1], [EffectLine1], [UpdateRateLine1]," & _
@@ -778,11 +778,11 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
                      spParam.ParameterName)
                 End If
                 ValidateParameterName(spParam.ParameterName)
-                lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
+                lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & _
                  "] = " & spParam.ParameterName)
             Next
-            If (lststrWhereClause.Count > 0) Then
-                strSQL &= " WHERE " & Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then
+                strSQL &= " WHERE " & Join(lstWhereClause.ToArray, " AND ")
             End If
 
             scCommand = New SqlClient.SqlCommand(strSQL, scConnection)

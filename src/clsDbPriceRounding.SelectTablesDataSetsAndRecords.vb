@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 
         Try
 
-            Dim lststrWhereList As New List(Of String)()
+            Dim lstWhereList As New List(Of String)()
             ' The statement is built up as a string: first the base SELECT, then an optional
             ' WHERE, then the command is created from the finished text.
             Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
@@ -148,12 +148,12 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 ' The column name is bracketed but taken straight from the parameter name, so a
                 ' name that is not a column of PriceRounding fails when the query runs.
-                lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
             ' Each parameter adds one condition and they are joined with AND, so a row must
             ' satisfy all of them. With no parameters the WHERE clause is left out and every row
             ' is returned. Two parameters with the same name fail when the statement runs.
-            If lststrWhereList.Count > 0 Then strSql &= " WHERE " & Join(lststrWhereList.ToArray(), " AND ")
+            If lstWhereList.Count > 0 Then strSql &= " WHERE " & Join(lstWhereList.ToArray(), " AND ")
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
@@ -195,15 +195,15 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 
         Try
 
-            Dim lststrWhereList As New List(Of String)()
+            Dim lstWhereList As New List(Of String)()
             Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             For Each sp As SqlParameter In aspParams
                 ' The same leading-'@' rule applies here, so every condition is built as "[column]
                 ' = @column".
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-                lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereList.Count > 0 Then strSql &= " WHERE " & Join(lststrWhereList.ToArray(), " AND ")
+            If lstWhereList.Count > 0 Then strSql &= " WHERE " & Join(lstWhereList.ToArray(), " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the conditions
             ' are built. An empty strOrderBy leaves a bare ORDER BY, and the statement fails.
             strSql &= " ORDER BY " & strOrderBy
@@ -246,7 +246,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 
         Try
 
-            Dim lststrWhereList As New List(Of String)()
+            Dim lstWhereList As New List(Of String)()
             Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' Parameter names are checked before the connection is opened, so a malformed name
             ' fails without touching the database.
@@ -256,12 +256,12 @@ Partial Friend NotInheritable Class clsDbPriceRounding
                 ' caller must put any '%' or '_' into the value itself; "%9" matches values ending
                 ' in 9. A Nothing, DBNull or numeric value takes the "=" branch.
                 If TypeOf sp.Value Is String Then
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhereList.Count > 0 Then strSql &= " WHERE " & Join(lststrWhereList.ToArray(), " AND ")
+            If lstWhereList.Count > 0 Then strSql &= " WHERE " & Join(lstWhereList.ToArray(), " AND ")
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
@@ -305,19 +305,19 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 
         Try
 
-            Dim lststrWhereList As New List(Of String)()
+            Dim lstWhereList As New List(Of String)()
             Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' The LIKE-or-equals choice per parameter is the same as in GetDataSetLike. Sorting is
             ' applied after the WHERE clause.
             For Each sp As SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 If TypeOf sp.Value Is String Then
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhereList.Count > 0 Then strSql &= " WHERE " & Join(lststrWhereList.ToArray(), " AND ")
+            If lstWhereList.Count > 0 Then strSql &= " WHERE " & Join(lstWhereList.ToArray(), " AND ")
             ' strOrderBy is added last, after any conditions.
             strSql &= " ORDER BY " & strOrderBy
 
@@ -460,14 +460,14 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 
         Try
 
-            Dim lststrWhereList As New List(Of String)()
+            Dim lstWhereList As New List(Of String)()
             Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' Parameters are matched by exact equality only, with no LIKE, even for string values.
             For Each sp As SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-                lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
-            If lststrWhereList.Count > 0 Then strSql &= " WHERE " & Join(lststrWhereList.ToArray(), " AND ")
+            If lstWhereList.Count > 0 Then strSql &= " WHERE " & Join(lstWhereList.ToArray(), " AND ")
 
             Using sqlConnection As New SqlConnection(Settings.RmsConnectionString)
                 sqlConnection.Open()
@@ -506,19 +506,19 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 
         Try
 
-            Dim lststrWhereList As New List(Of String)()
+            Dim lstWhereList As New List(Of String)()
             Dim strSql As String = "SELECT [ID], [HQID], [PriceFrom], [PriceTo], [UseMultipleOfRule], [MultipleOf], [UseEndsInRule], [EndsIn], [DBTimeStamp] FROM [PriceRounding]"
             ' As in GetDataSetLike, only String values use LIKE, and the caller supplies any
             ' wildcards.
             For Each sp As SqlParameter In aspParams
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 If TypeOf sp.Value Is String Then
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstWhereList.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
-            If lststrWhereList.Count > 0 Then strSql &= " WHERE " & Join(lststrWhereList.ToArray(), " AND ")
+            If lstWhereList.Count > 0 Then strSql &= " WHERE " & Join(lstWhereList.ToArray(), " AND ")
 
             ' A new connection is opened for each call and disposed before the method returns, so
             ' no connection outlives the call.

@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
    ByVal ParamArray aspParams() As SqlParameter)
 
     ' Build a list of the fields to be updated
-    Dim lststrFields As New List(Of String)
+    Dim lstFields As New List(Of String)
 
     Try
       For Each spParameter As SqlParameter In aspParams
@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
         ' The column name is taken from the parameter name, so each parameter must be named after
         ' a real column. For example "@Status" gives "[Status] = @Status". TrimStart strips only
         ' leading '@', whereas the select methods use Trim, which strips both ends.
-        lststrFields.Add( _
+        lstFields.Add( _
          "[" & spParameter.ParameterName.TrimStart(New Char() {"@"c}) & "] = " & _
          spParameter.ParameterName)
       Next
@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
       ' Create the SQL statement
       Dim strSql As String = _
        "UPDATE [PurchaseOrder]" & _
-       " SET " & String.Join(", ", lststrFields.ToArray()) & _
+       " SET " & String.Join(", ", lstFields.ToArray()) & _
        " WHERE [ID] = @ID"
 
       ' Create the command object
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     Dim pPurchaseOrder As clsDrPurchaseOrder = Nothing
 
     Try
-      Dim lststrFields As New List(Of String)
+      Dim lstFields As New List(Of String)
 
       ' Create the SQL statement
       Dim strSql As String = _
@@ -233,14 +233,14 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
            "Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
         End If
         ' For example "@PONumber" gives "[PONumber] = @PONumber".
-        lststrFields.Add( _
+        lstFields.Add( _
          "[" & spParameter.ParameterName.Trim(New Char() {"@"c}) & "]" & _
          " = " & spParameter.ParameterName)
       Next
 
       ' With no parameters the WHERE is left off and every row is read.
-      If lststrFields.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrFields.ToArray(), " AND ")
+      If lstFields.Count > 0 Then
+        strSql &= " WHERE " & Join(lstFields.ToArray(), " AND ")
       End If
 
       ' Create the connection object
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     Dim pPurchaseOrder As clsDrPurchaseOrder = Nothing
 
     Try
-      Dim lststrFields As New List(Of String)
+      Dim lstFields As New List(Of String)
 
       ' Create the SQL statement
       Dim strSql As String = _
@@ -349,13 +349,13 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
         ' Only a value that is already a String picks LIKE. Nothing, DBNull and every other type
         ' fall back to "=".
         If TypeOf (spParameter.Value) Is String Then
-          lststrFields.Add( _
+          lstFields.Add( _
            "[" & spParameter.ParameterName.Trim(New Char() {"@"c}) & "]" & _
            " LIKE " & spParameter.ParameterName)
         Else
           ' Non-string values still need an exact match, so numbers, dates and flags cannot be
           ' pattern-matched.
-          lststrFields.Add( _
+          lstFields.Add( _
           "[" & spParameter.ParameterName.Trim(New Char() {"@"c}) & "]" & _
           " = " & spParameter.ParameterName)
         End If
@@ -363,8 +363,8 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 
       ' With no parameters this returns the first row of the whole table, as the parameterless
       ' GetDataRow does.
-      If lststrFields.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrFields.ToArray(), " AND ")
+      If lstFields.Count > 0 Then
+        strSql &= " WHERE " & Join(lstFields.ToArray(), " AND ")
       End If
 
       ' Create the connection object
@@ -705,7 +705,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     Dim pPurchaseOrder As clsDtPurchaseOrder
 
     Try
-      Dim lststrFields As New List(Of String)
+      Dim lstFields As New List(Of String)
 
       ' Create the SQL statement
       Dim strSql As String = _
@@ -759,14 +759,14 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           Throw New ApplicationException( _
            "Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
         End If
-        lststrFields.Add( _
+        lstFields.Add( _
          "[" & spParameter.ParameterName.Trim(New Char() {"@"c}) & "]" & _
          " = " & spParameter.ParameterName)
       Next
 
       ' Without parameters no WHERE is added and the full table is returned.
-      If lststrFields.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrFields.ToArray(), " AND ")
+      If lstFields.Count > 0 Then
+        strSql &= " WHERE " & Join(lstFields.ToArray(), " AND ")
       End If
 
       ' Create the connection object
@@ -814,7 +814,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
     Dim pPurchaseOrder As clsDtPurchaseOrder
 
     Try
-      Dim lststrFields As New List(Of String)
+      Dim lstFields As New List(Of String)
 
       ' Create the SQL statement
       Dim strSql As String = _
@@ -868,14 +868,14 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
           Throw New ApplicationException( _
            "Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
         End If
-        lststrFields.Add( _
+        lstFields.Add( _
          "[" & spParameter.ParameterName.Trim(New Char() {"@"c}) & "]" & _
          " = " & spParameter.ParameterName)
       Next
 
       ' The WHERE has to be built before ORDER BY is appended below.
-      If lststrFields.Count > 0 Then
-        strSql &= " WHERE " & Join(lststrFields.ToArray(), " AND ")
+      If lstFields.Count > 0 Then
+        strSql &= " WHERE " & Join(lstFields.ToArray(), " AND ")
       End If
 
       ' Allow only column names, commas and sort keywords in the sort order

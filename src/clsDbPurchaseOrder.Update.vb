@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	)
 
 		' The list holds one "[Column] = @Column" entry per parameter, in the order given.
-		Dim lststrColumns As New List(Of String)
+		Dim lstColumns As New List(Of String)
 		' Validate parameters
 		For Each spParam As SqlParameter In aspParams
 			' This check runs before the Try block. Its ApplicationException therefore reaches the
@@ -206,13 +206,13 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 			' "@Remarks" becomes "[Remarks] = @Remarks". Each parameter name must therefore match
 			' a PurchaseOrder column exactly. TrimStart removes every leading "@", so "@@Remarks"
 			' would still address [Remarks].
-			lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+			lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 		Next
 
 		' With no parameters the text becomes "SET  WHERE [ID] = @ID". The server rejects that,
 		' and the error comes back as the wrapped ApplicationException below.
 		Dim strSql As String = "UPDATE [PurchaseOrder] " & _
-		 "SET " & String.Join(", ", lststrColumns.ToArray) & " WHERE [ID] = @ID"
+		 "SET " & String.Join(", ", lstColumns.ToArray) & " WHERE [ID] = @ID"
 
 		Try
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -407,7 +407,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 	 ByVal ParamArray aspParams() As SqlClient.SqlParameter _
 	)
 
-		Dim lststrColumns As New List(Of String)
+		Dim lstColumns As New List(Of String)
 		' Validate parameters
 		For Each spParam As SqlParameter In aspParams
 			' This check is also outside the Try block, so this exception is not wrapped.
@@ -416,12 +416,12 @@ Partial Friend NotInheritable Class clsDbPurchaseOrder
 			End If
 			' As above, "@Terms" becomes "[Terms] = @Terms". The parameter name must be an
 			' existing column name.
-			lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+			lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 		Next
 
 		' An empty aspParams yields invalid SQL, which the server rejects.
 		Dim strSql As String = "UPDATE [PurchaseOrder] " & _
-		 "SET " & String.Join(", ", lststrColumns.ToArray) & " WHERE [ID] = @ID"
+		 "SET " & String.Join(", ", lstColumns.ToArray) & " WHERE [ID] = @ID"
 
 		Try
 			Using scCommand As New SqlCommand(strSql, scConnection)

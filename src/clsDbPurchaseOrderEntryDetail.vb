@@ -519,7 +519,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 
 		' Builds the SET list from the given parameters. For example, "@Status" and "@Date" give
 		' "[Status] = @Status, [Date] = @Date".
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 
 		Try
 
@@ -532,13 +532,13 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 				' The column name is taken from the parameter name, so "@Status" becomes "[Status]
 				' = @Status". Each name must match a column of PurchaseOrderEntryDetail exactly,
 				' or the server rejects the whole statement.
-				lststrParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 
 			' With no parameters the SET list is empty and the server reports a syntax error,
 			' which surfaces as ApplicationException. A parameter named "@ID" clashes with the key
 			' parameter added below.
-			Dim strSql As String = "UPDATE [PurchaseOrderEntryDetail] SET " & String.Join(", ", lststrParams.ToArray()) & " WHERE [ID] = @ID"
+			Dim strSql As String = "UPDATE [PurchaseOrderEntryDetail] SET " & String.Join(", ", lstParams.ToArray()) & " WHERE [ID] = @ID"
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 	ByVal intID As Integer, _
 	ByVal ParamArray aspParams As SqlParameter())
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 
 		Try
 
@@ -659,10 +659,10 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntryDetail
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstParams.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			Dim strSql As String = "UPDATE [PurchaseOrderEntryDetail] SET " & String.Join(", ", lststrParams.ToArray()) & " WHERE [ID] = @ID"
+			Dim strSql As String = "UPDATE [PurchaseOrderEntryDetail] SET " & String.Join(", ", lstParams.ToArray()) & " WHERE [ID] = @ID"
 
 			' The caller's connection must be open and have no pending transaction. The SET list
 			' is built exactly as in the overload that opens its own connection.

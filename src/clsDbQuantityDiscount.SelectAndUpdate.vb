@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
       ' Each parameter's name, without its '@', is taken as the column to set, so "@Price1" yields
       ' "[Price1] = @Price1". At least one parameter is needed; with none the SET list is empty,
       ' the statement fails to parse and the error comes back as an ApplicationException.
-      Dim lststrColumns As New List(Of String)
+      Dim lstColumns As New List(Of String)
       Dim strSql As String               ' Update query
 
       Try
@@ -26,14 +26,14 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
             Else
                ' TrimStart removes only the leading '@', so "@Quantity1" becomes column
                ' [Quantity1].
-               lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & _
+               lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & _
                               " = " & spParam.ParameterName)
             End If
          Next spParam
 
          ' Build query string.
          strSql = "UPDATE [QuantityDiscount] SET" & _
-                  " " & String.Join(", ", lststrColumns.ToArray) & _
+                  " " & String.Join(", ", lstColumns.ToArray) & _
                   " WHERE [ID] = @ID"
 
          ' Process query.
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
       ' @HQID AND [Type] = @Type". With no parameters this behaves like the overload without
       ' arguments. Only the first matching row is returned, or Nothing when none match.
       Dim drRow As clsDrQuantityDiscount = Nothing
-      Dim lststrCriteria As New List(Of String)
+      Dim lstCriteria As New List(Of String)
       Dim strSql As String         ' Select query
       Dim cnConnection As SqlClient.SqlConnection
       Dim cmdCommand As SqlClient.SqlCommand
@@ -187,14 +187,14 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
             Else
                ' A DBNull value matches no rows under the default ANSI_NULLS setting, since =
                ' against NULL is never true.
-               lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+               lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
                                " = " & spParam.ParameterName)
             End If
          Next spParam
 
          ' Skipping WHERE when the list is empty keeps the SQL valid for a call with no arguments.
-         If lststrCriteria.Count > 0 Then
-            strSql &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+         If lstCriteria.Count > 0 Then
+            strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
          End If
 
          cnConnection = New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 
       ' Works like GetDataRow with parameters, except that String values are compared with LIKE.
       Dim drRow As clsDrQuantityDiscount = Nothing
-      Dim lststrCriteria As New List(Of String)
+      Dim lstCriteria As New List(Of String)
       Dim strSql As String         ' Select query
       Dim cnConnection As SqlClient.SqlConnection
       Dim cmdCommand As SqlClient.SqlCommand
@@ -282,17 +282,17 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
                ' "Bulk%" as @Description matches descriptions starting with "Bulk", while "Bulk"
                ' alone matches only that text. Numbers, dates and DBNull still use =.
                If TypeOf spParam.Value Is String Then
-                  lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+                  lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
                                   " LIKE " & spParam.ParameterName)
                Else
-                  lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+                  lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
                                   " = " & spParam.ParameterName)
                End If
             End If
          Next spParam
 
-         If lststrCriteria.Count > 0 Then
-            strSql &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+         If lstCriteria.Count > 0 Then
+            strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
          End If
 
          cnConnection = New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
       ' Same filtering as GetDataRow with parameters, but every matching row is returned; with no
       ' parameters the whole table comes back.
       Dim dtTable As clsDtQuantityDiscount
-      Dim lststrCriteria As New List(Of String)
+      Dim lstCriteria As New List(Of String)
       Dim strSql As String         ' Select query
       Dim cnConnection As SqlClient.SqlConnection
       Dim cmdCommand As SqlClient.SqlCommand
@@ -577,13 +577,13 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
                Throw New ApplicationException("Parameter name missing leading '@'. " & _
                                               "Parameter: " & spParam.ParameterName)
             Else
-               lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+               lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
                                " = " & spParam.ParameterName)
             End If
          Next spParam
 
-         If lststrCriteria.Count > 0 Then
-            strSql &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+         If lstCriteria.Count > 0 Then
+            strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
          End If
 
          cnConnection = New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
       ' Combines the filter of GetDataTable with the sort of GetDataTableSort; strOrderBy follows
       ' the same rule as in the other overload.
       Dim dtTable As clsDtQuantityDiscount
-      Dim lststrCriteria As New List(Of String)
+      Dim lstCriteria As New List(Of String)
       Dim strSql As String         ' Select query
       Dim cnConnection As SqlClient.SqlConnection
       Dim cmdCommand As SqlClient.SqlCommand
@@ -658,13 +658,13 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
                Throw New ApplicationException("Parameter name missing leading '@'. " & _
                                               "Parameter: " & spParam.ParameterName)
             Else
-               lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
+               lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & _
                                " = " & spParam.ParameterName)
             End If
          Next spParam
 
-         If lststrCriteria.Count > 0 Then
-            strSql &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+         If lstCriteria.Count > 0 Then
+            strSql &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
          End If
 
          ' Sort results.

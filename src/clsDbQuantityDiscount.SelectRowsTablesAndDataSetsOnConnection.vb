@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 	) As clsDtQuantityDiscount
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			' This is the base query without a WHERE clause. The conditions built below are
 			' appended to it.
 			Dim strSQL As String = _
@@ -161,14 +161,14 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 				' The column name is the parameter name with the '@' trimmed from both ends, so
 				' "@HQID" becomes "[HQID] = @HQID". The same name serves as both the column and
 				' the placeholder, so each parameter name must match a column of QuantityDiscount.
-				lststrWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
+				lstWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
 				 & "] = " & parameter.ParameterName)
 			Next
 			' With no parameters the WHERE clause is left off and every row is returned. Two
 			' parameters named "@HQID" and "@Type" give " WHERE [HQID] = @HQID AND [Type] =
 			' @Type".
-			If lststrWHERE.Count > 0 Then _
-			 strSQL &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If lstWHERE.Count > 0 Then _
+			 strSQL &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 15
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 	) As clsDtQuantityDiscount
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim strSQL As String = _
 			 "SELECT [Description], [HQID], [ID], [DiscountOddItems], [Quantity1], [Price1], [Price1A], [Price1B], [Price1C], [Quantity2], [Price2], [Price2A], [Price2B], [Price2C], [Quantity3], [Price3], [Price3A], [Price3B], [Price3C], [Quantity4], [Price4], [Price4A], [Price4B], [Price4C], [DBTimeStamp], [Type], [PercentOffPrice1], [PercentOffPrice1A], [PercentOffPrice1B], [PercentOffPrice1C], [PercentOffPrice2], [PercentOffPrice2A], [PercentOffPrice2B], [PercentOffPrice2C], [PercentOffPrice3], [PercentOffPrice3A], [PercentOffPrice3B], [PercentOffPrice3C], [PercentOffPrice4], [PercentOffPrice4A], [PercentOffPrice4B], [PercentOffPrice4C] FROM [QuantityDiscount]"
 
@@ -222,11 +222,11 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 				 New ApplicationException("Parameter name missing leading '@'. " _
 				 & "Parameter: " & parameter.ParameterName)
 
-				lststrWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
+				lstWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
 				 & "] = " & parameter.ParameterName)
 			Next
-			If lststrWHERE.Count > 0 Then _
-			 strSQL &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If lstWHERE.Count > 0 Then _
+			 strSQL &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 
 			' The ORDER BY text is appended exactly as given, after any WHERE clause. It must be a
 			' valid column list such as "[Description], [ID] DESC". An empty string leaves a bare
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 	) As clsDtQuantityDiscount
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim strSQL As String = _
 			 "SELECT [Description], [HQID], [ID], [DiscountOddItems], [Quantity1], [Price1], [Price1A], [Price1B], [Price1C], [Quantity2], [Price2], [Price2A], [Price2B], [Price2C], [Quantity3], [Price3], [Price3A], [Price3B], [Price3C], [Quantity4], [Price4], [Price4A], [Price4B], [Price4C], [DBTimeStamp], [Type], [PercentOffPrice1], [PercentOffPrice1A], [PercentOffPrice1B], [PercentOffPrice1C], [PercentOffPrice2], [PercentOffPrice2A], [PercentOffPrice2B], [PercentOffPrice2C], [PercentOffPrice3], [PercentOffPrice3A], [PercentOffPrice3B], [PercentOffPrice3C], [PercentOffPrice4], [PercentOffPrice4A], [PercentOffPrice4B], [PercentOffPrice4C] FROM [QuantityDiscount]"
 
@@ -283,15 +283,15 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 				' Nothing value is not a String, so it also goes to '=', and under the default
 				' ANSI_NULLS setting "= NULL" matches no rows.
 				If TypeOf parameter.Value Is String Then
-					lststrWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
+					lstWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
 					 & "] LIKE " & parameter.ParameterName)
 				Else
-					lststrWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
+					lstWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
 					 & "] = " & parameter.ParameterName)
 				End If
 			Next
-			If lststrWHERE.Count > 0 Then _
-			 strSQL &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If lstWHERE.Count > 0 Then _
+			 strSQL &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 
 			Using scmCommand As New SqlClient.SqlCommand(strSQL, scConnection)
 				scmCommand.CommandTimeout = 15
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 	) As clsDtQuantityDiscount
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim strSQL As String = _
 			 "SELECT [Description], [HQID], [ID], [DiscountOddItems], [Quantity1], [Price1], [Price1A], [Price1B], [Price1C], [Quantity2], [Price2], [Price2A], [Price2B], [Price2C], [Quantity3], [Price3], [Price3A], [Price3B], [Price3C], [Quantity4], [Price4], [Price4A], [Price4B], [Price4C], [DBTimeStamp], [Type], [PercentOffPrice1], [PercentOffPrice1A], [PercentOffPrice1B], [PercentOffPrice1C], [PercentOffPrice2], [PercentOffPrice2A], [PercentOffPrice2B], [PercentOffPrice2C], [PercentOffPrice3], [PercentOffPrice3A], [PercentOffPrice3B], [PercentOffPrice3C], [PercentOffPrice4], [PercentOffPrice4A], [PercentOffPrice4B], [PercentOffPrice4C] FROM [QuantityDiscount]"
 
@@ -344,15 +344,15 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 				' String values use LIKE, as in GetDataTableLike, and everything else uses '='.
 				' The caller supplies any wildcards in the value.
 				If TypeOf parameter.Value Is String Then
-					lststrWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
+					lstWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
 					 & "] LIKE " & parameter.ParameterName)
 				Else
-					lststrWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
+					lstWHERE.Add("[" & parameter.ParameterName.Trim("@"c) _
 					 & "] = " & parameter.ParameterName)
 				End If
 			Next
-			If lststrWHERE.Count > 0 Then _
-			 strSQL &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If lstWHERE.Count > 0 Then _
+			 strSQL &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 
 			' The ORDER BY comes after the WHERE clause, and strOrderBy is used as written.
 			strSQL &= " ORDER BY " & strOrderBy

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	Friend Overloads Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsQuoteTenderEntry
 		Try
 			' Obtain database records and populate the data set.
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
@@ -32,16 +32,16 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 					' and a value without them matches much as = would. Non-string values,
 					' DBNull.Value included, use =, and under SQL Server's default ANSI_NULLS
 					' setting "= NULL" matches no row.
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrWhere.Count > 0 Then
+			If lstWhere.Count > 0 Then
 				' Conditions are joined with AND, so a row must satisfy every parameter. With no
 				' parameters there is no WHERE and the whole table is read.
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' No transaction is attached here. If the connection has a pending local transaction,
@@ -127,7 +127,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDrQuoteTenderEntry
 		Dim drRow As clsDbQuoteTenderEntry.clsDrQuoteTenderEntry = Nothing
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
@@ -136,11 +136,11 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 				End If
 				' Unlike the Like variants, every value is compared with =, strings included, so
 				' '%' in a string is matched literally.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using dcCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDrQuoteTenderEntry
 		Dim drRow As clsDbQuoteTenderEntry.clsDrQuoteTenderEntry = Nothing
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
@@ -189,14 +189,14 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 				End If
 
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using dcCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
 	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
@@ -330,10 +330,10 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				' Every value is compared with =, strings included, as in the filtered GetDataRow.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using dcCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -363,17 +363,17 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
 			' complete.
@@ -406,7 +406,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
 	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
@@ -417,13 +417,13 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 				If TypeOf spParam.Value Is String Then
 					' This uses the same rule as GetRecordLike: wildcards in string values act as
 					' patterns, and other values use =.
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			Using dcCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 	''' <exception cref="ApplicationException">An error occurs while retrieving rows from the data store.</exception>
 	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDbQuoteTenderEntry.clsDtQuoteTenderEntry
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [OrderID], [TenderID], [CreditCardExpiration], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [RoundingError], [AccountHolder], [DBTimeStamp] FROM [QuoteTenderEntry]"
 			For Each spParam As SqlParameter In aspParams
@@ -462,13 +462,13 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
 				End If
 
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 			' Sorting applies to the rows left after the LIKE filter, and the same column-list
 			' check guards the sort text.

@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -32,20 +32,20 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                 If TypeOf scParam.Value Is String Then
                     ' The parameter name doubles as the column name. "@Name" with value "Bar%"
                     ' gives "[Name] LIKE @Name", so % and _ in a string value act as wildcards.
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
                     ' Non-string values, including DBNull, compare with "=". Under standard null
                     ' handling a DBNull value matches no row.
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
+            If lstWhereExprs.Count > 0 Then
                 ' Conditions are joined with AND. Example: @Name = "Bar%" and @Id = 3 give "...
                 ' WHERE [Name] LIKE @Name AND [Id] = @Id". With no parameters there is no WHERE
                 ' clause and every row is returned.
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -109,15 +109,15 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
                 End If
                 If TypeOf scParam.Value Is String Then
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+            If lstWhereExprs.Count > 0 Then
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             ' The sort text is appended exactly as given and must be a valid ORDER BY list. An
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -216,12 +216,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                 End If
                 ' Unlike the Like methods, strings also compare with "=", so % and _ in a value
                 ' are matched literally.
-                lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+            If lstWhereExprs.Count > 0 Then
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -274,15 +274,15 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
                 End If
                 If TypeOf scParam.Value Is String Then
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+            If lstWhereExprs.Count > 0 Then
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -377,12 +377,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                 End If
                 ' Exact match only. A string value is compared with "=", so wildcards in it are
                 ' not expanded.
-                lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+            If lstWhereExprs.Count > 0 Then
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strCmdText, scConnection)
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -437,15 +437,15 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
                 End If
                 If TypeOf scParam.Value Is String Then
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] LIKE " & scParam.ParameterName)
                 Else
-                    lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                    lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
                 End If
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+            If lstWhereExprs.Count > 0 Then
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strCmdText, scConnection)
@@ -557,7 +557,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                                             "[LayoutStyle], [MenuNumbers], [LastUpdated], " & _
                                             "[DBTimeStamp] " & _
                                             "FROM [RRTouch_LocalLayout]"
-            Dim lststrWhereExprs As New List(Of String)
+            Dim lstWhereExprs As New List(Of String)
             Dim strCmdText As String
             Dim scParam As SqlClient.SqlParameter
 
@@ -566,12 +566,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & scParam.ParameterName)
                 End If
                 ' Strings compare with "=" here too, so this is an exact match.
-                lststrWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
+                lstWhereExprs.Add("[" & scParam.ParameterName.Trim("@"c) & "] = " & scParam.ParameterName)
             Next
 
             strCmdText = cmdText
-            If lststrWhereExprs.Count > 0 Then
-                strCmdText += " WHERE " & Join(lststrWhereExprs.ToArray, " AND ")
+            If lstWhereExprs.Count > 0 Then
+                strCmdText += " WHERE " & Join(lstWhereExprs.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strCmdText, scConnection)

@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	Friend Shared Function GetDataTable(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim spParam As SqlParameter, strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
 			For Each spParam In aspParams
 				' The same name is used as the placeholder in the SQL text, so it must carry the
@@ -79,11 +79,11 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 				' The column name comes from the parameter name with the '@' removed, so
 				' "@Version" becomes "[Version] = @Version". Parameter names must match column
 				' names exactly.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters no WHERE is added and every row is returned. Several parameters
 			' are combined with AND.
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using sqCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				sqCommand.CommandTimeout = 15
 				' Each SqlParameter can belong to only one command's collection, so the caller
@@ -105,13 +105,13 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	Friend Shared Function GetDataTableSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim spParam As SqlParameter, strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
 			For Each spParam In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' The sort text is checked before any SQL runs, so a bad sort throws before the query
 			' reaches the server.
 			CheckVersionHistoryOrderBy(strOrderBy)
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	Friend Shared Function GetDataTableLike(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim spParam As SqlParameter, strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
 			For Each spParam In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -143,12 +143,12 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 				' string without wildcards matches like equality. A value of Nothing or DBNull is
 				' not a String and gets "=", which matches no rows in SQL.
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using sqCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				sqCommand.CommandTimeout = 15
 				sqCommand.Parameters.AddRange(aspParams)
@@ -168,17 +168,17 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	Friend Shared Function GetDataTableLikeSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDtRRTouch_VersionHistory
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim spParam As SqlParameter, strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
 			For Each spParam In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			CheckVersionHistoryOrderBy(strOrderBy)
 			strSQL &= " ORDER BY " & strOrderBy
 			Using sqCommand As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -293,13 +293,13 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	Friend Shared Function GetDataSet(scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDsRRTouch_VersionHistory
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim spParam As SqlParameter, strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
 			For Each spParam In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using sqCommand As New SqlCommand(strSQL, scConnection, stTransaction)
 				sqCommand.CommandTimeout = 15
 				sqCommand.Parameters.AddRange(aspParams)
@@ -319,13 +319,13 @@ Partial Friend NotInheritable Class clsDbRRTouch_VersionHistory
 	Friend Shared Function GetDataSetSort(strOrderBy As String, scConnection As SqlConnection, stTransaction As SqlTransaction, ParamArray aspParams As SqlParameter()) As clsDsRRTouch_VersionHistory
 
 		Try
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			Dim spParam As SqlParameter, strSQL As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp] FROM [RRTouch_VersionHistory]"
 			For Each spParam In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			CheckVersionHistoryOrderBy(strOrderBy)
 			strSQL &= " ORDER BY " & strOrderBy
 			Using sqCommand As New SqlCommand(strSQL, scConnection, stTransaction)

@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 
 		Dim dt As clsDtRR_AppKey
 		Try
-			Dim lststrWhere As New System.Collections.Generic.List(Of String)
+			Dim lstWhere As New System.Collections.Generic.List(Of String)
 
 			'' Setup the parameters
 			For Each scpParam As System.Data.SqlClient.SqlParameter In aspParams
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				' The parameter name doubles as the column name, so "@Code" yields "[Code] =
 				' @Code". Trim removes every leading and trailing '@'. A parameter must therefore
 				' be named exactly after a column of RR_AppKey, or the query fails when it runs.
-				lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
+				lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
 			Next scpParam
 
 			'' Setup the command string
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 			' Conditions are ANDed in the order given, so "@Code" and "@Version" give " WHERE
 			' [Code] = @Code AND [Version] = @Version". With no parameters no WHERE is added and
 			' every row is returned.
-			If (lststrWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If (lstWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			Using cmd As SqlCommand = New SqlCommand(_STR_CMD, scConnection, stTransaction)
 				'' Setup the parameters
 				cmd.CommandTimeout = 15
@@ -258,13 +258,13 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 
 		Dim dt As clsDtRR_AppKey
 		Try
-			Dim lststrWhere As New System.Collections.Generic.List(Of String)
+			Dim lstWhere As New System.Collections.Generic.List(Of String)
 
 			'' Setup the parameters
 			For Each scpParam As System.Data.SqlClient.SqlParameter In aspParams
 				If Not scpParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + scpParam.ParameterName)
 
-				lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
+				lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
 			Next scpParam
 
 			'' Setup the command string
@@ -281,7 +281,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 					" [ExpDate]," + _
 					" [ExtData]" + _
 				" FROM [RR_AppKey]"
-			If (lststrWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If (lstWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			' ORDER BY must follow WHERE in SQL, so it is appended only after the optional filter.
 			_STR_CMD &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 			Using cmd As SqlCommand = New SqlCommand(_STR_CMD, scConnection, stTransaction)
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 
 		Dim dt As clsDtRR_AppKey
 		Try
-			Dim lststrWhere As New System.Collections.Generic.List(Of String)
+			Dim lstWhere As New System.Collections.Generic.List(Of String)
 
 			'' Setup the parameters
 			For Each scpParam As System.Data.SqlClient.SqlParameter In aspParams
@@ -328,9 +328,9 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				' "AB%" matches every value starting with AB, and a string without wildcards acts
 				' as an exact match. All other values, including numbers and dates, use equality.
 				If TypeOf (scpParam.Value) Is String Then
-					lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] LIKE " + scpParam.ParameterName)
+					lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] LIKE " + scpParam.ParameterName)
 				Else
-					lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
+					lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
 				End If
 			Next scpParam
 
@@ -350,7 +350,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				" FROM [RR_AppKey]"
 			' LIKE and equality conditions can be mixed in one filter, e.g. " WHERE [Code] LIKE
 			' @Code AND [ID] = @ID".
-			If (lststrWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If (lstWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			Using cmd As SqlCommand = New SqlCommand(_STR_CMD, scConnection, stTransaction)
 				'' Setup the parameters
 				cmd.CommandTimeout = 15
@@ -387,7 +387,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 
 		Dim dt As clsDtRR_AppKey
 		Try
-			Dim lststrWhere As New System.Collections.Generic.List(Of String)
+			Dim lstWhere As New System.Collections.Generic.List(Of String)
 
 			'' Setup the parameters
 			For Each scpParam As System.Data.SqlClient.SqlParameter In aspParams
@@ -396,9 +396,9 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				If Not scpParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + scpParam.ParameterName)
 
 				If TypeOf (scpParam.Value) Is String Then
-					lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] LIKE " + scpParam.ParameterName)
+					lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] LIKE " + scpParam.ParameterName)
 				Else
-					lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
+					lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
 				End If
 			Next scpParam
 
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 					" [ExpDate]," + _
 					" [ExtData]" + _
 				" FROM [RR_AppKey]"
-			If (lststrWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If (lstWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			' ORDER BY must follow WHERE in SQL, so it is appended only after the optional filter.
 			_STR_CMD &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 			Using cmd As SqlCommand = New SqlCommand(_STR_CMD, scConnection, stTransaction)
@@ -662,7 +662,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 
 		Dim ds As clsDsRR_AppKey
 		Try
-			Dim lststrWhere As New System.Collections.Generic.List(Of String)
+			Dim lstWhere As New System.Collections.Generic.List(Of String)
 
 			'' Setup the parameters
 			For Each scpParam As System.Data.SqlClient.SqlParameter In aspParams
@@ -670,7 +670,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				' name in the WHERE clause.
 				If Not scpParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + scpParam.ParameterName)
 
-				lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
+				lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
 			Next scpParam
 
 			'' Setup the command string
@@ -689,7 +689,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				" FROM [RR_AppKey]"
 			' With no parameters no filter is added, and the dataset receives every row of the
 			' table.
-			If (lststrWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If (lstWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			Using cmd As SqlCommand = New SqlCommand(_STR_CMD, scConnection, stTransaction)
 				'' Setup the parameters
 				cmd.CommandTimeout = 15
@@ -726,13 +726,13 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 
 		Dim ds As clsDsRR_AppKey
 		Try
-			Dim lststrWhere As New System.Collections.Generic.List(Of String)
+			Dim lstWhere As New System.Collections.Generic.List(Of String)
 
 			'' Setup the parameters
 			For Each scpParam As System.Data.SqlClient.SqlParameter In aspParams
 				If Not scpParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + scpParam.ParameterName)
 
-				lststrWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
+				lstWhere.Add("[" + scpParam.ParameterName.Trim("@"c) + "] = " + scpParam.ParameterName)
 			Next scpParam
 
 			'' Setup the command string
@@ -751,7 +751,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				" FROM [RR_AppKey]"
 			' The filter is built before ORDER BY is appended, which keeps the clause order SQL
 			' requires.
-			If (lststrWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If (lstWhere.Count > 0) Then _STR_CMD &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			_STR_CMD &= " ORDER BY " & CheckOrderByClause(strOrderBy)
 			Using cmd As SqlCommand = New SqlCommand(_STR_CMD, scConnection, stTransaction)
 				'' Setup the parameters

@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 	 ByVal intID As Integer, _
 	 ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-		Dim lststrChanges As New List(Of String)
+		Dim lstChanges As New List(Of String)
 		Try
 			For Each p As SqlParameter In aspParams
 				' This check runs inside the Try, so its exception is caught below and wrapped
@@ -273,12 +273,12 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 				' Each parameter name doubles as the column name, so "@Version" becomes "[Version]
 				' = @Version". TrimStart strips every leading '@', so after that the name must
 				' match a column of RR_AppKey.
-				lststrChanges.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstChanges.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
 			' With no parameters the SET list is empty and the statement is invalid SQL, so the
 			' call fails with the wrapped ApplicationException rather than doing nothing.
 			Dim strSql As String = _
-			 "UPDATE [RR_AppKey] SET " & String.Join(", ", lststrChanges.ToArray()) & _
+			 "UPDATE [RR_AppKey] SET " & String.Join(", ", lstChanges.ToArray()) & _
 			 " WHERE [ID] = @ID"
 
 			Using cn As New SqlConnection(Settings.RmsConnectionString)
@@ -371,15 +371,15 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 	 ByVal intID As Integer, _
 	 ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-		Dim lststrChanges As New List(Of String)
+		Dim lstChanges As New List(Of String)
 		Try
 			For Each p As SqlParameter In aspParams
 				If Not p.ParameterName.StartsWith("@") Then _
 				 Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
-				lststrChanges.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstChanges.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
 			Dim strSql As String = _
-			 "UPDATE [RR_AppKey] SET " & String.Join(", ", lststrChanges.ToArray()) & _
+			 "UPDATE [RR_AppKey] SET " & String.Join(", ", lstChanges.ToArray()) & _
 			 " WHERE [ID] = @ID"
 
 			' Same ownership rule as Insert: the caller's connection must be open, is not closed
@@ -465,15 +465,15 @@ Partial Friend NotInheritable Class clsDbRR_AppKey
 	 ByVal intID As Integer, _
 	 ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-		Dim lststrChanges As New List(Of String)
+		Dim lstChanges As New List(Of String)
 		Try
 			For Each p As SqlParameter In aspParams
 				If Not p.ParameterName.StartsWith("@") Then _
 				 Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
-				lststrChanges.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
+				lstChanges.Add("[" & p.ParameterName.TrimStart("@"c) & "] = " & p.ParameterName)
 			Next
 			Dim strSql As String = _
-			 "UPDATE [RR_AppKey] SET " & String.Join(", ", lststrChanges.ToArray()) & _
+			 "UPDATE [RR_AppKey] SET " & String.Join(", ", lstChanges.ToArray()) & _
 			 " WHERE [ID] = @ID"
 
 			' Only the listed columns change, within the caller's transaction. The caller commits

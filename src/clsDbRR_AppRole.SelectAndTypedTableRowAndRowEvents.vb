@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization
 Partial Friend NotInheritable Class clsDbRR_AppRole
 
     Friend Shared Function LookupDataTableFromTable(ByVal dtTable As clsDtRR_AppRole, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_AppRole
-        Dim lststrSqlWhereClause As New List(Of String), drFound() As clsDrRR_AppRole, drFoundRow As clsDrRR_AppRole, dtImporter As clsDtRR_AppRole
+        Dim lstSqlWhereClause As New List(Of String), drFound() As clsDrRR_AppRole, drFoundRow As clsDrRR_AppRole, dtImporter As clsDtRR_AppRole
         Try
             dtImporter = New clsDtRR_AppRole
 
@@ -15,20 +15,20 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
                 If TypeOf (prm.Value) Is String Then
                     ' Embedded quotes are doubled so the value stays one literal in the filter
                     ' expression, e.g. @Code = "O'Neil" becomes Code = 'O''Neil'.
-                    lststrSqlWhereClause.Add(prm.ParameterName.Substring(1) & " = '" & CStr(prm.Value).Replace("'", "''") & "'")
+                    lstSqlWhereClause.Add(prm.ParameterName.Substring(1) & " = '" & CStr(prm.Value).Replace("'", "''") & "'")
                 ElseIf TypeOf (prm.Value) Is Boolean Then
                     ' CBool joined to a string gives "True" or "False", which is quoted here and
                     ' compared against the Boolean column.
-                    lststrSqlWhereClause.Add(prm.ParameterName.Substring(1) & " = '" & CBool(prm.Value) & "'")
+                    lstSqlWhereClause.Add(prm.ParameterName.Substring(1) & " = '" & CBool(prm.Value) & "'")
                 ElseIf TypeOf (prm.Value) Is Date Then
-                    lststrSqlWhereClause.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prm.ParameterName.Substring(1) & " = #{0}#", prm.Value))
+                    lstSqlWhereClause.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, prm.ParameterName.Substring(1) & " = #{0}#", prm.Value))
 
                 ElseIf IsNumeric(prm.Value) Then
                     ' The invariant culture keeps a dot as the decimal separator whatever the
                     ' machine's regional settings, e.g. 1.5 is written as "1.5" and not "1,5".
                     ' Strings never reach this branch, even numeric ones, because they are handled
                     ' first.
-                    lststrSqlWhereClause.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, prm.ParameterName.Substring(1) & " = {0}", prm.Value))
+                    lstSqlWhereClause.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, prm.ParameterName.Substring(1) & " = {0}", prm.Value))
                 Else
                     Throw New ApplicationException("Cannot select by data type '" & prm.Value.GetType.ToString & "' on field [" & prm.ParameterName.Substring(1) & "]")
                 End If
@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
             ' Every condition must hold, because they are joined with AND. With no parameters the
             ' filter is empty, and Select returns every row of dtTable. The same parameter name
             ' given twice with different values matches nothing.
-            drFound = dtTable.Select(String.Join(" AND ", lststrSqlWhereClause.ToArray))
+            drFound = dtTable.Select(String.Join(" AND ", lstSqlWhereClause.ToArray))
 
             If Not drFound Is Nothing Then
                 For Each drFoundRow In drFound

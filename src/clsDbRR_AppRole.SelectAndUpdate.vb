@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
 		Dim strSQL As String
-		Dim lststrColumns As New Generic.List(Of String)
+		Dim lstColumns As New Generic.List(Of String)
 
 		Try
 			For Each spParam As SqlClient.SqlParameter In aspParams
@@ -17,10 +17,10 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				' Example: a parameter "@Code" adds "[Code] = @Code" to the SET list. With no
 				' parameters the SET list is empty and the statement fails on the server, which
 				' surfaces as an ApplicationException.
-				lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 			strSQL = "UPDATE [RR_AppRole] SET" & _
-					" " & String.Join(", ", lststrColumns.ToArray) & _
+					" " & String.Join(", ", lstColumns.ToArray) & _
 					" WHERE [ID] = @ID"
 			Using cmdData As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
 				cmdData.CommandTimeout = 15
@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRR_AppRole
 
 		Dim drData As clsDrRR_AppRole = Nothing
-		Dim lststrWhere As New Generic.List(Of String)
+		Dim lstWhere As New Generic.List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -97,9 +97,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				End If
 				' Trim removes '@' from both ends of the name, whereas Update strips only leading
 				' ones.
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using cnData As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnData.Open()
 				Using cmdData As New SqlClient.SqlCommand(strSQL, cnData)
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrRR_AppRole
 
 		Dim drData As clsDrRR_AppRole = Nothing
-		Dim lststrWhere As New Generic.List(Of String)
+		Dim lstWhere As New Generic.List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -142,12 +142,12 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using cnData As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnData.Open()
 				Using cmdData As New SqlClient.SqlCommand(strSQL, cnData)
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_AppRole
 
 		Dim dtData As clsDtRR_AppRole
-		Dim lststrWhere As New Generic.List(Of String)
+		Dim lstWhere As New Generic.List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -291,9 +291,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using cnData As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnData.Open()
 				Using cmdData As New SqlClient.SqlCommand(strSQL, cnData)
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_AppRole
 
 		Dim dtData As clsDtRR_AppRole
-		Dim lststrWhere As New Generic.List(Of String)
+		Dim lstWhere As New Generic.List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -333,9 +333,9 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
 				Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
@@ -369,7 +369,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_AppRole
 
 		Dim dtData As clsDtRR_AppRole
-		Dim lststrWhere As New Generic.List(Of String)
+		Dim lstWhere As New Generic.List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -379,12 +379,12 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			Using cnData As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				cnData.Open()
 				Using cmdData As New SqlClient.SqlCommand(strSQL, cnData)
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 			ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_AppRole
 
 		Dim dtData As clsDtRR_AppRole
-		Dim lststrWhere As New Generic.List(Of String)
+		Dim lstWhere As New Generic.List(Of String)
 		Dim strSQL As String
 
 		Try
@@ -425,12 +425,12 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is String Then
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
 				Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If

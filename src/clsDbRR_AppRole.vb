@@ -560,7 +560,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 
   Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
-    Dim lststrFields As New List(Of String)
+    Dim lstFields As New List(Of String)
     Dim strSQL As String
 
     Try
@@ -570,12 +570,12 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
         ' the SQL text. It is rejected before any SQL is built.
         If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
         ' TrimStart removes every leading '@', so "@Rules" gives "[Rules] = @Rules".
-        lststrFields.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
+        lstFields.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
       Next
 
       ' An empty aspParams leaves nothing after SET, so SQL Server raises a syntax error and it is
       ' wrapped below.
-      strSQL = "UPDATE [RR_AppRole] SET " & String.Join(", ", lststrFields.ToArray) & " WHERE [ID] = @ID"
+      strSQL = "UPDATE [RR_AppRole] SET " & String.Join(", ", lstFields.ToArray) & " WHERE [ID] = @ID"
 
       Using cn As New SqlConnection(Settings.RmsConnectionString)
         cn.Open()
@@ -678,7 +678,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
                            ByVal intID As Integer, _
                            ByVal ParamArray aspParams() As SqlParameter)
 
-    Dim lststrFields As New List(Of String)
+    Dim lstFields As New List(Of String)
     Dim strSQL As String
 
     Try
@@ -686,12 +686,12 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
       For Each sp As SqlParameter In aspParams
         ' Checked for every parameter before any SQL runs, so one bad name stops the whole update.
         If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-        lststrFields.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
+        lstFields.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
       Next
 
       ' Column names come from parameter names, so the same rules apply: no @ID, and at least one
       ' parameter.
-      strSQL = "UPDATE [RR_AppRole] SET " & String.Join(", ", lststrFields.ToArray) & " WHERE [ID] = @ID"
+      strSQL = "UPDATE [RR_AppRole] SET " & String.Join(", ", lstFields.ToArray) & " WHERE [ID] = @ID"
 
       Using cm As New SqlCommand(strSQL, scConnection)
         cm.CommandTimeout = 15

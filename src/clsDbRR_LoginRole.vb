@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           ByVal intAppID As Integer, _
           ByVal ParamArray aspParams As SqlParameter())
 
-      Dim lststrColumns As New List(Of String)
+      Dim lstColumns As New List(Of String)
       Dim strSql As String
       Dim objConnection As SqlConnection
       Dim objCommand As SqlCommand
@@ -209,10 +209,10 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           ' Each column name comes from its parameter name with the leading "@" removed, so
           ' "@RoleID" becomes "[RoleID] = @RoleID". The name must match a column of RR_LoginRole
           ' exactly.
-          lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & " = " & spParam.ParameterName)
+          lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & " = " & spParam.ParameterName)
         Next
 
-        strSql = "UPDATE [RR_LoginRole] SET " & String.Join(", ", lststrColumns.ToArray) & " WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
+        strSql = "UPDATE [RR_LoginRole] SET " & String.Join(", ", lstColumns.ToArray) & " WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
 
         objConnection = New SqlConnection(Settings.RmsConnectionString)
 
@@ -296,7 +296,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           ByVal intAppID As Integer, _
           ByVal ParamArray aspParams As SqlParameter())
 
-      Dim lststrColumns As New List(Of String)
+      Dim lstColumns As New List(Of String)
       Dim strSql As String
 
       Try
@@ -305,10 +305,10 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           If Not spParam.ParameterName.StartsWith("@") Then
             Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
           End If
-          lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & " = " & spParam.ParameterName)
+          lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & " = " & spParam.ParameterName)
         Next
 
-        strSql = "UPDATE [RR_LoginRole] SET " & String.Join(", ", lststrColumns.ToArray) & " WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
+        strSql = "UPDATE [RR_LoginRole] SET " & String.Join(", ", lstColumns.ToArray) & " WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
 
         Using objCommand As New SqlCommand(strSql, scConnection)
 
@@ -380,7 +380,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
         ByVal intAppID As Integer, _
         ByVal ParamArray aspParams As SqlParameter())
 
-      Dim lststrColumns As New List(Of String)
+      Dim lstColumns As New List(Of String)
       Dim strSql As String
 
       Try
@@ -389,10 +389,10 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           If Not spParam.ParameterName.StartsWith("@") Then
             Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
           End If
-          lststrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & " = " & spParam.ParameterName)
+          lstColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "]" & " = " & spParam.ParameterName)
         Next
 
-        strSql = "UPDATE [RR_LoginRole] SET " & String.Join(", ", lststrColumns.ToArray) & " WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
+        strSql = "UPDATE [RR_LoginRole] SET " & String.Join(", ", lstColumns.ToArray) & " WHERE [LoginID] = @LoginID AND [AppID] = @AppID"
 
         Using objCommand As New SqlCommand(strSql, scConnection, stTransaction)
 
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams As SqlParameter()) As clsDbRR_LoginRole.clsDrRR_LoginRole
 
       Dim drRecord As clsDbRR_LoginRole.clsDrRR_LoginRole = Nothing
-      Dim lststrParamNames As New List(Of String)
+      Dim lstParamNames As New List(Of String)
       Dim strSql As String
       Dim objConnection As SqlConnection
       Dim objCommand As SqlCommand
@@ -507,14 +507,14 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           If Not spParam.ParameterName.StartsWith("@") Then
             Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
           End If
-          lststrParamNames.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+          lstParamNames.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
         Next
 
-        If (lststrParamNames.Count > 0) Then
+        If (lstParamNames.Count > 0) Then
           ' Every criterion must hold. For example, @LoginID = 5 and @AppID = 2 give "WHERE
           ' [LoginID] = @LoginID AND [AppID] = @AppID". With no parameters there is no WHERE
           ' clause, and the first row of the whole table comes back.
-          strSql &= " WHERE " & Join(lststrParamNames.ToArray, " AND ")
+          strSql &= " WHERE " & Join(lstParamNames.ToArray, " AND ")
         End If
 
         objConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -574,7 +574,7 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams As SqlParameter()) As clsDbRR_LoginRole.clsDrRR_LoginRole
 
       Dim drRecord As clsDbRR_LoginRole.clsDrRR_LoginRole = Nothing
-      Dim lststrParamNames As New List(Of String)
+      Dim lstParamNames As New List(Of String)
       Dim strSql As String
       Dim objConnection As SqlConnection
       Dim objCommand As SqlCommand
@@ -592,14 +592,14 @@ Partial Friend NotInheritable Class clsDbRR_LoginRole
           ' Only string values are matched with LIKE, so wildcards such as "%" must be part of the
           ' value itself. Any other value type is compared with equality.
           If TypeOf spParam.Value Is String Then
-            lststrParamNames.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
+            lstParamNames.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
           Else
-            lststrParamNames.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+            lstParamNames.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
           End If
         Next
 
-        If (lststrParamNames.Count > 0) Then
-          strSql &= " WHERE " & Join(lststrParamNames.ToArray, " AND ")
+        If (lstParamNames.Count > 0) Then
+          strSql &= " WHERE " & Join(lstParamNames.ToArray, " AND ")
         End If
 
         objConnection = New SqlConnection(Settings.RmsConnectionString)

@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_Role
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				' A name without the leading '@' is rejected before any SQL is sent. The catch
@@ -30,12 +30,12 @@ Partial Friend NotInheritable Class clsDbRR_Role
 				' The parameter name doubles as the column name, so "@RoleName" becomes
 				' "[RoleName] = @RoleName". Trim also strips any trailing '@', and the name must
 				' match a column of RR_Role exactly.
-				lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+				lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 			Next
 			' With no parameters there is no WHERE clause, and the whole table is read.
-			If lststrParams.Count > 0 Then
+			If lstParams.Count > 0 Then
 				' The conditions are joined with AND, so a row must satisfy every parameter.
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 
 			'Add the order by clause
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_Role
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				If (Not cParam.ParameterName.StartsWith("@")) Then
@@ -87,13 +87,13 @@ Partial Friend NotInheritable Class clsDbRR_Role
 				' For example "@RoleName" = "Man%" gives "[RoleName] LIKE @RoleName". Every other
 				' value type, DBNull included, is compared with "=".
 				If (TypeOf cParam.Value Is String) Then
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
 				Else
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 				End If
 			Next
-			If lststrParams.Count > 0 Then
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+			If lstParams.Count > 0 Then
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 			'Create the command
 			Using cmSelect As New SqlCommand(strSelect, scConnection)
@@ -121,20 +121,20 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_Role
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				If (Not cParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & cParam.ParameterName)
 				End If
 				If (TypeOf cParam.Value Is String) Then
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
 				Else
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 				End If
 			Next
-			If lststrParams.Count > 0 Then
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+			If lstParams.Count > 0 Then
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 
 			'Add the order by clause
@@ -263,16 +263,16 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_Role
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				If (Not cParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & cParam.ParameterName)
 				End If
-				lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+				lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 			Next
-			If lststrParams.Count > 0 Then
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+			If lstParams.Count > 0 Then
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 
 			'Create the command
@@ -301,20 +301,20 @@ Partial Friend NotInheritable Class clsDbRR_Role
 	Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_Role
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				If (Not cParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & cParam.ParameterName)
 				End If
 				If (TypeOf cParam.Value Is String) Then
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
 				Else
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 				End If
 			Next
-			If lststrParams.Count > 0 Then
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+			If lstParams.Count > 0 Then
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 
 			'Create the command
@@ -386,16 +386,16 @@ Partial Friend NotInheritable Class clsDbRR_Role
 		GetDataRow = Nothing
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				If (Not cParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & cParam.ParameterName)
 				End If
-				lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+				lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 			Next
-			If lststrParams.Count > 0 Then
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+			If lstParams.Count > 0 Then
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 
 			'Create the command
@@ -430,20 +430,20 @@ Partial Friend NotInheritable Class clsDbRR_Role
 		GetDataRowLike = Nothing
 		Try
 			'Setup the WHERE clause based on the passed in parameters
-			Dim lststrParams As New List(Of String)()
+			Dim lstParams As New List(Of String)()
 			Dim strSelect As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each cParam As SqlParameter In aspParams
 				If (Not cParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & cParam.ParameterName)
 				End If
 				If (TypeOf cParam.Value Is String) Then
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] LIKE " & cParam.ParameterName)
 				Else
-					lststrParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
+					lstParams.Add("[" & cParam.ParameterName.Trim("@"c) & "] = " & cParam.ParameterName)
 				End If
 			Next
-			If lststrParams.Count > 0 Then
-				strSelect &= " WHERE " & [String].Join(" AND ", lststrParams.ToArray())
+			If lstParams.Count > 0 Then
+				strSelect &= " WHERE " & [String].Join(" AND ", lstParams.ToArray())
 			End If
 
 			'Create the command

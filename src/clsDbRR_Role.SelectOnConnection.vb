@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbRR_Role
 
 		Dim drData As clsDrRR_Role = Nothing
 		Try
-			Dim lststrFields As New System.Collections.Generic.List(Of String)
+			Dim lstFields As New System.Collections.Generic.List(Of String)
 			' Every query in this class selects the same column list. Adding or renaming a column
 			' means changing each copy, so all methods keep returning the same shape.
 			Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
@@ -33,13 +33,13 @@ Partial Friend NotInheritable Class clsDbRR_Role
 					' Trim removes every leading and trailing "@", so "@RoleName" filters on
 					' [RoleName]. The column name comes only from the parameter name, so it must
 					' match a column of RR_Role or the server rejects the query.
-					lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] LIKE " & spParam.ParameterName)
+					lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
+					lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' With no parameters no WHERE is added, and the whole table is read.
-			If lststrFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrFields.ToArray)
+			If lstFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstFields.ToArray)
 			Using cmdTemp As New SqlCommand(strSQL, scConnection)
 				' Seconds. A query running longer throws a SqlException, which reaches the caller
 				' through the wrapping catch below.
@@ -178,17 +178,17 @@ Partial Friend NotInheritable Class clsDbRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
-			Dim lststrFields As New System.Collections.Generic.List(Of String)
+			Dim lstFields As New System.Collections.Generic.List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Unlike the Like variants, every parameter is compared with "=", strings
 				' included. Strings therefore match exactly, subject to the column's collation.
-				lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
+				lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters the result is the whole table, the same as the parameterless
 			' overload.
-			If lststrFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrFields.ToArray)
+			If lstFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstFields.ToArray)
 			Using cmdTemp As New SqlCommand(strSQL, scConnection)
 				cmdTemp.CommandTimeout = 15
 				cmdTemp.Parameters.AddRange(aspParams)
@@ -218,13 +218,13 @@ Partial Friend NotInheritable Class clsDbRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
-			Dim lststrFields As New System.Collections.Generic.List(Of String)
+			Dim lstFields As New System.Collections.Generic.List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-				lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
+				lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
 			Next
-			If lststrFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrFields.ToArray)
+			If lstFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstFields.ToArray)
 			' ORDER BY must come after WHERE, so it is appended only once the filter clause is
 			' complete.
 			strSQL &= " ORDER BY " & strOrderBy
@@ -262,19 +262,19 @@ Partial Friend NotInheritable Class clsDbRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
-			Dim lststrFields As New System.Collections.Generic.List(Of String)
+			Dim lstFields As New System.Collections.Generic.List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' String values use LIKE and all other values use "=", the same rule as
 				' GetDataRowLike. Unlike that method, every matching row is returned.
 				If TypeOf spParam.Value Is String Then
-					lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] LIKE " & spParam.ParameterName)
+					lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
+					lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrFields.ToArray)
+			If lstFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstFields.ToArray)
 			Using cmdTemp As New SqlCommand(strSQL, scConnection)
 				cmdTemp.CommandTimeout = 15
 				cmdTemp.Parameters.AddRange(aspParams)
@@ -304,19 +304,19 @@ Partial Friend NotInheritable Class clsDbRR_Role
 
 		Dim dt As clsDtRR_Role
 		Try
-			Dim lststrFields As New System.Collections.Generic.List(Of String)
+			Dim lstFields As New System.Collections.Generic.List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' String values use LIKE and other values use "=", the same as GetDataTableLike.
 				' The sort is then applied to the filtered rows.
 				If TypeOf spParam.Value Is String Then
-					lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] LIKE " & spParam.ParameterName)
+					lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
+					lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrFields.ToArray)
+			If lstFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstFields.ToArray)
 			' strOrderBy follows the same rule as elsewhere: it is raw SQL text and must not be
 			' empty.
 			strSQL &= " ORDER BY " & strOrderBy
@@ -463,17 +463,17 @@ Partial Friend NotInheritable Class clsDbRR_Role
 
 		Dim ds As clsDsRR_Role
 		Try
-			Dim lststrFields As New System.Collections.Generic.List(Of String)
+			Dim lstFields As New System.Collections.Generic.List(Of String)
 			Dim strSQL As String = "SELECT [ID], [HQID], [ProductNumber], [RoleName], [Privileges], [Deleted], [LastUpdated], [DBTimeStamp] FROM [RR_Role]"
 			For Each spParam As SqlParameter In aspParams
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				' Strings are compared with "=" here, as in GetDataTable with parameters. There is
 				' no LIKE variant for datasets.
-				lststrFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
+				lstFields.Add("[" & spParam.ParameterName.Trim(New Char() {CChar("@")}) & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters the WHERE is omitted, and the result equals GetDataSet without
 			' parameters.
-			If lststrFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrFields.ToArray)
+			If lstFields.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstFields.ToArray)
 			Using cmdTemp As New SqlCommand(strSQL, scConnection)
 				cmdTemp.CommandTimeout = 15
 				cmdTemp.Parameters.AddRange(aspParams)

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Friend Shared Sub Update(scConnection As SqlClient.SqlConnection, stTransaction As SqlClient.SqlTransaction, intID As Integer, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
         ' Builds "UPDATE [RR_User] SET [a] = @a, [b] = @b WHERE [ID] = @ID" from the parameters,
         ' in the order they are given.
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim strSql As String
         'Build list of parameters
         Try
@@ -24,10 +24,10 @@ Partial Friend NotInheritable Class clsDbRR_User
                 End If
                 ' TrimStart strips only leading '@' characters. Each parameter adds one "[col] =
                 ' @col" pair to the SET list, and the pairs are joined with commas.
-                lststrParams.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
+                lstParams.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
             Next
             'Form SQL
-            strSql = "UPDATE [RR_User] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+            strSql = "UPDATE [RR_User] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
             'Execute SQL
             Using cmd As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
                 ' Each command here waits at most 15 seconds before SqlClient raises a timeout,
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbRR_User
         ' Filters are equality tests joined with AND. With no parameters no WHERE is added, and
         ' the first row of the whole table is returned, as in the overload without arguments.
         Dim drExisting As clsDrRR_User = Nothing
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim strSql As String
         'Form SQL
         strSql = "SELECT " & _
@@ -146,10 +146,10 @@ Partial Friend NotInheritable Class clsDbRR_User
                 End If
                 ' Trim removes '@' from both ends of the name to form the column name, e.g.
                 ' "@StoreID" gives "[StoreID] = @StoreID".
-                lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
             'Complete SQL
-            If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             'Execute SQL
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbRR_User
         ' No wildcards are added, so the caller puts them in the value: "%son" matches names
         ' ending in "son", and a value with no % or _ matches only the whole text.
         Dim drExisting As clsDrRR_User = Nothing
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim strSql As String
         'Form SQL
         strSql = "SELECT " & _
@@ -215,13 +215,13 @@ Partial Friend NotInheritable Class clsDbRR_User
                 ' The choice depends on the runtime type of Value, not on SqlDbType. An Integer or
                 ' DBNull value still uses =, even on a text column.
                 If TypeOf sp.Value Is String Then
-                    lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
             'Complete SQL
-            If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             'Execute SQL
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -406,7 +406,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_User
         ' Returns all rows that match every parameter by equality, or all rows when no parameters
         ' are given.
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim dt As clsDtRR_User
         Dim strSql As String
         'Form SQL
@@ -431,10 +431,10 @@ Partial Friend NotInheritable Class clsDbRR_User
                 If Not sp.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
-                lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
             'Complete SQL
-            If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             'Execute SQL
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -465,7 +465,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     ''' <remarks>This method uses parameterized queries to help prevent Sql Injection.</remarks>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_User
         ' Combines the equality filter of GetDataTable with the sort text of GetDataTableSort.
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim dt As clsDtRR_User
         Dim strSql As String
         'Form SQL
@@ -490,10 +490,10 @@ Partial Friend NotInheritable Class clsDbRR_User
                 If Not sp.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
-                lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
             'Complete SQL
-            If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
             ' complete.
             strSql &= " ORDER BY " & strOrderBy
@@ -527,7 +527,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Friend Shared Function GetDataTableLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_User
         ' Returns every row the filters match, using LIKE for string values and = for the rest.
         ' The table is empty when nothing matches.
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim dt As clsDtRR_User
         Dim strSql As String
         'Form SQL
@@ -555,13 +555,13 @@ Partial Friend NotInheritable Class clsDbRR_User
                 ' A string value is a LIKE pattern, so "%" and "_" in it act as wildcards and must
                 ' be bracketed, as in "[%]", to match literally.
                 If TypeOf sp.Value Is String Then
-                    lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
             'Complete SQL
-            If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             'Execute SQL
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -592,7 +592,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     ''' <remarks>This method uses parameterized queries to help prevent Sql Injection.</remarks>
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtRR_User
         ' Filters as GetDataTableLike does, then sorts by strOrderBy as GetDataTableSort does.
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim dt As clsDtRR_User
         Dim strSql As String
         'Form SQL
@@ -618,13 +618,13 @@ Partial Friend NotInheritable Class clsDbRR_User
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
                 End If
                 If TypeOf sp.Value Is String Then
-                    lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstParams.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
             'Complete SQL
-            If lststrParams.Count > 0 Then strSql &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSql &= " WHERE " & Join(lstParams.ToArray, " AND ")
             ' Appended after the WHERE clause, because ORDER BY cannot come before it.
             strSql &= " ORDER BY " & strOrderBy
             'Execute SQL

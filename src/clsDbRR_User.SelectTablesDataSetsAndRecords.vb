@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     ' "@StoreID" with value 3 adds "[StoreID] = @StoreID", and several parameters are joined with
     ' AND. No parameters load every row. Passing Nothing for the array fails in the loop and
     ' surfaces as the ApplicationException below.
-    Dim lststrClause As List(Of String)
+    Dim lstClause As List(Of String)
     Dim spRun As SqlParameter
     Dim strSQL As String
     Dim lcnSelect As SqlConnection
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim ladSelect As SqlDataAdapter
     Try
       ' Define WHERE clause.
-      lststrClause = New List(Of String)()
+      lstClause = New List(Of String)()
       ' Define basic SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]"
       ' Add a WHERE clause for each parameter:
@@ -224,11 +224,11 @@ Partial Friend NotInheritable Class clsDbRR_User
               spRun.ParameterName)
         End If
         ' Build WHERE clause for equals.
-        lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
+        lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
       Next
       ' With no parameters the statement is sent without a WHERE clause.
-      If lststrClause.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrClause.ToArray(), " AND ")
+      If lstClause.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstClause.ToArray(), " AND ")
       End If
       ' Create database objects.
       lcnSelect = New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbRR_User
   ''' <returns>A Data Set containing the records.</returns>
   Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
-    Dim lststrClause As List(Of String)
+    Dim lstClause As List(Of String)
     Dim spRun As SqlParameter
     Dim strSQL As String
     Dim lcnSelect As SqlConnection
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim ladSelect As SqlDataAdapter
     Try
       ' Define WHERE clause.
-      lststrClause = New List(Of String)()
+      lstClause = New List(Of String)()
       ' Define basic SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]"
       ' Add a WHERE clause for each parameter:
@@ -287,10 +287,10 @@ Partial Friend NotInheritable Class clsDbRR_User
               spRun.ParameterName)
         End If
         ' Build WHERE clause for equals.
-        lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
+        lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
       Next
-      If lststrClause.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrClause.ToArray(), " AND ")
+      If lstClause.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstClause.ToArray(), " AND ")
       End If
       ' Add ORDER BY to SQL statement.
       strOrderBy = CheckOrderBy(strOrderBy)
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     ' Parameters with String values are compared with LIKE, so the caller supplies any wildcards.
     ' For example, "@Name" = "Jo%" matches "John", while a value without "%" or "_" matches only
     ' that exact text. Values of any other type, including Nothing, use "=".
-    Dim lststrClause As List(Of String)
+    Dim lstClause As List(Of String)
     Dim spRun As SqlParameter
     Dim strSQL As String
     Dim lcnSelect As SqlConnection
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim ladSelect As SqlDataAdapter
     Try
       ' Define WHERE clause.
-      lststrClause = New List(Of String)()
+      lstClause = New List(Of String)()
       ' Define basic SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]"
       ' Add a WHERE clause for each parameter:
@@ -355,14 +355,14 @@ Partial Friend NotInheritable Class clsDbRR_User
         ' Determine if wildcard searching must be used.
         If TypeOf spRun.Value Is String Then
           ' Build WHERE clause for text (with wildcard).
-          lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] LIKE " & spRun.ParameterName)
+          lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] LIKE " & spRun.ParameterName)
         Else
           ' Build WHERE clause for equals.
-          lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
+          lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
         End If
       Next
-      If lststrClause.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrClause.ToArray(), " AND ")
+      If lstClause.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstClause.ToArray(), " AND ")
       End If
       ' Create database objects.
       lcnSelect = New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbRR_User
       ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
     ' This combines the LIKE rules of GetDataSetLike with a checked ORDER BY appended after the
     ' WHERE clause.
-    Dim lststrClause As List(Of String)
+    Dim lstClause As List(Of String)
     Dim spRun As SqlParameter
     Dim strSQL As String
     Dim lcnSelect As SqlConnection
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim ladSelect As SqlDataAdapter
     Try
       ' Define WHERE clause.
-      lststrClause = New List(Of String)()
+      lstClause = New List(Of String)()
       ' Define basic SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]"
       ' Add a WHERE clause for each parameter:
@@ -422,14 +422,14 @@ Partial Friend NotInheritable Class clsDbRR_User
         ' Determine if wildcard searching must be used.
         If TypeOf spRun.Value Is String Then
           ' Build WHERE clause for text (with wildcard).
-          lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] LIKE " & spRun.ParameterName)
+          lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] LIKE " & spRun.ParameterName)
         Else
           ' Build WHERE clause for equals.
-          lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
+          lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
         End If
       Next
-      If lststrClause.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrClause.ToArray(), " AND ")
+      If lstClause.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstClause.ToArray(), " AND ")
       End If
       ' Add ORDER BY to SQL statement.
       strOrderBy = CheckOrderBy(strOrderBy)
@@ -606,7 +606,7 @@ Partial Friend NotInheritable Class clsDbRR_User
   Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsRR_User
     ' All conditions use "=", never LIKE. Every row matching all parameters is loaded, so the
     ' table may hold more than one row.
-    Dim lststrClause As List(Of String)
+    Dim lstClause As List(Of String)
     Dim spRun As SqlParameter
     Dim strSQL As String
     Dim lcnSelect As SqlConnection
@@ -614,7 +614,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     Dim ladSelect As SqlDataAdapter
     Try
       ' Define WHERE clause.
-      lststrClause = New List(Of String)()
+      lstClause = New List(Of String)()
       ' Define basic SQL statement.
       strSQL = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]"
       ' Add a WHERE clause for each parameter:
@@ -624,10 +624,10 @@ Partial Friend NotInheritable Class clsDbRR_User
               spRun.ParameterName)
         End If
         ' Build WHERE clause for equals.
-        lststrClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
+        lstClause.Add("[" & spRun.ParameterName.Trim("@"c) & "] = " & spRun.ParameterName)
       Next
-      If lststrClause.Count > 0 Then
-        strSQL &= " WHERE " & Join(lststrClause.ToArray(), " AND ")
+      If lstClause.Count > 0 Then
+        strSQL &= " WHERE " & Join(lstClause.ToArray(), " AND ")
       End If
       ' Create database objects.
       lcnSelect = New SqlConnection(modDeclarations.Settings.RmsConnectionString)

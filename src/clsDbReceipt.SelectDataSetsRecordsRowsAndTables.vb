@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbReceipt
         Try
 
             ' Prepare SQL statement.
-            Dim lststrWhere As New List(Of String), objParam As SqlParameter
+            Dim lstWhere As New List(Of String), objParam As SqlParameter
             Dim strSql As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt]"
             For Each objParam In aspParams
                 ' This check runs before any connection is opened, so a name such as "StoreID"
@@ -105,12 +105,12 @@ Partial Friend NotInheritable Class clsDbReceipt
                 ' The column name is the parameter name with its '@' trimmed, so "@StoreID" yields
                 ' "[StoreID] = @StoreID". The name must therefore match a [Receipt] column
                 ' exactly, or the server rejects the query.
-                lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
             Next
             ' With no parameters there is no WHERE and every row is returned. Two parameters give
             ' "WHERE [StoreID] = @StoreID AND [Title] = @Title", so a row must satisfy every
             ' filter.
-            If lststrWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Initialise objects
             Using myConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -147,7 +147,7 @@ Partial Friend NotInheritable Class clsDbReceipt
         Try
 
             ' Prepare SQL statement.
-            Dim lststrWhere As New List(Of String), objParam As SqlParameter
+            Dim lstWhere As New List(Of String), objParam As SqlParameter
             Dim strSql As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt]"
             For Each objParam In aspParams
                 If Not objParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
@@ -156,14 +156,14 @@ Partial Friend NotInheritable Class clsDbReceipt
                 ' titles starting with "Sale". A Nothing or DBNull value is not a String and falls
                 ' to "=".
                 If TypeOf objParam.Value Is String Then
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] LIKE " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] LIKE " & objParam.ParameterName)
                 Else
                     ' Numbers, dates and other non-string values are compared with "=", as in
                     ' GetRecord.
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Initialise objects
             Using myConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -238,13 +238,13 @@ Partial Friend NotInheritable Class clsDbReceipt
         Dim objDr As clsDrReceipt = Nothing
         Try
             ' Prepare SQL statement.
-            Dim lststrWhere As New List(Of String), objParam As SqlParameter
+            Dim lstWhere As New List(Of String), objParam As SqlParameter
             Dim strSql As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt]"
             For Each objParam In aspParams
                 If Not objParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
-                lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Initialise objects
             Using scCommand As New SqlCommand(strSql, scConnection)
@@ -275,19 +275,19 @@ Partial Friend NotInheritable Class clsDbReceipt
         Dim objDr As clsDrReceipt = Nothing
         Try
             ' Prepare SQL statement.
-            Dim lststrWhere As New List(Of String), objParam As SqlParameter
+            Dim lstWhere As New List(Of String), objParam As SqlParameter
             Dim strSql As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt]"
             For Each objParam In aspParams
                 If Not objParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
                 ' As in GetRecordLike, only a String value uses LIKE and the caller supplies the
                 ' wildcards; every other value, Nothing included, uses "=".
                 If TypeOf objParam.Value Is String Then
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] LIKE " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] LIKE " & objParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
+                    lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Initialise objects
             Using scCommand As New SqlCommand(strSql, scConnection)
@@ -409,13 +409,13 @@ Partial Friend NotInheritable Class clsDbReceipt
         Try
 
             ' Prepare SQL statement.
-            Dim lststrWhere As New List(Of String), objParam As SqlParameter
+            Dim lstWhere As New List(Of String), objParam As SqlParameter
             Dim strSql As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt]"
             For Each objParam In aspParams
                 If Not objParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
-                lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Initialise objects
             Using scCommand As New SqlCommand(strSql, scConnection)
@@ -442,13 +442,13 @@ Partial Friend NotInheritable Class clsDbReceipt
         Try
 
             ' Prepare SQL statement.
-            Dim lststrWhere As New List(Of String), objParam As SqlParameter
+            Dim lstWhere As New List(Of String), objParam As SqlParameter
             Dim strSql As String = "SELECT [ID], [Description], [Title], [TemplateCancel], [TemplateDrop], [TemplateLayaway], [TemplatePayment], [TemplatePayout], [TemplateQuote], [TemplateSale], [TemplateWorkOrder], [TemplateReport], [DBTimeStamp], [StoreID] FROM [Receipt]"
             For Each objParam In aspParams
                 If Not objParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & objParam.ParameterName)
-                lststrWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
+                lstWhere.Add("[" & objParam.ParameterName.Trim("@"c) & "] = " & objParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY has to follow the WHERE clause, so it is appended last. As with the other
             ' sort overload, strOrderBy must not be empty.
             strSql = strSql & " ORDER BY " & strOrderBy

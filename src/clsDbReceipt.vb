@@ -641,7 +641,7 @@ Partial Friend NotInheritable Class clsDbReceipt
   End Sub ' Update
 
   Friend Shared Overloads Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
-    Dim lststrFieldName As New List(Of String)
+    Dim lstFieldName As New List(Of String)
     Try
 
       For Each spParam As SqlParameter In aspParams
@@ -652,7 +652,7 @@ Partial Friend NotInheritable Class clsDbReceipt
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
           spParam.ParameterName)
         End If
-        lststrFieldName.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & _
+        lstFieldName.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & _
         spParam.ParameterName)
       Next
 
@@ -660,7 +660,7 @@ Partial Friend NotInheritable Class clsDbReceipt
       ' comes back wrapped as ApplicationException.
       Dim strUpdateStatement As String = _
       "UPDATE [Receipt] SET " & _
-      String.Join(", ", lststrFieldName.ToArray) & _
+      String.Join(", ", lstFieldName.ToArray) & _
       " WHERE [ID] = @ID"
 
       Using cn As New SqlConnection(Settings.RmsConnectionString)

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' -------------------------------------------------------------------
             ' Initiate query using supplied parameters
             ' -------------------------------------------------------------------
-            Dim lststrColParamPairs As New List(Of String)
+            Dim lstColParamPairs As New List(Of String)
             For Each spCurr As SqlParameter In aspParams
                 ' Each parameter name, without its '@', is pasted into the SQL as a column name,
                 ' so only '@' followed by letters, digits or underscores is accepted. Anything
@@ -28,10 +28,10 @@ Partial Friend NotInheritable Class clsDbRegister
                     ' wildcards. For example, @Description = "Front%" matches every description
                     ' that begins with "Front". Trim strips only the leading '@', since the check
                     ' above allows no other, so "@Description" becomes "[Description]".
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] LIKE " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] LIKE " & spCurr.ParameterName)
                 Else
                     ' Non-string values such as numbers, booleans and dates are matched exactly.
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
                 End If
             Next
 
@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' With no parameters there is no WHERE clause and every register row is returned.
             ' Several parameters must all match. For example, @StoreID = 1 with @Description =
             ' "Till%" gives "WHERE [StoreID] = @StoreID AND [Description] LIKE @Description".
-            If lststrColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lststrColParamPairs.ToArray, " AND ")
+            If lstColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lstColParamPairs.ToArray, " AND ")
             ' The sort text cannot be sent as a parameter, so it is limited to letters, digits,
             ' underscores, brackets, whitespace, commas and dots, for example "[Number] DESC,
             ' [ID]". Quotes, semicolons, dashes and parentheses are rejected. An empty string also
@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' -------------------------------------------------------------------
             ' Initiate query using supplied parameters
             ' -------------------------------------------------------------------
-            Dim lststrColParamPairs As New List(Of String)
+            Dim lstColParamPairs As New List(Of String)
             For Each spCurr As SqlParameter In aspParams
                 If Not spCurr.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurr.ParameterName)
@@ -281,7 +281,7 @@ Partial Friend NotInheritable Class clsDbRegister
                 Else
                     ' Strings land here too, so a value containing '%' only matches text that
                     ' holds a literal '%'.
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
                 End If
             Next
 
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbRegister
             Dim strSQL As String = "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register]"
             ' With no parameters this overload returns every row, just like the overload without
             ' ParamArray.
-            If lststrColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lststrColParamPairs.ToArray, " AND ")
+            If lstColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lstColParamPairs.ToArray, " AND ")
 
             ' -------------------------------------------------------------------
             ' Execute query - System.Data.DataSet
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' -------------------------------------------------------------------
             ' Initiate query using supplied parameters
             ' -------------------------------------------------------------------
-            Dim lststrColParamPairs As New List(Of String)
+            Dim lstColParamPairs As New List(Of String)
             For Each spCurr As SqlParameter In aspParams
                 If Not spCurr.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurr.ParameterName)
@@ -339,7 +339,7 @@ Partial Friend NotInheritable Class clsDbRegister
                 Else
                     ' Strings land here too, so a value containing '%' only matches text that
                     ' holds a literal '%'.
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
                 End If
             Next
 
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' Create SELECT SQL statement
             ' -------------------------------------------------------------------
             Dim strSQL As String = "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register]"
-            If lststrColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lststrColParamPairs.ToArray, " AND ")
+            If lstColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lstColParamPairs.ToArray, " AND ")
             ' The sort text is checked after the WHERE text is built but still before the command
             ' exists, so a bad sort never reaches the server.
             If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' -------------------------------------------------------------------
             ' Initiate query using supplied parameters
             ' -------------------------------------------------------------------
-            Dim lststrColParamPairs As New List(Of String)
+            Dim lstColParamPairs As New List(Of String)
             For Each spCurr As SqlParameter In aspParams
                 If Not spCurr.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurr.ParameterName)
@@ -399,9 +399,9 @@ Partial Friend NotInheritable Class clsDbRegister
                 ElseIf TypeOf spCurr.Value Is String Then
                     ' As in the table overload, '%' and '_' in a string value act as wildcards
                     ' here.
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] LIKE " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] LIKE " & spCurr.ParameterName)
                 Else
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
                 End If
             Next
 
@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' -------------------------------------------------------------------
             Dim strSQL As String = "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register]"
             ' With no parameters there is no WHERE clause and every register row is returned.
-            If lststrColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lststrColParamPairs.ToArray, " AND ")
+            If lstColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lstColParamPairs.ToArray, " AND ")
 
             ' -------------------------------------------------------------------
             ' Execute query - System.Data.DataSet
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' -------------------------------------------------------------------
             ' Initiate query using supplied parameters
             ' -------------------------------------------------------------------
-            Dim lststrColParamPairs As New List(Of String)
+            Dim lstColParamPairs As New List(Of String)
             For Each spCurr As SqlParameter In aspParams
                 If Not spCurr.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spCurr.ParameterName)
@@ -460,9 +460,9 @@ Partial Friend NotInheritable Class clsDbRegister
                 ElseIf TypeOf spCurr.Value Is String Then
                     ' As in the table overload, '%' and '_' in a string value act as wildcards
                     ' here.
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] LIKE " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] LIKE " & spCurr.ParameterName)
                 Else
-                    lststrColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
+                    lstColParamPairs.Add("[" & spCurr.ParameterName.Trim("@"c) & "] = " & spCurr.ParameterName)
                 End If
             Next
 
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' Create SELECT SQL statement
             ' -------------------------------------------------------------------
             Dim strSQL As String = "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register]"
-            If lststrColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lststrColParamPairs.ToArray, " AND ")
+            If lstColParamPairs.Count > 0 Then strSQL &= " WHERE " & Join(lstColParamPairs.ToArray, " AND ")
             ' An empty or Nothing sort text fails here, so this overload always needs a real sort
             ' expression.
             If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)

@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' E.g. Parameters.Add(New SqlParameter("@UserName", strUserName))
             ' The function builds SET update statement from supplied parameters
 
-            Dim lststrFieldList As New List(Of String)
+            Dim lstFieldList As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 ' Without a leading @ the SET text would name a column rather than a parameter,
                 ' and the value would be ignored. Such a name is rejected before any SQL is built.
@@ -238,13 +238,13 @@ Partial Friend NotInheritable Class clsDbRegister
                 ' Column names come from the parameter names with every leading @ trimmed, so
                 ' "@Description" becomes "[Description] = @Description". Each name must therefore
                 ' match a Register column, and its value is bound under that same name below.
-                lststrFieldList.Add("[" & pParam.ParameterName.TrimStart("@"c) & "] = " & pParam.ParameterName)
+                lstFieldList.Add("[" & pParam.ParameterName.TrimStart("@"c) & "] = " & pParam.ParameterName)
             Next
 
             ' Callers must pass at least one parameter, because an empty SET list is not valid
             ' T-SQL. No parameter may be named @ID, since that name is already taken by the key
             ' added below.
-            Dim strSql As String = "UPDATE [Register] SET " & String.Join(", ", lststrFieldList.ToArray) & " WHERE [ID] = @ID"
+            Dim strSql As String = "UPDATE [Register] SET " & String.Join(", ", lstFieldList.ToArray) & " WHERE [ID] = @ID"
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -484,18 +484,18 @@ Partial Friend NotInheritable Class clsDbRegister
             ' E.g. Parameters.Add(New SqlParameter("@UserName", strUserName))
             ' The function builds SET update statement from supplied parameters
 
-            Dim lststrFieldList As New List(Of String)
+            Dim lstFieldList As New List(Of String)
             For Each pParam As SqlParameter In aspParams
                 ' The same leading-@ check as in the overload above, for the same reason.
                 If Not pParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pParam.ParameterName)
                 End If
-                lststrFieldList.Add("[" & pParam.ParameterName.TrimStart("@"c) & "] = " & pParam.ParameterName)
+                lstFieldList.Add("[" & pParam.ParameterName.TrimStart("@"c) & "] = " & pParam.ParameterName)
             Next
 
             ' The same preconditions as the overload above apply: at least one parameter is
             ' required, and none may be named @ID.
-            Dim strSql As String = "UPDATE [Register] SET " & String.Join(", ", lststrFieldList.ToArray) & " WHERE [ID] = @ID"
+            Dim strSql As String = "UPDATE [Register] SET " & String.Join(", ", lstFieldList.ToArray) & " WHERE [ID] = @ID"
 
             Using scCommand As New SqlCommand(strSql, scConnection)
 

@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbReport
 			' Each parameter name minus its '@' becomes the column name, so callers must name
 			' parameters after Report columns. Example: @StoreID = 3 and @Description = "Sales%"
 			' give WHERE [StoreID] = @StoreID AND [Description] LIKE @Description.
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
@@ -30,14 +30,14 @@ Partial Friend NotInheritable Class clsDbReport
 				' String values are matched with LIKE, so % and _ inside them act as wildcards.
 				' Every other value type, including DBNull, is matched with =.
 				If TypeOf (paramWhere.Value) Is String Then
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
 				Else
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 				End If
 			Next
 			' With no parameters there is no WHERE clause and the whole table is returned. All
 			' conditions must hold, since they are joined with AND.
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 
 			Using cmdSelect As New SqlClient.SqlCommand(strSqlCommand, scConnection, stTransaction)
 				' A query running longer than 15 seconds fails with a timeout, which reaches the
@@ -91,18 +91,18 @@ Partial Friend NotInheritable Class clsDbReport
 
 			' The WHERE clause is built as in GetDataTableLike: string values use LIKE, others use
 			' =, and the parameter names give the columns.
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
 				If Not paramWhere.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & paramWhere.ParameterName)
 				If TypeOf (paramWhere.Value) Is String Then
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
 				Else
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 				End If
 			Next
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 			' ORDER BY must come after WHERE. If the sort text fails CheckOrderBy, no query is
 			' sent, and the throw is wrapped by the catch below.
 			strSqlCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -305,17 +305,17 @@ Partial Friend NotInheritable Class clsDbReport
 
 		Try
 
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
 				If Not paramWhere.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & paramWhere.ParameterName)
 				' Unlike the Like variants, strings are compared with = here, so % and _ in a
 				' value are matched literally.
-				lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+				lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 			Next
 			' An empty parameter array leaves out the WHERE clause and returns the whole table.
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 
 			Using cmdSelect As New SqlClient.SqlCommand(strSqlCommand, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
@@ -358,16 +358,16 @@ Partial Friend NotInheritable Class clsDbReport
 
 		Try
 
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
 				If Not paramWhere.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & paramWhere.ParameterName)
 				' Every value is compared with =, whatever its type, so no pattern matching takes
 				' place.
-				lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+				lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 			Next
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 			' WHERE must come before ORDER BY. The sort text is checked first, and an invalid one
 			' throws before any query runs.
 			strSqlCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class clsDbReport
 
 		Try
 
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
@@ -417,13 +417,13 @@ Partial Friend NotInheritable Class clsDbReport
 				' String values become LIKE patterns and other types use =, as in
 				' GetDataTableLike.
 				If TypeOf (paramWhere.Value) Is String Then
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
 				Else
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 				End If
 			Next
 			' With no parameters every row is returned.
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 
 			Using cmdSelect As New SqlClient.SqlCommand(strSqlCommand, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15
@@ -465,7 +465,7 @@ Partial Friend NotInheritable Class clsDbReport
 
 		Try
 
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
@@ -473,12 +473,12 @@ Partial Friend NotInheritable Class clsDbReport
 				' String values become LIKE patterns and other types use =. For example, "%Daily%"
 				' matches any value containing Daily.
 				If TypeOf (paramWhere.Value) Is String Then
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] LIKE " & paramWhere.ParameterName)
 				Else
-					lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+					lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 				End If
 			Next
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 			' The sort clause is appended after the filter. CheckOrderBy throws on text it
 			' rejects.
 			strSqlCommand &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -597,16 +597,16 @@ Partial Friend NotInheritable Class clsDbReport
 
 		Try
 
-			Dim lststrFieldNames As New List(Of String)
+			Dim lstFieldNames As New List(Of String)
 			Dim strSqlCommand As String = "SELECT [ID], [ReportFilename], [Description], [Settings], [DBTimeStamp], [StoreID] FROM [Report]"
 
 			For Each paramWhere As SqlClient.SqlParameter In aspParams
 				If Not paramWhere.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & paramWhere.ParameterName)
 				' Despite the name, every matching row is returned. With no parameters that means
 				' the whole table.
-				lststrFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
+				lstFieldNames.Add("[" & paramWhere.ParameterName.Trim("@"c) & "] = " & paramWhere.ParameterName)
 			Next
-			If lststrFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lststrFieldNames.ToArray, " AND ")
+			If lstFieldNames.Count > 0 Then strSqlCommand &= " WHERE " & Join(lstFieldNames.ToArray, " AND ")
 
 			Using cmdSelect As New SqlClient.SqlCommand(strSqlCommand, scConnection, stTransaction)
 				cmdSelect.CommandTimeout = 15

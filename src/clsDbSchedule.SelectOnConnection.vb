@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbSchedule
                                         ByVal ParamArray aspParams() As SqlParameter) As clsDtSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             ' The same five columns are selected by every method here and listed in the regex in
             ' ValidateOrderBy. Change them together.
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
@@ -33,13 +33,13 @@ Partial Friend NotInheritable Class clsDbSchedule
                         spThis.ParameterName)
                 ' For example, a parameter named "@HQID" adds "[HQID] = @HQID". The name must
                 ' match a Schedule column or the server rejects the query.
-                lststrColumnComparison.Add( _
+                lstColumnComparison.Add( _
                     "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
             Next
             ' Conditions are joined with AND, so every parameter must match. With no parameters
             ' there is no WHERE clause and every row is returned.
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             Using cmdThis As New SqlClient.SqlCommand(strSql, scConnection)
                 ' The timeout is in seconds. This and every other query here gives up after 15.
                 cmdThis.CommandTimeout = CLng(15)
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbSchedule
             ByVal ParamArray aspParams() As SqlParameter) As clsDtSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -98,11 +98,11 @@ Partial Friend NotInheritable Class clsDbSchedule
                         "@") Then Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
                         spThis.ParameterName)
-                lststrColumnComparison.Add( _
+                lstColumnComparison.Add( _
                     "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
             Next
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             ' The sort text is checked before the command is created. An invalid sort throws and
             ' no query is sent.
             strSql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbSchedule
                                         ByVal ParamArray aspParams() As SqlParameter) As clsDtSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -157,15 +157,15 @@ Partial Friend NotInheritable Class clsDbSchedule
                 If TypeOf spThis.Value Is String Then
                     ' A string with no wildcards matches the same rows as "=", apart from LIKE's
                     ' own escape rules for '[' characters.
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] LIKE " & spThis.ParameterName)
                 Else
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
                 End If
             Next
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             Using cmdThis As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdThis.CommandTimeout = CLng(15)
                 cmdThis.Parameters.AddRange(aspParams)
@@ -205,7 +205,7 @@ Partial Friend NotInheritable Class clsDbSchedule
             ByVal ParamArray aspParams() As SqlParameter) As clsDtSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -216,15 +216,15 @@ Partial Friend NotInheritable Class clsDbSchedule
                 ' As in GetDataTableLike, only String values are compared with LIKE. All other
                 ' values use "=".
                 If TypeOf spThis.Value Is String Then
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] LIKE " & spThis.ParameterName)
                 Else
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
                 End If
             Next
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             strSql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
             Using cmdThis As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdThis.CommandTimeout = CLng(15)
@@ -428,7 +428,7 @@ Partial Friend NotInheritable Class clsDbSchedule
         ' exact-match conditions joined with AND.
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -436,12 +436,12 @@ Partial Friend NotInheritable Class clsDbSchedule
                         "@") Then Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
                         spThis.ParameterName)
-                lststrColumnComparison.Add( _
+                lstColumnComparison.Add( _
                     "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
             Next
             ' With an empty parameter array there is no WHERE clause, and all rows are returned.
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             Using cmdThis As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdThis.CommandTimeout = CLng(15)
                 cmdThis.Parameters.AddRange(aspParams)
@@ -481,7 +481,7 @@ Partial Friend NotInheritable Class clsDbSchedule
             ByVal ParamArray aspParams() As SqlParameter) As clsDsSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -489,11 +489,11 @@ Partial Friend NotInheritable Class clsDbSchedule
                         "@") Then Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & _
                         spThis.ParameterName)
-                lststrColumnComparison.Add( _
+                lstColumnComparison.Add( _
                     "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
             Next
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             ' The ORDER BY clause is added after the WHERE clause, as SQL requires.
             strSql &= " ORDER BY " & ValidateOrderBy(strOrderBy)
             Using cmdThis As New SqlClient.SqlCommand(strSql, scConnection)
@@ -532,7 +532,7 @@ Partial Friend NotInheritable Class clsDbSchedule
                                       ByVal ParamArray aspParams() As SqlParameter) As clsDsSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -543,15 +543,15 @@ Partial Friend NotInheritable Class clsDbSchedule
                 ' As in GetDataTableLike, only String values are compared with LIKE. All other
                 ' values use "=".
                 If TypeOf spThis.Value Is String Then
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] LIKE " & spThis.ParameterName)
                 Else
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
                 End If
             Next
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             Using cmdThis As New SqlClient.SqlCommand(strSql, scConnection)
                 cmdThis.CommandTimeout = CLng(15)
                 cmdThis.Parameters.AddRange(aspParams)
@@ -591,7 +591,7 @@ Partial Friend NotInheritable Class clsDbSchedule
             ByVal ParamArray aspParams() As SqlParameter) As clsDsSchedule
         Try
 
-            Dim lststrColumnComparison As New List(Of String)
+            Dim lstColumnComparison As New List(Of String)
             Dim strSql As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] " & _
                 "FROM [Schedule]"
             For Each spThis As SqlParameter In aspParams
@@ -602,15 +602,15 @@ Partial Friend NotInheritable Class clsDbSchedule
                 ' As in GetDataTableLike, only String values are compared with LIKE. All other
                 ' values use "=".
                 If TypeOf spThis.Value Is String Then
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] LIKE " & spThis.ParameterName)
                 Else
-                    lststrColumnComparison.Add( _
+                    lstColumnComparison.Add( _
                         "[" & spThis.ParameterName.Trim("@") & "] = " & spThis.ParameterName)
                 End If
             Next
-            If lststrColumnComparison.Count > 0 Then strSql &= _
-                " WHERE " & Join(lststrColumnComparison.ToArray, " AND ")
+            If lstColumnComparison.Count > 0 Then strSql &= _
+                " WHERE " & Join(lstColumnComparison.ToArray, " AND ")
             ' The sort is checked after the filter is built and before the command is created. An
             ' invalid sort therefore throws only after every parameter name has passed its '@'
             ' check.

@@ -127,7 +127,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <returns>DataTable object</returns>
 	Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
-		Dim lststrCriteria As New List(Of String)
+		Dim lstCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -147,12 +147,12 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
                 ' The parameter name without its '@' doubles as the column name, so "@ScheduleID"
                 ' yields "[ScheduleID] = @ScheduleID". A name that matches no column of
                 ' ScheduleSegment makes the query fail.
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next spParam
             ' With no parameters no WHERE clause is added and every row of the table is returned.
-            If lststrCriteria.Count > 0 Then
+            If lstCriteria.Count > 0 Then
                 ' Criteria are joined with AND, so a row must satisfy every parameter given.
-                strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             End If
 
             Using scmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>DataTable object</returns>
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
-		Dim lststrCriteria As New List(Of String)
+		Dim lstCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -201,10 +201,10 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 
                 ' The column comes from the parameter name as in GetDataTable, so names must match
                 ' columns of ScheduleSegment.
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next spParam
-            If lststrCriteria.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             End If
 
             ' ORDER BY has to follow the WHERE clause. strOrderBy is pasted in as SQL text, not as
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <returns>DataTable object</returns>
 	Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
-		Dim lststrCriteria As New List(Of String)
+		Dim lstCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -256,16 +256,16 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
                 ' "%" or "_" in the value. A string without wildcards matches much as equality
                 ' would.
                 If TypeOf spParam.Value Is String Then
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & _
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & _
                      spParam.ParameterName)
                 Else
                     ' Numbers, dates and DBNull values use "=". Under the default ANSI_NULLS
                     ' setting, "= NULL" is never true, so a DBNull criterion returns no rows.
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next spParam
-            If lststrCriteria.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             End If
 
             Using scmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>DataTable object</returns>
 	Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDtScheduleSegment
-		Dim lststrCriteria As New List(Of String)
+		Dim lstCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dtScheduleSegment As clsDtScheduleSegment
 
@@ -312,14 +312,14 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
                 ' Same split as GetDataTableLike: String values use LIKE, all other values use
                 ' "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & _
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & _
                      spParam.ParameterName)
                 Else
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next spParam
-            If lststrCriteria.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             End If
 
             strSQL &= " ORDER BY " & strOrderBy
@@ -495,7 +495,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' </summary>
 	''' <returns>clsDsScheduleSegment</returns>
 	Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsScheduleSegment
-		Dim lststrCriteria As New List(Of String)
+		Dim lstCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dsScheduleSegment As clsDsScheduleSegment
 
@@ -511,10 +511,10 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 
                 ' Every value is compared with "=", strings included. Pattern matching is only
                 ' done by the Like variants.
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next spParam
-            If lststrCriteria.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             End If
 
             Using scmSelect As New SqlCommand(strSQL, scConnection, stTransaction)
@@ -546,7 +546,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
 	''' <param name="strOrderBy">ORDER BY information (not including ORDER BY syntax)</param>
 	''' <returns>clsDsScheduleSegment</returns>
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsScheduleSegment
-		Dim lststrCriteria As New List(Of String)
+		Dim lstCriteria As New List(Of String)
         Dim strSQL As String
 		Dim dsScheduleSegment As clsDsScheduleSegment
 
@@ -560,10 +560,10 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
                      spParam.ParameterName)
                 End If
 
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next spParam
-            If lststrCriteria.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             End If
 
             ' The sort list is appended after any WHERE clause and is taken as SQL text, not as a

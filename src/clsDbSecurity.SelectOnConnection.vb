@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class clsDbSecurity
         ' a bad parameter name or sort expression, is rethrown as an ApplicationException holding
         ' the original as InnerException.
         Try
-            Dim strWhereList As New Collections.Generic.List(Of String)
+            Dim lstWhereList As New Collections.Generic.List(Of String)
             ' first build the SQL statement from the passed parameters
             strSQL = "SELECT [ID], [FormName], [ClassName], [ControlType], [ControlName], [ControlIndex], " & _
                   "[ReadDisableCode], [ChangeDisableCode], [ColumnTitle], [DBTimeStamp], " & _
@@ -65,17 +65,17 @@ Partial Friend NotInheritable Class clsDbSecurity
                 ' is compared with =.
                 If TypeOf spParam.Value Is String Then
                     ' match as a string
-                    strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' match as a value
-                    strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' With no parameters the WHERE clause is left off and every row is returned. Filters
             ' are joined with AND, so @FormName = "frm%" and @StoreID = 3 give "WHERE [FormName]
             ' LIKE @FormName AND [StoreID] = @StoreID".
-            If strWhereList.Count > 0 Then
-                strSQL &= " WHERE " & Join(strWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             End If
 
             CheckOrderBy(strOrderBy)
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbSecurity
         Const strTABLE_NAME As String = "Security"
 
         Try
-            Dim strWhereList As New Collections.Generic.List(Of String)
+            Dim lstWhereList As New Collections.Generic.List(Of String)
             ' first build the SQL statement from the passed parameters
             strSQL = "SELECT [ID], [FormName], [ClassName], [ControlType], [ControlName], [ControlIndex], " & _
                   "[ReadDisableCode], [ChangeDisableCode], [ColumnTitle], [DBTimeStamp], " & _
@@ -336,11 +336,11 @@ Partial Friend NotInheritable Class clsDbSecurity
 
                 ' Unlike the Like variants, every value here, strings included, is compared with
                 ' =, so % and _ in a value are matched as literal characters.
-                strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If strWhereList.Count > 0 Then
+            If lstWhereList.Count > 0 Then
                 ' Filters are joined with AND, so a row must match every parameter to be returned.
-                strSQL &= " WHERE " & Join(strWhereList.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class clsDbSecurity
         Const strTABLE_NAME As String = "Security"
 
         Try
-            Dim strWhereList As New Collections.Generic.List(Of String)
+            Dim lstWhereList As New Collections.Generic.List(Of String)
             ' first build the SQL statement from the passed parameters
             strSQL = "SELECT [ID], [FormName], [ClassName], [ControlType], [ControlName], [ControlIndex], " & _
                   "[ReadDisableCode], [ChangeDisableCode], [ColumnTitle], [DBTimeStamp], " & _
@@ -395,11 +395,11 @@ Partial Friend NotInheritable Class clsDbSecurity
 
                 ' String values are matched with = as well, so wildcards in them are literal
                 ' characters.
-                strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If strWhereList.Count > 0 Then
+            If lstWhereList.Count > 0 Then
                 ' Filters are joined with AND, so a row must match every parameter to be returned.
-                strSQL &= " WHERE " & Join(strWhereList.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             End If
             ' The check sits after the WHERE loop, so a bad parameter name is reported before a
             ' bad sort expression.
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class clsDbSecurity
         Const strTABLE_NAME As String = "Security"
 
         Try
-            Dim strWhereList As New Collections.Generic.List(Of String)
+            Dim lstWhereList As New Collections.Generic.List(Of String)
             ' first build the SQL statement from the passed parameters
             strSQL = "SELECT [ID], [FormName], [ClassName], [ControlType], [ControlName], [ControlIndex], " & _
                   "[ReadDisableCode], [ChangeDisableCode], [ColumnTitle], [DBTimeStamp], " & _
@@ -462,15 +462,15 @@ Partial Friend NotInheritable Class clsDbSecurity
                 ' other type is compared with =.
                 If TypeOf spParam.Value Is String Then
                     ' match as a string
-                    strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' match as a value
-                    strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' No parameters leaves the WHERE clause off, so the whole table comes back.
-            If strWhereList.Count > 0 Then
-                strSQL &= " WHERE " & Join(strWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             End If
 
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -514,7 +514,7 @@ Partial Friend NotInheritable Class clsDbSecurity
         Const strTABLE_NAME As String = "Security"
 
         Try
-            Dim strWhereList As New Collections.Generic.List(Of String)
+            Dim lstWhereList As New Collections.Generic.List(Of String)
             ' first build the SQL statement from the passed parameters
             strSQL = "SELECT [ID], [FormName], [ClassName], [ControlType], [ControlName], [ControlIndex], " & _
                   "[ReadDisableCode], [ChangeDisableCode], [ColumnTitle], [DBTimeStamp], " & _
@@ -528,14 +528,14 @@ Partial Friend NotInheritable Class clsDbSecurity
                 ' other type is compared with =.
                 If TypeOf spParam.Value Is String Then
                     ' match as a string
-                    strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' match as a value
-                    strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If strWhereList.Count > 0 Then
-                strSQL &= " WHERE " & Join(strWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             End If
 
             ' The check sits after the WHERE loop, so a bad parameter name is reported before a
@@ -733,7 +733,7 @@ Partial Friend NotInheritable Class clsDbSecurity
         Const strTABLE_NAME As String = "Security"
 
         Try
-            Dim strWhereList As New Collections.Generic.List(Of String)
+            Dim lstWhereList As New Collections.Generic.List(Of String)
             ' first build the SQL statement from the passed parameters
             strSQL = "SELECT [ID], [FormName], [ClassName], [ControlType], [ControlName], [ControlIndex], " & _
                   "[ReadDisableCode], [ChangeDisableCode], [ColumnTitle], [DBTimeStamp], " & _
@@ -745,11 +745,11 @@ Partial Friend NotInheritable Class clsDbSecurity
 
                 ' Every value, strings included, is matched with =; a string is never treated as a
                 ' pattern.
-                strWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhereList.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' No parameters leaves the WHERE clause off, so the whole table comes back.
-            If strWhereList.Count > 0 Then
-                strSQL &= " WHERE " & Join(strWhereList.ToArray, " AND ")
+            If lstWhereList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstWhereList.ToArray, " AND ")
             End If
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15

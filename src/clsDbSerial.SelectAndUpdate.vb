@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbSerial
     ''' row updates nothing and raises no error.
     ''' </summary>
     Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
-        Dim lststrParams As New List(Of String)
+        Dim lstParams As New List(Of String)
         Dim strSql As String
         Dim sp As SqlParameter
 
@@ -21,12 +21,12 @@ Partial Friend NotInheritable Class clsDbSerial
                 ' @Status". No parameter may be named "@ID", because that name is already taken by
                 ' the key in the WHERE clause.
                 If Not sp.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sp.ParameterName)
-                lststrParams.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
+                lstParams.Add("[" & sp.ParameterName.TrimStart("@"c) & "] = " & sp.ParameterName)
             Next
 
             ' At least one parameter is needed. With none the SET list is empty and the server
             ' rejects the statement.
-            strSql = "UPDATE [Serial] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+            strSql = "UPDATE [Serial] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
             ' When the connection has a pending transaction, SqlClient requires the command to
             ' carry that same transaction, so stTransaction must not be Nothing then.
             Using cmdCommand As New SqlCommand(strSql, scConnection, stTransaction)

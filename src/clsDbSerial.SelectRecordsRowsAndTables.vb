@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbSerial
       ' --- Beginning of Generated Code ---
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
       ' Build SQL Select statement using passed-in parameters for the WHERE clause, if any.
       strSelect = "SELECT " & _
                   "[HQID], " & _
@@ -43,19 +43,19 @@ Partial Friend NotInheritable Class clsDbSerial
           ' String values are matched with LIKE, so % and _ inside the value act as wildcards. A
           ' value of "AB%" matches every serial number starting with AB. Pass a non-string value
           ' to get an exact match.
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
         Else
           ' DBNull.Value is not a String, so it lands here. Under the default ANSI_NULLS setting,
           ' "= @x" against NULL matches no row.
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
         End If
       Next
       ' With no parameters no WHERE clause is added, and every row of the table is returned.
-      If lststrWhere.Count > 0 Then
+      If lstWhere.Count > 0 Then
         ' With "@StoreID" = 3 and "@SerialNumber" = "AB%", this appends " WHERE [StoreID] =
         ' @StoreID AND [SerialNumber] LIKE @SerialNumber". Every condition must hold, since they
         ' are joined only with AND.
-        strSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+        strSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       ' This method opens its own connection from the settings. The other methods run on the
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class clsDbSerial
       ' --- Beginning of Generated Code ---
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
       strSelect = "SELECT " & _
                   "[HQID], " & _
                   "[LastUpdated], " & _
@@ -210,10 +210,10 @@ Partial Friend NotInheritable Class clsDbSerial
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & oParam.ParameterName)
         End If
         ' Unlike the Like variants, every value here, strings included, is an exact match.
-        lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+        lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
       Next
-      If lststrWhere.Count > 0 Then
-        strSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using oCommand As New SqlClient.SqlCommand(strSelect, scConnection)
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbSerial
       ' --- Beginning of Generated Code ---
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
       strSelect = "SELECT " & _
                   "[HQID], " & _
                   "[LastUpdated], " & _
@@ -289,13 +289,13 @@ Partial Friend NotInheritable Class clsDbSerial
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & oParam.ParameterName)
         End If
         If TypeOf oParam.Value Is String Then
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
         Else
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then
-        strSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using oCommand As New SqlClient.SqlCommand(strSelect, scConnection)
@@ -517,7 +517,7 @@ Partial Friend NotInheritable Class clsDbSerial
     Try
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
       strSelect = "SELECT " & _
                   "[HQID], " & _
                   "[LastUpdated], " & _
@@ -536,10 +536,10 @@ Partial Friend NotInheritable Class clsDbSerial
         If Not oParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & oParam.ParameterName)
         End If
-        lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+        lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
       Next
-      If lststrWhere.Count > 0 Then
-        strSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using oCommand As New SqlClient.SqlCommand(strSelect, scConnection)
@@ -584,7 +584,7 @@ Partial Friend NotInheritable Class clsDbSerial
     Try
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
 
       strSelect = "SELECT " & _
                   "[HQID], " & _
@@ -604,10 +604,10 @@ Partial Friend NotInheritable Class clsDbSerial
         If Not oParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & oParam.ParameterName)
         End If
-        lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+        lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
       Next
-      If lststrWhere.Count > 0 Then 
-        strSelect &= " WHERE " & Join( lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then 
+        strSelect &= " WHERE " & Join( lstWhere.ToArray, " AND ")
       End If
       
       ' ORDER BY must follow the WHERE clause for the SQL to be valid.
@@ -653,7 +653,7 @@ Partial Friend NotInheritable Class clsDbSerial
     Try
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
 
       strSelect = "SELECT " & _
                   "[HQID], " & _
@@ -674,13 +674,13 @@ Partial Friend NotInheritable Class clsDbSerial
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & oParam.ParameterName)
         End If
         If TypeOf oParam.Value Is String Then
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
         Else
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then
-        strSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
 
       Using oCommand As New SqlClient.SqlCommand(strSelect, scConnection)
@@ -725,7 +725,7 @@ Partial Friend NotInheritable Class clsDbSerial
     Try
 
       Dim strSelect As String
-      Dim lststrWhere As New Generic.List(Of String)
+      Dim lstWhere As New Generic.List(Of String)
 
       strSelect = "SELECT " & _
                   "[HQID], " & _
@@ -746,13 +746,13 @@ Partial Friend NotInheritable Class clsDbSerial
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & oParam.ParameterName)
         End If
         If TypeOf oParam.Value Is String Then
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] LIKE " & oParam.ParameterName)
         Else
-          lststrWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
+          lstWhere.Add("[" & oParam.ParameterName.Trim("@"c) & "] = " & oParam.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then
-        strSelect &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then
+        strSelect &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       End If
       strSelect &= " ORDER BY " & CheckedOrderBy(strOrderBy)
 

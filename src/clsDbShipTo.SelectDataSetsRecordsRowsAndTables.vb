@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsShipTo
         Try
 
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams
                 ' Names are checked before any connection is opened, so a bad name fails without
                 ' touching the database.
@@ -124,13 +124,13 @@ Partial Friend NotInheritable Class clsDbShipTo
                 ' The parameter name doubles as the column name, so "@City" becomes "[City] =
                 ' @City". Several parameters are joined with AND, and the name must match a ShipTo
                 ' column or the server rejects the query.
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next ' spParam
             Dim strSql As String = "SELECT [Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], " & _
                 "[Name], [State], [StoreID], [Zip], [ID], [DBTimeStamp], [EmailAddress], [PhoneNumber], [FaxNumber] FROM [ShipTo]"
             ' With no parameters there is no WHERE clause, so every ShipTo row is returned.
-            If lststrCriteria.Count > 0 Then _
-                strSql &= " WHERE " & String.Join(" AND ", lststrCriteria.ToArray)
+            If lstCriteria.Count > 0 Then _
+                strSql &= " WHERE " & String.Join(" AND ", lstCriteria.ToArray)
 
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbShipTo
     ''' </summary>
     Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsShipTo
         Try
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException( _
@@ -172,16 +172,16 @@ Partial Friend NotInheritable Class clsDbShipTo
                     ' LIKE is used only for string values, and the wildcards must be in the value
                     ' itself, for example "Smi%". Values of any other type, including DBNull, fall
                     ' back to equality.
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next ' spParam
             Dim strSql As String = "SELECT [Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], " & _
                 "[Name], [State], [StoreID], [Zip], [ID], [DBTimeStamp], [EmailAddress], [PhoneNumber], [FaxNumber] FROM [ShipTo]"
             ' With no parameters there is no WHERE clause, so every ShipTo row is returned.
-            If lststrCriteria.Count > 0 Then _
-                strSql &= " WHERE " & String.Join(" AND ", lststrCriteria.ToArray)
+            If lstCriteria.Count > 0 Then _
+                strSql &= " WHERE " & String.Join(" AND ", lstCriteria.ToArray)
 
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
@@ -249,19 +249,19 @@ Partial Friend NotInheritable Class clsDbShipTo
         ' and without an ORDER BY which one that is is up to the server.
         GetDataRow = Nothing
         Try
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next ' spParam
             Dim strSql As String = "SELECT [Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], " & _
                 "[Name], [State], [StoreID], [Zip], [ID], [DBTimeStamp], [EmailAddress], [PhoneNumber], [FaxNumber] FROM [ShipTo]"
             ' With no parameters there is no WHERE clause, so only the first row of the whole
             ' table comes back.
-            If lststrCriteria.Count > 0 Then _
-                strSql &= " WHERE " & String.Join(" AND ", lststrCriteria.ToArray)
+            If lstCriteria.Count > 0 Then _
+                strSql &= " WHERE " & String.Join(" AND ", lstCriteria.ToArray)
 
             ' The connection is neither opened nor closed here. Fill opens a closed connection and
             ' closes it again, but leaves an already open one open.
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class clsDbShipTo
         ' and without an ORDER BY which one that is is up to the server.
         GetDataRowLike = Nothing
         Try
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException( _
@@ -304,15 +304,15 @@ Partial Friend NotInheritable Class clsDbShipTo
                     ' LIKE is used only for string values, and the wildcards must be in the value
                     ' itself, for example "Smi%". Values of any other type, including DBNull, fall
                     ' back to equality.
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next ' spParam
             Dim strSql As String = "SELECT [Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], " & _
                 "[Name], [State], [StoreID], [Zip], [ID], [DBTimeStamp], [EmailAddress], [PhoneNumber], [FaxNumber] FROM [ShipTo]"
-            If lststrCriteria.Count > 0 Then _
-                strSql &= " WHERE " & String.Join(" AND ", lststrCriteria.ToArray)
+            If lstCriteria.Count > 0 Then _
+                strSql &= " WHERE " & String.Join(" AND ", lstCriteria.ToArray)
 
             ' The connection is neither opened nor closed here. Fill opens a closed connection and
             ' closes it again, but leaves an already open one open.
@@ -429,17 +429,17 @@ Partial Friend NotInheritable Class clsDbShipTo
     '''<summary>Returns a filtered datatable using the given connection.</summary>
     Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShipTo
         Try
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then _
                     Throw New ApplicationException( _
                         "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next ' spParam
             Dim strSql As String = "SELECT [Address], [Address2], [City], [Company], [Country], [CustomerID], [HQID], [LastUpdated], " & _
                 "[Name], [State], [StoreID], [Zip], [ID], [DBTimeStamp], [EmailAddress], [PhoneNumber], [FaxNumber] FROM [ShipTo]"
-            If lststrCriteria.Count > 0 Then _
-                strSql &= " WHERE " & String.Join(" AND ", lststrCriteria.ToArray)
+            If lstCriteria.Count > 0 Then _
+                strSql &= " WHERE " & String.Join(" AND ", lstCriteria.ToArray)
 
             ' The connection is neither opened nor closed here. Fill opens a closed connection and
             ' closes it again, but leaves an already open one open.

@@ -282,19 +282,19 @@ Partial Friend NotInheritable Class clsDbShipTo
     End Sub
 
     Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
-        Dim lststrList As New List(Of String)
+        Dim lstList As New List(Of String)
         Try
             For Each spParam As SqlParameter In aspParams
                 ' Checked before any connection opens. This exception is caught by the general
                 ' handler below and wrapped again with the Update prefix.
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrList.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                lstList.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' With no parameters the SET list is empty, the statement is invalid SQL, and the call
             ' fails. A caller parameter named "@ID" would clash with the @ID added below for the
             ' WHERE clause.
-            Dim strSQL As String = "UPDATE [ShipTo] SET " & String.Join(", ", lststrList.ToArray) & " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [ShipTo] SET " & String.Join(", ", lstList.ToArray) & " WHERE [ID] = @ID"
             Using cn As New SqlConnection(Settings.RmsConnectionString)
                 cn.Open()
                 Using cm As New SqlCommand(strSQL, cn)

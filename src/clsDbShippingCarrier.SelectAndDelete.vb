@@ -13,14 +13,14 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 		Try
 
 			' Build WHERE clause conditions, if needed
-			Dim lststrWhereConditions As New List(Of String)()
+			Dim lstWhereConditions As New List(Of String)()
 			For Each spThisParam As SqlParameter In aspParams
 				' The '@' prefix is required because the same name is used both as the SQL
 				' placeholder and, once stripped, as the column name.
 				If (Not spThisParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
-				lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
+				lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
 			Next
 
 			' Build SQL SELECT statement
@@ -29,8 +29,8 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				" FROM [ShippingCarrier]"
 
 			' Add WHERE clause, if supplied
-			If lststrWhereConditions.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+			If lstWhereConditions.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
 			End If
 
 			' Add ORDER BY clause, if supplied
@@ -76,18 +76,18 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 		Try
 
 			' Build WHERE clause conditions, if needed
-			Dim lststrWhereConditions As New List(Of String)()
+			Dim lstWhereConditions As New List(Of String)()
 			For Each spThisParam As SqlParameter In aspParams
 				If (Not spThisParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 
 				If (TypeOf spThisParam.Value Is String) Then
-					lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] LIKE " & spThisParam.ParameterName)
+					lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] LIKE " & spThisParam.ParameterName)
 				Else
 					' Non-string values, including DBNull, use '='. Under ANSI_NULLS ON, "= NULL"
 					' matches no rows.
-					lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
+					lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
 
@@ -97,8 +97,8 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				" FROM [ShippingCarrier]"
 
 			' Add WHERE clause, if supplied
-			If lststrWhereConditions.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhereConditions.ToArray, " AND ")
+			If lstWhereConditions.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhereConditions.ToArray, " AND ")
 			End If
 
 			' Open data adapter
@@ -131,16 +131,16 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 		Try
 
 			' Build WHERE clause conditions, if needed
-			Dim lststrWhereConditions As New List(Of String)()
+			Dim lstWhereConditions As New List(Of String)()
 			For Each spThisParam As SqlParameter In aspParams
 				If (Not spThisParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 
 				If (TypeOf spThisParam.Value Is String) Then
-					lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] LIKE " & spThisParam.ParameterName)
+					lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] LIKE " & spThisParam.ParameterName)
 				Else
-					lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
+					lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
 
@@ -150,8 +150,8 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				" FROM [ShippingCarrier]"
 
 			' Add WHERE clause, if supplied
-			If lststrWhereConditions.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+			If lstWhereConditions.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
 			End If
 
 			' Add ORDER BY clause, if supplied
@@ -256,12 +256,12 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 		Try
 
 			' Build WHERE clause conditions, if needed
-			Dim lststrWhereConditions As New List(Of String)()
+			Dim lstWhereConditions As New List(Of String)()
 			For Each spThisParam As SqlParameter In aspParams
 				If (Not spThisParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
-				lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
+				lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
 			Next
 
 			' Build SQL SELECT statement
@@ -270,8 +270,8 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				" FROM [ShippingCarrier]"
 
 			' Add WHERE clause, if supplied
-			If lststrWhereConditions.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhereConditions.ToArray(), " AND ")
+			If lstWhereConditions.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhereConditions.ToArray(), " AND ")
 			End If
 
 			' Open data adapter
@@ -303,16 +303,16 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 		Try
 
 			' Build WHERE clause conditions, if needed
-			Dim lststrWhereConditions As New List(Of String)()
+			Dim lstWhereConditions As New List(Of String)()
 			For Each spThisParam As SqlParameter In aspParams
 				If (Not spThisParam.ParameterName.StartsWith("@")) Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 
 				If (TypeOf spThisParam.Value Is String) Then
-					lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] LIKE " & spThisParam.ParameterName)
+					lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] LIKE " & spThisParam.ParameterName)
 				Else
-					lststrWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
+					lstWhereConditions.Add("[" & spThisParam.ParameterName.Trim("@"c) & "] = " & spThisParam.ParameterName)
 				End If
 			Next
 
@@ -322,8 +322,8 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				" FROM [ShippingCarrier]"
 
 			' Add WHERE clause, if supplied
-			If lststrWhereConditions.Count > 0 Then
-				strSql &= " WHERE " & Join(lststrWhereConditions.ToArray, " AND ")
+			If lstWhereConditions.Count > 0 Then
+				strSql &= " WHERE " & Join(lstWhereConditions.ToArray, " AND ")
 			End If
 
 			' Open data adapter
@@ -468,7 +468,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 	''' </summary>
 	Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDtShippingCarrier, ByVal ParamArray aspParams() As SqlParameter) As clsDrShippingCarrier
 
-		Dim lststrWhereConditions As New List(Of String)
+		Dim lstWhereConditions As New List(Of String)
 
 		Try
 			' Build WHERE clause conditions
@@ -479,15 +479,15 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 				If (TypeOf spThisParam.Value Is String) Then
 					' Single quotes are doubled for the filter syntax, so O'Neil becomes
 					' 'O''Neil'.
-					lststrWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(spThisParam.Value).Replace("'", "''") & "'")
+					lstWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(spThisParam.Value).Replace("'", "''") & "'")
 				ElseIf (TypeOf spThisParam.Value Is Boolean) Then
-					lststrWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spThisParam.Value)) & "'")
+					lstWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spThisParam.Value)) & "'")
 				ElseIf (TypeOf spThisParam.Value Is DateTime) Then
-					lststrWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = #{0}#", spThisParam.Value))
+					lstWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = #{0}#", spThisParam.Value))
 				ElseIf IsNumeric(spThisParam.Value) Then
 					' Invariant culture keeps the decimal point as '.', so 1.5 is written as "1.5"
 					' and not "1,5" on comma-decimal systems.
-					lststrWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
+					lstWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
 				Else
 					' A Nothing or DBNull value reaches this branch. Either way the outer handler
 					' reports it as an ApplicationException.
@@ -496,7 +496,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 			Next
 
 			' Lookup row in table
-			Dim drFound As clsDrShippingCarrier() = DirectCast(dtTable.Select(String.Join(" AND ", lststrWhereConditions.ToArray())), clsDrShippingCarrier())
+			Dim drFound As clsDrShippingCarrier() = DirectCast(dtTable.Select(String.Join(" AND ", lstWhereConditions.ToArray())), clsDrShippingCarrier())
 
 			' Return found row, if any
 			If drFound Is Nothing OrElse drFound.Length = 0 Then
@@ -526,7 +526,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 	''' </summary>
 	Friend Shared Function LookupDataTableFromTable(ByVal dtTable As clsDtShippingCarrier, ByVal ParamArray aspParams() As SqlParameter) As clsDtShippingCarrier
 
-		Dim lststrWhereConditions As New List(Of String)
+		Dim lstWhereConditions As New List(Of String)
 
 		Try
 			' Build WHERE clause conditions
@@ -535,13 +535,13 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spThisParam.ParameterName)
 				End If
 				If (TypeOf spThisParam.Value Is String) Then
-					lststrWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(spThisParam.Value).Replace("'", "''") & "'")
+					lstWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(spThisParam.Value).Replace("'", "''") & "'")
 				ElseIf (TypeOf spThisParam.Value Is Boolean) Then
-					lststrWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spThisParam.Value)) & "'")
+					lstWhereConditions.Add(spThisParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spThisParam.Value)) & "'")
 				ElseIf (TypeOf spThisParam.Value Is DateTime) Then
-					lststrWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = #{0}#", spThisParam.Value))
+					lstWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThisParam.ParameterName.Substring(1) & " = #{0}#", spThisParam.Value))
 				ElseIf IsNumeric(spThisParam.Value) Then
-					lststrWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
+					lstWhereConditions.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spThisParam.ParameterName.Substring(1) & " = {0}", spThisParam.Value))
 				Else
 					Throw New ApplicationException("Cannot select by data type '" & spThisParam.Value.GetType().ToString & "' on field [" & spThisParam.ParameterName.Substring(1) & "]")
 				End If
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class clsDbShippingCarrier
 
 			' Lookup row in table
 			Dim dtReturn As New clsDtShippingCarrier
-			Dim drFound As clsDrShippingCarrier() = DirectCast(dtTable.Select(String.Join(" AND ", lststrWhereConditions.ToArray())), clsDrShippingCarrier())
+			Dim drFound As clsDrShippingCarrier() = DirectCast(dtTable.Select(String.Join(" AND ", lstWhereConditions.ToArray())), clsDrShippingCarrier())
 			If Not drFound Is Nothing Then
 				For Each drThis As clsDrShippingCarrier In drFound
 					' ImportRow keeps each row's RowState and original values, so an Added or

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         ' a column of ShippingService. An unknown name fails when the query runs and is rethrown
         ' wrapped below. With no parameters there is no WHERE clause and every row is returned.
         Try
-            Dim lststrFieldnames As New List(Of String)
+            Dim lstFieldnames As New List(Of String)
             ' Get the first fields - this is a generic for all tables
             Dim strSQL As String = "SELECT " & _
               "[ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], " & _
@@ -44,17 +44,17 @@ Partial Friend NotInheritable Class clsDbShippingService
                 If TypeOf sp.Value Is String Then
                     ' Trim strips '@' from both ends, so "@Name" gives the column [Name] while the
                     ' placeholder keeps its '@'.
-                    lststrFieldnames.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstFieldnames.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrFieldnames.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstFieldnames.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
 
             ' Fix up the rest
-            If lststrFieldnames.Count > 0 Then
+            If lstFieldnames.Count > 0 Then
                 ' Clauses are joined with AND in parameter order: two parameters give WHERE
                 ' [CarrierID] = @CarrierID AND [Name] LIKE @Name.
-                strSQL &= " WHERE " & Join(lststrFieldnames.ToArray, " AND ")
+                strSQL &= " WHERE " & Join(lstFieldnames.ToArray, " AND ")
             End If
             Using cmd As New SqlCommand(strSQL, scConnection, stTransaction)
                 ' 15 seconds, half the SqlCommand default of 30. A slow query surfaces as a
@@ -182,7 +182,7 @@ Partial Friend NotInheritable Class clsDbShippingService
       ByVal ParamArray aspParams() As SqlParameter) As clsDrShippingService
         ' Builds a DataTable.Select filter expression, not SQL. Values are written into the text,
         ' so each type is formatted for the expression parser.
-        Dim lststrFields As New List(Of String)
+        Dim lstFields As New List(Of String)
         Try
             Dim aDr() As clsDrShippingService
             For Each sp As SqlParameter In aspParams
@@ -195,23 +195,23 @@ Partial Friend NotInheritable Class clsDbShippingService
                 If TypeOf sp.Value Is String Then
                     ' Single quotes are doubled inside the literal: "A'B" becomes Name = 'A''B'.
                     ' Substring(1) drops only the leading '@'.
-                    lststrFields.Add(sp.ParameterName.Substring(1) & " = '" & _
+                    lstFields.Add(sp.ParameterName.Substring(1) & " = '" & _
                       CStr(sp.Value).Replace("'", "''") & "'")
                 ElseIf TypeOf sp.Value Is Boolean Then
                     ' Concatenating the Boolean writes True or False, giving ChargeByWeight =
                     ' 'True'.
-                    lststrFields.Add(sp.ParameterName.Substring(1) & " = '" & _
+                    lstFields.Add(sp.ParameterName.Substring(1) & " = '" & _
                       CBool(sp.Value) & "'")
                 ElseIf TypeOf sp.Value Is DateTime Then
                     ' The invariant format writes month/day/year inside #...#, which the
                     ' expression parser reads the same under any current culture.
-                    lststrFields.Add(String.Format( _
+                    lstFields.Add(String.Format( _
                       System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                       sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
                 ElseIf IsNumeric(sp.Value) Then
                     ' Invariant formatting keeps '.' as the decimal separator: 2.5 is written
                     ' Value1 = 2.5, never 2,5.
-                    lststrFields.Add(String.Format( _
+                    lstFields.Add(String.Format( _
                       System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                       sp.ParameterName.Substring(1) & " = {0}", sp.Value))
                 Else
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             Next
             ' With no parameters the filter is empty and Select returns every row. Select skips
             ' deleted rows by default.
-            aDr = DirectCast(dtTable.Select(String.Join(" AND ", lststrFields.ToArray)), clsDrShippingService())
+            aDr = DirectCast(dtTable.Select(String.Join(" AND ", lstFields.ToArray)), clsDrShippingService())
             ' No match returns Nothing, not an exception.
             If aDr Is Nothing OrElse aDr.Length = 0 Then Return Nothing
             ' No sort order is given, so with several matches the first in Select's default order
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbShippingService
       ByVal dtTable As clsDtShippingService, _
       ByVal ParamArray aspParams() As SqlParameter) As clsDtShippingService
         ' Builds the filter the same way as LookupDataRowFromTable, so the two must stay in step.
-        Dim lststrFields As New List(Of String)
+        Dim lstFields As New List(Of String)
         Try
             Dim aClsDr() As clsDrShippingService
             Dim dtResults As New clsDtShippingService
@@ -261,17 +261,17 @@ Partial Friend NotInheritable Class clsDbShippingService
                       "Parameter: " & sp.ParameterName)
                 End If
                 If TypeOf sp.Value Is String Then
-                    lststrFields.Add(sp.ParameterName.Substring(1) & " = '" & _
+                    lstFields.Add(sp.ParameterName.Substring(1) & " = '" & _
                       CStr(sp.Value).Replace("'", "''") & "'")
                 ElseIf TypeOf sp.Value Is Boolean Then
-                    lststrFields.Add(sp.ParameterName.Substring(1) & " = '" & _
+                    lstFields.Add(sp.ParameterName.Substring(1) & " = '" & _
                       CBool(sp.Value) & "'")
                 ElseIf TypeOf sp.Value Is DateTime Then
-                    lststrFields.Add(String.Format( _
+                    lstFields.Add(String.Format( _
                       System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                       sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
                 ElseIf IsNumeric(sp.Value) Then
-                    lststrFields.Add(String.Format( _
+                    lstFields.Add(String.Format( _
                       System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                       sp.ParameterName.Substring(1) & " = {0}", sp.Value))
                 Else
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbShippingService
                       "' on field [" & sp.ParameterName.Substring(1) & "]")
                 End If
             Next
-            aClsDr = DirectCast(dtTable.Select(String.Join(" AND ", lststrFields.ToArray)), clsDrShippingService())
+            aClsDr = DirectCast(dtTable.Select(String.Join(" AND ", lstFields.ToArray)), clsDrShippingService())
             If aClsDr Is Nothing = False Then
                 For Each dr As clsDrShippingService In aClsDr
                     ' ImportRow copies values and row state into dtResults, and the rows stay in

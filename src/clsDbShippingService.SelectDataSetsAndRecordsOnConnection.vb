@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             '****************************
             '* Define SQL 
             '****************************
-            Dim lststrWhereParams As New List(Of String)
+            Dim lstWhereParams As New List(Of String)
             ' The column list is repeated word for word in every method and must stay aligned
             ' with the typed data set's columns.
             Dim strSQL As String = "" & _
@@ -140,13 +140,13 @@ Partial Friend NotInheritable Class clsDbShippingService
                  prmParameter.ParameterName)
                 ' Trim removes '@' from both ends of the name, so "@Name" yields the column
                 ' [Name].
-                lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                  "] = " & prmParameter.ParameterName)
             Next
             ' With no parameters no WHERE clause is added, so every row of the table is
             ' returned.
-            If lststrWhereParams.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhereParams.ToArray, " AND ")
+            If lstWhereParams.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhereParams.ToArray, " AND ")
 
             '****************************
             '* Create objects
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             '****************************
             '* Define SQL 
             '****************************
-            Dim lststrWhereParams As New List(Of String)
+            Dim lstWhereParams As New List(Of String)
             Dim strSQL As String = "" & _
              "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code]" & _
              " FROM [ShippingService]" & ""
@@ -201,11 +201,11 @@ Partial Friend NotInheritable Class clsDbShippingService
                 If Not (prmParameter.ParameterName.StartsWith("@")) Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                  prmParameter.ParameterName)
-                lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                  "] = " & prmParameter.ParameterName)
             Next
-            If lststrWhereParams.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhereParams.ToArray, " AND ")
+            If lstWhereParams.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhereParams.ToArray, " AND ")
             ' ORDER BY is appended after the optional WHERE clause because SQL requires that
             ' clause order.
             strSQL &= " ORDER BY " & strOrderBy
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             '****************************
             '* Define SQL 
             '****************************
-            Dim lststrWhereParams As New List(Of String)
+            Dim lstWhereParams As New List(Of String)
             Dim strSQL As String = "" & _
              "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code]" & _
              " FROM [ShippingService]" & ""
@@ -263,15 +263,15 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' and a literal % must be passed as "[%]". Every other value, including
                 ' Nothing and DBNull, falls through to "=".
                 If TypeOf prmParameter.Value Is String Then
-                    lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                    lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                      "] LIKE " & prmParameter.ParameterName)
                 Else
-                    lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                    lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                      "] = " & prmParameter.ParameterName)
                 End If
             Next
-            If lststrWhereParams.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhereParams.ToArray, " AND ")
+            If lstWhereParams.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhereParams.ToArray, " AND ")
 
             '****************************
             '* Create objects
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             '****************************
             '* Define SQL 
             '****************************
-            Dim lststrWhereParams As New List(Of String)
+            Dim lstWhereParams As New List(Of String)
             Dim strSQL As String = "" & _
              "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code]" & _
              " FROM [ShippingService]" & ""
@@ -325,15 +325,15 @@ Partial Friend NotInheritable Class clsDbShippingService
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                  prmParameter.ParameterName)
                 If TypeOf prmParameter.Value Is String Then
-                    lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                    lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                      "] LIKE " & prmParameter.ParameterName)
                 Else
-                    lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                    lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                      "] = " & prmParameter.ParameterName)
                 End If
             Next
-            If lststrWhereParams.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhereParams.ToArray, " AND ")
+            If lstWhereParams.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhereParams.ToArray, " AND ")
             strSQL &= " ORDER BY " & strOrderBy
 
             '****************************
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             '****************************
             '* Define SQL 
             '****************************
-            Dim lststrWhereParams As New List(Of String)
+            Dim lstWhereParams As New List(Of String)
             Dim strSQL As String = "" & _
              "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code]" & _
              " FROM [ShippingService]" & ""
@@ -521,11 +521,11 @@ Partial Friend NotInheritable Class clsDbShippingService
                 If Not (prmParameter.ParameterName.StartsWith("@")) Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                  prmParameter.ParameterName)
-                lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                  "] = " & prmParameter.ParameterName)
             Next
-            If lststrWhereParams.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhereParams.ToArray, " AND ")
+            If lstWhereParams.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhereParams.ToArray, " AND ")
 
             '****************************
             '* Create objects
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class clsDbShippingService
             '****************************
             '* Define SQL 
             '****************************
-            Dim lststrWhereParams As New List(Of String)
+            Dim lstWhereParams As New List(Of String)
             Dim strSQL As String = "" & _
              "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code]" & _
              " FROM [ShippingService]" & ""
@@ -575,15 +575,15 @@ Partial Friend NotInheritable Class clsDbShippingService
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & _
                  prmParameter.ParameterName)
                 If TypeOf prmParameter.Value Is String Then
-                    lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                    lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                      "] LIKE " & prmParameter.ParameterName)
                 Else
-                    lststrWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
+                    lstWhereParams.Add("[" & prmParameter.ParameterName.Trim("@"c) & _
                      "] = " & prmParameter.ParameterName)
                 End If
             Next
-            If lststrWhereParams.Count > 0 Then _
-             strSQL &= " WHERE " & Join(lststrWhereParams.ToArray, " AND ")
+            If lstWhereParams.Count > 0 Then _
+             strSQL &= " WHERE " & Join(lstWhereParams.ToArray, " AND ")
 
             '****************************
             '* Create objects

@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Try
 
             ' Holds one condition per parameter; the conditions are later joined with AND.
-            Dim lststrFilter As New List(Of String)             'WHERE clause
+            Dim lstFilter As New List(Of String)             'WHERE clause
             Dim strSql As String             'SQL statement
             strSql = "SELECT [ID], " & _
              "[CarrierID], " & _
@@ -171,16 +171,16 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' The column name is the parameter name with '@' trimmed, so each parameter must
                 ' be named after a real column. For example, "@CarrierID" becomes "[CarrierID] =
                 ' @CarrierID". Trim removes '@' only from the ends of the name.
-                lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
             ' The WHERE keyword is added only when at least one filter exists. Otherwise the SQL
             ' would end in a bare WHERE.
-            If lststrFilter.Count > 0 Then
+            If lstFilter.Count > 0 Then
                 ' Every filter must hold at once; two parameters give "WHERE [CarrierID] =
                 ' @CarrierID AND [Code] = @Code". With an empty ParamArray no WHERE is added and
                 ' the whole table is read.
-                strSql &= " WHERE " & Join(lststrFilter.ToArray, " AND ")
+                strSql &= " WHERE " & Join(lstFilter.ToArray, " AND ")
             End If
 
             'Get data
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
         Try
 
-            Dim lststrFilter As New List(Of String)             'WHERE clause
+            Dim lstFilter As New List(Of String)             'WHERE clause
             Dim strSql As String             'SQL statement
             strSql = "SELECT [ID], " & _
              "[CarrierID], " & _
@@ -284,17 +284,17 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' value without wildcards acts like an exact match. Numbers, dates and DBNull fall
                 ' through to "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' A DBNull value also lands here. Under the default ANSI_NULLS setting, "=
                     ' NULL" matches no row, so null columns cannot be selected through these
                     ' filters.
-                    lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
-            If lststrFilter.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrFilter.ToArray, " AND ")
+            If lstFilter.Count > 0 Then
+                strSql &= " WHERE " & Join(lstFilter.ToArray, " AND ")
             End If
 
             'Get data
@@ -575,7 +575,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
         Try
 
-            Dim lststrFilter As New List(Of String)             'WHERE clause
+            Dim lstFilter As New List(Of String)             'WHERE clause
             Dim strSql As String             'SQL statement
             strSql = "SELECT [ID], " & _
              "[CarrierID], " & _
@@ -626,11 +626,11 @@ Partial Friend NotInheritable Class clsDbShippingService
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
-            If lststrFilter.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrFilter.ToArray, " AND ")
+            If lstFilter.Count > 0 Then
+                strSql &= " WHERE " & Join(lstFilter.ToArray, " AND ")
             End If
 
             'Get data
@@ -664,7 +664,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
         Try
 
-            Dim lststrFilter As New List(Of String)             'WHERE clause
+            Dim lstFilter As New List(Of String)             'WHERE clause
             Dim strSql As String             'SQL statement
             strSql = "SELECT [ID], " & _
              "[CarrierID], " & _
@@ -715,11 +715,11 @@ Partial Friend NotInheritable Class clsDbShippingService
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
 
-                lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
 
-            If lststrFilter.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrFilter.ToArray, " AND ")
+            If lstFilter.Count > 0 Then
+                strSql &= " WHERE " & Join(lstFilter.ToArray, " AND ")
             End If
 
             ' ORDER BY must come after the WHERE clause, so it is appended only once the filters
@@ -757,7 +757,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
         Try
 
-            Dim lststrFilter As New List(Of String)             'WHERE clause
+            Dim lstFilter As New List(Of String)             'WHERE clause
             Dim strSql As String             'SQL statement
             strSql = "SELECT [ID], " & _
              "[CarrierID], " & _
@@ -811,14 +811,14 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' Same rule as GetDataRowLike: String values use LIKE with caller-supplied
                 ' wildcards, and every other value, DBNull included, uses "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
-            If lststrFilter.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrFilter.ToArray, " AND ")
+            If lstFilter.Count > 0 Then
+                strSql &= " WHERE " & Join(lstFilter.ToArray, " AND ")
             End If
 
             'Get data
@@ -852,7 +852,7 @@ Partial Friend NotInheritable Class clsDbShippingService
 
         Try
 
-            Dim lststrFilter As New List(Of String)             'WHERE clause
+            Dim lstFilter As New List(Of String)             'WHERE clause
             Dim strSql As String             'SQL statement
             strSql = "SELECT [ID], " & _
              "[CarrierID], " & _
@@ -906,14 +906,14 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' String values use LIKE with wildcards supplied in the value; anything else,
                 ' DBNull included, is compared with "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFilter.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
-            If lststrFilter.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrFilter.ToArray, " AND ")
+            If lstFilter.Count > 0 Then
+                strSql &= " WHERE " & Join(lstFilter.ToArray, " AND ")
             End If
 
             ' Appended after the WHERE clause, which SQL requires; strOrderBy goes into the text

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Dim drToReturn As clsDrShippingService = Nothing
 
         Try
-            Dim lststrFilter As New Generic.List(Of String)
+            Dim lstFilter As New Generic.List(Of String)
             ' Every method uses this same column list so each returned table has the same
             ' shape.
             Dim strSql As String = "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingService]"
@@ -33,12 +33,12 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' "[CarrierID] = @CarrierID". Trim removes every leading and trailing '@'. A
                 ' value of DBNull.Value matches no rows, because "= NULL" is never true under
                 ' the default ANSI_NULLS setting.
-                lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
 
             ' Conditions are joined with AND, so a row must match every parameter. With no
             ' parameters there is no WHERE clause and the whole table is read.
-            If lststrFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrFilter.ToArray(), " AND ")
+            If lstFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lstFilter.ToArray(), " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 ' Fifteen seconds. A query running longer raises a SqlException, which the
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Dim drToReturn As clsDrShippingService = Nothing
 
         Try
-            Dim lststrFilter As New Generic.List(Of String)
+            Dim lstFilter As New Generic.List(Of String)
             Dim strSql As String = "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingService]"
 
             For Each sp As SqlParameter In aspParams
@@ -103,13 +103,13 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' be in the value. For example, "UPS%" matches names starting with UPS. Other
                 ' types, including DBNull, stay as equality tests.
                 If TypeOf sp.Value Is String Then
-                    lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
 
-            If lststrFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrFilter.ToArray(), " AND ")
+            If lstFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lstFilter.ToArray(), " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class clsDbShippingService
     Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShippingService
         Dim dtToReturn As clsDtShippingService
         Try
-            Dim lststrFilter As New Generic.List(Of String)
+            Dim lstFilter As New Generic.List(Of String)
             Dim strSql As String = "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingService]"
 
             For Each sp As SqlParameter In aspParams
@@ -269,10 +269,10 @@ Partial Friend NotInheritable Class clsDbShippingService
                 End If
 
                 ' Equality only. GetDataTableLike turns string values into partial matches.
-                lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
 
-            If lststrFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrFilter.ToArray(), " AND ")
+            If lstFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lstFilter.ToArray(), " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbShippingService
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShippingService
         Dim dtToReturn As clsDtShippingService
         Try
-            Dim lststrFilter As New Generic.List(Of String)
+            Dim lstFilter As New Generic.List(Of String)
             Dim strSql As String = "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingService]"
 
             For Each sp As SqlParameter In aspParams
@@ -314,10 +314,10 @@ Partial Friend NotInheritable Class clsDbShippingService
                 End If
 
                 ' Equality only, joined with AND like the unsorted overload.
-                lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
 
-            If lststrFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrFilter.ToArray(), " AND ")
+            If lstFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lstFilter.ToArray(), " AND ")
 
             ' ORDER BY must follow the WHERE clause, so this append has to stay after the
             ' filter is joined.
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbShippingService
     Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShippingService
         Dim dtToReturn As clsDtShippingService
         Try
-            Dim lststrFilter As New Generic.List(Of String)
+            Dim lstFilter As New Generic.List(Of String)
             Dim strSql As String = "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingService]"
 
             For Each sp As SqlParameter In aspParams
@@ -364,13 +364,13 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' String values become LIKE tests, with wildcards supplied by the caller.
                 ' Every other type, including DBNull, stays an equality test.
                 If TypeOf sp.Value Is String Then
-                    lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
 
-            If lststrFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrFilter.ToArray(), " AND ")
+            If lstFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lstFilter.ToArray(), " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class clsDbShippingService
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As clsDtShippingService
         Dim dtToReturn As clsDtShippingService
         Try
-            Dim lststrFilter As New Generic.List(Of String)
+            Dim lstFilter As New Generic.List(Of String)
             Dim strSql As String = "SELECT [ID], [CarrierID], [Name], [ChargeByWeight], [Interpolate], [Value1], [Charge1], [Value2], [Charge2], [Value3], [Charge3], [Value4], [Charge4], [Value5], [Charge5], [Value6], [Charge6], [Value7], [Charge7], [Value8], [Charge8], [Value9], [Charge9], [Value10], [Charge10], [Value11], [Charge11], [Value12], [Charge12], [Value13], [Charge13], [Value14], [Charge14], [Value15], [Charge15], [LastUpdated], [DBTimeStamp], [HQID], [Code] FROM [ShippingService]"
 
             For Each sp As SqlParameter In aspParams
@@ -413,13 +413,13 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' String values use LIKE with the caller's wildcards, and other values use
                 ' equality, matching GetDataTableLike.
                 If TypeOf sp.Value Is String Then
-                    lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
+                    lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] LIKE " & sp.ParameterName)
                 Else
-                    lststrFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
+                    lstFilter.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
                 End If
             Next
 
-            If lststrFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrFilter.ToArray(), " AND ")
+            If lstFilter.Count > 0 Then strSql = strSql & " WHERE " & Join(lstFilter.ToArray(), " AND ")
             ' Must stay after the WHERE clause is appended, for the same reason as in
             ' GetDataTableSort.
             strSql = strSql & " ORDER BY " & strOrderBy

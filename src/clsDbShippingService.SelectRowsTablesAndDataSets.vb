@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Dim dtData As clsDtShippingService
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "" & _
              "SELECT " & _
              "[ID], " & _
@@ -310,14 +310,14 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' Trim removes every leading and trailing '@', so "@CarrierID" gives "[CarrierID]
                 ' = @CarrierID". The parameter name therefore has to be an exact column name of
                 ' ShippingService, and each clause refers to the very parameter added below.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' If no parameters are given, the WHERE keyword is left out, since a bare "WHERE"
             ' would be invalid SQL.
-            If lststrWhere.Count > 0 Then
+            If lstWhere.Count > 0 Then
                 ' Example: @CarrierID and @Code give " WHERE [CarrierID] = @CarrierID AND [Code] =
                 ' @Code".
-                strSql += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+                strSql += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using sqlConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Dim dtData As clsDtShippingService
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "" & _
              "SELECT " & _
              "[ID], " & _
@@ -402,10 +402,10 @@ Partial Friend NotInheritable Class clsDbShippingService
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then
-                strSql += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' ORDER BY must come after the WHERE clause, so it is appended only once all filter
             ' clauses are joined. strOrderBy goes in verbatim, as in GetDataTableSort.
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Dim dtData As clsDtShippingService
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "" & _
              "SELECT " & _
              "[ID], " & _
@@ -494,16 +494,16 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' matches any value starting with "100". Numbers, booleans and dates fall through
                 ' to the "=" branch.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' A value of DBNull.Value also takes this branch and becomes "= @Name". Under
                     ' the server's default null handling that comparison is never true, so it
                     ' returns no rows rather than the rows where the column is null.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSql += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
             Using sqlConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -536,7 +536,7 @@ Partial Friend NotInheritable Class clsDbShippingService
         Dim dtData As clsDtShippingService
         Try
 
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = "" & _
              "SELECT " & _
              "[ID], " & _
@@ -587,13 +587,13 @@ Partial Friend NotInheritable Class clsDbShippingService
                 ' This uses the same rule as GetDataTableLike: String values get LIKE with
                 ' caller-supplied wildcards, and every other value gets "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then
-                strSql += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then
+                strSql += " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
             ' ORDER BY is appended after the WHERE clause, and strOrderBy is inserted verbatim as
             ' in the other Sort methods.

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 		Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsShippingWebPair
 			Try
 				Dim strSqlStatement As String
-				Dim lststrWhereClause As New List(Of String)
+				Dim lstWhereClause As New List(Of String)
 
 				' Build the base SQL statement
 				strSqlStatement = "SELECT [ID], [CarrierID], [Variable], [Value], [LastUpdated], [DBTimeStamp], [URL], [Direction] " & _
@@ -34,15 +34,15 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 					End If
 
 					' Add the parameters to the WHERE clause of the SQL statement
-					lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				Next
 
 				' If there are SqlParameter objects, then add the WHERE clause
-				If lststrWhereClause.Count > 0 Then
+				If lstWhereClause.Count > 0 Then
 					' Several parameters are joined with AND, so every condition must hold. With
 					' no parameters there is no WHERE clause and the whole table is returned.
-					strSqlStatement &= " WHERE " & Join(lststrWhereClause.ToArray(), " AND ")
+					strSqlStatement &= " WHERE " & Join(lstWhereClause.ToArray(), " AND ")
 
 				End If
 
@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 		Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsShippingWebPair
 			Try
 				Dim strSqlStatement As String
-				Dim lststrWhereClause As New List(Of String)
+				Dim lstWhereClause As New List(Of String)
 
 				' Build the base SQL statement
 				strSqlStatement = "SELECT [ID], [CarrierID], [Variable], [Value], [LastUpdated], [DBTimeStamp], [URL], [Direction] " & _
@@ -120,18 +120,18 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 						' A String value is compared with LIKE, so the caller supplies any
 						' wildcards. "Acc%" matches every value starting with "Acc", while a value
 						' with no wildcard behaves as an exact match.
-						lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+						lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
 						' Every other value, DBNull included, is compared with "=". In SQL Server
 						' "= NULL" never matches, so a DBNull filter returns no rows.
-						lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+						lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 
 				Next
 
 				' If there are SqlParameter objects, then add the WHERE clause
-				If lststrWhereClause.Count > 0 Then
-					strSqlStatement &= " WHERE " & Join(lststrWhereClause.ToArray(), " AND ")
+				If lstWhereClause.Count > 0 Then
+					strSqlStatement &= " WHERE " & Join(lstWhereClause.ToArray(), " AND ")
 
 				End If
 
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 		Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams As SqlParameter()) As clsDsShippingWebPair
 			Try
 				Dim strSqlStatement As String
-				Dim lststrWhereClause As New List(Of String)
+				Dim lstWhereClause As New List(Of String)
 
 				' Build the base SQL statement
 				strSqlStatement = "SELECT [ID], [CarrierID], [Variable], [Value], [LastUpdated], [DBTimeStamp], [URL], [Direction] " & _
@@ -190,16 +190,16 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 					If TypeOf spParam.Value Is String Then
 						' The rules for LIKE and "=" are the same as in GetDataSetLike; only the
 						' ORDER BY step is added.
-						lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+						lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
-						lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+						lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 
 				Next
 
 				' If there are SqlParameter objects, then add the WHERE clause
-				If lststrWhereClause.Count > 0 Then
-					strSqlStatement &= " WHERE " & Join(lststrWhereClause.ToArray(), " AND ")
+				If lstWhereClause.Count > 0 Then
+					strSqlStatement &= " WHERE " & Join(lstWhereClause.ToArray(), " AND ")
 
 				End If
 
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 			' String.
 			Try
 				Dim strSqlStatement As String
-				Dim lststrWhereClause As New List(Of String)
+				Dim lstWhereClause As New List(Of String)
 
 				' Build the base SQL statement
 				strSqlStatement = "SELECT [ID], [CarrierID], [Variable], [Value], [LastUpdated], [DBTimeStamp], [URL], [Direction] " & _
@@ -357,13 +357,13 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 					End If
 
 					' Add the parameters to the WHERE clause of the SQL statement
-					lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 
 				Next
 
 				' If there are SqlParameter objects, then add the WHERE clause
-				If lststrWhereClause.Count > 0 Then
-					strSqlStatement &= " WHERE " & Join(lststrWhereClause.ToArray(), " AND ")
+				If lstWhereClause.Count > 0 Then
+					strSqlStatement &= " WHERE " & Join(lstWhereClause.ToArray(), " AND ")
 
 				End If
 
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 			' Applies the same LIKE and "=" rules as GetDataSetLike.
 			Try
 				Dim strSqlStatement As String
-				Dim lststrWhereClause As New List(Of String)
+				Dim lstWhereClause As New List(Of String)
 
 				' Build the base SQL statement
 				strSqlStatement = "SELECT [ID], [CarrierID], [Variable], [Value], [LastUpdated], [DBTimeStamp], [URL], [Direction] " & _
@@ -420,16 +420,16 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 
 					' Add the parameters to the WHERE clause of the SQL statement
 					If TypeOf spParam.Value Is String Then
-						lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+						lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 					Else
-						lststrWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+						lstWhereClause.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 					End If
 
 				Next
 
 				' If there are SqlParameter objects, then add the WHERE clause
-				If lststrWhereClause.Count > 0 Then
-					strSqlStatement &= " WHERE " & Join(lststrWhereClause.ToArray(), " AND ")
+				If lstWhereClause.Count > 0 Then
+					strSqlStatement &= " WHERE " & Join(lstWhereClause.ToArray(), " AND ")
 
 				End If
 

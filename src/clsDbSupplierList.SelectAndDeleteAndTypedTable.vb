@@ -616,7 +616,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 
 		'Declarations
 		Dim adrResults() As clsDrSupplierList		'Array of datarows to retrieve by lookup
-		Dim lststrSelect As New List(Of String)		'String of where items to select
+		Dim lstSelect As New List(Of String)		'String of where items to select
 		Dim spThis As SqlParameter
 
 		Try
@@ -635,20 +635,20 @@ Partial Friend NotInheritable Class clsDbSupplierList
 						' This is DataTable.Select expression syntax, not T-SQL. The field name
 						' has no brackets, and single quotes are doubled, so O'Neil becomes
 						' 'O''Neil'.
-						lststrSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CStr(spThis.Value).Replace("'", "''") & "'")
+						lstSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CStr(spThis.Value).Replace("'", "''") & "'")
 					Case TypeOf spThis.Value Is Boolean
 						' Booleans go in as the quoted text 'True' or 'False', and the table
 						' expression converts them to the column type.
-						lststrSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CBool(spThis.Value) & "'")
+						lstSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CBool(spThis.Value) & "'")
 					Case TypeOf spThis.Value Is DateTime
 						' The invariant culture keeps the filter text the same whatever the
 						' machine's regional settings are.
-						lststrSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = #{0}#", spThis.Value))
+						lstSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = #{0}#", spThis.Value))
 					Case IsNumeric(spThis.Value)
 						' Formatting uses the invariant culture so the decimal separator is always
 						' a point. For example, 12.5 is written as 12.5, not 12,5, which would
 						' break the expression.
-						lststrSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))
+						lstSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))
 					Case Else
 						' A DBNull value lands here. A Nothing value fails on GetType instead, and
 						' the outer catch wraps that NullReferenceException.
@@ -659,7 +659,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 			Next spThis
 
 			'Select the row matching the criteria
-			adrResults = CType(dtTable.Select(Join(lststrSelect.ToArray(), " AND ")), clsDbSupplierList.clsDrSupplierList())
+			adrResults = CType(dtTable.Select(Join(lstSelect.ToArray(), " AND ")), clsDbSupplierList.clsDrSupplierList())
 
 			'Return the first row, or null
 			If adrResults Is Nothing OrElse adrResults.Length = 0 Then Return Nothing
@@ -692,7 +692,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 		Dim adrResults() As clsDrSupplierList		'Array of datarows to retrieve by lookup
 		Dim drThis As clsDrSupplierList		'The current datarow being processed
 		Dim dtResults As clsDtSupplierList		'Our resulting datatable
-		Dim lststrSelect As New List(Of String)		'String of where items to select
+		Dim lstSelect As New List(Of String)		'String of where items to select
 		Dim spThis As SqlParameter 'The current SqlParameter being processed
 
 		' When nothing matches, an empty table is returned, never Nothing, unlike
@@ -711,16 +711,16 @@ Partial Friend NotInheritable Class clsDbSupplierList
 				Select Case True
 
 					Case TypeOf spThis.Value Is String
-						lststrSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CStr(spThis.Value).Replace("'", "''") & "'")
+						lstSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CStr(spThis.Value).Replace("'", "''") & "'")
 
 					Case TypeOf spThis.Value Is Boolean
-						lststrSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CBool(spThis.Value) & "'")
+						lstSelect.Add(spThis.ParameterName.Substring(1) & " = '" & CBool(spThis.Value) & "'")
 
 					Case TypeOf spThis.Value Is DateTime
-						lststrSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = #{0}#", spThis.Value))
+						lstSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spThis.ParameterName.Substring(1) & " = #{0}#", spThis.Value))
 
 					Case IsNumeric(spThis.Value)
-						lststrSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))
+						lstSelect.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, spThis.ParameterName.Substring(1) & " = {0}", spThis.Value))
 
 					Case Else
 						Throw New ApplicationException("Cannot select by data type '" & _
@@ -731,7 +731,7 @@ Partial Friend NotInheritable Class clsDbSupplierList
 			Next spThis
 
 			'Select the rows matching the criteria
-			adrResults = CType(dtTable.Select(Join(lststrSelect.ToArray(), " AND ")), clsDbSupplierList.clsDrSupplierList())
+			adrResults = CType(dtTable.Select(Join(lstSelect.ToArray(), " AND ")), clsDbSupplierList.clsDrSupplierList())
 
 			'Validate
 			If Not adrResults Is Nothing Then

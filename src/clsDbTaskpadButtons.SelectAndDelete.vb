@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 
   Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaskpadButtons
     Try
-      Dim lststrWhereClauses As New List(Of String)
+      Dim lstWhereClauses As New List(Of String)
       Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], " & _
        "[ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"
 
@@ -48,10 +48,10 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         ' The parameter name doubles as the column name: "@TaskpadID" becomes "[TaskpadID] =
         ' @TaskpadID". So callers must name each parameter exactly after a column of
         ' TaskpadButtons.
-        lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
       ' With no parameters there is no WHERE clause, and the whole table is returned.
-      If lststrWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereClauses.ToArray, " AND ")
+      If lstWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClauses.ToArray, " AND ")
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 15
@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 
   Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaskpadButtons
     Try
-      Dim lststrWhereClauses As New List(Of String)
+      Dim lstWhereClauses As New List(Of String)
       Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], " & _
        "[ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"
 
@@ -82,10 +82,10 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
       ' The WHERE clause has to be appended before ORDER BY for the statement to be valid.
-      If lststrWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereClauses.ToArray, " AND ")
+      If lstWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClauses.ToArray, " AND ")
 
       ' The sort text is inserted as given. It must be a valid ORDER BY list of columns from
       ' TaskpadButtons, for example "[ButtonIndex], [ID]".
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 
   Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaskpadButtons
     Try
-      Dim lststrWhereClauses As New List(Of String)
+      Dim lstWhereClauses As New List(Of String)
       Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], " & _
        "[ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"
 
@@ -122,12 +122,12 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         ' Wildcards such as % are not added here, so the caller puts them in the value. A string
         ' without wildcards therefore behaves as an equality test.
         If TypeOf spParam.Value Is String Then
-          lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereClauses.ToArray, " AND ")
+      If lstWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClauses.ToArray, " AND ")
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 15
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 
   Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaskpadButtons
     Try
-      Dim lststrWhereClauses As New List(Of String)
+      Dim lstWhereClauses As New List(Of String)
       Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], " & _
        "[ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"
 
@@ -157,12 +157,12 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         If TypeOf spParam.Value Is String Then
-          lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereClauses.ToArray, " AND ")
+      If lstWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClauses.ToArray, " AND ")
 
       strSQL &= " ORDER BY " & strOrderBy
 
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
   ''' </summary>
   Friend Shared Function GetRecord(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaskpadButtons
     Try
-      Dim lststrWhereClauses As New List(Of String)
+      Dim lstWhereClauses As New List(Of String)
       Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], " & _
        "[ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"
 
@@ -251,9 +251,9 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         If Not spParam.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
-        lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereClauses.ToArray, " AND ")
+      If lstWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClauses.ToArray, " AND ")
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 15
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
   ''' </summary>
   Friend Shared Function GetRecordLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaskpadButtons
     Try
-      Dim lststrWhereClauses As New List(Of String)
+      Dim lstWhereClauses As New List(Of String)
       Dim strSQL As String = "SELECT [ID], [TaskpadID], [Type], [FontSize], [FontName], [Color], [CaptionCustom], [FontOption], [Image], " & _
        "[ButtonIndex], [ObjectID], [ImageAlignment], [FontColor], [HQID], [DBTimeStamp] FROM [TaskpadButtons]"
 
@@ -286,12 +286,12 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         End If
         If TypeOf spParam.Value Is String Then
-          lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhereClauses.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhereClauses.ToArray, " AND ")
+      If lstWhereClauses.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereClauses.ToArray, " AND ")
 
       Using cmdSelect As New SqlCommand(strSQL, scConnection, stTransaction)
         cmdSelect.CommandTimeout = 15
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
   Friend Shared Function LookupDataRowFromTable(ByVal dtTable As clsDtTaskpadButtons, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTaskpadButtons
     ' This builds a filter over rows already loaded in memory, so no query is sent to the
     ' database.
-    Dim lststrWhereClauses As New List(Of String)
+    Dim lstWhereClauses As New List(Of String)
     Try
       For Each spParam As SqlClient.SqlParameter In aspParams
         If Not spParam.ParameterName.StartsWith("@") Then
@@ -399,18 +399,18 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
           ' Single quotes are doubled because the value is embedded as a literal in a
           ' DataTable.Select filter expression rather than sent as a parameter. For example,
           ' O'Brien becomes 'O''Brien'.
-          lststrWhereClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
+          lstWhereClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(spParam.Value).Replace("'", "''") & "'")
         ElseIf TypeOf spParam.Value Is Boolean Then
           ' The Boolean becomes the text True or False in quotes. The filter expression converts
           ' that literal when it compares it against the column.
-          lststrWhereClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
+          lstWhereClauses.Add(spParam.ParameterName.Substring(1) & " = '" & CStr(CBool(spParam.Value)) & "'")
         ElseIf TypeOf spParam.Value Is Date Then
-          lststrWhereClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
+          lstWhereClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, spParam.ParameterName.Substring(1) & " = #{0}#", spParam.Value))
         ElseIf IsNumeric(spParam.Value) Then
           ' The invariant culture keeps the decimal separator a period, so 1.5 is written as 1.5
           ' and not 1,5 under cultures that use a comma. Strings never reach this branch even when
           ' they look numeric, because they are handled above.
-          lststrWhereClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
+          lstWhereClauses.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, spParam.ParameterName.Substring(1) & " = {0}", spParam.Value))
         Else
           ' Any other value type, such as a byte array for the Image column, cannot be expressed
           ' in the filter and is rejected.
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
       Next
 
       ' With no parameters the filter is empty, and every row of the table is returned.
-      Dim selRows() As clsDrTaskpadButtons = DirectCast(dtTable.Select(String.Join(" AND ", lststrWhereClauses.ToArray)), clsDrTaskpadButtons())
+      Dim selRows() As clsDrTaskpadButtons = DirectCast(dtTable.Select(String.Join(" AND ", lstWhereClauses.ToArray)), clsDrTaskpadButtons())
       ' When several rows match, only the first one in Select order is returned. Nothing means no
       ' row matched.
       If selRows Is Nothing OrElse selRows.Length = 0 Then

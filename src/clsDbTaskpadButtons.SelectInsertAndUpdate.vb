@@ -278,7 +278,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
 #Region " Scheming "
   Friend Shared Sub Update(ByVal intID As Int32, ByVal ParamArray aspParams As SqlParameter())
     Try
-      Dim lststrParams As New List(Of String)
+      Dim lstParams As New List(Of String)
       For Each Param As SqlParameter In aspParams
         ' Names are checked before any connection is opened, so a bad name fails without touching
         ' the database.
@@ -287,11 +287,11 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         End If
         ' The column name is taken from the parameter name, so renaming a parameter changes which
         ' column is written.
-        lststrParams.Add("[" & Param.ParameterName.TrimStart("@"c) & "] = " & Param.ParameterName)
+        lstParams.Add("[" & Param.ParameterName.TrimStart("@"c) & "] = " & Param.ParameterName)
       Next
       Dim strSQL As String = _
         "UPDATE [TaskpadButtons] SET " & _
-  String.Join(", ", lststrParams.ToArray()) & " " & _
+  String.Join(", ", lstParams.ToArray()) & " " & _
         "WHERE " & _
         "[ID] = @ID"
 
@@ -464,16 +464,16 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
     ByVal ParamArray aspParams As SqlParameter())
 
     Try
-      Dim lststrParams As New List(Of String)
+      Dim lstParams As New List(Of String)
       For Each Param As SqlParameter In aspParams
         If Not Param.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
         End If
-        lststrParams.Add("[" & Param.ParameterName.TrimStart("@"c) & "] = " & Param.ParameterName)
+        lstParams.Add("[" & Param.ParameterName.TrimStart("@"c) & "] = " & Param.ParameterName)
       Next
       Dim strSQL As String = _
         "UPDATE [TaskpadButtons] SET " & _
-  String.Join(", ", lststrParams.ToArray()) & " " & _
+  String.Join(", ", lstParams.ToArray()) & " " & _
         "WHERE " & _
         "[ID] = @ID"
 
@@ -638,16 +638,16 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
   ''' </summary>
   Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Int32, ByVal ParamArray aspParams As SqlParameter())
     Try
-      Dim lststrParams As New List(Of String)
+      Dim lstParams As New List(Of String)
       For Each Param As SqlParameter In aspParams
         If Not Param.ParameterName.StartsWith("@") Then
           Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & Param.ParameterName)
         End If
-        lststrParams.Add("[" & Param.ParameterName.TrimStart("@"c) & "] = " & Param.ParameterName)
+        lstParams.Add("[" & Param.ParameterName.TrimStart("@"c) & "] = " & Param.ParameterName)
       Next
       Dim strSQL As String = _
         "UPDATE [TaskpadButtons] SET " & _
-        String.Join(", ", lststrParams.ToArray()) & " " & _
+        String.Join(", ", lstParams.ToArray()) & " " & _
         "WHERE " & _
         "[ID] = @ID"
 

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
         Dim dtResult As clsDtTaskpadButtons
         ' Holds one 'Column = value' term per parameter, in parameter order. Dates and numbers use
         ' the invariant culture, so 1.5 is written with a '.' and is not split by a locale comma.
-        Dim lststrWhere As New List(Of String)
+        Dim lstWhere As New List(Of String)
         Dim sp As SqlParameter
         Dim ThreadEx As Threading.ThreadAbortException
         Dim ex As Exception
@@ -40,23 +40,23 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
                 If TypeOf sp.Value Is String Then
 
                     ' If a string, quote the string and escape any quotes:
-                    lststrWhere.Add(sp.ParameterName.Substring(1) & " = '" & CStr(sp.Value).Replace("'", "''") & "'")
+                    lstWhere.Add(sp.ParameterName.Substring(1) & " = '" & CStr(sp.Value).Replace("'", "''") & "'")
 
                 ElseIf TypeOf sp.Value Is Boolean Then
 
                     ' If a boolean field, quote the value as "True"/"False":
-                    lststrWhere.Add(sp.ParameterName.Substring(1) & " = '" & CStr(CBool(sp.Value)) & "'")
+                    lstWhere.Add(sp.ParameterName.Substring(1) & " = '" & CStr(CBool(sp.Value)) & "'")
 
                 ElseIf TypeOf sp.Value Is Date Then
 
                     ' If a date field, write the date as a date literal in the invariant culture format
-                    lststrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
+                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                         sp.ParameterName.Substring(1) & " = #{0}#", sp.Value))
 
                 ElseIf IsNumeric(sp.Value) Then
 
                     ' If a numeric (real value, not string or object type containing a number)
-                    lststrWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
+                    lstWhere.Add(String.Format(System.Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                         sp.ParameterName.Substring(1) & " = {0}", sp.Value))
 
                 Else
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class clsDbTaskpadButtons
             Next
 
             ' Select the matching rows from the table:
-            arrRows = dtTable.Select(String.Join(" AND ", lststrWhere.ToArray))
+            arrRows = dtTable.Select(String.Join(" AND ", lstWhere.ToArray))
             ' When nothing matches, dtResult comes back empty but still has the full column set.
             If Not arrRows Is Nothing Then
 

@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbTax
      ByVal intID As Integer, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-        Dim lststrFields As New Generic.List(Of String)
+        Dim lstFields As New Generic.List(Of String)
         Dim strSql As String
         Dim spParam As SqlClient.SqlParameter
 
@@ -31,14 +31,14 @@ Partial Friend NotInheritable Class clsDbTax
                 End If
                 ' Example: "@Percentage" becomes "[Percentage] = @Percentage". The part after '@'
                 ' must match a Tax column exactly.
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " _
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " _
                  & spParam.ParameterName)
             Next spParam
 
             ' At least one parameter is needed. With none the SET list is empty, the statement
             ' fails, and the error surfaces as the wrapped ApplicationException.
             strSql = "UPDATE [Tax] SET " _
-             & String.Join(", ", lststrFields.ToArray) _
+             & String.Join(", ", lstFields.ToArray) _
              & " WHERE [ID] = @ID"
 
             Using cmdToExecute As New SqlClient.SqlCommand(strSql, scConnection)
@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class clsDbTax
      ByVal intID As Integer, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-        Dim lststrFields As New Generic.List(Of String)
+        Dim lstFields As New Generic.List(Of String)
         Dim strSql As String
         Dim spParam As SqlClient.SqlParameter
 
@@ -350,12 +350,12 @@ Partial Friend NotInheritable Class clsDbTax
                      "Parameter name missing leading '@'. Parameter: " _
                      & spParam.ParameterName)
                 End If
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " _
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " _
                  & spParam.ParameterName)
             Next spParam
 
             strSql = "UPDATE [Tax] SET " _
-             & String.Join(", ", lststrFields.ToArray) _
+             & String.Join(", ", lstFields.ToArray) _
              & " WHERE [ID] = @ID"
 
             Using cmdToExecute As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbTax
         GetDataRow = Nothing
 
         Try
-            Dim lststrFields As New Generic.List(Of String)
+            Dim lstFields As New Generic.List(Of String)
             Dim strSql As String
             Dim spParam As SqlClient.SqlParameter
 
@@ -456,14 +456,14 @@ Partial Friend NotInheritable Class clsDbTax
                 End If
                 ' Under default ANSI_NULLS, a parameter holding DBNull.Value matches no rows,
                 ' because "= NULL" is never true.
-                lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) _
+                lstFields.Add("[" & spParam.ParameterName.Trim("@"c) _
                  & "] = " & spParam.ParameterName)
             Next spParam
 
-            If lststrFields.Count > 0 Then
+            If lstFields.Count > 0 Then
                 ' Example: @Code and @HQID give "WHERE [Code] = @Code AND [HQID] = @HQID". Every
                 ' condition must hold.
-                strSql &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+                strSql &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbTax
         GetDataRowLike = Nothing
 
         Try
-            Dim lststrFields As New Generic.List(Of String)
+            Dim lstFields As New Generic.List(Of String)
             Dim strSql As String
             Dim spParam As SqlClient.SqlParameter
 
@@ -528,16 +528,16 @@ Partial Friend NotInheritable Class clsDbTax
                 ' non-string values always compare with =. Example: @Description = "Sales%" and
                 ' @HQID = 0 give "WHERE [Description] LIKE @Description AND [HQID] = @HQID".
                 If TypeOf spParam.Value Is String Then
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) _
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) _
                      & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) _
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) _
                      & "] = " & spParam.ParameterName)
                 End If
             Next spParam
 
-            If lststrFields.Count > 0 Then
-                strSql &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then
+                strSql &= " WHERE " & Join(lstFields.ToArray, " AND ")
             End If
 
             Using cn As New SqlClient.SqlConnection(Settings.RmsConnectionString)

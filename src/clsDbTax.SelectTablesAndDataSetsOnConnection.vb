@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class clsDbTax
             ' Each parameter both names the column and supplies the value. "@Code" becomes "[Code]
             ' = @Code", and "@Code" with "@HQID" gives "WHERE [Code] = @Code AND [HQID] = @HQID".
             ' With no parameters there is no WHERE clause and every row is returned.
-            Dim lststrWhereClause As New Generic.List(Of String)
+            Dim lstWhereClause As New Generic.List(Of String)
             Dim strCommand As String = "SELECT [FixedAmount], [HQID], [ID], [Description], [Percentage], [UsePartialDollar], [ItemMaximum], [IncludePreviousTax], [Bracket00], [Bracket01], [Bracket02], [Bracket03], [Bracket04], [Bracket05], [Bracket06], [Bracket07], [Bracket08], [Bracket09], [Bracket10], [Code], [DBTimeStamp], [ItemMinimum], [ApplyOverMinimum], [Bracket11], [Bracket12], [Bracket13], [Bracket14], [Bracket15], [Bracket16], [Bracket17], [Bracket18], [Bracket19], [Bracket20], [Bracket21], [Bracket22], [Bracket23], [Bracket24], [Bracket25], [Bracket26], [Bracket27], [Bracket28], [Bracket29], [Bracket30], [BracketValue01], [BracketValue02], [BracketValue03], [BracketValue04], [BracketValue05], [BracketValue06], [BracketValue07], [BracketValue08], [BracketValue09], [BracketValue10], [BracketValue11], [BracketValue12], [BracketValue13], [BracketValue14], [BracketValue15], [BracketValue16], [BracketValue17], [BracketValue18], [BracketValue19], [BracketValue20], [BracketValue21], [BracketValue22], [BracketValue23], [BracketValue24], [BracketValue25], [BracketValue26], [BracketValue27], [BracketValue28], [BracketValue29], [BracketValue30] FROM [Tax]"
 
             ' Each name is written into the SQL twice: once with the "@" trimmed as the bracketed
@@ -119,11 +119,11 @@ Partial Friend NotInheritable Class clsDbTax
                 ' Check that parameter name is in the correct format.
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
                 ' Add the WHERE component.
-                lststrWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
+                lstWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
             Next
 
             ' Add the Where clause to the command text.
-            If (lststrWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
 
             Using cmdToExecute As SqlCommand = New SqlCommand(strCommand, scConnection)
                 cmdToExecute.CommandTimeout = 15 ' Allow up to one quarter of a minute.
@@ -167,18 +167,18 @@ Partial Friend NotInheritable Class clsDbTax
 
             ' This has the same filter rules as the unsorted overload. The WHERE clause is added
             ' before the ORDER BY clause because SQL requires that order.
-            Dim lststrWhereClause As New Generic.List(Of String)
+            Dim lstWhereClause As New Generic.List(Of String)
             Dim strCommand As String = "SELECT [FixedAmount], [HQID], [ID], [Description], [Percentage], [UsePartialDollar], [ItemMaximum], [IncludePreviousTax], [Bracket00], [Bracket01], [Bracket02], [Bracket03], [Bracket04], [Bracket05], [Bracket06], [Bracket07], [Bracket08], [Bracket09], [Bracket10], [Code], [DBTimeStamp], [ItemMinimum], [ApplyOverMinimum], [Bracket11], [Bracket12], [Bracket13], [Bracket14], [Bracket15], [Bracket16], [Bracket17], [Bracket18], [Bracket19], [Bracket20], [Bracket21], [Bracket22], [Bracket23], [Bracket24], [Bracket25], [Bracket26], [Bracket27], [Bracket28], [Bracket29], [Bracket30], [BracketValue01], [BracketValue02], [BracketValue03], [BracketValue04], [BracketValue05], [BracketValue06], [BracketValue07], [BracketValue08], [BracketValue09], [BracketValue10], [BracketValue11], [BracketValue12], [BracketValue13], [BracketValue14], [BracketValue15], [BracketValue16], [BracketValue17], [BracketValue18], [BracketValue19], [BracketValue20], [BracketValue21], [BracketValue22], [BracketValue23], [BracketValue24], [BracketValue25], [BracketValue26], [BracketValue27], [BracketValue28], [BracketValue29], [BracketValue30] FROM [Tax]"
 
             For Each spParam As SqlParameter In aspParams
                 ' Check that parameter name is in the correct format.
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
                 ' Add the WHERE component.
-                lststrWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
+                lstWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
             Next
 
             ' Add the Where clause to the command text.
-            If (lststrWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
             ' Add the ORDER BY clause.
             strCommand += " ORDER BY " + strOrderBy
 
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class clsDbTax
             ' containing GST. A string with no % or _ behaves like an exact match, and a literal %
             ' or _ in the value still acts as a wildcard. Values of any other type, including
             ' DBNull and Nothing, are compared with =.
-            Dim lststrWhereClause As New Generic.List(Of String)
+            Dim lstWhereClause As New Generic.List(Of String)
             Dim strCommand As String = "SELECT [FixedAmount], [HQID], [ID], [Description], [Percentage], [UsePartialDollar], [ItemMaximum], [IncludePreviousTax], [Bracket00], [Bracket01], [Bracket02], [Bracket03], [Bracket04], [Bracket05], [Bracket06], [Bracket07], [Bracket08], [Bracket09], [Bracket10], [Code], [DBTimeStamp], [ItemMinimum], [ApplyOverMinimum], [Bracket11], [Bracket12], [Bracket13], [Bracket14], [Bracket15], [Bracket16], [Bracket17], [Bracket18], [Bracket19], [Bracket20], [Bracket21], [Bracket22], [Bracket23], [Bracket24], [Bracket25], [Bracket26], [Bracket27], [Bracket28], [Bracket29], [Bracket30], [BracketValue01], [BracketValue02], [BracketValue03], [BracketValue04], [BracketValue05], [BracketValue06], [BracketValue07], [BracketValue08], [BracketValue09], [BracketValue10], [BracketValue11], [BracketValue12], [BracketValue13], [BracketValue14], [BracketValue15], [BracketValue16], [BracketValue17], [BracketValue18], [BracketValue19], [BracketValue20], [BracketValue21], [BracketValue22], [BracketValue23], [BracketValue24], [BracketValue25], [BracketValue26], [BracketValue27], [BracketValue28], [BracketValue29], [BracketValue30] FROM [Tax]"
 
             ' The "@" check and the column-name rule are the same as in the exact-match overloads.
@@ -244,14 +244,14 @@ Partial Friend NotInheritable Class clsDbTax
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
                 ' Add the WHERE component.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
+                    lstWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
                 Else
-                    lststrWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
+                    lstWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
                 End If
             Next
 
             ' Add the Where clause to the command text.
-            If (lststrWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
 
             Using cmdToExecute As SqlCommand = New SqlCommand(strCommand, scConnection)
                 cmdToExecute.CommandTimeout = 15 ' Allow up to one quarter of a minute.
@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class clsDbTax
             ' The LIKE and = rules are the same as in GetDataTableLike. The ORDER BY clause
             ' follows the WHERE clause, and strOrderBy must hold a full expression without the
             ' ORDER BY keywords.
-            Dim lststrWhereClause As New Generic.List(Of String)
+            Dim lstWhereClause As New Generic.List(Of String)
             Dim strCommand As String = "SELECT [FixedAmount], [HQID], [ID], [Description], [Percentage], [UsePartialDollar], [ItemMaximum], [IncludePreviousTax], [Bracket00], [Bracket01], [Bracket02], [Bracket03], [Bracket04], [Bracket05], [Bracket06], [Bracket07], [Bracket08], [Bracket09], [Bracket10], [Code], [DBTimeStamp], [ItemMinimum], [ApplyOverMinimum], [Bracket11], [Bracket12], [Bracket13], [Bracket14], [Bracket15], [Bracket16], [Bracket17], [Bracket18], [Bracket19], [Bracket20], [Bracket21], [Bracket22], [Bracket23], [Bracket24], [Bracket25], [Bracket26], [Bracket27], [Bracket28], [Bracket29], [Bracket30], [BracketValue01], [BracketValue02], [BracketValue03], [BracketValue04], [BracketValue05], [BracketValue06], [BracketValue07], [BracketValue08], [BracketValue09], [BracketValue10], [BracketValue11], [BracketValue12], [BracketValue13], [BracketValue14], [BracketValue15], [BracketValue16], [BracketValue17], [BracketValue18], [BracketValue19], [BracketValue20], [BracketValue21], [BracketValue22], [BracketValue23], [BracketValue24], [BracketValue25], [BracketValue26], [BracketValue27], [BracketValue28], [BracketValue29], [BracketValue30] FROM [Tax]"
 
             For Each spParam As SqlParameter In aspParams
@@ -302,14 +302,14 @@ Partial Friend NotInheritable Class clsDbTax
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " + spParam.ParameterName)
                 ' Add the WHERE component.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
+                    lstWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] LIKE " + spParam.ParameterName)
                 Else
-                    lststrWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
+                    lstWhereClause.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
                 End If
             Next
 
             ' Add the Where clause to the command text.
-            If (lststrWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lststrWhereClause.ToArray, " AND ")
+            If (lstWhereClause.Count > 0) Then strCommand += " WHERE " + Join(lstWhereClause.ToArray, " AND ")
             ' Add the ORDER BY clause.
             strCommand += " ORDER BY " + strOrderBy
 

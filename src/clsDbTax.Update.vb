@@ -143,7 +143,7 @@ Partial Friend Class clsDbTax
     Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
         Try
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             For Each spParam As SqlParameter In aspParams
                 ' Checked before anything is built so that a bad name fails with a clear message.
                 ' Without the "@", the name would be used both as the column name and as the
@@ -154,12 +154,12 @@ Partial Friend Class clsDbTax
                 ' The column name comes from the parameter name. For example, "@ItemMinimum"
                 ' becomes "[ItemMinimum] = @ItemMinimum". Two parameters for the same column fail
                 ' on the server because that column then appears twice in the SET list.
-                lststrCriteria.Add("[" + spParam.ParameterName.TrimStart("@"c) + "] = " + spParam.ParameterName)
+                lstCriteria.Add("[" + spParam.ParameterName.TrimStart("@"c) + "] = " + spParam.ParameterName)
             Next
             ' With no parameters the statement reads "UPDATE [Tax] SET  WHERE [ID] = @ID". That is
             ' a syntax error, so at least one parameter is required. The caller must not pass
             ' "@ID", because it is added below and the name would then be sent twice.
-            Dim strSQL As String = "UPDATE [Tax] SET " + String.Join(", ", lststrCriteria.ToArray) + " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [Tax] SET " + String.Join(", ", lstCriteria.ToArray) + " WHERE [ID] = @ID"
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()

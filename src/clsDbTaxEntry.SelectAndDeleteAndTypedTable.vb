@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                                                  ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
                           As clsDrTaxEntry
 
-      Dim lststrCriteria As New List(Of String)
+      Dim lstCriteria As New List(Of String)
       Dim pr As SqlClient.SqlParameter
       Dim adrFound() As clsDrTaxEntry
 
@@ -541,17 +541,17 @@ Partial Friend NotInheritable Class clsDbTaxEntry
             ' instead of 'True' or 'False'.
             If TypeOf pr.Value Is String Then
                ' Single quotes are doubled so the filter still parses, e.g. A'B becomes 'A''B'.
-               lststrCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(pr.Value).Replace("'", "''") & "'")
+               lstCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(pr.Value).Replace("'", "''") & "'")
             ElseIf TypeOf pr.Value Is Boolean Then
-               lststrCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(CBool(pr.Value)) & "'")
+               lstCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(CBool(pr.Value)) & "'")
             ElseIf TypeOf pr.Value Is DateTime Then
-               lststrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
+               lstCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                                                Mid(pr.ParameterName, 2) & " = #{0}#", pr.Value))
             ElseIf IsNumeric(pr.Value) Then
                ' InvariantCulture keeps '.' as the decimal separator whatever the machine's
                ' culture. For example, 12.5 is written as "12.5", never "12,5", which the filter
                ' parser would not read as one number.
-               lststrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
+               lstCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                                                Mid(pr.ParameterName, 2) & " = {0}", pr.Value))
             Else
                ' DBNull and every other type not listed above end here, so a null comparison
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
          ' Select takes a DataTable filter expression, not SQL. The DirectCast succeeds only if
          ' the array Select returns was created as clsDrTaxEntry(). A plain DataRow() array would
          ' throw InvalidCastException here.
-         adrFound = DirectCast(dtTable.Select(Join(lststrCriteria.ToArray, " AND ")), clsDrTaxEntry())
+         adrFound = DirectCast(dtTable.Select(Join(lstCriteria.ToArray, " AND ")), clsDrTaxEntry())
          ' With no parameters the filter is empty and Select returns every row. When several rows
          ' match, only the first is returned. No match returns Nothing.
          If adrFound Is Nothing OrElse adrFound.Length = 0 Then
@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                                                    ByVal ParamArray aspParams() As SqlClient.SqlParameter) _
                           As clsDtTaxEntry
 
-      Dim lststrCriteria As New List(Of String)
+      Dim lstCriteria As New List(Of String)
       Dim pr As SqlClient.SqlParameter
       Dim adrFound() As clsDrTaxEntry
       Dim drFound As clsDrTaxEntry
@@ -611,14 +611,14 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                                 pr.ParameterName)
             End If
             If TypeOf pr.Value Is String Then
-               lststrCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(pr.Value).Replace("'", "''") & "'")
+               lstCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(pr.Value).Replace("'", "''") & "'")
             ElseIf TypeOf pr.Value Is Boolean Then
-               lststrCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(CBool(pr.Value)) & "'")
+               lstCriteria.Add(Mid(pr.ParameterName, 2) & " = '" & CStr(CBool(pr.Value)) & "'")
             ElseIf TypeOf pr.Value Is DateTime Then
-               lststrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
+               lstCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.DateTimeFormat, _
                                                Mid(pr.ParameterName, 2) & " = #{0}#", pr.Value))
             ElseIf IsNumeric(pr.Value) Then
-               lststrCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
+               lstCriteria.Add(String.Format(Globalization.CultureInfo.InvariantCulture.NumberFormat, _
                                                Mid(pr.ParameterName, 2) & " = {0}", pr.Value))
             Else
                Throw New ApplicationException( _
@@ -628,7 +628,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
             End If
          Next
 
-         adrFound = DirectCast(dtTable.Select(Join(lststrCriteria.ToArray, " AND ")), clsDrTaxEntry())
+         adrFound = DirectCast(dtTable.Select(Join(lstCriteria.ToArray, " AND ")), clsDrTaxEntry())
          If Not adrFound Is Nothing Then
             For Each drFound In adrFound
                ' ImportRow copies the values and the RowState into dtFound. The source table and

@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     Friend Shared Function GetDataSet(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaxEntry
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
@@ -42,10 +42,10 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' "@TaxID" becomes "[TaxID] = @TaxID". Trim removes '@' from both ends of the
                 ' name.
-                lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' Zero parameters leave no WHERE clause at all.
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 ' Fifteen seconds, half the ADO.NET default of 30.
@@ -83,14 +83,14 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaxEntry
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
             ' ORDER BY must follow WHERE. The clause is checked first because it is concatenated
             ' into the SQL text rather than bound as a parameter.
             strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     Friend Shared Function GetDataSetLike(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaxEntry
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
@@ -126,12 +126,12 @@ Partial Friend NotInheritable Class clsDbTaxEntry
                 ' Only the runtime type of Value decides; a number passed for a text column still
                 ' uses "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -154,18 +154,18 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaxEntry
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
             strSql &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -254,14 +254,14 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaxEntry
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -285,18 +285,18 @@ Partial Friend NotInheritable Class clsDbTaxEntry
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTaxEntry
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
                 scCommand.CommandTimeout = 15
@@ -351,14 +351,14 @@ Partial Friend NotInheritable Class clsDbTaxEntry
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbTaxEntry.clsDrTaxEntry
         GetDataRow = Nothing
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
@@ -385,18 +385,18 @@ Partial Friend NotInheritable Class clsDbTaxEntry
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDbTaxEntry.clsDrTaxEntry
         GetDataRowLike = Nothing
         Try
-            Dim lststrColumns As New Generic.List(Of String)
+            Dim lstColumns As New Generic.List(Of String)
             Dim strSql As String = "SELECT [StoreID], [ID], [TaxID], [TransactionNumber], [Tax], [TaxableAmount], [DBTimeStamp], [TransactionEntryID] FROM [TaxEntry]"
 
             For Each spParam As SqlClient.SqlParameter In aspParams
                 If Not (spParam.ParameterName.StartsWith("@")) Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 If TypeOf spParam.Value Is String Then
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstColumns.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrColumns.Count > 0 Then strSql &= " WHERE " & Join(lststrColumns.ToArray, " AND ")
+            If lstColumns.Count > 0 Then strSql &= " WHERE " & Join(lstColumns.ToArray, " AND ")
 
             Using scCommand As New SqlClient.SqlCommand(strSql, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15

@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 		' The validation exceptions thrown inside this Try are caught below and wrapped in a
 		' second ApplicationException.
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim spParam As SqlParameter
 
 			Dim strSELECT As String = "SELECT " & _
@@ -182,10 +182,10 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 				' Trim removes only the leading '@', because the check above allows nothing else
 				' at either end. With no parameters the loop adds nothing and every row is
 				' returned. Several parameters are joined with AND.
-				lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If (lststrWHERE.Count > 0) Then
-				strSELECT &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If (lstWHERE.Count > 0) Then
+				strSELECT &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 			End If
 
 			' AddRange takes the caller's SqlParameter objects into this command's collection. An
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 		Dim dtVal As clsDtTaxEntry
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim spParam As SqlParameter
 
 			Dim strSELECT As String = "SELECT " & _
@@ -243,10 +243,10 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				CheckParameterName(spParam.ParameterName)
-				lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If (lststrWHERE.Count > 0) Then
-				strSELECT &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If (lstWHERE.Count > 0) Then
+				strSELECT &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is appended last.
 			strSELECT &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 		Dim dtVal As clsDtTaxEntry
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim spParam As SqlParameter
 
 			Dim strSELECT As String = "SELECT " & _
@@ -305,13 +305,13 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 				If TypeOf spParam.Value Is String Then
 					' Only String values get LIKE, so the caller puts % or _ in the value to match
 					' a pattern. Values of other types are compared with '='.
-					lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If (lststrWHERE.Count > 0) Then
-				strSELECT &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If (lstWHERE.Count > 0) Then
+				strSELECT &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 			End If
 
 			Using scCommand As SqlCommand = New SqlCommand(strSELECT, scConnection, stTransaction)
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 		Dim dtVal As clsDtTaxEntry
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim spParam As SqlParameter
 
 			Dim strSELECT As String = "SELECT " & _
@@ -367,13 +367,13 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 				End If
 				CheckParameterName(spParam.ParameterName)
 				If TypeOf spParam.Value Is String Then
-					lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If (lststrWHERE.Count > 0) Then
-				strSELECT &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If (lstWHERE.Count > 0) Then
+				strSELECT &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 			End If
 			strSELECT &= " ORDER BY " & CheckOrderBy(strOrderBy)
 
@@ -582,7 +582,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 		Dim dsVal As clsDsTaxEntry
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim spParam As SqlParameter
 
 			Dim strSELECT As String = "SELECT " & _
@@ -601,10 +601,10 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				CheckParameterName(spParam.ParameterName)
-				lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If (lststrWHERE.Count > 0) Then
-				strSELECT &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If (lstWHERE.Count > 0) Then
+				strSELECT &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 			End If
 
 			Using scCommand As SqlCommand = New SqlCommand(strSELECT, scConnection, stTransaction)
@@ -645,7 +645,7 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 		Dim dsVal As clsDsTaxEntry
 
 		Try
-			Dim lststrWHERE As New List(Of String)
+			Dim lstWHERE As New List(Of String)
 			Dim spParam As SqlParameter
 
 			Dim strSELECT As String = "SELECT " & _
@@ -664,10 +664,10 @@ Partial Friend NotInheritable Class clsDbTaxEntry
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				CheckParameterName(spParam.ParameterName)
-				lststrWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstWHERE.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If (lststrWHERE.Count > 0) Then
-				strSELECT &= " WHERE " & Join(lststrWHERE.ToArray, " AND ")
+			If (lstWHERE.Count > 0) Then
+				strSELECT &= " WHERE " & Join(lstWHERE.ToArray, " AND ")
 			End If
 			strSELECT &= " ORDER BY " & CheckOrderBy(strOrderBy)
 

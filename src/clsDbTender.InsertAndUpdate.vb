@@ -261,13 +261,13 @@ Partial Friend NotInheritable Class clsDbTender
 	''' </summary>
 	Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 		Try
 			For Each sprmParam As SqlParameter In aspParams
 				' The column name is the parameter name without its '@'. A name lacking the '@'
 				' would not match its placeholder, so it is rejected before any SQL is built.
 				If Not sprmParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
-				lststrParams.Add("[" & sprmParam.ParameterName.TrimStart("@"c) & "] = " & sprmParam.ParameterName)
+				lstParams.Add("[" & sprmParam.ParameterName.TrimStart("@"c) & "] = " & sprmParam.ParameterName)
 			Next
 
 			' Example: parameters @Description and @Inactive build "UPDATE [Tender] SET
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbTender
 			' parameter name becomes a column name in the SQL text, so every name must match a
 			' Tender column. With no parameters the SET list is empty and the server rejects the
 			' statement.
-			Dim strSQL As String = "UPDATE [Tender] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			Dim strSQL As String = "UPDATE [Tender] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 
 			' Uses its own connection here too, so this update also commits outside any caller's
 			' transaction.
@@ -376,18 +376,18 @@ Partial Friend NotInheritable Class clsDbTender
 	''' </summary>
 	Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal intID As Integer, ByVal ParamArray aspParams() As System.Data.SqlClient.SqlParameter)
 
-		Dim lststrParams As New List(Of String)
+		Dim lstParams As New List(Of String)
 		Try
 			For Each sprmParam As SqlParameter In aspParams
 				' The '@' check serves the same purpose as in the overload that opens its own
 				' connection.
 				If Not sprmParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sprmParam.ParameterName)
-				lststrParams.Add("[" & sprmParam.ParameterName.TrimStart("@"c) & "] = " & sprmParam.ParameterName)
+				lstParams.Add("[" & sprmParam.ParameterName.TrimStart("@"c) & "] = " & sprmParam.ParameterName)
 			Next
 
 			' Builds the SET list the same way as the overload that opens its own connection, but
 			' runs on the caller's connection.
-			Dim strSQL As String = "UPDATE [Tender] SET " & String.Join(", ", lststrParams.ToArray) & " WHERE [ID] = @ID"
+			Dim strSQL As String = "UPDATE [Tender] SET " & String.Join(", ", lstParams.ToArray) & " WHERE [ID] = @ID"
 
 			' The same connection rules apply: the connection must be open, with no pending local
 			' transaction.

@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -47,11 +47,11 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
                 ' Trim strips every leading and trailing '@', so "@@ID@" also yields "[ID]".
                 ' Passing the same name twice repeats the condition and declares the parameter
                 ' twice, which the server rejects.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' Conditions are joined with AND only. With no parameters no WHERE is added and every
             ' row comes back, sorted.
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' The sort text is spliced into the SQL rather than sent as a parameter, so it must
             ' pass this pattern check before it is appended. Nothing and an empty string both
             ' fail, so a sort is mandatory here.
@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -146,14 +146,14 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
                 ' SqlString, a number or a value of Nothing is not a String and takes the equality
                 ' branch.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
             ' Mixed example: "@TenderID" = 1 and "@Description" = "Note%" give "[TenderID] =
             ' @TenderID AND [Description] LIKE @Description".
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create a connection to the database.
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -230,12 +230,12 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
                 ' A String without % or _ still goes through LIKE. To match a literal % or _, the
                 ' caller has to escape it inside the value, e.g. "[%]".
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' The sort is checked after the WHERE text is built but before anything runs. A
             ' rejected sort never opens a connection.
             If Not IsSafeOrderByClause(strOrderBy) Then Throw New ApplicationException( _
@@ -506,7 +506,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -519,9 +519,9 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException( _
                  "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create a connection to the database.
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -587,7 +587,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -602,12 +602,12 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
                 ' Only String values use LIKE; every other value type, including Nothing, compares
                 ' with =.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSQL &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' Create a connection to the database.
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -754,7 +754,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -768,9 +768,9 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
             For Each spParam As SqlParameter In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException( _
                  "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
             ' Create the select command object with the WHERE parameters.
             Using scmSelect As New SqlCommand(strSQL, scConnection)
@@ -831,7 +831,7 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
 
         Try
             ' Generate WHERE expression.
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = _
              "SELECT [ID], " & _
              "[TenderID], " & _
@@ -845,12 +845,12 @@ Partial Friend NotInheritable Class clsDbTenderDenominations
                  "Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Same rule as GetDataSetLike: only String values use LIKE, all others use =.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray(), " AND ")
 
             ' Create the select command object with the WHERE LIKE parameters.
             Using scmSelect As New SqlCommand(strSQL, scConnection)

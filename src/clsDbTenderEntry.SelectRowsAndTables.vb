@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
         ' without touching the database.
         Try
             ' declare local variables
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
 
             ' declare sql
             Dim strSql As String = "SELECT [BatchNumber], [CreditCardExpiration], [OrderHistoryID], [DropPayoutID], [StoreID], [ID], [TransactionNumber], [TenderID], [PaymentID], [Description], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [AccountHolder], [DBTimeStamp], [RoundingError], [AmountForeign], [BankNumber], [SerialNumber], [State], [License], [BirthDate], [TransitNumber], [VisaNetAuthorizationID], [DebitSurcharge], [CashBackSurcharge], [IsCreateNew] FROM [TenderEntry]"
@@ -88,12 +88,12 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                     ' SqlParameter must be named after a TenderEntry column. For example,
                     ' "@StoreID" yields "[StoreID] = @StoreID". Trim removes every leading and
                     ' trailing "@".
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
             ' add where
-            If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' create connection
             Using cn As SqlConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
 
         Try
             ' declare local variables
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
 
             ' declare sql
             Dim strSql As String = "SELECT [BatchNumber], [CreditCardExpiration], [OrderHistoryID], [DropPayoutID], [StoreID], [ID], [TransactionNumber], [TenderID], [PaymentID], [Description], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [AccountHolder], [DBTimeStamp], [RoundingError], [AmountForeign], [BankNumber], [SerialNumber], [State], [License], [BirthDate], [TransitNumber], [VisaNetAuthorizationID], [DebitSurcharge], [CashBackSurcharge], [IsCreateNew] FROM [TenderEntry]"
@@ -158,14 +158,14 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                     ' Only String values are compared with LIKE, so the caller puts any % or _
                     ' wildcards in the value itself. "Visa%" matches values starting with Visa,
                     ' while "Visa" with no wildcard behaves close to an equality test.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
             ' add where
-            If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' create connection
             Using cn As SqlConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -382,7 +382,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
 
         Try
             ' declare local variables
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
 
             ' declare sql
             Dim strSql As String = "SELECT [BatchNumber], [CreditCardExpiration], [OrderHistoryID], [DropPayoutID], [StoreID], [ID], [TransactionNumber], [TenderID], [PaymentID], [Description], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [AccountHolder], [DBTimeStamp], [RoundingError], [AmountForeign], [BankNumber], [SerialNumber], [State], [License], [BirthDate], [TransitNumber], [VisaNetAuthorizationID], [DebitSurcharge], [CashBackSurcharge], [IsCreateNew] FROM [TenderEntry]"
@@ -393,12 +393,12 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
             ' add where
-            If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' create connection
             Using cn As SqlConnection = New SqlConnection(Settings.RmsConnectionString)
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
 
         Try
             ' declare local variables
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
 
             ' declare sql
             Dim strSql As String = "SELECT [BatchNumber], [CreditCardExpiration], [OrderHistoryID], [DropPayoutID], [StoreID], [ID], [TransactionNumber], [TenderID], [PaymentID], [Description], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [AccountHolder], [DBTimeStamp], [RoundingError], [AmountForeign], [BankNumber], [SerialNumber], [State], [License], [BirthDate], [TransitNumber], [VisaNetAuthorizationID], [DebitSurcharge], [CashBackSurcharge], [IsCreateNew] FROM [TenderEntry]"
@@ -461,12 +461,12 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
             ' add where
-            If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' validate sort expression
             If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class clsDbTenderEntry
 
         Try
             ' declare local variables
-            Dim lststrWhere As List(Of String) = New List(Of String)
+            Dim lstWhere As List(Of String) = New List(Of String)
 
             ' declare sql
             Dim strSql As String = "SELECT [BatchNumber], [CreditCardExpiration], [OrderHistoryID], [DropPayoutID], [StoreID], [ID], [TransactionNumber], [TenderID], [PaymentID], [Description], [CreditCardNumber], [CreditCardApprovalCode], [Amount], [AccountHolder], [DBTimeStamp], [RoundingError], [AmountForeign], [BankNumber], [SerialNumber], [State], [License], [BirthDate], [TransitNumber], [VisaNetAuthorizationID], [DebitSurcharge], [CashBackSurcharge], [IsCreateNew] FROM [TenderEntry]"
@@ -537,14 +537,14 @@ Partial Friend NotInheritable Class clsDbTenderEntry
                 ElseIf TypeOf spParam.Value Is String Then
                     ' Same rule as in GetDataRowLike: String values get LIKE, and every other
                     ' value type, including DBNull, gets an equality test.
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
 
             ' add where
-            If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' create connection
             Using cn As SqlConnection = New SqlConnection(Settings.RmsConnectionString)

@@ -139,8 +139,8 @@ Partial Friend NotInheritable Class clsDbTimeCard
     ''' pick the row to change. The connection is opened and closed here.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal ParamArray aspParams() As SqlClient.SqlParameter)
-        Dim lststrFields As New List(Of String)
-        Dim lststrKeys As New List(Of String)
+        Dim lstFields As New List(Of String)
+        Dim lstKeys As New List(Of String)
         Try
             For Each spParam In aspParams
                 ' The leading "@" is required because the same name is used both as the SQL
@@ -149,13 +149,13 @@ Partial Friend NotInheritable Class clsDbTimeCard
                 ' The column name is the parameter name without its "@". For example, "@Hours"
                 ' becomes "[Hours] = @Hours". Names must therefore be real TimeCard columns, since
                 ' they go into the SQL text and are not sent as values.
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
-                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then lststrKeys.Add(lststrFields(lststrFields.Count - 1))
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then lstKeys.Add(lstFields(lstFields.Count - 1))
             Next
             ' With no parameters the statement ends at "SET " and the server rejects it. The error
             ' surfaces as the ApplicationException below.
-            Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", lststrFields.ToArray)
-            If lststrKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrKeys.ToArray)
+            Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", lstFields.ToArray)
+            If lstKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstKeys.ToArray)
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnDb.Open()
                 Using cmDb As New SqlClient.SqlCommand(strSQL, cnDb)
@@ -202,16 +202,16 @@ Partial Friend NotInheritable Class clsDbTimeCard
     ''' transaction.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
-        Dim lststrFields As New List(Of String)
-        Dim lststrKeys As New List(Of String)
+        Dim lstFields As New List(Of String)
+        Dim lstKeys As New List(Of String)
         Try
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
-                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then lststrKeys.Add(lststrFields(lststrFields.Count - 1))
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then lstKeys.Add(lstFields(lstFields.Count - 1))
             Next
-            Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", lststrFields.ToArray)
-            If lststrKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrKeys.ToArray)
+            Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", lstFields.ToArray)
+            If lstKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstKeys.ToArray)
             Using cmDb As New SqlClient.SqlCommand(strSQL, scConnection)
                 cmDb.CommandTimeout = 15
                 cmDb.Parameters.AddRange(aspParams)
@@ -251,16 +251,16 @@ Partial Friend NotInheritable Class clsDbTimeCard
     ''' connection.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
-        Dim lststrFields As New List(Of String)
-        Dim lststrKeys As New List(Of String)
+        Dim lstFields As New List(Of String)
+        Dim lstKeys As New List(Of String)
         Try
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-                lststrFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
-                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then lststrKeys.Add(lststrFields(lststrFields.Count - 1))
+                lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+                If spParam.ParameterName.ToUpperInvariant = "@STOREID" OrElse spParam.ParameterName.ToUpperInvariant = "@ID" Then lstKeys.Add(lstFields(lstFields.Count - 1))
             Next
-            Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", lststrFields.ToArray)
-            If lststrKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lststrKeys.ToArray)
+            Dim strSQL As String = "UPDATE [TimeCard] SET " & String.Join(", ", lstFields.ToArray)
+            If lstKeys.Count > 0 Then strSQL &= " WHERE " & String.Join(" AND ", lstKeys.ToArray)
             Using cmDb As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 cmDb.CommandTimeout = 15
                 cmDb.Parameters.AddRange(aspParams)
@@ -312,17 +312,17 @@ Partial Friend NotInheritable Class clsDbTimeCard
     Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTimeCard
         Dim drData As clsDrTimeCard = Nothing
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [RegisterID], [TimeIn], [TimeOut], [Hours], [DBTimeStamp], [CashierProfile] FROM [TimeCard]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 ' Conditions are joined with AND. For example, "@StoreID" and "@ID" give "WHERE
                 ' [StoreID] = @StoreID AND [ID] = @ID".
-                lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' With no parameters there is no WHERE clause, and the first row of the whole table is
             ' returned.
-            If lststrFields.Count > 0 Then strSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnDb.Open()
                 Using cmDb As New SqlClient.SqlCommand(strSQL, cnDb)
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
     Friend Shared Function GetDataRowLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTimeCard
         Dim drData As clsDrTimeCard = Nothing
         Try
-            Dim lststrFields As New List(Of String)
+            Dim lstFields As New List(Of String)
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [RegisterID], [TimeIn], [TimeOut], [Hours], [DBTimeStamp], [CashierProfile] FROM [TimeCard]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -359,12 +359,12 @@ Partial Friend NotInheritable Class clsDbTimeCard
                 ' wildcards. A string with none matches only that text. Every other value type,
                 ' DBNull included, is compared with "=".
                 If TypeOf spParam.Value Is String Then
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstFields.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrFields.Count > 0 Then strSQL &= " WHERE " & Join(lststrFields.ToArray, " AND ")
+            If lstFields.Count > 0 Then strSQL &= " WHERE " & Join(lstFields.ToArray, " AND ")
             Using cnDb As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 cnDb.Open()
                 Using cmDb As New SqlClient.SqlCommand(strSQL, cnDb)

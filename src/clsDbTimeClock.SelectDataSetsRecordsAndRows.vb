@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             For Each spParam In aspParams
@@ -87,11 +87,11 @@ Partial Friend NotInheritable Class clsDbTimeClock
                 ' The column name comes from the parameter name with '@' trimmed from both ends.
                 ' For example, "@CashierID" becomes "[CashierID] = @CashierID", so each parameter
                 ' name must match a TimeClock column.
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
             ' Conditions are combined with AND, so every parameter must match. With no parameters
             ' there is no WHERE clause and the whole table is returned.
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 
             Using scConn As New SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -134,16 +134,16 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             ' ORDER BY must follow the WHERE clause, so it is appended only after all conditions
             ' are joined.
             strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             For Each spParam In aspParams
@@ -197,14 +197,14 @@ Partial Friend NotInheritable Class clsDbTimeClock
                     ' String values use LIKE, so the caller supplies any '%' or '_' wildcards. For
                     ' example, "Sm%" matches values starting with "Sm", and a string with no
                     ' wildcard acts much like equality.
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
                     ' Values that are not strings, including DBNull, use '='. In SQL a comparison
                     ' with NULL is never true, so a DBNull value matches no rows.
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 
             Using scConn As New SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             For Each spParam In aspParams
@@ -256,12 +256,12 @@ Partial Friend NotInheritable Class clsDbTimeClock
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 If TypeOf spParam.Value Is String Then
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
             ' As in the exact-match version, ORDER BY is appended only after the mixed LIKE and
             ' '=' conditions.
             strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -435,16 +435,16 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             For Each spParam In aspParams
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 
             Using scConn As New SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -486,7 +486,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             For Each spParam In aspParams
@@ -494,12 +494,12 @@ Partial Friend NotInheritable Class clsDbTimeClock
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
                 If TypeOf spParam.Value Is String Then
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
                 Else
-                    lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                    lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
                 End If
             Next
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 
             Using scConn As New SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -594,7 +594,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         Try
 
             ' Build parameterized array of record keys to return...
-            Dim lststrCriteria As New List(Of String)
+            Dim lstCriteria As New List(Of String)
             Dim spParam As SqlParameter
             Dim strSQL As String = "SELECT [StoreID], [ID], [CashierID], [TimeIn], [TimeOut], [BatchNumber], [DBTimeStamp] FROM [TimeClock]"
             ' An entry of Nothing fails when ParameterName is read, and the caller receives that
@@ -603,9 +603,9 @@ Partial Friend NotInheritable Class clsDbTimeClock
                 If Not spParam.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 End If
-                lststrCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+                lstCriteria.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             Next
-            If lststrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lststrCriteria.ToArray, " AND ")
+            If lstCriteria.Count > 0 Then strSQL &= " WHERE " & Join(lstCriteria.ToArray, " AND ")
 
             Using scCmd As New SqlCommand(strSQL, scConnection)
                 scCmd.CommandTimeout = 15

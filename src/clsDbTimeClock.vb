@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 	Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
 		' List of field update parts
-		Dim lststrAssign As New List(Of String)
+		Dim lstAssign As New List(Of String)
 
 		Try
 
@@ -345,11 +345,11 @@ Partial Friend NotInheritable Class clsDbTimeClock
 				' Column names are taken from parameter names with the leading @ removed, so
 				' "@TimeOut" becomes "[TimeOut] = @TimeOut". Each parameter name must therefore
 				' match a TimeClock column.
-				lststrAssign.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstAssign.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
 			' With no parameters the SET list is empty and the statement fails on the server. That
 			' error is wrapped like any other.
-			Dim strSql As String = "UPDATE [TimeClock] SET " & String.Join(", ", lststrAssign.ToArray) & " WHERE [ID] = @ID"
+			Dim strSql As String = "UPDATE [TimeClock] SET " & String.Join(", ", lstAssign.ToArray) & " WHERE [ID] = @ID"
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
 				Using cmdToExecute As New SqlCommand(strSql, scConnection)
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 							 ByVal ParamArray aspParams() As SqlParameter)
 
 		' List of field update parts
-		Dim lststrAssign As New List(Of String)
+		Dim lstAssign As New List(Of String)
 
 		Try
 
@@ -429,9 +429,9 @@ Partial Friend NotInheritable Class clsDbTimeClock
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrAssign.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstAssign.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
-			Dim strSql As String = "UPDATE [TimeClock] SET " & String.Join(", ", lststrAssign.ToArray) & " WHERE [ID] = @ID"
+			Dim strSql As String = "UPDATE [TimeClock] SET " & String.Join(", ", lstAssign.ToArray) & " WHERE [ID] = @ID"
 			Using cmdToExecute As New SqlCommand(strSql, scConnection)
 				cmdToExecute.CommandTimeout = 15
 				cmdToExecute.Parameters.Add("@ID", SqlDbType.Int).Value = intID
@@ -498,7 +498,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
 							 ByVal ParamArray aspParams() As SqlParameter)
 
 		' List of field update parts
-		Dim lststrAssign As New List(Of String)
+		Dim lstAssign As New List(Of String)
 
 		Try
 
@@ -507,9 +507,9 @@ Partial Friend NotInheritable Class clsDbTimeClock
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrAssign.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
+				lstAssign.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next
-			Dim strSql As String = "UPDATE [TimeClock] SET " & String.Join(", ", lststrAssign.ToArray) & " WHERE [ID] = @ID"
+			Dim strSql As String = "UPDATE [TimeClock] SET " & String.Join(", ", lstAssign.ToArray) & " WHERE [ID] = @ID"
 			Using cmdToExecute As New SqlCommand(strSql, scConnection, stTransaction)
 				cmdToExecute.CommandTimeout = 15
 				cmdToExecute.Parameters.Add("@ID", SqlDbType.Int).Value = intID

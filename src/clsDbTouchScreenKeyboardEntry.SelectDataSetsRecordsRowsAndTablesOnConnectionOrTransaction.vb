@@ -90,13 +90,13 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     Friend Shared Function GetRecord(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboardEntry
 
-        Dim lststrParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
+        Dim lstParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
         Dim sqParameter As SqlClient.SqlParameter 'As SqlClient.SqlParameter - Parameter in parameter array
         Dim strSQL As String                    'As String - SQL code to fill the dataset
         Dim dsDataSet As clsDsTouchScreenKeyboardEntry 'As New clsDsTouchScreenKeyboardEntry - Dataset to fill
 
         Try
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _
              & " FROM [TouchScreenKeyboardEntry]"
@@ -110,11 +110,11 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' @TouchScreenKeyboardID". The column name is taken from the parameter name
                 ' unchecked, so it must match a column of the table or the query fails. Trim
                 ' strips '@' from both ends of the name.
-                lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
+                lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
             Next
             ' With no parameters there is no WHERE and every row is returned. With several, all
             ' conditions must hold, e.g. "WHERE [KeyCode] = @KeyCode AND [Style] = @Style".
-            If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15
                 ' The caller's own parameter objects are added, not copies. A SqlParameter already
@@ -139,13 +139,13 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     Friend Shared Function GetRecordLike(ByVal scConnection As SqlClient.SqlConnection, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsTouchScreenKeyboardEntry
 
-        Dim lststrParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
+        Dim lstParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
         Dim sqParameter As SqlClient.SqlParameter 'As SqlClient.SqlParameter - Parameter in parameter array
         Dim strSQL As String                    'As String - SQL code to fill the dataset
         Dim dsDataSet As clsDsTouchScreenKeyboardEntry 'As New clsDsTouchScreenKeyboardEntry - Dataset to fill
 
         Try
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _
              & " FROM [TouchScreenKeyboardEntry]"
@@ -157,14 +157,14 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' types, including DBNull and Nothing values, use "=". Under SQL Server's default
                 ' ANSI_NULLS setting, "= NULL" matches no rows.
                 If TypeOf sqParameter.Value Is String Then
-                    lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] LIKE " & sqParameter.ParameterName)
+                    lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] LIKE " & sqParameter.ParameterName)
                 Else
-                    lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
+                    lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
                 End If
             Next
             ' Same rule as the exact-match version: no parameters means no WHERE and the whole
             ' table.
-            If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15
                 scCommand.Parameters.AddRange(aspParams)
@@ -221,13 +221,13 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     Friend Shared Function GetDataRow(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTouchScreenKeyboardEntry
 
-        Dim lststrParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
+        Dim lstParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
         Dim sqParameter As SqlClient.SqlParameter 'As SqlClient.SqlParameter - Parameter in parameter array
         Dim strSQL As String                    'As String - SQL code to fill the datatable
         Dim drDataRow As clsDrTouchScreenKeyboardEntry = Nothing 'As New clsDrTouchScreenKeyboardEntry - Datarow to fill
 
         Try
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _
              & " FROM [TouchScreenKeyboardEntry]"
@@ -235,10 +235,10 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not sqParameter.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqParameter.ParameterName)
                 ' Same column-from-parameter-name rule as GetRecord; the name must match a column.
-                lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
+                lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
             Next
             ' No parameters gives no WHERE, so the first row of the whole table is returned.
-            If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
                 scCommand.Parameters.AddRange(aspParams)
@@ -266,13 +266,13 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     Friend Shared Function GetDataRowLike(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDrTouchScreenKeyboardEntry
 
-        Dim lststrParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
+        Dim lstParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
         Dim sqParameter As SqlClient.SqlParameter 'As SqlClient.SqlParameter - Parameter in parameter array
         Dim strSQL As String                    'As String - SQL code to fill the datatable
         Dim drDataRow As clsDrTouchScreenKeyboardEntry = Nothing 'As New clsDrTouchScreenKeyboardEntry - Datarow to fill
 
         Try
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _
              & " FROM [TouchScreenKeyboardEntry]"
@@ -282,12 +282,12 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' Same LIKE-for-strings rule as GetRecordLike; DBNull and Nothing values fall
                 ' through to "=".
                 If TypeOf sqParameter.Value Is String Then
-                    lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] LIKE " & sqParameter.ParameterName)
+                    lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] LIKE " & sqParameter.ParameterName)
                 Else
-                    lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
+                    lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
                 End If
             Next
-            If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
                 scCommand.Parameters.AddRange(aspParams)
@@ -410,13 +410,13 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
     Friend Shared Function GetDataTable(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, _
      ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDtTouchScreenKeyboardEntry
 
-        Dim lststrParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
+        Dim lstParams As List(Of String)        'As New List(Of String) - Individual WHERE clauses
         Dim sqParameter As SqlClient.SqlParameter 'As SqlClient.SqlParameter - Parameter in parameter array
         Dim strSQL As String                    'As String - SQL code to fill the datatable
         Dim dtDataTable As clsDtTouchScreenKeyboardEntry 'As clsDtTouchScreenKeyboardEntry - Datatable to receive the data
 
         Try
-            lststrParams = New List(Of String)
+            lstParams = New List(Of String)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _
              & " FROM [TouchScreenKeyboardEntry]"
@@ -424,10 +424,10 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not sqParameter.ParameterName.StartsWith("@") Then _
                  Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & sqParameter.ParameterName)
                 ' Same column-from-parameter-name rule as GetRecord.
-                lststrParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
+                lstParams.Add("[" & sqParameter.ParameterName.Trim("@"c) & "] = " & sqParameter.ParameterName)
             Next
             ' No parameters gives no WHERE and every row; several are all required to match.
-            If lststrParams.Count > 0 Then strSQL &= " WHERE " & Join(lststrParams.ToArray, " AND ")
+            If lstParams.Count > 0 Then strSQL &= " WHERE " & Join(lstParams.ToArray, " AND ")
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
                 scCommand.Parameters.AddRange(aspParams)

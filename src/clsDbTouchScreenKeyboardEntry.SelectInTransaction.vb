@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
 
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -57,14 +57,14 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' a real column exactly. For example, "@KeyCode" gives "[KeyCode] = @KeyCode".
                 ' Trim strips @ from both ends of the name. An unknown column makes the query fail
                 ' on the server.
-                lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
+            If lstSelectList.Count > 0 Then
                 ' Conditions are joined with AND, so a row must meet every one of them. With no
                 ' parameters there is no WHERE clause and every row in the table is returned.
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
             ' ORDER BY must follow the WHERE clause, so it is appended last. An invalid sort
             ' string throws here, before any command is built.
@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
         ' Works like the exact-match version, except that string values are matched with LIKE.
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -158,19 +158,19 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' to "Del%" matches every caption starting with Del. Any other value, including
                 ' Nothing, uses =.
                 If TypeOf spParam.Value Is String Then
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
                 Else
                     ' A DBNull value also lands here. Under SQL Server's default ANSI_NULLS
                     ' setting "= NULL" matches no row, so NULL columns cannot be selected this
                     ' way.
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
                 End If
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
+            If lstSelectList.Count > 0 Then
                 ' AND joins the conditions, and no parameters means no filter.
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
 
             ' Execute the query
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         ' Combines LIKE matching for string values with the sort check; the ORDER BY goes after
         ' the WHERE clause.
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -244,15 +244,15 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 End If
 
                 If TypeOf spParam.Value Is String Then
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
                 Else
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
                 End If
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+            If lstSelectList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
             ' Appended after the WHERE clause. A bad sort string throws before the command is
             ' created.
@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
 
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -540,13 +540,13 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
                 ' Exact match only: unlike GetDataSetLike, string values are compared with =, so %
                 ' and _ in them are literal characters.
-                lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
+            If lstSelectList.Count > 0 Then
                 ' With no parameters the WHERE clause is left out and the whole table is read.
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
 
             ' Execute the query
@@ -603,7 +603,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
 
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -620,12 +620,12 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
                 ' Exact match for every type, strings included, so wildcards here are not
                 ' expanded.
-                lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+            If lstSelectList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
             ' The sort clause goes last, after the WHERE clause; an invalid sort string throws
             ' before any command is built.
@@ -684,7 +684,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
 
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -702,17 +702,17 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' A String value gets LIKE and any other type gets =. Only the type of Value
                 ' decides, not SqlDbType.
                 If TypeOf spParam.Value Is String Then
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
                 Else
                     ' DBNull and Nothing both fall through to =, which selects no NULL column
                     ' under the default ANSI_NULLS setting.
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
                 End If
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+            If lstSelectList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
 
             ' Execute the query
@@ -769,7 +769,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 
 
         Try
-            Dim lststrSelectList As New List(Of String)
+            Dim lstSelectList As New List(Of String)
 
             ' Build the selection criteria
             Dim strSQL As String = _
@@ -787,15 +787,15 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 ' LIKE applies only when Value is a String, so "K%" finds every match starting
                 ' with K.
                 If TypeOf spParam.Value Is String Then
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " LIKE " & spParam.ParameterName)
                 Else
-                    lststrSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
+                    lstSelectList.Add("[" & spParam.ParameterName.Trim("@"c) & "]" & " = " & spParam.ParameterName)
                 End If
             Next
 
             ' Add to SQL
-            If lststrSelectList.Count > 0 Then
-                strSQL &= " WHERE " & Join(lststrSelectList.ToArray(), " AND ")
+            If lstSelectList.Count > 0 Then
+                strSQL &= " WHERE " & Join(lstSelectList.ToArray(), " AND ")
             End If
             ' Checked and appended after the WHERE clause, as SQL requires.
             strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)

@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Dim dt As clsDtTouchScreenKeyboardEntry
 
         Try
-            Dim lststrAndList As New List(Of String)
+            Dim lstAndList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown], [Picture], [LastUpdated], [DBTimeStamp], [Style] FROM [TouchScreenKeyboardEntry]"
 
 
@@ -48,15 +48,15 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                     ' The column name comes from the parameter name with the '@' trimmed:
                     ' "@Caption" gives "[Caption] LIKE @Caption". Each parameter name must
                     ' therefore be a real column of the table.
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
                 Else
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
                 End If
 
             Next
 
             ' If parameters were specified then add to SQL SELECT:
-            If lststrAndList.Count > 0 Then strSQL &= " WHERE " & Join(lststrAndList.ToArray, " AND ")
+            If lstAndList.Count > 0 Then strSQL &= " WHERE " & Join(lstAndList.ToArray, " AND ")
             ' Make DB connection:
             Using dbConn As New SqlConnection(Settings.RmsConnectionString)
                 dbConn.Open()
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Dim dt As clsDtTouchScreenKeyboardEntry
 
         Try
-            Dim lststrAndList As New List(Of String)
+            Dim lstAndList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown], [Picture], [LastUpdated], [DBTimeStamp], [Style] FROM [TouchScreenKeyboardEntry]"
 
 
@@ -119,15 +119,15 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
                 If TypeOf (p.Value) Is String Then
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
                 Else
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
                 End If
 
             Next
 
             ' If parameters were specified then add to SQL SELECT:
-            If lststrAndList.Count > 0 Then strSQL &= " WHERE " & Join(lststrAndList.ToArray, " AND ")
+            If lstAndList.Count > 0 Then strSQL &= " WHERE " & Join(lstAndList.ToArray, " AND ")
             ' ORDER BY must come after the WHERE clause. The check runs before the connection
             ' opens, so rejected text costs no round trip.
             strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Dim ds As clsDsTouchScreenKeyboardEntry
 
         Try
-            Dim lststrAndList As New List(Of String)
+            Dim lstAndList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown], [Picture], [LastUpdated], [DBTimeStamp], [Style] FROM [TouchScreenKeyboardEntry]"
 
 
@@ -336,11 +336,11 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 End If
                 ' A string value such as "Cash" matches only that exact value; wildcards are
                 ' treated as ordinary characters.
-                lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
             Next
 
             ' If parameters were specified then add to SQL SELECT:
-            If lststrAndList.Count > 0 Then strSQL &= " WHERE " & Join(lststrAndList.ToArray, " AND ")
+            If lstAndList.Count > 0 Then strSQL &= " WHERE " & Join(lstAndList.ToArray, " AND ")
             ' Make DB connection:
             Using dbConn As New SqlConnection(Settings.RmsConnectionString)
                 dbConn.Open()
@@ -380,7 +380,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Dim ds As clsDsTouchScreenKeyboardEntry
 
         Try
-            Dim lststrAndList As New List(Of String)
+            Dim lstAndList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown], [Picture], [LastUpdated], [DBTimeStamp], [Style] FROM [TouchScreenKeyboardEntry]"
 
 
@@ -390,11 +390,11 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                 If Not p.ParameterName.StartsWith("@") Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
-                lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
             Next
 
             ' If parameters were specified then add to SQL SELECT:
-            If lststrAndList.Count > 0 Then strSQL &= " WHERE " & Join(lststrAndList.ToArray, " AND ")
+            If lstAndList.Count > 0 Then strSQL &= " WHERE " & Join(lstAndList.ToArray, " AND ")
             ' This is appended after any WHERE clause, so the ORDER BY stays last in the
             ' statement.
             strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
@@ -435,7 +435,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Dim ds As clsDsTouchScreenKeyboardEntry
 
         Try
-            Dim lststrAndList As New List(Of String)
+            Dim lstAndList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown], [Picture], [LastUpdated], [DBTimeStamp], [Style] FROM [TouchScreenKeyboardEntry]"
 
 
@@ -446,15 +446,15 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
                 If TypeOf (p.Value) Is String Then
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
                 Else
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
                 End If
 
             Next
 
             ' If parameters were specified then add to SQL SELECT:
-            If lststrAndList.Count > 0 Then strSQL &= " WHERE " & Join(lststrAndList.ToArray, " AND ")
+            If lstAndList.Count > 0 Then strSQL &= " WHERE " & Join(lstAndList.ToArray, " AND ")
             ' Make DB connection:
             Using dbConn As New SqlConnection(Settings.RmsConnectionString)
                 dbConn.Open()
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Dim ds As clsDsTouchScreenKeyboardEntry
 
         Try
-            Dim lststrAndList As New List(Of String)
+            Dim lstAndList As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown], [Picture], [LastUpdated], [DBTimeStamp], [Style] FROM [TouchScreenKeyboardEntry]"
 
 
@@ -503,15 +503,15 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & p.ParameterName)
                 End If
                 If TypeOf (p.Value) Is String Then
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] LIKE " & p.ParameterName)
                 Else
-                    lststrAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
+                    lstAndList.Add("[" & p.ParameterName.Trim("@"c) & "] = " & p.ParameterName)
                 End If
 
             Next
 
             ' If parameters were specified then add to SQL SELECT:
-            If lststrAndList.Count > 0 Then strSQL &= " WHERE " & Join(lststrAndList.ToArray, " AND ")
+            If lstAndList.Count > 0 Then strSQL &= " WHERE " & Join(lstAndList.ToArray, " AND ")
             strSQL &= " ORDER BY " & CheckOrderBy(strOrderBy)
             ' Make DB connection:
             Using dbConn As New SqlConnection(Settings.RmsConnectionString)

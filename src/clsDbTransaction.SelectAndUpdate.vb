@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class clsDbTransaction
 		Try
 
 			' Build sql update statement
-			Dim lststrSetStatement As New List(Of String)
+			Dim lstSetStatement As New List(Of String)
 			For Each aParam As SqlParameter In aspParams
 				If Not aParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aParam.ParameterName)
@@ -135,11 +135,11 @@ Partial Friend NotInheritable Class clsDbTransaction
 				' @Status". Names must therefore match Transaction columns exactly, and only the
 				' value travels as a parameter. An empty aspParams leaves the SET list empty, and
 				' the server rejects the statement.
-				lststrSetStatement.Add("[" & aParam.ParameterName.TrimStart("@"c) & "] = " & aParam.ParameterName)
+				lstSetStatement.Add("[" & aParam.ParameterName.TrimStart("@"c) & "] = " & aParam.ParameterName)
 			Next
 			Dim strSql As String _
 				= "UPDATE [Transaction]" _
-					& " SET " & String.Join(", ", lststrSetStatement.ToArray) _
+					& " SET " & String.Join(", ", lstSetStatement.ToArray) _
 					& " WHERE [TransactionNumber] = @TransactionNumber"
 
 			' Enclose in Using block to auto close and dispose connection and command
@@ -289,16 +289,16 @@ Partial Friend NotInheritable Class clsDbTransaction
 		Try
 
 			' Build sql update statement
-			Dim lststrSetStatement As New List(Of String)
+			Dim lstSetStatement As New List(Of String)
 			For Each aParam As SqlParameter In aspParams
 				If Not aParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aParam.ParameterName)
 				End If
-				lststrSetStatement.Add("[" & aParam.ParameterName.TrimStart("@"c) & "] = " & aParam.ParameterName)
+				lstSetStatement.Add("[" & aParam.ParameterName.TrimStart("@"c) & "] = " & aParam.ParameterName)
 			Next
 			Dim strSql As String _
 				= "UPDATE [Transaction]" _
-					& " SET " & String.Join(", ", lststrSetStatement.ToArray) _
+					& " SET " & String.Join(", ", lstSetStatement.ToArray) _
 					& " WHERE [TransactionNumber] = @TransactionNumber"
 			' Enclose in Using block to auto close and dispose command
 			' Note: closing and disposing the command does NOT dispose the injected connection.
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class clsDbTransaction
 		Try
 
 			' Build where clause and sql select statement
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each aParam As SqlParameter In aspParams
 				If Not aParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aParam.ParameterName)
@@ -423,7 +423,7 @@ Partial Friend NotInheritable Class clsDbTransaction
 				' The column name comes from the parameter name, as in Update. A parameter holding
 				' DBNull.Value is compared with =, which matches no row under default null
 				' handling, so rows with NULL in that column cannot be found this way.
-				lststrWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] = " & aParam.ParameterName)
+				lstWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] = " & aParam.ParameterName)
 			Next
 			Dim strSql As String _
 				= "SELECT" _
@@ -448,10 +448,10 @@ Partial Friend NotInheritable Class clsDbTransaction
 					& " FROM [Transaction]"
 
 			' Append where clause if specified.
-			If (lststrWhere.Count > 0) Then
+			If (lstWhere.Count > 0) Then
 				' With no parameters the WHERE clause is omitted, and this behaves like
 				' GetDataRow() with no arguments.
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' Enclose in Using block to auto close and dispose connection and adapter
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbTransaction
 		Try
 
 			' Build where clause and sql select statement
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each aParam As SqlParameter In aspParams
 				If Not aParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aParam.ParameterName)
@@ -513,9 +513,9 @@ Partial Friend NotInheritable Class clsDbTransaction
 					' "%refund%" for @Comment matches any comment containing that word. A literal
 					' % or _ in the value also acts as a wildcard. Values of any other type,
 					' including DBNull.Value, are compared with =.
-					lststrWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] LIKE " & aParam.ParameterName)
+					lstWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] LIKE " & aParam.ParameterName)
 				Else
-					lststrWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] = " & aParam.ParameterName)
+					lstWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] = " & aParam.ParameterName)
 				End If
 			Next
 			Dim strSql As String _
@@ -541,9 +541,9 @@ Partial Friend NotInheritable Class clsDbTransaction
 					& " FROM [Transaction]"
 
 			' Append where clause if specified.
-			If (lststrWhere.Count > 0) Then
+			If (lstWhere.Count > 0) Then
 				' Conditions are joined with AND, so every parameter must match.
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' Enclose in Using block to auto close and dispose connection and adapter
@@ -819,14 +819,14 @@ Partial Friend NotInheritable Class clsDbTransaction
 		Try
 
 			' Build where clause and sql select statement
-			Dim lststrWhere As New List(Of String)
+			Dim lstWhere As New List(Of String)
 			For Each aParam As SqlParameter In aspParams
 				If Not aParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & aParam.ParameterName)
 				End If
 				' Each parameter adds an equality test: "@Status" and "@StoreID" give "WHERE
 				' [Status] = @Status AND [StoreID] = @StoreID".
-				lststrWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] = " & aParam.ParameterName)
+				lstWhere.Add("[" & aParam.ParameterName.Trim("@"c) & "] = " & aParam.ParameterName)
 			Next
 			Dim strSql As String _
 				= "SELECT" _
@@ -851,8 +851,8 @@ Partial Friend NotInheritable Class clsDbTransaction
 					& " FROM [Transaction]"
 
 			' Append where clause if specified.
-			If (lststrWhere.Count > 0) Then
-				strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+			If (lstWhere.Count > 0) Then
+				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
 			' Enclose in Using block to auto close and dispose connection and adapter

@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class clsDbTransaction
 
    Friend Shared Function GetRecord(ByVal ParamArray aspParams() As SqlParameter) As clsDsTransaction
       Try
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          ' The same column list is repeated in every method here, so a column change has to be
          ' made in each of them.
          Const strSQL As String = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [MRSUploaded] FROM [Transaction]"
@@ -96,12 +96,12 @@ Partial Friend NotInheritable Class clsDbTransaction
             ' Trim removes every leading and trailing '@', so "@CustomerID" becomes "[CustomerID]
             ' = @CustomerID": each parameter name must be a column name of Transaction. A name
             ' without the leading '@' is rejected before any connection is opened.
-            lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          Dim strStatement As String = strSQL
          ' With no parameters no WHERE clause is added and every row of Transaction is returned.
          ' Several parameters are combined with AND, so all of them must match.
-         If (lststrWhere.Count > 0) Then strStatement &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If (lstWhere.Count > 0) Then strStatement &= " WHERE " & Join(lstWhere.ToArray, " AND ")
          Using scConnection As New SqlConnection(Settings.RmsConnectionString)
             scConnection.Open()
             Using scCommand As New SqlCommand(strStatement, scConnection)
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbTransaction
    ''' </summary>
    Friend Shared Function GetRecordLike(ByVal ParamArray aspParams() As SqlParameter) As clsDsTransaction
       Try
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          Const strSQL As String = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [MRSUploaded] FROM [Transaction]"
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
@@ -137,13 +137,13 @@ Partial Friend NotInheritable Class clsDbTransaction
             ' "SMI%" matches "SMITH". Other types, including DBNull, use "=". Under the usual ANSI
             ' null rules, "= NULL" matches no row.
             If TypeOf (spParam.Value) Is String Then
-               lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+               lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
-               lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+               lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
          Dim strStatement As String = strSQL
-         If (lststrWhere.Count > 0) Then strStatement &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If (lstWhere.Count > 0) Then strStatement &= " WHERE " & Join(lstWhere.ToArray, " AND ")
          Using scConnection As New SqlConnection(Settings.RmsConnectionString)
             scConnection.Open()
             Using scCommand As New SqlCommand(strStatement, scConnection)
@@ -194,14 +194,14 @@ Partial Friend NotInheritable Class clsDbTransaction
    ByVal ParamArray aspParams() As SqlParameter) As clsDrTransaction
       Dim drRow As clsDrTransaction = Nothing
       Try
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          Const strSQL As String = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [MRSUploaded] FROM [Transaction]"
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-            lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          Dim strStatement As String = strSQL
-         If (lststrWhere.Count > 0) Then strStatement &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If (lstWhere.Count > 0) Then strStatement &= " WHERE " & Join(lstWhere.ToArray, " AND ")
          Using scCommand As New SqlCommand(strStatement, scConnection)
             scCommand.CommandTimeout = 15
             scCommand.Parameters.AddRange(aspParams)
@@ -228,18 +228,18 @@ Partial Friend NotInheritable Class clsDbTransaction
    ByVal ParamArray aspParams() As SqlParameter) As clsDrTransaction
       Dim drRow As clsDrTransaction = Nothing
       Try
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          Const strSQL As String = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [MRSUploaded] FROM [Transaction]"
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
             If TypeOf (spParam.Value) Is String Then
-               lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+               lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
-               lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+               lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
          Dim strStatement As String = strSQL
-         If (lststrWhere.Count > 0) Then strStatement &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If (lstWhere.Count > 0) Then strStatement &= " WHERE " & Join(lstWhere.ToArray, " AND ")
          Using scCommand As New SqlCommand(strStatement, scConnection)
             scCommand.CommandTimeout = 15
             scCommand.Parameters.AddRange(aspParams)
@@ -336,14 +336,14 @@ Partial Friend NotInheritable Class clsDbTransaction
    Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, _
    ByVal ParamArray aspParams() As SqlParameter) As clsDtTransaction
       Try
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          Const strSQL As String = "SELECT [ShipToID], [StoreID], [TransactionNumber], [BatchNumber], [Time], [CustomerID], [CashierID], [Total], [SalesTax], [Comment], [ReferenceNumber], [DBTimeStamp], [Status], [ExchangeID], [ChannelType], [RecallID], [RecallType], [MRSUploaded] FROM [Transaction]"
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-            lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+            lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          Dim strStatement As String = strSQL
-         If (lststrWhere.Count > 0) Then strStatement &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If (lstWhere.Count > 0) Then strStatement &= " WHERE " & Join(lstWhere.ToArray, " AND ")
          Using scCommand As New SqlCommand(strStatement, scConnection)
             scCommand.CommandTimeout = 15
             scCommand.Parameters.AddRange(aspParams)

@@ -143,11 +143,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
           ByVal scConnection As SqlConnection, _
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDsTransactionEntry
-        Dim lststrParamList As List(Of String)
+        Dim lstParamList As List(Of String)
         Dim strWhereClause As String
         Dim strSQL As String
         Try
-            lststrParamList = New List(Of String)
+            lstParamList = New List(Of String)
             strSQL = "SELECT " _
                     & "[Commission], " _
                     & "[Cost], " _
@@ -181,13 +181,13 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 If Not spParameter.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 ' Trim removes "@" from both ends of the name. For example, "@ItemID" becomes
                 ' "[ItemID] = @ItemID".
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next
             ' With no parameters there is no WHERE clause, and every row in the table is
             ' returned.
-            If lststrParamList.Count > 0 Then
+            If lstParamList.Count > 0 Then
                 ' Conditions are combined with AND, so a row must satisfy all of them.
-                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lststrParamList.ToArray, " AND ")
+                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lstParamList.ToArray, " AND ")
                 strSQL &= strWhereClause
             End If
             Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -219,11 +219,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
           ByVal scConnection As SqlConnection, _
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDsTransactionEntry
-        Dim lststrParamList As List(Of String)
+        Dim lstParamList As List(Of String)
         Dim strWhereClause As String
         Dim strSQL As String
         Try
-            lststrParamList = New List(Of String)
+            lstParamList = New List(Of String)
             strSQL = "SELECT " _
                     & "[Commission], " _
                     & "[Cost], " _
@@ -256,15 +256,15 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 ' Only values that are actually of type String get LIKE. Numbers, dates and
                 ' DBNull still use "=".
                 If TypeOf (spParameter.Value) Is String Then
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
                 Else
                     ' A DBNull value compared with "=" matches no rows under ANSI null rules,
                     ' so a NULL column cannot be found through these filters.
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
                 End If
             Next
-            If lststrParamList.Count > 0 Then
-                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lstParamList.ToArray, " AND ")
                 strSQL &= strWhereClause
             End If
             Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection)
@@ -362,12 +362,12 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDbTransactionEntry.clsDrTransactionEntry
 
-        Dim lststrParamList As List(Of String)
+        Dim lstParamList As List(Of String)
         Dim strWhereClause As String
         Dim strSQL As String
         Dim drDataRow As clsDbTransactionEntry.clsDrTransactionEntry = Nothing
         Try
-            lststrParamList = New List(Of String)
+            lstParamList = New List(Of String)
             strSQL = "SELECT " _
                     & "[Commission], " _
                     & "[Cost], " _
@@ -399,10 +399,10 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 If Not spParameter.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 ' For example, "@TransactionNumber" produces "[TransactionNumber] =
                 ' @TransactionNumber".
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next
-            If lststrParamList.Count > 0 Then
-                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lstParamList.ToArray, " AND ")
                 strSQL &= strWhereClause
             End If
             Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -438,12 +438,12 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDbTransactionEntry.clsDrTransactionEntry
 
-        Dim lststrParamList As List(Of String)
+        Dim lstParamList As List(Of String)
         Dim strWhereClause As String
         Dim strSQL As String
         Dim drDataRow As clsDbTransactionEntry.clsDrTransactionEntry = Nothing
         Try
-            lststrParamList = New List(Of String)
+            lstParamList = New List(Of String)
             strSQL = "SELECT " _
                     & "[Commission], " _
                     & "[Cost], " _
@@ -474,13 +474,13 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
             For Each spParameter As SqlParameter In aspParams
                 If Not spParameter.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 If TypeOf (spParameter.Value) Is String Then
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] LIKE " & spParameter.ParameterName)
                 Else
-                    lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                    lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
                 End If
             Next
-            If lststrParamList.Count > 0 Then
-                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lstParamList.ToArray, " AND ")
                 strSQL &= strWhereClause
             End If
             Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)
@@ -694,11 +694,11 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
           ByVal ParamArray aspParams() As SqlParameter _
       ) As clsDbTransactionEntry.clsDtTransactionEntry
 
-        Dim lststrParamList As List(Of String)
+        Dim lstParamList As List(Of String)
         Dim strWhereClause As String
         Dim strSQL As String
         Try
-            lststrParamList = New List(Of String)
+            lstParamList = New List(Of String)
             strSQL = "SELECT " _
                     & "[Commission], " _
                     & "[Cost], " _
@@ -730,10 +730,10 @@ Partial Friend NotInheritable Class clsDbTransactionEntry
                 If Not spParameter.ParameterName.StartsWith("@") Then Throw New System.ApplicationException("Parameter name missing leading '@'. Parameter: " & spParameter.ParameterName)
                 ' Parameter names must be real column names, because the column part of each
                 ' condition comes only from the name.
-                lststrParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
+                lstParamList.Add("[" & spParameter.ParameterName.Trim("@"c) & "] = " & spParameter.ParameterName)
             Next
-            If lststrParamList.Count > 0 Then
-                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lststrParamList.ToArray, " AND ")
+            If lstParamList.Count > 0 Then
+                strWhereClause = " WHERE " & Microsoft.VisualBasic.Join(lstParamList.ToArray, " AND ")
                 strSQL &= strWhereClause
             End If
             Using cmdToExecute As SqlCommand = New SqlCommand(strSQL, scConnection, stTransaction)

@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
     Friend Shared Sub Update(ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
         ' This overload opens and closes its own connection, so the update runs on its own and
         ' cannot be part of a caller's transaction.
-        Dim lststrTokens As New List(Of String)
+        Dim lstTokens As New List(Of String)
         Try
             For Each aspParam As SqlParameter In aspParams
                 ' This check sits inside Try, so its ApplicationException is caught below and
@@ -17,12 +17,12 @@ Partial Friend NotInheritable Class clsDbTransactionHold
                 ' The column name is taken from the parameter name, so "@StoreID" becomes
                 ' "[StoreID] = @StoreID". The name goes into the SQL text as written, so it must
                 ' match a TransactionHold column exactly.
-                lststrTokens.Add(("[" & aspParam.ParameterName.TrimStart("@"c) & "] = " & aspParam.ParameterName))
+                lstTokens.Add(("[" & aspParam.ParameterName.TrimStart("@"c) & "] = " & aspParam.ParameterName))
             Next aspParam
             ' At least one parameter is needed. With none, SET is followed directly by WHERE and
             ' SQL Server rejects the statement. A parameter named "@ID" clashes with the key
             ' parameter added below.
-            Dim strSQL As String = "UPDATE [TransactionHold] SET " & String.Join(", ", lststrTokens.ToArray) & " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [TransactionHold] SET " & String.Join(", ", lstTokens.ToArray) & " WHERE [ID] = @ID"
             'Open connection to the database
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 'Open the database connection.
@@ -142,13 +142,13 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
         ' This overload uses the caller's open connection and leaves it open. A connection with a
         ' pending transaction needs the overload that takes stTransaction.
-        Dim lststrTokens As New List(Of String)
+        Dim lstTokens As New List(Of String)
         Try
             For Each aspParam As SqlParameter In aspParams
                 If Not aspParam.ParameterName.StartsWith("@") Then Throw (New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName))
-                lststrTokens.Add(("[" & aspParam.ParameterName.TrimStart("@"c) & "] = " & aspParam.ParameterName))
+                lstTokens.Add(("[" & aspParam.ParameterName.TrimStart("@"c) & "] = " & aspParam.ParameterName))
             Next aspParam
-            Dim strSQL As String = "UPDATE [TransactionHold] SET " & String.Join(", ", lststrTokens.ToArray) & " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [TransactionHold] SET " & String.Join(", ", lstTokens.ToArray) & " WHERE [ID] = @ID"
             'Execute SQL...
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 'Set optional command timeout, if specified...
@@ -243,15 +243,15 @@ Partial Friend NotInheritable Class clsDbTransactionHold
     ''' <exclude/>
     Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, _
         ByVal intID As Integer, ByVal ParamArray aspParams() As SqlParameter)
-        Dim lststrTokens As New List(Of String)
+        Dim lstTokens As New List(Of String)
         Try
             For Each aspParam As SqlParameter In aspParams
                 If Not aspParam.ParameterName.StartsWith("@") Then Throw (New ApplicationException("Parameter name missing leading '@'. Parameter: " & aspParam.ParameterName))
-                lststrTokens.Add(("[" & aspParam.ParameterName.TrimStart("@"c) & "] = " & aspParam.ParameterName))
+                lstTokens.Add(("[" & aspParam.ParameterName.TrimStart("@"c) & "] = " & aspParam.ParameterName))
             Next aspParam
             ' The statement is built the same way as in the other partial-field overloads, but
             ' here it runs inside stTransaction.
-            Dim strSQL As String = "UPDATE [TransactionHold] SET " & String.Join(", ", lststrTokens.ToArray) & " WHERE [ID] = @ID"
+            Dim strSQL As String = "UPDATE [TransactionHold] SET " & String.Join(", ", lstTokens.ToArray) & " WHERE [ID] = @ID"
             'Execute SQL...
             Using scCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 'Set optional command timeout, if specified...

@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry]"
 
@@ -28,15 +28,15 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				' wildcards. Without them the match is on the whole value, but '_' and '[' in the
 				' text still act as pattern characters. Any other value type is compared with '='.
 				If TypeOf spParam.Value Is String Then
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
 			' With no conditions the WHERE keyword is left out entirely, since an empty WHERE
 			' would be invalid SQL.
-			If lststrConditions.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrConditions.ToArray, " AND ")
+			If lstConditions.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
 
 			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry]"
 
@@ -128,10 +128,10 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrConditions.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrConditions.ToArray, " AND ")
+			If lstConditions.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry]"
 
@@ -178,13 +178,13 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
 				If TypeOf spParam.Value Is String Then
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
 				Else
-					lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+					lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 				End If
 			Next
-			If lststrConditions.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrConditions.ToArray, " AND ")
+			If lstConditions.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -326,7 +326,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry]"
 
@@ -334,10 +334,10 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrConditions.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrConditions.ToArray, " AND ")
+			If lstConditions.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
 
 			Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 
 		Try
 
-			Dim lststrConditions As New List(Of String)
+			Dim lstConditions As New List(Of String)
 
 			Dim strSQL As String = "SELECT [ID], [EntryKey], [StoreID], [TransactionHoldID], [RecallID], [Description], [QuantityPurchased], [QuantityOnOrder], [QuantityRTD], [QuantityReserved], [Price], [FullPrice], [PriceSource], [Comment], [DetailID], [Taxable], [ItemID], [SalesRepID], [SerialNumber1], [SerialNumber2], [SerialNumber3], [VoucherNumber], [VoucherExpirationDate], [DBTimeStamp], [DiscountReasonCodeID], [ReturnReasonCodeID], [TaxChangeReasonCodeID], [ItemTaxID], [ComponentQuantityReserved], [TransactionTime], [IsAddMoney], [VoucherID] FROM [TransactionHoldEntry]"
 
@@ -378,10 +378,10 @@ Partial Friend NotInheritable Class clsDbTransactionHoldEntry
 				If Not spParam.ParameterName.StartsWith("@") Then
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				End If
-				lststrConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+				lstConditions.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
-			If lststrConditions.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrConditions.ToArray, " AND ")
+			If lstConditions.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstConditions.ToArray, " AND ")
 			End If
 			' The order text is checked only after the WHERE clause has been built, but still
 			' before any command is created, so a rejected value never reaches the server.

@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				As clsDsVersionHistory
 
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
@@ -31,11 +31,11 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					' Each parameter name also serves as the column name, so "@Version" becomes
 					' "[Version] = @Version". A name that is not a VersionHistory column fails at
 					' the server. Trim drops '@' from both ends only.
-					lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				Next
 				' Conditions are joined with AND. With no parameters there is no WHERE clause and
 				' every row is returned.
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 				' The pattern admits only letters, digits, underscores, whitespace, brackets,
 				' commas and dots. "[Version] DESC, [Date]" passes, while quotes, semicolons,
 				' parentheses and dashes are rejected. The accepted text is pasted into the SQL as
@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				As clsDsVersionHistory
 
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
@@ -96,12 +96,12 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 						' String values are compared with LIKE, so the caller supplies any % or _
 						' wildcards; "1.%" matches every version starting with "1.". Values of any
 						' other type, including DBNull, use equality.
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 					Else
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 					End If
 				Next
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection)
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				As clsDsVersionHistory
 
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
@@ -142,12 +142,12 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				For Each spParam In aspParams
 					If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 					If TypeOf spParam.Value Is String Then
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 					Else
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 					End If
 				Next
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
@@ -283,16 +283,16 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				As clsDsVersionHistory
 
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
 
 				For Each spParam In aspParams
 					If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-					lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				Next
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection)
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				As clsDsVersionHistory
 
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
@@ -331,12 +331,12 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				For Each spParam In aspParams
 					If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 					If TypeOf spParam.Value Is String Then
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 					Else
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 					End If
 				Next
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection)
@@ -407,16 +407,16 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 			GetDataRow = Nothing
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
 
 				For Each spParam In aspParams
 					If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-					lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+					lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 				Next
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 
 			GetDataRowLike = Nothing
 			Try
-				Dim lststrWhereColumns As New List(Of String)
+				Dim lstWhereColumns As New List(Of String)
 				Dim spParam As SqlParameter
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory]"
 
@@ -458,12 +458,12 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				For Each spParam In aspParams
 					If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 					If TypeOf spParam.Value Is String Then
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] LIKE " & spParam.ParameterName)
 					Else
-						lststrWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
+						lstWhereColumns.Add("[" & spParam.ParameterName.Trim("@") & "] = " & spParam.ParameterName)
 					End If
 				Next
-				If lststrWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lststrWhereColumns.ToArray, " AND ")
+				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
 
 
 				Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)

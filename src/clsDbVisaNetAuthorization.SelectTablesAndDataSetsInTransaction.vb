@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
 
         Try
             ' Build the command and the WHERE section of the SQL statement
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = _
              "SELECT [ID], [StoreID], [RequestRecordFormat], [RequestApplicationType], [RequestAcquirerBIN], [RequestMerchantNumber], [RequestStoreNumber], [RequestTerminalNumber], [RequestDeviceCode], [RequestIndustryCode], [RequestCurrencyCode], [RequestCountryCode], [RequestCityCode], [RequestLanguageIndicator], [RequestTimeZoneDifferential], [RequestMerchantCategoryCode], [RequestRequestedACI], [RequestTransactionSequenceNumber], [RequestAuthorizationTransactionCode], [RequestCardholderIdentificationCode], [RequestAccountDataSource], [RequestTrack1Data], [RequestTrack2Data], [RequestManualAccountData], [RequestManualExpirationDate], [RequestCardholderIdentificationData], [RequestReceivingInstitutionID], [RequestTransactionAmount], [RequestSecondaryAmount], [RequestMarketSpecificData], [RequestCardAcceptorData], [RequestReversalTranID], [RequestReversalData], [RequestPurchaseIdentifier], [RequestGroupIIIVersionNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseReturnedACI], [ResponseStoreNumber], [ResponseTerminalNumber], [ResponseAuthorizationSourceCode], [ResponseTransactionSequenceNumber], [ResponseResponseCode], [ResponseApprovalCode], [ResponseLocalTransactionDateTime], [ResponseAuthorizationResponseText], [ResponseAVSResultCode], [ResponseRetrievalReferenceNumber], [ResponseMarketSpecificDataID], [ResponseTransactionID], [ResponseValidationCode], [VisaNetBatchID], [Status], [DBTimeStamp], [RequestSharingGroup], [ResponseSharingGroup], [ResponseSystemTraceAuditNumber], [ResponseHostMessageIdentifier], [ResponseTransactionStatusCode], [SettlementDate], [ResponseApprovedAmount], [ResponseCardLevel] FROM [VisaNetAuthorization]"
 
@@ -202,13 +202,13 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
                 ' Trim removes every "@" at either end, so "@StoreID" becomes the column
                 ' "StoreID". A DBNull value still gets "=", which matches no rows while ANSI_NULLS
                 ' is on.
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & _
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & _
                  spParam.ParameterName)
             Next spParam
             ' Nothing is appended when the list is empty, so the statement stays valid as a plain
             ' SELECT.
-            If lststrWhere.Count > 0 Then _
-             strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scmdSelect As New SqlCommand(strSql, scConnection, stTransaction)
                 With scmdSelect
@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
 
         Try
             ' Build the command and the WHERE section of the SQL statement
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = _
              "SELECT [ID], [StoreID], [RequestRecordFormat], [RequestApplicationType], [RequestAcquirerBIN], [RequestMerchantNumber], [RequestStoreNumber], [RequestTerminalNumber], [RequestDeviceCode], [RequestIndustryCode], [RequestCurrencyCode], [RequestCountryCode], [RequestCityCode], [RequestLanguageIndicator], [RequestTimeZoneDifferential], [RequestMerchantCategoryCode], [RequestRequestedACI], [RequestTransactionSequenceNumber], [RequestAuthorizationTransactionCode], [RequestCardholderIdentificationCode], [RequestAccountDataSource], [RequestTrack1Data], [RequestTrack2Data], [RequestManualAccountData], [RequestManualExpirationDate], [RequestCardholderIdentificationData], [RequestReceivingInstitutionID], [RequestTransactionAmount], [RequestSecondaryAmount], [RequestMarketSpecificData], [RequestCardAcceptorData], [RequestReversalTranID], [RequestReversalData], [RequestPurchaseIdentifier], [RequestGroupIIIVersionNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseReturnedACI], [ResponseStoreNumber], [ResponseTerminalNumber], [ResponseAuthorizationSourceCode], [ResponseTransactionSequenceNumber], [ResponseResponseCode], [ResponseApprovalCode], [ResponseLocalTransactionDateTime], [ResponseAuthorizationResponseText], [ResponseAVSResultCode], [ResponseRetrievalReferenceNumber], [ResponseMarketSpecificDataID], [ResponseTransactionID], [ResponseValidationCode], [VisaNetBatchID], [Status], [DBTimeStamp], [RequestSharingGroup], [ResponseSharingGroup], [ResponseSystemTraceAuditNumber], [ResponseHostMessageIdentifier], [ResponseTransactionStatusCode], [SettlementDate], [ResponseApprovedAmount], [ResponseCardLevel] FROM [VisaNetAuthorization]"
 
@@ -261,11 +261,11 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
                  Throw New ApplicationException( _
                   "Parameter name missing leading '@'. Parameter: " & _
                   spParam.ParameterName)
-                lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & _
+                lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & _
                  spParam.ParameterName)
             Next spParam
-            If lststrWhere.Count > 0 Then _
-             strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' The check runs after the WHERE part is built but before anything touches the
             ' database. A refused sort text therefore never reaches the server.
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
 
         Try
             ' Build the command and the WHERE section of the SQL statement
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSql As String = _
              "SELECT [ID], [StoreID], [RequestRecordFormat], [RequestApplicationType], [RequestAcquirerBIN], [RequestMerchantNumber], [RequestStoreNumber], [RequestTerminalNumber], [RequestDeviceCode], [RequestIndustryCode], [RequestCurrencyCode], [RequestCountryCode], [RequestCityCode], [RequestLanguageIndicator], [RequestTimeZoneDifferential], [RequestMerchantCategoryCode], [RequestRequestedACI], [RequestTransactionSequenceNumber], [RequestAuthorizationTransactionCode], [RequestCardholderIdentificationCode], [RequestAccountDataSource], [RequestTrack1Data], [RequestTrack2Data], [RequestManualAccountData], [RequestManualExpirationDate], [RequestCardholderIdentificationData], [RequestReceivingInstitutionID], [RequestTransactionAmount], [RequestSecondaryAmount], [RequestMarketSpecificData], [RequestCardAcceptorData], [RequestReversalTranID], [RequestReversalData], [RequestPurchaseIdentifier], [RequestGroupIIIVersionNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseReturnedACI], [ResponseStoreNumber], [ResponseTerminalNumber], [ResponseAuthorizationSourceCode], [ResponseTransactionSequenceNumber], [ResponseResponseCode], [ResponseApprovalCode], [ResponseLocalTransactionDateTime], [ResponseAuthorizationResponseText], [ResponseAVSResultCode], [ResponseRetrievalReferenceNumber], [ResponseMarketSpecificDataID], [ResponseTransactionID], [ResponseValidationCode], [VisaNetBatchID], [Status], [DBTimeStamp], [RequestSharingGroup], [ResponseSharingGroup], [ResponseSystemTraceAuditNumber], [ResponseHostMessageIdentifier], [ResponseTransactionStatusCode], [SettlementDate], [ResponseApprovedAmount], [ResponseCardLevel] FROM [VisaNetAuthorization]"
 
@@ -322,17 +322,17 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
                 ' DbType. A DBNull value takes the "=" branch and matches no rows while ANSI_NULLS
                 ' is on.
                 If TypeOf spParam.Value Is String Then
-                    lststrWhere.Add( _
+                    lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & _
                      spParam.ParameterName)
                 Else
-                    lststrWhere.Add( _
+                    lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] = " & _
                      spParam.ParameterName)
                 End If
             Next spParam
-            If lststrWhere.Count > 0 Then _
-             strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then _
+             strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using scmdSelect As New SqlCommand(strSql, scConnection, stTransaction)
                 With scmdSelect

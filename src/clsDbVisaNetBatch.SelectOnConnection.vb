@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 		Try
 
 			' Each parameter becomes one "[column] = @param" or "[column] LIKE @param" condition.
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -41,13 +41,13 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 				' The column name comes from the parameter name, so "@StoreID" filters as
 				' "[StoreID] = @StoreID". The name must match a column of VisaNetBatch or the
 				' query fails. Trim also strips any trailing '@' characters.
-				lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+				lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 			Next
 
 			' With no parameters, no WHERE is added and every row of the table is returned.
 			' Filters are joined with AND, so each added parameter narrows the result.
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			' This is appended after the WHERE clause because SQL requires that order. strOrderBy
@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -117,15 +117,15 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 				' Any other type, DBNull included, takes the = branch. Under SQL Server's default
 				' ANSI_NULLS setting, "= NULL" matches no row.
 				If TypeOf prmFilter.Value Is String Then
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
 				Else
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 				End If
 
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			' There is no ORDER BY in this overload, so SQL Server does not guarantee the row
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -177,15 +177,15 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 				End If
 
 				If TypeOf prmFilter.Value Is String Then
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
 				Else
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 				End If
 
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			strSQL &= " ORDER BY " & strOrderBy
@@ -298,7 +298,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -313,11 +313,11 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 				' This overload uses exact match only: String values are compared with = as well,
 				' so % in a value is matched literally.
-				lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+				lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			Using scmdNew As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -366,11 +366,11 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 					Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & prmFilter.ParameterName)
 				End If
 
-				lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+				lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			strSQL &= " ORDER BY " & strOrderBy
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -422,15 +422,15 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 				End If
 
 				If TypeOf prmFilter.Value Is String Then
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
 				Else
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 				End If
 
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			Using scmdNew As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -480,15 +480,15 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 				End If
 
 				If TypeOf prmFilter.Value Is String Then
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] LIKE " & prmFilter.ParameterName)
 				Else
-					lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+					lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 				End If
 
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			strSQL &= " ORDER BY " & strOrderBy
@@ -563,7 +563,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 		Try
 
-			Dim lststrWhere As List(Of String) = New List(Of String)()
+			Dim lstWhere As List(Of String) = New List(Of String)()
 			Dim prmFilter As SqlParameter
 			Dim strSQL As String = "SELECT [ID], [StoreID], [RequestTerminalNumber], [RequestTransmissionDate], " & _
 				"[RequestBatchNumber], [ResponseRecordFormat], [ResponseApplicationType], [ResponseX25RoutingID], " & _
@@ -578,11 +578,11 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 
 				' Exact match only: unlike the Like methods, String values are compared with =
 				' here as well.
-				lststrWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
+				lstWhere.Add("[" & prmFilter.ParameterName.Trim("@"c) & "] = " & prmFilter.ParameterName)
 			Next
 
-			If lststrWhere.Count > 0 Then
-				strSQL &= " WHERE " & Join(lststrWhere.ToArray(), " AND ")
+			If lstWhere.Count > 0 Then
+				strSQL &= " WHERE " & Join(lstWhere.ToArray(), " AND ")
 			End If
 
 			Using scmdNew As New SqlClient.SqlCommand(strSQL, scConnection)

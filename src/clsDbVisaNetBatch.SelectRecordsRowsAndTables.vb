@@ -36,7 +36,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          ' Each parameter name also serves as the column name. "@StoreID" filters on [StoreID], so
          ' a name must match a column of VisaNetBatch exactly, apart from the "@".
          For Each spParam As SqlParameter In aspParams
@@ -51,21 +51,21 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             ' they take the "=" branch.
             If TypeOf spParam.Value Is String Then
                ' Use WHERE-clause for LIKE condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
                ' Use WHERE-clause for = (equality) condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
          Dim strSql As String
          ' With no parameters there is no WHERE clause and every row of the table is returned.
-         If lststrWhere.Count > 0 Then
+         If lstWhere.Count > 0 Then
             ' All conditions must hold together. For "@StoreID" = 3 and "@ResponseBatchNumber" =
             ' "12%" this gives "WHERE [StoreID] = @StoreID AND [ResponseBatchNumber] LIKE
             ' @ResponseBatchNumber".
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          ' Unlike GetDataRowLike, every parameter here is compared with "=", including strings, so
          ' "%" and "_" in a value are matched literally.
          For Each spParam As SqlParameter In aspParams
@@ -212,12 +212,12 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             End If
 
             ' Use WHERE-clause for = (equality) condition
-            lststrWhere.Add( _
+            lstWhere.Add( _
                   "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          Dim strSql As String
-         If lststrWhere.Count > 0 Then
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If lstWhere.Count > 0 Then
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then
                Throw New ApplicationException( _
@@ -301,17 +301,17 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             ' an exact match. Callers add the wildcards themselves, e.g. "12%".
             If TypeOf spParam.Value Is String Then
                ' Use WHERE-clause for LIKE condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
                ' Use WHERE-clause for = (equality) condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
          Dim strSql As String
-         If lststrWhere.Count > 0 Then
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If lstWhere.Count > 0 Then
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          ' Every parameter is compared with "=". A DBNull or Nothing value is sent as-is and also
          ' uses "=".
          For Each spParam As SqlParameter In aspParams
@@ -513,14 +513,14 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             End If
 
             ' Use WHERE-clause for = (equality) condition
-            lststrWhere.Add( _
+            lstWhere.Add( _
                   "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          Dim strSql As String
-         If lststrWhere.Count > 0 Then
+         If lstWhere.Count > 0 Then
             ' Conditions are combined with AND, so each added parameter can only narrow the
             ' result.
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If
@@ -585,7 +585,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          ' Every parameter is compared with "=", as in GetDataTable. Only the Like variants switch
          ' strings to LIKE.
          For Each spParam As SqlParameter In aspParams
@@ -595,12 +595,12 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             End If
 
             ' Use WHERE-clause for = (equality) condition
-            lststrWhere.Add( _
+            lstWhere.Add( _
                   "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
          Next
          Dim strSql As String
-         If lststrWhere.Count > 0 Then
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If lstWhere.Count > 0 Then
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If
@@ -671,7 +671,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then
                Throw New ApplicationException( _
@@ -682,17 +682,17 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             ' "VN". Other value types still use "=".
             If TypeOf spParam.Value Is String Then
                ' Use WHERE-clause for LIKE condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
                ' Use WHERE-clause for = (equality) condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
          Dim strSql As String
-         If lststrWhere.Count > 0 Then
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If lstWhere.Count > 0 Then
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If
@@ -760,7 +760,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                & ", [DBTimeStamp]" _
                & " FROM [VisaNetBatch]"
          ' Append the WHERE clause, if any
-         Dim lststrWhere As New List(Of String)
+         Dim lstWhere As New List(Of String)
          For Each spParam As SqlParameter In aspParams
             If Not spParam.ParameterName.StartsWith("@") Then
                Throw New ApplicationException( _
@@ -770,17 +770,17 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
             ' Strings get LIKE and all other values get "=", the same rule as GetDataTableLike.
             If TypeOf spParam.Value Is String Then
                ' Use WHERE-clause for LIKE condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
             Else
                ' Use WHERE-clause for = (equality) condition
-               lststrWhere.Add( _
+               lstWhere.Add( _
                      "[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
             End If
          Next
          Dim strSql As String
-         If lststrWhere.Count > 0 Then
-            strSql = strSqlSelect & " WHERE " & Join(lststrWhere.ToArray, " AND ")
+         If lstWhere.Count > 0 Then
+            strSql = strSqlSelect & " WHERE " & Join(lstWhere.ToArray, " AND ")
          Else
             strSql = strSqlSelect
          End If

@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 	 ByVal ParamArray aspParams As SqlClient.SqlParameter())
 
 		'Define a generic list of strings to read each parameter name into.
-		Dim lststrParameters As New List(Of String)
+		Dim lstParameters As New List(Of String)
 
 		' The statement depends on the parameter names, so it is built at run time instead of
 		' being a constant.
@@ -549,7 +549,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 				End If
 				' TrimStart removes every leading '@', so @@Name would map to the column
 				' [Name].
-				lststrParameters.Add( _
+				lstParameters.Add( _
 				 "[" & spParam.ParameterName.TrimStart(CType("@", Char)) & _
 				 "] = " & spParam.ParameterName)
 			Next
@@ -557,7 +557,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 			'Define the SQL UPDATE query.
 			strSQL = _
 			 "UPDATE [VisaNetBatch] SET " & _
-			 String.Join(", ", lststrParameters.ToArray()) & _
+			 String.Join(", ", lstParameters.ToArray()) & _
 			 ""
 
 			'Create a new database connection object to connect to the Rms

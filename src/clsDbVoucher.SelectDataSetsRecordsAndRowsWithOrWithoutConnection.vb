@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<remarks>NOTE: Each parameter's name must match a field name in the table.</remarks>
   Friend Shared Function GetDataSet(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       'Build the SQL SELECT statement and WHERE clause from the given parameters
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
@@ -83,11 +83,11 @@ Partial Friend NotInheritable Class clsDbVoucher
         ' The column name is the parameter name with @ stripped from both ends, so "@Balance"
         ' yields "[Balance] = @Balance". The name goes into the SQL text inside brackets, so it
         ' must exactly match a column of [Voucher] or the server rejects the query.
-        lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
       ' With no parameters the WHERE clause is left out and every row of [Voucher] is returned.
       ' Several parameters are joined with AND, so a row must match all of them.
-      If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       'Use a Connection object to access the database
       Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -122,16 +122,16 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<remarks>NOTE: Each parameter's name must match a field name in the table.</remarks>
   Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       'Build the SQL SELECT statement and WHERE clause from the given parameters
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
       For Each spParam As SqlClient.SqlParameter In aspParams
         ' Same rule as GetDataSet: a name without @ would compare the column with itself.
         If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-        lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       ' ORDER BY has to follow the WHERE clause, so it is appended only after the filters are
       ' joined. The sort expression is still checked before any connection is opened.
       CheckOrderBy(strOrderBy)
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<remarks>NOTE: Each parameter's name must match a field name in the table.</remarks>
   Friend Shared Overloads Function GetDataSetLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       'Build the SQL SELECT statement and WHERE clause from the given parameters
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
@@ -177,12 +177,12 @@ Partial Friend NotInheritable Class clsDbVoucher
         ' including Nothing, is compared with =. A DBNull value therefore gives "= @x", which
         ' matches no rows under the default ANSI_NULLS setting.
         If TypeOf (spParam.Value) Is String Then
-          lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       'Use a Connection object to access the database
       Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<remarks>NOTE: Each parameter's name must match a field name in the table.</remarks>
   Friend Shared Overloads Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       'Build the SQL SELECT statement and WHERE clause from the given parameters
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
@@ -224,12 +224,12 @@ Partial Friend NotInheritable Class clsDbVoucher
         ' String values use LIKE with their wildcards, and everything else uses =, as in
         ' GetDataSetLike.
         If TypeOf (spParam.Value) Is String Then
-          lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
       ' Same ordering as the filtered sort: WHERE first, then the checked ORDER BY.
       CheckOrderBy(strOrderBy)
       strSql &= " ORDER BY " & strOrderBy
@@ -342,16 +342,16 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<param name="aspParams">The parameters to apply to the SQL SELECT statement.</param>
   Friend Shared Overloads Function GetRecord(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       'Build the SQL SELECT statement and WHERE clause from the given parameters
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
       For Each spParam As SqlClient.SqlParameter In aspParams
         ' A name without @ would compare the column with itself and match every non-null row.
         If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
-        lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+        lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
       Next
-      If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       'Use a Connection object to access the database
       Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class clsDbVoucher
   '''<param name="aspParams">The parameters to apply to the SQL SELECT statement.</param>
   Friend Shared Overloads Function GetRecordLike(ByVal ParamArray aspParams() As SqlClient.SqlParameter) As clsDsVoucher
     Try
-      Dim lststrWhere As New List(Of String)
+      Dim lstWhere As New List(Of String)
 
       'Build the SQL SELECT statement and WHERE clause from the given parameters
       Dim strSql As String = "SELECT [ID], [StoreID], [Number], [ExpirationDate], [DBTimeStamp], [ItemID], [Balance], [voucheronlineID] FROM [Voucher]"
@@ -391,12 +391,12 @@ Partial Friend NotInheritable Class clsDbVoucher
         If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
         ' String values use LIKE, so % and _ act as wildcards; every other value type uses =.
         If TypeOf (spParam.Value) Is String Then
-          lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] LIKE " & spParam.ParameterName)
         Else
-          lststrWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
+          lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
         End If
       Next
-      If lststrWhere.Count > 0 Then strSql &= " WHERE " & Join(lststrWhere.ToArray, " AND ")
+      If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
       'Use a Connection object to access the database
       Using scConnection As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)

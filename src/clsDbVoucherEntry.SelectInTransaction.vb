@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
     Friend Shared Function GetDataRowLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDrVoucherEntry
         Dim drRow As clsDrVoucherEntry = Nothing
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [VoucherID], [TransactionEntryID], [TenderEntryID], [Date], [Amount], [DBTimeStamp], [TransactionNumber], [voucheronlineID] " & "FROM [VoucherEntry]"
             For Each param As SqlParameter In aspParams
                 ' Each parameter name doubles as the column name, so it must begin with "@". This
@@ -29,14 +29,14 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
                 If TypeOf param.Value Is String Then
                     ' Trim removes "@" from both ends, so "@StoreID" becomes the column [StoreID]
                     ' and the clause reads "[StoreID] LIKE @StoreID".
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next param
             ' Clauses are joined with AND, e.g. "WHERE [StoreID] = @StoreID AND [VoucherID] =
             ' @VoucherID". An empty ParamArray leaves the query unfiltered.
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             ' stTransaction may be Nothing. If the connection has a pending transaction, though,
             ' it must be passed here, or SqlCommand raises InvalidOperationException when
@@ -149,15 +149,15 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
     Friend Shared Function GetDataTable(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
         Dim odDataTable As clsDtVoucherEntry
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [VoucherID], [TransactionEntryID], [TenderEntryID], [Date], [Amount], [DBTimeStamp], [TransactionNumber], [voucheronlineID] " & "FROM [VoucherEntry]"
             For Each param As SqlParameter In aspParams
                 If param.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 End If
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next param
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 15
@@ -182,15 +182,15 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
         Dim odDataTable As clsDtVoucherEntry
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [VoucherID], [TransactionEntryID], [TenderEntryID], [Date], [Amount], [DBTimeStamp], [TransactionNumber], [voucheronlineID] " & "FROM [VoucherEntry]"
             For Each param As SqlParameter In aspParams
                 If param.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 End If
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next param
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' ORDER BY must follow WHERE, so it is appended only once the filter is complete.
             strSQL += " ORDER BY " & strOrderBy
 
@@ -217,19 +217,19 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
     Friend Shared Function GetDataTableLike(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
         Dim odDataTable As clsDtVoucherEntry
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [VoucherID], [TransactionEntryID], [TenderEntryID], [Date], [Amount], [DBTimeStamp], [TransactionNumber], [voucheronlineID] " & "FROM [VoucherEntry]"
             For Each param As SqlParameter In aspParams
                 If param.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 End If
                 If TypeOf param.Value Is String Then
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next param
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 15
@@ -254,19 +254,19 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
     Friend Shared Function GetDataTableLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDtVoucherEntry
         Dim odDataTable As clsDtVoucherEntry
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [VoucherID], [TransactionEntryID], [TenderEntryID], [Date], [Amount], [DBTimeStamp], [TransactionNumber], [voucheronlineID] " & "FROM [VoucherEntry]"
             For Each param As SqlParameter In aspParams
                 If param.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 End If
                 If TypeOf param.Value Is String Then
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] LIKE " & param.ParameterName)
                 Else
-                    lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                    lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
                 End If
             Next param
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' Appended after the WHERE clause, as SQL requires.
             strSQL += " ORDER BY " & strOrderBy
 
@@ -392,15 +392,15 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
     Friend Shared Function GetDataSet(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsVoucherEntry
         Dim odDataSet As clsDsVoucherEntry
         Try
-            Dim lststrWhere As New List(Of String)
+            Dim lstWhere As New List(Of String)
             Dim strSQL As String = "SELECT [ID], [StoreID], [VoucherID], [TransactionEntryID], [TenderEntryID], [Date], [Amount], [DBTimeStamp], [TransactionNumber], [voucheronlineID] " & "FROM [VoucherEntry]"
             For Each param As SqlParameter In aspParams
                 If param.ParameterName.StartsWith("@") = False Then
                     Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & param.ParameterName)
                 End If
-                lststrWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
+                lstWhere.Add("[" & param.ParameterName.Trim("@"c) & "] = " & param.ParameterName)
             Next param
-            If lststrWhere.Count > 0 Then strSQL += " WHERE " & Join(lststrWhere.ToArray, " AND ")
+            If lstWhere.Count > 0 Then strSQL += " WHERE " & Join(lstWhere.ToArray, " AND ")
 
             Using cmdCommand As New SqlCommand(strSQL, scConnection, stTransaction)
                 cmdCommand.CommandTimeout = 15
