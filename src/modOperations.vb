@@ -105,9 +105,8 @@ Module modOperations
                                 (LimitStringLength(ValnevikCustomer.Phone, 30) <> drCustomer.PhoneNumber) OrElse _
                                 (LimitStringLength(ValnevikCustomer.Fax, 30) <> drCustomer.FaxNumber) OrElse _
                                 ((ValnevikCustomer.AccountBalance <> drCustomer.AccountBalance) And Settings.IncludeAccountBalance) Then
-                                    ' decAccountBalance is 0 when IncludeAccountBalance is off, so
-                                    ' an update triggered by any other field also writes 0 to
-                                    ' AccountBalance.
+                                    ' When IncludeAccountBalance is off, an update triggered by
+                                    ' any other field keeps the balance RMS holds.
                                     clsDbCustomer.Update(cn, drCustomer.ID, _
                                         New SqlParameter("@Company", LimitStringLength(ValnevikCustomer.CompanyName, 50)), _
                                         New SqlParameter("@Country", LimitStringLength(ValnevikCustomer.Country, 20)), _
@@ -117,7 +116,7 @@ Module modOperations
                                         New SqlParameter("@Address", LimitStringLength(ValnevikCustomer.Address, 50)), _
                                         New SqlParameter("@City", LimitStringLength(ValnevikCustomer.City, 50)), _
                                         New SqlParameter("@Zip", LimitStringLength(ValnevikCustomer.Postcode, 15)), _
-                                        New SqlParameter("@AccountBalance", decAccountBalance), _
+                                        New SqlParameter("@AccountBalance", If(Settings.IncludeAccountBalance, decAccountBalance, drCustomer.AccountBalance)), _
                                         New SqlParameter("@Title", LimitStringLength(ValnevikCustomer.Salutation, 20)), _
                                         New SqlParameter("@EmailAddress", LimitStringLength(ValnevikCustomer.Email, 255)), _
                                         New SqlParameter("@PhoneNumber", LimitStringLength(ValnevikCustomer.Phone, 30)), _

@@ -122,13 +122,13 @@ Public Class SyncCustomersTests
         Assert.Equal("0/1/1", Counts(Entry(RunSync(), "CustomersToRms")))
         Assert.Equal(75.25D, CDec(CustomerRow("[Company] = 'Harbour Cafe'")("AccountBalance")))
 
-        ' Without it a changed balance alone is skipped, and an update for another field writes 0.
+        ' Without it a changed balance alone is skipped, and an update for another field keeps RMS's balance.
         stSettings.IncludeAccountBalance = False
         clsStandIns.CompanyExecute("UPDATE Customers SET CurrentBalance = 10 WHERE Name = 'Harbour Cafe'")
         Assert.Equal("0/0/2", Counts(Entry(RunSync(), "CustomersToRms")))
         clsStandIns.CompanyExecute("UPDATE Customers SET Fax = '1' WHERE Name = 'Harbour Cafe'")
         Assert.Equal("0/1/1", Counts(Entry(RunSync(), "CustomersToRms")))
-        Assert.Equal(0D, CDec(CustomerRow("[Company] = 'Harbour Cafe'")("AccountBalance")))
+        Assert.Equal(75.25D, CDec(CustomerRow("[Company] = 'Harbour Cafe'")("AccountBalance")))
     End Sub
 
     <Fact>
