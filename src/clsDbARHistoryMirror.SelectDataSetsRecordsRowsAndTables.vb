@@ -200,7 +200,8 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
     ''' <summary>
     ''' Uses the caller's connection and leaves it undisposed. SqlDataAdapter.Fill opens a
     ''' closed connection and closes it again, so the connection may be passed in open or
-    ''' closed. If it is open, any transaction on it must be set by the caller.
+    ''' closed. If a local transaction is pending on it, SqlClient refuses this command, which
+    ''' has none; use the overload that takes stTransaction instead.
     ''' </summary>
     Friend Shared Function GetDataRow(ByVal scConnection As SqlConnection) As clsDrARHistoryMirror
         Dim drData As clsDrARHistoryMirror = Nothing
