@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
 
       ' With no parameters the SET list is empty and the statement fails at the server. That error
       ' is wrapped in an ApplicationException below.
-      strSQL = "UPDATE [NORLELIA_DCCTable] SET " & String.Join(", ", lstSets.ToArray) & ""
+      strSQL = "UPDATE [NORLELIA_DCCTable] SET " & String.Join(", ", lstSets.ToArray) & If(lstSets.Contains("[TransactionNo] = @TransactionNo"), " WHERE [TransactionNo] = @TransactionNo", "")
 
       ' The command joins the caller's transaction, so the connection must be open and belong to
       ' that transaction. Commit or rollback is left to the caller.

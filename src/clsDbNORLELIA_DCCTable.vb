@@ -434,7 +434,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ByVal strCardReadMethod As String, _
          ByVal strCustCurrNumericCode As String)
 
-      ' Every column, including TransactionNo, is written from the arguments. Nothing for an
+      ' Every column of the row with the given TransactionNo is written from the arguments. Nothing for an
       ' optional column sets it to NULL rather than leaving its current value.
       Const strSql As String = "UPDATE [NORLELIA_DCCTable] SET " & _
             "[TransactionNo] = @TransactionNo, " & _
@@ -448,7 +448,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
             "[Field2] = @Field2, " & _
             "[ConvRate] = @ConvRate, " & _
             "[CardReadMethod] = @CardReadMethod, " & _
-            "[CustCurrNumericCode] = @CustCurrNumericCode"
+            "[CustCurrNumericCode] = @CustCurrNumericCode WHERE [TransactionNo] = @TransactionNo"
 
       ' This call uses a connection of its own, so the update runs outside any caller's
       ' transaction.
@@ -567,7 +567,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ' [NORLELIA_DCCTable] SET [Amount] = @Amount, [ConvRate] = @ConvRate", and "@@Amount" gives
          ' "[Amount] = @@Amount". Passing the same name twice puts that column twice in SET, which
          ' SQL Server rejects.
-         strSql = "UPDATE [NORLELIA_DCCTable] SET " & strSqlColumns & ""
+         strSql = "UPDATE [NORLELIA_DCCTable] SET " & strSqlColumns & If(lstrColumns.Contains("[TransactionNo] = @TransactionNo"), " WHERE [TransactionNo] = @TransactionNo", "")
 
          'Open connection.
          Using cnDb As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -643,7 +643,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ByVal strCardReadMethod As String, _
          ByVal strCustCurrNumericCode As String)
 
-      ' Every column, including TransactionNo, is overwritten. An optional argument passed as
+      ' Every column of the row with the given TransactionNo is overwritten. An optional argument passed as
       ' Nothing sets that column to NULL.
       Const strSql As String = "UPDATE [NORLELIA_DCCTable] SET " & _
             "[TransactionNo] = @TransactionNo, " & _
@@ -657,7 +657,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
             "[Field2] = @Field2, " & _
             "[ConvRate] = @ConvRate, " & _
             "[CardReadMethod] = @CardReadMethod, " & _
-            "[CustCurrNumericCode] = @CustCurrNumericCode"
+            "[CustCurrNumericCode] = @CustCurrNumericCode WHERE [TransactionNo] = @TransactionNo"
 
       ' scConnection must be open and must not have a pending local transaction, or SqlClient
       ' rejects the command. Only the command is disposed here.
@@ -761,7 +761,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ' Each entry becomes "[name without leading '@'] = @name". For example, "@TxnDate" gives
          ' "UPDATE [NORLELIA_DCCTable] SET [TxnDate] = @TxnDate". A repeated name puts the column
          ' twice in SET, which SQL Server rejects.
-         strSql = "UPDATE [NORLELIA_DCCTable] SET " & strSqlColumns & ""
+         strSql = "UPDATE [NORLELIA_DCCTable] SET " & strSqlColumns & If(lstrColumns.Contains("[TransactionNo] = @TransactionNo"), " WHERE [TransactionNo] = @TransactionNo", "")
 
          'Create command.
          Using cmdDb As New SqlCommand(strSql, scConnection)
@@ -827,7 +827,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ByVal strCardReadMethod As String, _
          ByVal strCustCurrNumericCode As String)
 
-      ' Every column, including TransactionNo, is overwritten. An optional argument passed as
+      ' Every column of the row with the given TransactionNo is overwritten. An optional argument passed as
       ' Nothing sets that column to NULL.
       Const strSql As String = "UPDATE [NORLELIA_DCCTable] SET " & _
             "[TransactionNo] = @TransactionNo, " & _
@@ -841,7 +841,7 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
             "[Field2] = @Field2, " & _
             "[ConvRate] = @ConvRate, " & _
             "[CardReadMethod] = @CardReadMethod, " & _
-            "[CustCurrNumericCode] = @CustCurrNumericCode"
+            "[CustCurrNumericCode] = @CustCurrNumericCode WHERE [TransactionNo] = @TransactionNo"
 
       ' stTransaction must belong to scConnection and still be active. On failure the exception is
       ' wrapped, and commit or rollback is left to the caller.
