@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                 alSetFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
             Dim strSQL As String = "UPDATE [VisaNetBatch] " & _
-             "SET " & String.Join(", ", alSetFields.ToArray) & ""
+             "SET " & String.Join(", ", alSetFields.ToArray) & If(alSetFields.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             Using scUpdate As New SqlClient.SqlCommand(strSQL, scConnection)
                 scUpdate.CommandTimeout = 15
                 ' AddRange attaches the caller's own parameter objects to this command. A
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
                 alSetFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
             Dim strSQL As String = "UPDATE [VisaNetBatch] " & _
-             "SET " & String.Join(", ", alSetFields.ToArray) & ""
+             "SET " & String.Join(", ", alSetFields.ToArray) & If(alSetFields.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             Using scUpdate As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scUpdate.CommandTimeout = 15
                 ' The caller's parameter objects now belong to this command and cannot be added to

@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class clsDbVisaNetBatch
 			strSQL = _
 			 "UPDATE [VisaNetBatch] SET " & _
 			 String.Join(", ", lstParameters.ToArray()) & _
-			 ""
+			 If(lstParameters.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
 			'Create a new database connection object to connect to the Rms
 			' database, using the connection string from the settings.
