@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
 			Next ' spParam
 			' With no parameters the SET list is empty and the statement fails on execute,
 			' surfacing as the wrapped exception.
-			Dim strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET " & String.Join(", ", lstrColumns.ToArray) & ""
+			Dim strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET " & String.Join(", ", lstrColumns.ToArray) & If(lstrColumns.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
 			Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 				scConnection.Open()
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				lstrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next ' spParam
-			Dim strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET " & String.Join(", ", lstrColumns.ToArray) & ""
+			Dim strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET " & String.Join(", ", lstrColumns.ToArray) & If(lstrColumns.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
 			' Runs on the caller's open connection, which stays open after the call.
 			Using scCommand As New SqlClient.SqlCommand(strSql, scConnection)
@@ -520,7 +520,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
 				If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
 				lstrColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
 			Next ' spParam
-			Dim strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET " & String.Join(", ", lstrColumns.ToArray) & ""
+			Dim strSql As String = "UPDATE [NORLELIA_ChangedTenders] SET " & String.Join(", ", lstrColumns.ToArray) & If(lstrColumns.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
 			' Enlisted in the caller's transaction; committing or rolling back remains the
 			' caller's job.
