@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbRecordDeletedLog
             Next
 
             ' Compile the query string
-            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET " & String.Join(", ", aQuerySet.ToArray) & ""
+            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET " & String.Join(", ", aQuerySet.ToArray) & If(aQuerySet.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' Execute query
             Using scConn As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class clsDbRecordDeletedLog
             Next
 
             ' Compile the query string
-            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET " & String.Join(", ", aQuerySet.ToArray) & ""
+            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET " & String.Join(", ", aQuerySet.ToArray) & If(aQuerySet.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' Execute query
             Using scComm As New SqlClient.SqlCommand(strSQLUpdate, scConnection)
@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class clsDbRecordDeletedLog
             Next
 
             ' Compile the query string
-            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET " & String.Join(", ", aQuerySet.ToArray) & ""
+            Dim strSQLUpdate As String = "UPDATE [RecordDeletedLog] SET " & String.Join(", ", aQuerySet.ToArray) & If(aQuerySet.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' Execute query
             Using scComm As New SqlClient.SqlCommand(strSQLUpdate, scConnection, stTransaction)
