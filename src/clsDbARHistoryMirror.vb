@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             ' build the SQL
-            Dim strSql As String = "UPDATE [ARHistoryMirror] SET " & String.Join(", ", lstSets.ToArray) & ""
+            Dim strSql As String = "UPDATE [ARHistoryMirror] SET " & String.Join(", ", lstSets.ToArray) & If(lstSets.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' run SQL
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             ' build the SQL
-            Dim strSql As String = "UPDATE [ARHistoryMirror] SET " & String.Join(", ", lstSets.ToArray) & ""
+            Dim strSql As String = "UPDATE [ARHistoryMirror] SET " & String.Join(", ", lstSets.ToArray) & If(lstSets.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' run SQL
             Using scupdate As New SqlCommand(strSql, scConnection)
@@ -421,7 +421,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Next
 
             ' build the SQL
-            Dim strSql As String = "UPDATE [ARHistoryMirror] SET " & String.Join(", ", lstSets.ToArray) & ""
+            Dim strSql As String = "UPDATE [ARHistoryMirror] SET " & String.Join(", ", lstSets.ToArray) & If(lstSets.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' run SQL
             Using scupdate As New SqlCommand(strSql, scConnection, stTransaction)
