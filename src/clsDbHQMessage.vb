@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
             Next ' spCurrent [aspParams]
 
             ' Construct UPDATE command.
-            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & ""
+            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & If(lstSetList.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' Open connection to database.
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
             Next ' spCurrent [aspParams]
 
             ' Construct UPDATE command.
-            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & ""
+            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & If(lstSetList.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' Define UPDATE command.
             Using scCommand As New SqlCommand(strSqlUpdate, scConnection)
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class clsDbHQMessage
             Next ' spCurrent [aspParams]
 
             ' Construct UPDATE command.
-            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & ""
+            strSqlUpdate = "UPDATE [HQMessage] SET " & String.Join(", ", lstSetList.ToArray) & If(lstSetList.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' Define UPDATE command.
             Using scCommand As New SqlCommand(strSqlUpdate, scConnection, stTransaction)
