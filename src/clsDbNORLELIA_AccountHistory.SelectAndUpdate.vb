@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 #Region " SQL Update Row "
 
     ''' <summary>
-    ''' Update the rows in the NORLELIA_AccountHistory table.
+    ''' Update the row with the given ID in the NORLELIA_AccountHistory table.
     ''' </summary>
     ''' <param name="scConnection">A SqlConnection object.</param>
     ''' <param name="intID">A value to assign to ID.</param>
@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
         ' The statement sets all 29 columns from the parameters, so a field passed as null is
         ' written as NULL, not left unchanged. To change only some columns, use the ParamArray
         ' overload.
-        Const strSql As String = "UPDATE [NORLELIA_AccountHistory] SET [ID] = @ID, [CashierID] = @CashierID, [CustomerID] = @CustomerID, [TransactionNumber] = @TransactionNumber, [TransactionType] = @TransactionType, [Time] = @Time, [AccountNumber] = @AccountNumber, [ExpiryDate] = @ExpiryDate, [Amount] = @Amount, [Gratuity] = @Gratuity, [CashBack] = @CashBack, [Street] = @Street, [Zip] = @Zip, [ResultCode] = @ResultCode, [AVSResultCode] = @AVSResultCode, [CVVResultCode] = @CVVResultCode, [CustomText1] = @CustomText1, [CustomText2] = @CustomText2, [CustomText3] = @CustomText3, [CustomText4] = @CustomText4, [CustomText5] = @CustomText5, [CustomNumber1] = @CustomNumber1, [CustomNumber2] = @CustomNumber2, [CustomNumber3] = @CustomNumber3, [CustomNumber4] = @CustomNumber4, [CustomNumber5] = @CustomNumber5, [CustomStatus] = @CustomStatus, [Signature] = @Signature, [LastUpdated] = @LastUpdated"
+        Const strSql As String = "UPDATE [NORLELIA_AccountHistory] SET [ID] = @ID, [CashierID] = @CashierID, [CustomerID] = @CustomerID, [TransactionNumber] = @TransactionNumber, [TransactionType] = @TransactionType, [Time] = @Time, [AccountNumber] = @AccountNumber, [ExpiryDate] = @ExpiryDate, [Amount] = @Amount, [Gratuity] = @Gratuity, [CashBack] = @CashBack, [Street] = @Street, [Zip] = @Zip, [ResultCode] = @ResultCode, [AVSResultCode] = @AVSResultCode, [CVVResultCode] = @CVVResultCode, [CustomText1] = @CustomText1, [CustomText2] = @CustomText2, [CustomText3] = @CustomText3, [CustomText4] = @CustomText4, [CustomText5] = @CustomText5, [CustomNumber1] = @CustomNumber1, [CustomNumber2] = @CustomNumber2, [CustomNumber3] = @CustomNumber3, [CustomNumber4] = @CustomNumber4, [CustomNumber5] = @CustomNumber5, [CustomStatus] = @CustomStatus, [Signature] = @Signature, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
         Try
             ' scConnection belongs to the caller and must already be open. This method neither
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 
             ' If aspParams is empty, the statement ends at "SET " and fails on the server. That
             ' error comes back wrapped in the ApplicationException below.
-            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lstUpdateStatementParams.ToArray) & ""
+            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lstUpdateStatementParams.ToArray) & If(lstUpdateStatementParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' scConnection belongs to the caller and must already be open. This method neither
             ' opens nor closes it.
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
         End Try
     End Sub
     ''' <summary>
-    ''' Update the rows in the NORLELIA_AccountHistory table within the specified transaction.
+    ''' Update the row with the given ID in the NORLELIA_AccountHistory table within the specified transaction.
     ''' </summary>
     ''' <param name="scConnection">A SqlConnection object.</param>
     ''' <param name="stTransaction">A SqlTransaction object that will apply to this operation.</param>
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
         ' The statement sets all 29 columns from the parameters, so a field passed as null is
         ' written as NULL, not left unchanged. To change only some columns, use the ParamArray
         ' overload.
-        Const strSql As String = "UPDATE [NORLELIA_AccountHistory] SET [ID] = @ID, [CashierID] = @CashierID, [CustomerID] = @CustomerID, [TransactionNumber] = @TransactionNumber, [TransactionType] = @TransactionType, [Time] = @Time, [AccountNumber] = @AccountNumber, [ExpiryDate] = @ExpiryDate, [Amount] = @Amount, [Gratuity] = @Gratuity, [CashBack] = @CashBack, [Street] = @Street, [Zip] = @Zip, [ResultCode] = @ResultCode, [AVSResultCode] = @AVSResultCode, [CVVResultCode] = @CVVResultCode, [CustomText1] = @CustomText1, [CustomText2] = @CustomText2, [CustomText3] = @CustomText3, [CustomText4] = @CustomText4, [CustomText5] = @CustomText5, [CustomNumber1] = @CustomNumber1, [CustomNumber2] = @CustomNumber2, [CustomNumber3] = @CustomNumber3, [CustomNumber4] = @CustomNumber4, [CustomNumber5] = @CustomNumber5, [CustomStatus] = @CustomStatus, [Signature] = @Signature, [LastUpdated] = @LastUpdated"
+        Const strSql As String = "UPDATE [NORLELIA_AccountHistory] SET [ID] = @ID, [CashierID] = @CashierID, [CustomerID] = @CustomerID, [TransactionNumber] = @TransactionNumber, [TransactionType] = @TransactionType, [Time] = @Time, [AccountNumber] = @AccountNumber, [ExpiryDate] = @ExpiryDate, [Amount] = @Amount, [Gratuity] = @Gratuity, [CashBack] = @CashBack, [Street] = @Street, [Zip] = @Zip, [ResultCode] = @ResultCode, [AVSResultCode] = @AVSResultCode, [CVVResultCode] = @CVVResultCode, [CustomText1] = @CustomText1, [CustomText2] = @CustomText2, [CustomText3] = @CustomText3, [CustomText4] = @CustomText4, [CustomText5] = @CustomText5, [CustomNumber1] = @CustomNumber1, [CustomNumber2] = @CustomNumber2, [CustomNumber3] = @CustomNumber3, [CustomNumber4] = @CustomNumber4, [CustomNumber5] = @CustomNumber5, [CustomStatus] = @CustomStatus, [Signature] = @Signature, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
         Try
             ' While the connection has a pending transaction, a command without that transaction
@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
 
             ' If aspParams is empty, the statement ends at "SET " and fails on the server. That
             ' error comes back wrapped in the ApplicationException below.
-            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lstUpdateStatementParams.ToArray) & ""
+            Dim strSql As String = "UPDATE [NORLELIA_AccountHistory] SET " & String.Join(", ", lstUpdateStatementParams.ToArray) & If(lstUpdateStatementParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' While the connection has a pending transaction, a command without that transaction
             ' throws on execute. stTransaction must therefore be the transaction open on
