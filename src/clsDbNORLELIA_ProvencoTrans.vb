@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
     Friend Shared Sub Update(ByVal intID As Integer, ByVal intProvencoTransNo As Integer?, ByVal intRMSTransactionNo As Integer?, ByVal strRctData As String, ByVal intProFlag As Integer?)
         Try
 
-            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET [ID] = @ID, [ProvencoTransNo] = @ProvencoTransNo, [RMSTransactionNo] = @RMSTransactionNo, [RctData] = @RctData, [ProFlag] = @ProFlag"
+            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET [ID] = @ID, [ProvencoTransNo] = @ProvencoTransNo, [RMSTransactionNo] = @RMSTransactionNo, [RctData] = @RctData, [ProFlag] = @ProFlag WHERE [ID] = @ID"
             Using scConnection As New System.Data.SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
 
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
             Next
             ' With no parameters the statement ends in "SET ", which the server rejects. That
             ' error comes back wrapped in the ApplicationException below.
-            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET " & String.Join(", ", aList.ToArray) & ""
+            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET " & String.Join(", ", aList.ToArray) & If(aList.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             Using scConnection As New System.Data.SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
 
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal intID As Integer, ByVal intProvencoTransNo As Integer?, ByVal intRMSTransactionNo As Integer?, ByVal strRctData As String, ByVal intProFlag As Integer?)
         Try
 
-            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET [ID] = @ID, [ProvencoTransNo] = @ProvencoTransNo, [RMSTransactionNo] = @RMSTransactionNo, [RctData] = @RctData, [ProFlag] = @ProFlag"
+            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET [ID] = @ID, [ProvencoTransNo] = @ProvencoTransNo, [RMSTransactionNo] = @RMSTransactionNo, [RctData] = @RctData, [ProFlag] = @ProFlag WHERE [ID] = @ID"
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15
 
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 aList.Add("[" & spParam.ParameterName.TrimStart("@") & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET " & String.Join(", ", aList.ToArray) & ""
+            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET " & String.Join(", ", aList.ToArray) & If(aList.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15
 
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal stTransaction As SqlClient.SqlTransaction, ByVal intID As Integer, ByVal intProvencoTransNo As Integer?, ByVal intRMSTransactionNo As Integer?, ByVal strRctData As String, ByVal intProFlag As Integer?)
         Try
 
-            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET [ID] = @ID, [ProvencoTransNo] = @ProvencoTransNo, [RMSTransactionNo] = @RMSTransactionNo, [RctData] = @RctData, [ProFlag] = @ProFlag"
+            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET [ID] = @ID, [ProvencoTransNo] = @ProvencoTransNo, [RMSTransactionNo] = @RMSTransactionNo, [RctData] = @RctData, [ProFlag] = @ProFlag WHERE [ID] = @ID"
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
 
@@ -276,7 +276,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
                 If Not spParam.ParameterName.StartsWith("@") Then Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & spParam.ParameterName)
                 aList.Add("[" & spParam.ParameterName.TrimStart("@") & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET " & String.Join(", ", aList.ToArray) & ""
+            Dim strSQL As String = "UPDATE [NORLELIA_ProvencoTrans] SET " & String.Join(", ", aList.ToArray) & If(aList.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             Using scCommand As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
                 scCommand.CommandTimeout = 15
 
