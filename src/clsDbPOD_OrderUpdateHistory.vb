@@ -134,13 +134,13 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
   ''' Update a record in table "POD_OrderUpdateHistory".
   ''' </summary>
   Friend Overloads Shared Sub Update(intID As Integer, dtLastUpdated As Nullable(Of DateTime), intRMSID As Integer)
-    ' There is no WHERE clause, so every row in the table gets these three values, ID included.
+    ' Only the row whose ID is intID gets these three values.
     Try
       'Update query.
       Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " &
                                   "[ID] = @ID, " &
                                   "[LastUpdated] = @LastUpdated, " &
-                                  "[RMSID] = @RMSID"
+                                  "[RMSID] = @RMSID WHERE [ID] = @ID"
       'Connection object.
       Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         scConnection.Open()
@@ -186,9 +186,9 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
         ' name between brackets.
         alColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
       Next
-      ' Like the fixed overload, this has no WHERE clause, so the listed columns are set on every
-      ' row.
-      Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " & String.Join(", ", alColumns.ToArray()) & ""
+      ' Like the fixed overload, this sets only the row with the given @ID. Without an @ID
+      ' parameter there is no WHERE clause, so the listed columns are set on every row.
+      Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " & String.Join(", ", alColumns.ToArray()) & If(alColumns.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
       'Connection object.
       Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
         scConnection.Open()
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
       Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " &
                                   "[ID] = @ID, " &
                                   "[LastUpdated] = @LastUpdated, " &
-                                  "[RMSID] = @RMSID"
+                                  "[RMSID] = @RMSID WHERE [ID] = @ID"
       'Command object.
       Using scCommand As New SqlClient.SqlCommand(strQuery, scConnection)
         scCommand.CommandTimeout = 15
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
         End If
         alColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
       Next
-      Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " & String.Join(", ", alColumns.ToArray()) & ""
+      Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " & String.Join(", ", alColumns.ToArray()) & If(alColumns.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
       'Command object.
       Using scCommand As New SqlClient.SqlCommand(strQuery, scConnection)
         scCommand.CommandTimeout = 15
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
       Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " &
                                   "[ID] = @ID, " &
                                   "[LastUpdated] = @LastUpdated, " &
-                                  "[RMSID] = @RMSID"
+                                  "[RMSID] = @RMSID WHERE [ID] = @ID"
       'Command object.
       Using scCommand As New SqlClient.SqlCommand(strQuery, scConnection, stTransaction)
         scCommand.CommandTimeout = 15
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
         End If
         alColumns.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
       Next
-      Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " & String.Join(", ", alColumns.ToArray()) & ""
+      Dim strQuery As String = "UPDATE [POD_OrderUpdateHistory] SET " & String.Join(", ", alColumns.ToArray()) & If(alColumns.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
       'Command object.
       Using scCommand As New SqlClient.SqlCommand(strQuery, scConnection, stTransaction)
         scCommand.CommandTimeout = 15
