@@ -120,13 +120,13 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
 #Region " Database Access Methods - Update "
 
     ''' <summary>
-    ''' Update all columns of the rows in the table. 
+    ''' Update all columns of the row with the given ID. 
     ''' </summary>
     ''' <remarks></remarks>
     Friend Shared Sub Update(intID As Int32, intUserID As Int32, strLayoutField As String, dtLastUpdated As DateTime)
         Try
             ' Setup the SQL update statement 
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET [ID] = @ID, [UserID] = @UserID, [LayoutField] = @LayoutField, [LastUpdated] = @LastUpdated"
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET [ID] = @ID, [UserID] = @UserID, [LayoutField] = @LayoutField, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
             Using scConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' supplied.
                 lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & ""
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & If(lstFields.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             Using scConn As New SqlClient.SqlConnection(Settings.RmsConnectionString)
                 scConn.Open()
@@ -192,14 +192,14 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
 
 
     ''' <summary>
-    ''' Update all columns of the rows in the table. This variant uses caller provided 
+    ''' Update all columns of the row with the given ID. This variant uses caller provided 
     ''' connection object. The update will not be part of a transaction. 
     ''' </summary>
     ''' <remarks></remarks>
     Friend Shared Sub Update(scConnection As SqlClient.SqlConnection, intID As Int32, intUserID As Int32, strLayoutField As String, dtLastUpdated As DateTime)
         Try
             ' Setup the SQL update statement 
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET [ID] = @ID, [UserID] = @UserID, [LayoutField] = @LayoutField, [LastUpdated] = @LastUpdated"
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET [ID] = @ID, [UserID] = @UserID, [LayoutField] = @LayoutField, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
             ' The connection must already be open and stays open afterwards. It must not carry a
             ' pending local transaction; use the overload that takes one.
             Using scCmd As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' parameter must be supplied.
                 lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & ""
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & If(lstFields.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             ' The connection must already be open and stays open afterwards. It must not carry a
             ' pending local transaction.
             Using scCmd As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
 
 
     ''' <summary>
-    ''' Update all columns of the rows in the table. This variant uses 
+    ''' Update all columns of the row with the given ID. This variant uses 
     ''' caller provided connection object and optional transaction object. If you provide
     ''' a transaction object, the update will be part of the caller's transaction(s). If 
     ''' transaction object is Nothing, the update will not be part of a transaction. 
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
     Friend Shared Sub Update(scConnection As SqlClient.SqlConnection, stTransaction As SqlClient.SqlTransaction, intID As Int32, intUserID As Int32, strLayoutField As String, dtLastUpdated As DateTime)
         Try
             ' Setup the SQL update statement 
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET [ID] = @ID, [UserID] = @UserID, [LayoutField] = @LayoutField, [LastUpdated] = @LastUpdated"
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET [ID] = @ID, [UserID] = @UserID, [LayoutField] = @LayoutField, [LastUpdated] = @LastUpdated WHERE [ID] = @ID"
             ' When given, stTransaction must belong to scConnection. Commit or rollback stays with
             ' the caller.
             Using scCmd As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -304,7 +304,7 @@ Partial Friend NotInheritable Class clsDbPOP_AdvItemUpdateLayout
                 ' below, so they cannot be reused in a later call.
                 lstFields.Add("[" & spParam.ParameterName.TrimStart("@"c) & "] = " & spParam.ParameterName)
             Next
-            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & ""
+            Dim strSQL As String = "UPDATE [POP_AdvItemUpdateLayout] SET " & String.Join(", ", lstFields.ToArray) & If(lstFields.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
             ' When given, stTransaction must belong to scConnection. Commit or rollback stays with
             ' the caller.
             Using scCmd As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
