@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
     ''' ----------------------------------------------------------------------------------------------------
     ''' <summary>
-    ''' Updates all records in the table "POP_FilterDetails" using default connection credentials.
+    ''' Updates the record with the given ID in the table "POP_FilterDetails" using default connection credentials.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal intID As Integer, _
                                     ByVal intFilterType As Integer, _
@@ -200,7 +200,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                                     ByVal strSelectedAdvFilter As String, _
                                     ByVal dtLastUpdated As DateTime)
 
-        ' There is no WHERE clause, so every row in the table gets these values, including ID.
+        ' Only the row whose ID is intID gets these values.
         ' With no row present, zero rows are affected and no error is raised. The row count from
         ' ExecuteNonQuery is not checked, so Insert must have run first.
         Dim strSQL As String = _
@@ -210,7 +210,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 "[SelectedFilter] = @SelectedFilter, " & _
                 "[FilterName] = @FilterName, " & _
                 "[SelectedAdvFilter] = @SelectedAdvFilter, " & _
-                "[LastUpdated] = @LastUpdated"
+                "[LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
         Try
 
@@ -265,8 +265,8 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
-        ' Each parameter both names the column to set and supplies its value. There is still no
-        ' WHERE, so these columns change on every row.
+        ' Each parameter both names the column to set and supplies its value. With an @ID
+        ' parameter only that row changes; without one there is no WHERE and every row changes.
         Dim liParams As New List(Of String)
 
         Try
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
             ' With no parameters, the statement ends at "SET " and the server rejects it. The
             ' resulting SqlException comes back wrapped in ApplicationException.
             Dim strSQL As String = _
-                "UPDATE [POP_FilterDetails] SET " & String.Join(", ", liParams.ToArray) & ""
+                "UPDATE [POP_FilterDetails] SET " & String.Join(", ", liParams.ToArray) & If(liParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             'Create and open a connection using the default credentials.
             Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
     ''' ----------------------------------------------------------------------------------------------------
     ''' <summary>
-    ''' Updates all records in the table "POP_FilterDetails" using the specified database connection.
+    ''' Updates the record with the given ID in the table "POP_FilterDetails" using the specified database connection.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
                                     ByVal intID As Integer, _
@@ -333,7 +333,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                                     ByVal strSelectedAdvFilter As String, _
                                     ByVal dtLastUpdated As DateTime)
 
-        ' There is no WHERE clause, so all rows are overwritten. On an empty table, nothing is
+        ' Only the row whose ID is intID is overwritten. With no such row, nothing is
         ' written and no error is raised.
         Dim strSQL As String = _
             "UPDATE [POP_FilterDetails] SET " & _
@@ -342,7 +342,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 "[SelectedFilter] = @SelectedFilter, " & _
                 "[FilterName] = @FilterName, " & _
                 "[SelectedAdvFilter] = @SelectedAdvFilter, " & _
-                "[LastUpdated] = @LastUpdated"
+                "[LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
         Try
 
@@ -388,7 +388,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, ByVal ParamArray aspParams() As SqlClient.SqlParameter)
 
         ' Column names come from parameter names exactly as in the default-connection overload.
-        ' The SET list has no WHERE, so every row is affected.
+        ' With an @ID parameter only that row is affected; without one, every row is.
         Dim liParams As New List(Of String)
 
         Try
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
             Next
 
             Dim strSQL As String = _
-                "UPDATE [POP_FilterDetails] SET " & String.Join(", ", liParams.ToArray) & ""
+                "UPDATE [POP_FilterDetails] SET " & String.Join(", ", liParams.ToArray) & If(liParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             'Create and configure the database command.
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -441,8 +441,8 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                                     ByVal strSelectedAdvFilter As String, _
                                     ByVal dtLastUpdated As DateTime)
 
-        ' All rows are rewritten inside the caller's transaction. The change becomes visible to
-        ' other connections only after the caller commits.
+        ' The row whose ID is intID is rewritten inside the caller's transaction. The change
+        ' becomes visible to other connections only after the caller commits.
         Dim strSQL As String = _
             "UPDATE [POP_FilterDetails] SET " & _
                 "[ID] = @ID, " & _
@@ -450,7 +450,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
                 "[SelectedFilter] = @SelectedFilter, " & _
                 "[FilterName] = @FilterName, " & _
                 "[SelectedAdvFilter] = @SelectedAdvFilter, " & _
-                "[LastUpdated] = @LastUpdated"
+                "[LastUpdated] = @LastUpdated WHERE [ID] = @ID"
 
         Try
 
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
             Next
 
             Dim strSQL As String = _
-                "UPDATE [POP_FilterDetails] SET " & String.Join(", ", liParams.ToArray) & ""
+                "UPDATE [POP_FilterDetails] SET " & String.Join(", ", liParams.ToArray) & If(liParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             'Create and configure the database command.
             Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
