@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
 
             ' With an empty parameter list the statement ends at "SET" and the server rejects it.
             ' The caller then sees an ApplicationException rather than a silent no-op.
-            Dim strSql As String = "UPDATE [RRTouch_LastSynchronized] SET " + String.Join(", ", alParams.ToArray()) + ""
+            Dim strSql As String = "UPDATE [RRTouch_LastSynchronized] SET " + String.Join(", ", alParams.ToArray()) + If(alParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
 
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
                 alParams.Add("[" + spParameter.ParameterName.TrimStart("@"c) + "] = " + spParameter.ParameterName)
             Next spParameter
 
-            Dim strSql As String = "UPDATE [RRTouch_LastSynchronized] SET " + String.Join(", ", alParams.ToArray()) + ""
+            Dim strSql As String = "UPDATE [RRTouch_LastSynchronized] SET " + String.Join(", ", alParams.ToArray()) + If(alParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' The caller's connection must be open and have no pending transaction. For a
             ' transaction, use the overload that takes stTransaction.
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LastSynchronized
                 alParams.Add("[" + spParameter.ParameterName.TrimStart("@"c) + "] = " + spParameter.ParameterName)
             Next spParameter
 
-            Dim strSql As String = "UPDATE [RRTouch_LastSynchronized] SET " + String.Join(", ", alParams.ToArray()) + ""
+            Dim strSql As String = "UPDATE [RRTouch_LastSynchronized] SET " + String.Join(", ", alParams.ToArray()) + If(alParams.Contains("[ID] = @ID"), " WHERE [ID] = @ID", "")
 
             ' This is the same enlistment rule as the transactional Insert: without stTransaction,
             ' SqlClient throws on a connection inside a local transaction.
