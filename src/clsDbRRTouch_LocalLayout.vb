@@ -209,17 +209,15 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ' 
     Friend Shared Sub Update(ByVal intId As Int32, ByVal strName As String, ByVal strConfiguration As String, ByVal strLocalConfiguration As String, ByVal intLayoutStyle As Int32, ByVal intMenuNumbers As Int32, ByVal dtLastUpdated As Date)
 
-        ' purpose: sets the supplied field values on the records in the RRTouch_LocalLayout table
+        ' purpose: sets the supplied field values on the record with the given Id in the RRTouch_LocalLayout table
         ' arguments: the field values to set
         ' return: nil
 
         Try
             ' SQL statement
             Dim strSQL As String
-            ' There is no WHERE clause, so every row in the table receives these values, Id
-            ' included; on a table with several rows they all end up with the same Id and field
-            ' values.
-            strSQL = "UPDATE [RRTouch_LocalLayout] SET [Id] = @Id, [Name] = @Name, [Configuration] = @Configuration, [LocalConfiguration] = @LocalConfiguration, [LayoutStyle] = @LayoutStyle, [MenuNumbers] = @MenuNumbers, [LastUpdated] = @LastUpdated"
+            ' Only the row whose Id is intId receives these values.
+            strSQL = "UPDATE [RRTouch_LocalLayout] SET [Id] = @Id, [Name] = @Name, [Configuration] = @Configuration, [LocalConfiguration] = @LocalConfiguration, [LayoutStyle] = @LayoutStyle, [MenuNumbers] = @MenuNumbers, [LastUpdated] = @LastUpdated WHERE [Id] = @Id"
 
             Using scConnection As New SqlClient.SqlConnection(Settings.RmsConnectionString)
 
@@ -309,13 +307,13 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
 
             ' construct the sql statement
             Dim strSQL As String
-            ' Only the SET list comes from the parameters and no WHERE is added, so every row gets
-            ' these values. Example: "@Name" and "@LayoutStyle" give "UPDATE [RRTouch_LocalLayout]
-            ' SET [Name] = @Name, [LayoutStyle] = @LayoutStyle". With no parameters the SET list
-            ' is empty and the server rejects the statement, which arrives wrapped in the
-            ' ApplicationException below.
+            ' The SET list comes from the parameters. WHERE [Id] = @Id is added only when @Id is one
+            ' of them; otherwise every row gets these values. Example: "@Name" and "@LayoutStyle"
+            ' give "UPDATE [RRTouch_LocalLayout] SET [Name] = @Name, [LayoutStyle] = @LayoutStyle".
+            ' With no parameters the SET list is empty and the server rejects the statement, which
+            ' arrives wrapped in the ApplicationException below.
             strSQL = "UPDATE [RRTouch_LocalLayout]" & _
-                " SET " & String.Join(", ", lstFieldValues.ToArray) & ""
+                " SET " & String.Join(", ", lstFieldValues.ToArray) & If(lstFieldValues.Contains("[Id] = @Id"), " WHERE [Id] = @Id", "")
 
             ' The name loop has already run, so a badly named parameter fails before any
             ' connection is opened.
@@ -360,16 +358,16 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
         ByVal intId As Int32, ByVal strName As String, ByVal strConfiguration As String, ByVal strLocalConfiguration As String, ByVal intLayoutStyle As Int32, ByVal intMenuNumbers As Int32, ByVal dtLastUpdated As Date)
 
-        ' purpose: sets the supplied field values on the records in the RRTouch_LocalLayout table
+        ' purpose: sets the supplied field values on the record with the given Id in the RRTouch_LocalLayout table
         ' arguments: the field values to set
         ' return: nil
 
         Try
             ' SQL statement
             Dim strSQL As String
-            ' Same statement as the own-connection version: with no WHERE clause every row in the
-            ' table is overwritten, Id included.
-            strSQL = "UPDATE [RRTouch_LocalLayout] SET [Id] = @Id, [Name] = @Name, [Configuration] = @Configuration, [LocalConfiguration] = @LocalConfiguration, [LayoutStyle] = @LayoutStyle, [MenuNumbers] = @MenuNumbers, [LastUpdated] = @LastUpdated"
+            ' Same statement as the own-connection version: only the row whose Id is intId is
+            ' overwritten.
+            strSQL = "UPDATE [RRTouch_LocalLayout] SET [Id] = @Id, [Name] = @Name, [Configuration] = @Configuration, [LocalConfiguration] = @LocalConfiguration, [LayoutStyle] = @LayoutStyle, [MenuNumbers] = @MenuNumbers, [LastUpdated] = @LastUpdated WHERE [Id] = @Id"
 
 
                 ' setup the command object
@@ -449,7 +447,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             ' parameter names, so each name after "@" must be a real column of this table or the
             ' server rejects the statement.
             strSQL = "UPDATE [RRTouch_LocalLayout]" & _
-                " SET " & String.Join(", ", lstFieldValues.ToArray) & ""
+                " SET " & String.Join(", ", lstFieldValues.ToArray) & If(lstFieldValues.Contains("[Id] = @Id"), " WHERE [Id] = @Id", "")
 
                 ' setup the command object
                 Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection)
@@ -484,16 +482,16 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                              ByVal stTransaction As SqlClient.SqlTransaction, _
                              ByVal intId As Int32, ByVal strName As String, ByVal strConfiguration As String, ByVal strLocalConfiguration As String, ByVal intLayoutStyle As Int32, ByVal intMenuNumbers As Int32, ByVal dtLastUpdated As Date)
 
-        ' purpose: sets the supplied field values on the records in the RRTouch_LocalLayout table
+        ' purpose: sets the supplied field values on the record with the given Id in the RRTouch_LocalLayout table
         ' arguments: the field values to set
         ' return: nil
 
         Try
             ' SQL statement
             Dim strSQL As String
-            ' Same unfiltered statement again; every row in the table is changed, and the change
+            ' Same statement again; only the row whose Id is intId is changed, and the change
             ' is kept or discarded with the caller's transaction.
-            strSQL = "UPDATE [RRTouch_LocalLayout] SET [Id] = @Id, [Name] = @Name, [Configuration] = @Configuration, [LocalConfiguration] = @LocalConfiguration, [LayoutStyle] = @LayoutStyle, [MenuNumbers] = @MenuNumbers, [LastUpdated] = @LastUpdated"
+            strSQL = "UPDATE [RRTouch_LocalLayout] SET [Id] = @Id, [Name] = @Name, [Configuration] = @Configuration, [LocalConfiguration] = @LocalConfiguration, [LayoutStyle] = @LayoutStyle, [MenuNumbers] = @MenuNumbers, [LastUpdated] = @LastUpdated WHERE [Id] = @Id"
 
                 ' setup the command object
                 Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
@@ -574,7 +572,7 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
             ' Same construction; the statement runs inside stTransaction, so committing or rolling
             ' back the change stays with the caller.
             strSQL = "UPDATE [RRTouch_LocalLayout]" & _
-                " SET " & String.Join(", ", lstFieldValues.ToArray) & ""
+                " SET " & String.Join(", ", lstFieldValues.ToArray) & If(lstFieldValues.Contains("[Id] = @Id"), " WHERE [Id] = @Id", "")
 
                 ' setup the command object
                 Using scCommand As New SqlClient.SqlCommand(strSQL, scConnection, stTransaction)
