@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
 #If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
         ' Only column names, brackets, commas, dots and sort keywords are allowed.
-        If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+        If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
     End Sub

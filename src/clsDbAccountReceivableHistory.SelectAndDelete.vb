@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
 			End If
 
 			'Only column names, brackets, commas and sort directions are allowed in the sort clause
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 				Throw New ApplicationException("Invalid sort clause: " & strOrderBy)
 			End If
 

@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class clsDbAccountReceivableHistory
                 ' semicolons and dashes fail. An empty string also passes, which leaves a bare
                 ' ORDER BY that SQL Server rejects. Nothing, as well as that rejection, ends up as
                 ' the ApplicationException below.
-                If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+                If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
                 strSql &= " ORDER BY " & strOrderBy
 
                 Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -138,7 +138,7 @@ ByVal intID As integer) As clsDsAccountReceivableHistory
 
                 ' The sort expression is checked before it is joined to the SQL, by the same rule
                 ' as in GetDataSetLikeSort.
-                If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+                If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
                 Dim strSql As String = "SELECT [ID], [StoreID], [AccountReceivableID], [BatchNumber], [Amount], [PaymentID], [Comment], [CashierID], [Date], [DBTimeStamp], [HistoryType], [TransferArID], [ReasonCodeID], [RemoteStoreID], [RemotePaymentID], [MRSUploaded] FROM [AccountReceivableHistory] WHERE [ID] = @ID ORDER BY " & strOrderBy
 
                 Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)

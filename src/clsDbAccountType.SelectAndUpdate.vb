@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 			' DESC, [ID]" is accepted and anything with quotes, semicolons, dashes or parentheses
 			' is rejected. Nothing and an empty string both pass but leave "ORDER BY" with nothing
 			' after it, which the server rejects, so a non-empty sort is required.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s,\.\[\]]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 			' The sort text is checked before it is appended, because it goes into the SQL as
 			' written rather than as a parameter.
-			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s,\.\[\]]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 

@@ -338,7 +338,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 			' pass, so "[Code] DESC, ID" is accepted. Quotes, semicolons, parentheses and hyphens
 			' are rejected, and so is an empty string. A null strOrderBy makes Regex.IsMatch
 			' throw, and the catch below wraps that as well.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
 			' strOrderBy has passed the character check above before it is added to the SQL text.
 			Dim strSQL As String = "SELECT [ID], [Description], [DateDueType], [GracePeriod], [MinimumFinanceCharge], [AnnualInterestRate], [ApplyFinanceChargesOnFinanceCharges], [MinimumPayment], [DBTimeStamp], [Code], [HQID] FROM [AccountType] ORDER BY " & strOrderBy
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 
 			' The same character rule as the unfiltered sort applies. The check runs after the
 			' WHERE clause is built, so a bad parameter name is reported before a bad sort order.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			strSQL &= " ORDER BY " & strOrderBy
 
 			Using scSelect As New SqlCommand(strSQL, scConnection)

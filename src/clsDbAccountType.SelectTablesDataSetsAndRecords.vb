@@ -423,7 +423,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 		' "ORDER BY" and makes the query fail, so sorting callers must pass at least one
 		' column. Quotes, semicolons, parentheses and dashes are rejected: "[Code] DESC, [ID]"
 		' passes, "ID DESC;" does not.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		Return strOrderBy
 	End Function
 

@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbCalendarEvent
         ' because this text is pasted into the SQL rather than sent as a parameter. "[DateTime]
         ' DESC, [ID]" passes; "ID; x" fails on the semicolon and "ID--x" fails on the dash.
         ' Nothing skips the test and is returned as Nothing.
-        If (strOrderBy IsNot Nothing) AndAlso (Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") = False) Then
+        If (strOrderBy IsNot Nothing) AndAlso (Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") = False) Then
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
         End If
         Return strOrderBy

@@ -7,15 +7,15 @@ Imports System.Text.RegularExpressions
 Partial Friend NotInheritable Class clsDbCategory
 
 	''' <summary>
-	''' Lets an ORDER BY string through only if it is limited to word characters, whitespace, square
-	''' brackets, dots, commas and parentheses. A null or empty string comes back unchanged and does
-	''' not throw.
+	''' Lets an ORDER BY string through only if it is a comma-separated list of column names, plain
+	''' or in square brackets and optionally dotted, each with an optional ASC or DESC. A null or
+	''' empty string comes back unchanged and does not throw.
 	''' </summary>
 #If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
 		' For example "[Name] DESC, [ID]" passes, while "Name;" or "Name--" throws, because ';'
 		' and '-' are outside the allowed set.
-		If (Not String.IsNullOrEmpty(strOrderBy)) AndAlso (Not Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,()]*$")) Then
+		If (Not String.IsNullOrEmpty(strOrderBy)) AndAlso (Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$")) Then
 			Throw (New ApplicationException("Invalid ORDER BY clause: " & strOrderBy))
 		End If
 		Return strOrderBy

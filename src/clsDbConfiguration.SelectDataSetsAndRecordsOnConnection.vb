@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class clsDbConfiguration
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         ' Null or empty text skips the pattern test and is returned as given.
         If String.IsNullOrEmpty(strOrderBy) Then Return strOrderBy
-        If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\].,]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         Return strOrderBy
     End Function
 #End If

@@ -850,7 +850,7 @@ Partial Friend NotInheritable Class clsDbCurrency
         ' The pattern accepts only letters, digits, underscores, whitespace, square brackets, dots
         ' and commas, so "[Code] DESC, [ID]" passes while anything containing a quote, semicolon,
         ' parenthesis or hyphen fails. The * quantifier also lets an empty string through.
-        Return Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,]*$")
+        Return Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$")
     End Function
 
 #End Region

@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
             ' word characters, brackets, whitespace, commas and dots are accepted, e.g. "[Number]
             ' DESC, Caption". Quotes, semicolons, parentheses and dashes are rejected before any
             ' SQL is built.
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
             If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim.Length > 0 Then strSelect &= " ORDER BY " & strOrderBy
 
@@ -193,7 +193,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
             Next
 
             If alsWhere.Count > 0 Then strSelect &= " WHERE " & Join(alsWhere.ToArray, " AND ")
-            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim.Length > 0 Then strSelect &= " ORDER BY " & strOrderBy
 
             'Get data

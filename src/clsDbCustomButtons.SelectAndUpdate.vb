@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 
     Try
       ' Accept only column names, brackets, commas and sort directions in the ORDER BY clause.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 
       ' Create the database command for retrieving the records.
       Using scConnection As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -411,7 +411,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
       Next
       If (alColumns.Count > 0) Then strSql &= " WHERE " & Join(alColumns.ToArray, " AND ")
       ' Accept only column names, brackets, commas and sort directions in the ORDER BY clause.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' The ORDER BY clause is appended after WHERE, as SQL requires. It uses the text validated
       ' on the line above.
       If Not String.IsNullOrEmpty(Trim(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
@@ -520,7 +520,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
       Next
       If (alColumns.Count > 0) Then strSql &= " WHERE " & Join(alColumns.ToArray, " AND ")
       ' Accept only column names, brackets, commas and sort directions in the ORDER BY clause.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' ORDER BY must follow the WHERE clause built above.
       If Not String.IsNullOrEmpty(Trim(strOrderBy)) Then strSql &= " ORDER BY " & strOrderBy
 

@@ -665,7 +665,7 @@ Partial Friend NotInheritable Class clsDbCustomButtons
 		' passes, while "Number;" is rejected because of the semicolon. The expression is returned
 		' as given and concatenated into the SQL text, so any column name it holds must exist in
 		' CustomButtons or the server rejects the query.
-		If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+		If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 			Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 		End If
 		Return strOrderBy

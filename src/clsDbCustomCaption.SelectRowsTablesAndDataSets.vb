@@ -659,7 +659,7 @@ Partial Friend NotInheritable Class clsDbCustomCaption
     ' "[Caption] DESC, ID" passes, while any quote, semicolon, hyphen or parenthesis throws
     ' before the text is placed in the SQL. The value is returned unchanged; this method only
     ' rejects and never rewrites.
-    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+    If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
       Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End If
 

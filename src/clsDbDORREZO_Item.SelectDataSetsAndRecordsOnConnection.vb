@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             ' string fails because the pattern needs at least one character, and Nothing makes
             ' IsMatch throw; the catch below wraps both cases. Text that passes is appended
             ' verbatim after ORDER BY, so an unknown column only shows up as a SQL error.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,\[\]\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim aswhere As New List(Of String)
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         Try
             ' Same allowed characters as in GetDataSetSort. Empty text or Nothing ends in the
             ' wrapped ApplicationException.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,\[\]\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim aswhere As New List(Of String)
@@ -623,7 +623,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
         ' shares that ID.
         Try
             ' Same pattern check as the other sorted methods, run before the SQL text is built.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s,\[\]\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             ' The sort text is joined to the fixed WHERE clause, so it can only order the rows

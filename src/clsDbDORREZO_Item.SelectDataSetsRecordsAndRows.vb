@@ -64,7 +64,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 	Friend Shared Function GetDataSetSort(strOrderBy As String, intID As Integer) As clsDsDORREZO_Item
 		Try
 			' Only column names, brackets, commas and sort keywords are allowed in the sort clause
-			If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ArgumentException("Invalid sort clause.", "strOrderBy")
+			If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort clause.", "strOrderBy")
 
 			' The sort text has already passed the character check above and is inserted as
 			' written, for example "[Price] DESC, [ID]". A Nothing or empty value also passes that

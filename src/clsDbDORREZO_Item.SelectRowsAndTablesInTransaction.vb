@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 		' wrapped by the catch below with the "clsDbDORREZO_Item.GetDataTable:" prefix.
 		Try
 			' Only allow column names, brackets, commas and sort keywords in the Order By clause.
-			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid Order By clause: " & strOrderBy)
+			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid Order By clause: " & strOrderBy)
 			' Build the SQL string.
 			Dim strSql = "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], [SubDescription2], [SubDescription3], [Weight], [BinLocation], [ExtendedDescription], [Notes], [Price], [PriceA], [PriceB], [PriceC], [Cost], [ReplacementCost], [TaxID], [ItemType], [SupplierID], [SupplierCost], [ReorderNumber], [MasterPackQuantity], [BarcodeFormat], [PictureName], [TagAlongItem], [TagAlongQuantity], [ParentItem], [ParentQuantity], [ItemClassID], [ItemClassDetail1], [ItemClassDetail2], [ItemClassDetail3], [AttributeID], [Attribute0], [Attribute1], [Attribute2], [Attribute3], [UserFieldID], [UserField1], [UserField2], [UserField3], [UserField4], [UserField5], [Include], [Existed], [SequenceNo], [Alias], [ReorderPoint], [RestockLevel], [Inactive], [TaxRate], [ItemNotDiscountable] FROM [DORREZO_Item] ORDER BY " & strOrderBy
 			' Create the command builder.
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
 			' Add param names to SQL string.
 			If aryParamNames.Count > 0 Then strSql &= " WHERE " & Join(aryParamNames.ToArray, " AND ")
 			' Only allow column names, brackets, commas and sort keywords in the Order By clause.
-			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid Order By clause: " & strOrderBy)
+			If strOrderBy Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid Order By clause: " & strOrderBy)
 			' ORDER BY must follow the WHERE clause, so the filter is built first and the sort is
 			' added last. The pattern check just above is the only check on strOrderBy before it
 			' enters the SQL text.

@@ -64,7 +64,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             End If
 
             ' Add the ORDER BY clause
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
             ' The ORDER BY text is pasted into the SQL as is, so the pattern check above must stay
             ' before this line. It accepts names, brackets, dots, commas and whitespace, e.g.
             ' "[Description] DESC, [ID]", and refuses quotes, semicolons, parentheses and dashes.
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             ' strOrderBy is concatenated into the SQL, so only identifiers, brackets, dots, commas
             ' and whitespace are let through. Appending "" turns Nothing into an empty string, so
             ' Regex.IsMatch is not handed a null input.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
 
             ' Initialise the SQL
             Dim strSQL As String = "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], " _
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             ' Appending "" turns Nothing into an empty string so IsMatch does not receive null.
             ' Only identifiers, brackets, dots, commas and whitespace pass, since the text is
             ' concatenated into the SQL.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
 
             ' Initialise the SQL
             Dim strSQL As String = "SELECT [ID], [ItemLookupCode], [Description], [DepartmentID], [CategoryID], [SubDescription1], " _
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             End If
 
             ' Add the ORDER BY clause
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
             ' The ORDER BY check above must stay before this concatenation. An empty expression
             ' passes it but SQL Server rejects "ORDER BY" with nothing after it.
             strSQL &= " ORDER BY " & strOrderBy
@@ -635,7 +635,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_Item
             End If
 
             ' Add the ORDER BY clause
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
             ' The ORDER BY check above must run before this concatenation. An empty expression
             ' passes the check but fails in SQL Server.
             strSQL &= " ORDER BY " & strOrderBy

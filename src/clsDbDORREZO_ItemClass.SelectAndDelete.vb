@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class clsDbDORREZO_ItemClass
         ' after it and the server rejects the statement. Only letters, digits, underscores,
         ' whitespace, dots, brackets and commas are accepted. Quotes, semicolons, parentheses and
         ' dashes are refused.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\.\[\],]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             ' Every caller runs this inside its Try. The exception therefore reaches the caller
             ' wrapped a second time, inside the "Error retrieving data" message.
             Throw New ApplicationException("Invalid sort expression: " & strOrderBy)

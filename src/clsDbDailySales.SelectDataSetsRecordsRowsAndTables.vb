@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' The pattern admits only letters, digits, underscores, brackets, whitespace,
                 ' commas and dots. So "[Date] DESC, [ID]" passes, but text holding a quote,
                 ' semicolon, hyphen or parenthesis is rejected before any SQL is built. This is
@@ -240,7 +240,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' This uses the same pattern and wrapping as GetDataSetLikeSort.
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
@@ -769,7 +769,7 @@ Partial Friend NotInheritable Class clsDbDailySales
         Try
 
             'Validate sort expression
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

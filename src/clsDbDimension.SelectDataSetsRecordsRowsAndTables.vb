@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			' check. For example, "[DimensionName] DESC, [Id]" passes, while anything containing a
 			' quote, semicolon, hyphen or parenthesis throws. The check runs before any connection
 			' is opened.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbDimension
 		Try
 			' The sort text is checked before the SQL is built and before any connection is
 			' opened.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			Dim strSql As String = "SELECT [Id]" & ", [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id" & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 
 			Using scConnection As New SqlConnection(Settings.RmsConnectionString)
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class clsDbDimension
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDtDimension
 		Try
 			' The sort text is checked before the SQL is built.
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			Dim strSql As String = "SELECT [Id]" & ", [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]" & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection)

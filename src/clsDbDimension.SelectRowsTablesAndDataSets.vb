@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			' dots, so an expression such as "[DimensionName] DESC, Id" passes and quotes,
 			' semicolons and dashes are rejected. An empty string also passes and leaves the
 			' ORDER BY out.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			Dim strSql As String = strBaseSql & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray, " AND ")
 			' The sort expression is checked before any connection is opened, so a rejected
 			' expression never reaches the server.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class clsDbDimension
             Next
 			Dim strSql As String = strBaseSql
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray, " AND ")
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class clsDbDimension
 			' The WHERE clause comes before the appended ORDER BY, so the Id filter stays in
 			' effect.
 			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension] WHERE [Id] = @Id"
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			Dim strSql As String = strBaseSql & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class clsDbDimension
 
 		Try
 			Const strBaseSql As String = "SELECT [Id], [DimensionName], [Description], [DBTimeStamp] FROM [Dimension]"
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			Dim strSql As String = strBaseSql & If(Trim(strOrderBy) = "", "", " ORDER BY " & strOrderBy)
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class clsDbDimension
             Next
 			Dim strSql As String = strBaseSql
 			If asWhere.Count > 0 Then strSql &= " WHERE " & Join(asWhere.ToArray, " AND ")
-			If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			If Trim(strOrderBy) <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using sqlConn As New SqlConnection(Settings.RmsConnectionString)
 				sqlConn.Open()

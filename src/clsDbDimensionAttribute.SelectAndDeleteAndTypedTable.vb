@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			If aryWhere.Count > 0 Then strSQL &= " WHERE " & Join(aryWhere.ToArray, " AND ")
 			
 			' Only allow column names, brackets, commas and sort directions in the ORDER BY clause
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			
 			' Add the ORDER BY clause
 			If (strOrderBy & "").Trim() <> "" Then strSQL &= " ORDER BY " & strOrderBy

@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			' "[DisplayOrder] DESC, [Code]" passes and "Code;" is refused. An empty string passes
 			' and leaves the ORDER BY out. A null sort string makes IsMatch throw, which surfaces
 			' as the wrapped ApplicationException below.
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' Appended after the WHERE clause, as SQL requires. The sort expression is placed in
 			' the text as given, not passed as a parameter.
 			If strOrderBy.Trim() <> "" Then strSql &= " ORDER BY " & strOrderBy
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 				End If
 			Next spParam
 			If astrConds.Count > 0 Then strSql &= " WHERE " & Join(astrConds.ToArray(), " AND ")
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow the WHERE clause built above.
 			If strOrderBy.Trim() <> "" Then strSql &= " ORDER BY " & strOrderBy
 			Using cmdToExecute As SqlClient.SqlCommand = New SqlClient.SqlCommand(strSql, scConnection)
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 		Try
 			' The sort expression is checked before the SQL text is built, under the same
 			' character rule as the filtered overloads.
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			Dim strSql As String = _
 				"SELECT [Id], [Attribute], [Code], [DisplayOrder], [DimensionId], [DBTimeStamp] " & _
 				"FROM [DimensionAttribute] " & _

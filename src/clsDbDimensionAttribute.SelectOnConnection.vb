@@ -703,7 +703,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
 			' concatenated SQL. At least one character is needed, so an empty clause throws, and
 			' Nothing makes Regex.IsMatch throw ArgumentNullException. Any word passes, so a
 			' misspelt column fails only when SQL Server runs the query.
-			If (Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$")) Then
+			If (Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$")) Then
 				Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
 			End If
 			' The clause is returned exactly as given, with no trimming or quoting.

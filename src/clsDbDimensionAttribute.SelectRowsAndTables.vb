@@ -410,7 +410,7 @@ Partial Friend NotInheritable Class clsDbDimensionAttribute
         ' ApplicationException. Parentheses, quotes, semicolons and hyphens are refused, so
         ' expressions and comments cannot be used. ASC and DESC pass because they are plain
         ' word characters.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
     End Sub
 #End If
 

@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
             ' Only word characters, whitespace, square brackets, commas and dots pass, for example
             ' "[Time] DESC, [ID]". Nothing or an empty string fails, because the pattern needs at
             ' least one character. Text that passes is appended to the SQL exactly as given.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
                 strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             End If
 
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -593,7 +593,7 @@ Partial Friend NotInheritable Class clsDbDropPayout
 
             ' This uses the same sort-order rule as GetDataTableSort. It is checked before the
             ' connection opens, so a rejected value never reaches the server.
-            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, String.Empty), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 

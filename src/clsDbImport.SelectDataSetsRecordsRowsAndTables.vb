@@ -601,7 +601,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' [ID]" passes, while anything with a quote, semicolon, hyphen or parenthesis fails. In
         ' .NET, \w also matches non-ASCII letters and digits and the underscore. Nothing skips the
         ' test and is returned unchanged.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             ' Every caller builds its SQL inside its own Try, so this exception reaches the
             ' outside wrapped in that method's "Error retrieving data" ApplicationException.
             Throw New ApplicationException("Invalid order by clause: " & strOrderBy)

@@ -789,7 +789,7 @@ Partial Friend NotInheritable Class clsDbImport
         ' Nothing and "" both pass, because the pattern allows zero characters. \w covers letters,
         ' digits and underscore, so "[Date] DESC, [ID]" passes. A clause holding a semicolon,
         ' quote, dash or parenthesis is rejected.
-        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub

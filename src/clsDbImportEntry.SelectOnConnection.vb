@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsDbImportEntry
         ' ID" is accepted, while semicolons, quotes, parentheses and dashes are rejected. Nothing
         ' and the empty string also pass, which leaves "ORDER BY " with no column. The server
         ' rejects that statement.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub

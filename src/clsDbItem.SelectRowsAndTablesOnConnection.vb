@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class clsDbItem
             ' example, "[Description] DESC, ID" passes, while quotes, semicolons, dashes and
             ' parentheses are rejected. The string is pasted into the SQL, so this pattern is the
             ' only guard on it.
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -391,7 +391,7 @@ Partial Friend NotInheritable Class clsDbItem
             ' The same pattern as the unfiltered sort. Checking here, after the WHERE clause is
             ' built but before anything is sent, means a bad sort string fails without touching
             ' the database.
-            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 

@@ -469,9 +469,8 @@ Partial Friend NotInheritable Class clsDbItem
         ' Only word characters, square brackets, whitespace, commas and periods are allowed.
         ' "[Description] DESC, ID" and "[Item].[Price]" pass. "LEN(Description)" fails on the
         ' parentheses, and anything with quotes, semicolons or hyphens fails too. Nothing and an
-        ' empty string are rejected. A whitespace-only string passes here and is left for SQL
-        ' Server to reject.
-        If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+        ' empty string are rejected, and so is a string of whitespace alone.
+        If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         ' The text is returned unchanged. Column names are not checked against Item, so an unknown

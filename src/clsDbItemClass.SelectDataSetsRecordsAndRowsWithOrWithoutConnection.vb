@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class clsDbItemClass
 			' DESC" passes. Text with quotes, semicolons, dashes or parentheses is rejected, and
 			' so is an empty string. A Nothing value makes Regex.IsMatch throw, and that reaches
 			' the caller wrapped as an ApplicationException.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnDb As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -184,7 +184,7 @@ Partial Friend NotInheritable Class clsDbItemClass
 			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 
 			' This is the same ORDER BY character check as GetDataSetSort.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			strSQL &= " ORDER BY " & strOrderBy
 
 			Using cnDb As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class clsDbItemClass
 
 			' The sort clause is validated before the SQL string is built, with the same character
 			' rule as the parameter overloads.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			Dim strSQL As String = "SELECT [ID], [Description], [Dimensions], [Title1], [Title2], [Title3], [ClassType], [DBTimeStamp], [UseComponentPrice], [HQID], [ItemLookupCode], [Notes], [DepartmentID], [CategoryID], [Price], [Cost], [SupplierID], [BarcodeFormat], [SubDescription1], [SubDescription2], [SubDescription3], [TaxID] FROM [ItemClass] WHERE [ID] = @ID ORDER BY " & strOrderBy
 
 			Using cnDb As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)

@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbItemClass
             ' commas and periods, for example "[Description], [Price] DESC". Quotes, semicolons,
             ' parentheses and hyphens are rejected before any SQL is built. A Nothing value skips
             ' this check.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT " & _
                 "[ID], " & _
                 "[Description], " & _
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class clsDbItemClass
             If lsFieldList.Count > 0 Then strSQL &= " WHERE " & Join(lsFieldList.ToArray, " AND ")
 
             ' Append Order By clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             ' Add to SQL Command
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class clsDbItemClass
             If lsFieldList.Count > 0 Then strSQL &= " WHERE " & Join(lsFieldList.ToArray, " AND ")
 
             ' Append Order By clause
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             ' Add to SQL Command
@@ -610,7 +610,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Int32) As clsDtItemClass
         Try
 
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT " & _
                 "[ID], " & _
                 "[Description], " & _
@@ -711,7 +711,7 @@ Partial Friend NotInheritable Class clsDbItemClass
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsItemClass
         Try
 
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT " & _
                 "[ID], " & _
                 "[Description], " & _

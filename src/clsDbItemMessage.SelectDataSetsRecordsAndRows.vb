@@ -366,7 +366,7 @@ Partial Friend NotInheritable Class clsDbItemMessage
         ' ID" is accepted, while "ID;" or "ID--" is rejected. A null or empty string skips the
         ' check altogether.
         If Not String.IsNullOrEmpty(strOrderBy) AndAlso _
-            Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") _
+            Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") _
             Then Throw New ApplicationException("Invalid sort string: " & strOrderBy)
         ' A non-empty string is returned as given; the check only accepts or rejects and never
         ' quotes or rewrites it. A null or empty string becomes a constant sort key, so the

@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class clsDbItemTax
 
         Try
             '** Only field names, brackets, commas and sort directions are allowed in ORDER BY
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' Thrown inside the Try, so it reaches the caller wrapped by the generic catch.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class clsDbItemTax
             End If
 
             '** Only field names, brackets, commas and sort directions are allowed in ORDER BY
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' The check runs after the WHERE clause is built but before any connection is
                 ' opened, so a rejected sort never reaches the database. ORDER BY is appended last
                 ' because SQL requires it after WHERE.
@@ -643,7 +643,7 @@ Partial Friend NotInheritable Class clsDbItemTax
             End If
 
             '** Only field names, brackets, commas and sort directions are allowed in ORDER BY
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' Same rule as in GetDataTableSort: only word characters, brackets, whitespace,
                 ' commas and dots, and at least one character.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbItemTax
         ' "[Code] DESC, [ID]" is accepted, while "Code;" or "Code--" throws. Nothing and an empty
         ' string both pass unchanged, which leaves nothing after ORDER BY, and SQL Server rejects
         ' that when the query runs.
-        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New System.ApplicationException("Invalid sort criteria: " & strOrderBy)
+        If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New System.ApplicationException("Invalid sort criteria: " & strOrderBy)
 
         Return strOrderBy
 

@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			' value. Only letters, digits, underscores, brackets, whitespace, commas and periods
 			' pass. So "[Time] DESC, ID" is accepted, while quotes, semicolons, dashes and
 			' parentheses are refused.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is appended only after the filter is
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class clsDbJournal
 		' sorted lookups.
 		Try
 
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 
@@ -372,7 +372,7 @@ Partial Friend NotInheritable Class clsDbJournal
 		' reach the ORDER BY.
 		Try
 
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 
@@ -540,7 +540,7 @@ Partial Friend NotInheritable Class clsDbJournal
 				strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
 
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			If (strOrderBy & "").Trim() <> "" Then strSQL &= " " & "ORDER BY" & " " & strOrderBy
@@ -699,7 +699,7 @@ Partial Friend NotInheritable Class clsDbJournal
 			End If
 
 			' Same pattern check as the other sorted lookups, done before the text joins the SQL.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			If (strOrderBy & "").Trim() <> "" Then strSQL &= " " & "ORDER BY" & " " & strOrderBy
@@ -797,7 +797,7 @@ Partial Friend NotInheritable Class clsDbJournal
 		' Sort text is validated first. Then the rows for one ID are ordered by it.
 		Try
 
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\[\]\s,\.]*$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 

@@ -473,7 +473,7 @@ Partial Friend NotInheritable Class clsDbKit
         ' The pattern allows only word characters, brackets, whitespace, commas and dots. For
         ' example, "[Quantity] DESC, ID" passes, while quotes, semicolons, parentheses and "--"
         ' fail. The "*" lets an empty string through, and Nothing skips the check entirely.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
     End Sub
 #End If
 

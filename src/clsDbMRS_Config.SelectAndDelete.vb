@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
       ' the sort text goes into the SQL as written. For example, "[Property] DESC, [Value]"
       ' passes, while "Value;" or a quote fails. An empty string fails too, since at least one
       ' character is required.
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' The ORDER BY text is appended without parameters, so the check above must stay in front of
@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     Try
       ' This is the same sort-text check as the overload without filters, and for the same reason
       ' it must run before the text is appended.
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' build WHERE clause
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
   ' ********************************************************************************
   Friend Shared Function GetDataSetLikeSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal ParamArray aspParams() As SqlParameter) As clsDsMRS_Config
     Try
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' build WHERE clause

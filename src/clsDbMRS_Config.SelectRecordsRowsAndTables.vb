@@ -561,7 +561,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
 		' Null or empty input skips the pattern test. Anything else must be made only of word
 		' characters, whitespace, square brackets, commas and dots, so "[Property] DESC, [Value]"
 		' passes, while a quote, semicolon or hyphen throws.
-		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+		If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 			Throw New ApplicationException("Invalid ORDER BY clause.")
 		End If
 	End Sub

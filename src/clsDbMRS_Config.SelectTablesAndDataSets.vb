@@ -869,7 +869,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
     ' rejects. The pattern admits only word characters, square brackets, whitespace, commas and
     ' dots, so "[Property] DESC, Value" passes while any quote, semicolon, dash or parenthesis
     ' fails.
-    If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+    If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
       Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
     End If
     ' The clause is returned unchanged and pasted after ORDER BY, so every column it names must

@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class clsDbMRS_Config
             ' Only letters, digits, underscores, brackets, whitespace, commas and dots pass, as in
             ' "[Property] DESC, [Value]". Quotes, semicolons, hyphens and parentheses are rejected
             ' before the text is placed in the SQL.
-            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,.]*$") Then
+            If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

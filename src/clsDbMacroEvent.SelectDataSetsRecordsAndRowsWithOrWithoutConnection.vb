@@ -299,7 +299,7 @@ Partial Friend NotInheritable Class clsDbMacroEvent
 	''' </summary>
 #If False Then
 	Private Shared Sub ValidateOrderBy(ByVal strOrderBy As String)
-		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\s,\[\]\.]+$") Then
+		If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 	End Sub

@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class clsDbMatrixAttributeDisplayOrder
         ' [DisplayOrder] DESC" is accepted and "LEN(Code)" is rejected because of its parentheses.
         ' An empty string also passes and leaves a bare ORDER BY, which the server rejects.
         ' Nothing skips the check and is returned unchanged.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\]\.,]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         Return strOrderBy

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
      ByVal stTransaction As SqlTransaction) As clsDsNORLELIA_BudgetPeriod
 
         Try
-            If strOrderBy IsNot Nothing AndAlso System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "[;']|--|/\*") Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
             ' This check comes after the WHERE clause is built, so a bad parameter name is
             ' reported before a bad sort expression.
-            If strOrderBy IsNot Nothing AndAlso System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "[;']|--|/\*") Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
                 strSQL &= " WHERE " & Join(aryWhereFields.ToArray, " AND ")
             End If
 
-            If strOrderBy IsNot Nothing AndAlso System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "[;']|--|/\*") Then
+            If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 

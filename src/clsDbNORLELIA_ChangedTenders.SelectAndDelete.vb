@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
       ' The ORDER BY text is spliced into the SQL, not parameterised. The pattern allows only word
       ' characters, square brackets, whitespace, commas and dots, so "[BatchNumber] DESC, [ID]"
       ' passes while anything containing a quote, semicolon, parenthesis or operator throws.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException( _
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException( _
           "Invalid ORDER BY clause: " & strOrderBy)
       If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
@@ -147,7 +147,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
         End If
       Next
       If alsWhere.Count > 0 Then strSql &= " WHERE " & Join(alsWhere.ToArray, " AND ")
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException( _
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException( _
           "Invalid ORDER BY clause: " & strOrderBy)
       If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 

@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
         strSelect &= " WHERE " & Join(aWhereClauseItems.ToArray, " AND ")
       End If
       ' Only column names, brackets, commas and ASC / DESC are allowed in the ORDER BY clause
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,]+$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         ' The pattern allows word characters, brackets, commas and whitespace, so ASC and DESC
         ' pass as words. An empty string fails because + needs at least one character. Dots,
         ' quotes, dashes, semicolons and parentheses are all rejected, so "t.[ID]" is refused. A
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
         strSelect &= " WHERE " & Join(aWhereClauseItems.ToArray, " AND ")
       End If
       ' Only column names, brackets, commas and ASC / DESC are allowed in the ORDER BY clause
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,]+$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
       ' Add the ORDER BY clause to the SELECT sql
@@ -605,7 +605,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ChangedTenders
     Try
 
       ' Only column names, brackets, commas and ASC / DESC are allowed in the ORDER BY clause
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,]+$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
 

@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
 			' [StoreID]". Nothing or an empty string also passes and leaves a bare ORDER BY, which
 			' the server rejects, so callers must name at least one column. The ArgumentException
 			' is thrown inside the Try and reaches the caller rewrapped as ApplicationException.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			End If
 			' ORDER BY goes after the WHERE clause because T-SQL requires that clause order.
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_DCCTable
 			' The sort text is checked before the command is built, by the same rule as in
 			' GetDataSetLikeSort. An empty or Nothing value passes and leaves a bare ORDER BY. The
 			' ArgumentException is likewise rewrapped by the Catch below.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ArgumentException("Invalid sort expression: " & strOrderBy)
 			End If
 			Dim strCmd As String = "SELECT [TransactionNo], [EPSReferenceNumber], [PosID], [StoreID], [ApprovalCode], [Amount], [TxnDate], [Field1], [Field2], [ConvRate], [CardReadMethod], [CustCurrNumericCode] FROM [NORLELIA_DCCTable] ORDER BY " & strOrderBy

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProjectConfiguration
 	''' </summary>
 #If False Then
 	Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 			Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 		End If
 		Return strOrderBy

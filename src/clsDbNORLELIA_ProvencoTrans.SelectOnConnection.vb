@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
         ' Only letters, digits, underscores, brackets, whitespace, commas and dots pass. For
         ' example "[ProvencoTransNo] DESC, ID" is accepted, but anything with quotes, semicolons,
         ' parentheses or hyphens is rejected. Nothing and the empty string are rejected too.
-        If (strOrderBy Is Nothing) OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+        If (strOrderBy Is Nothing) OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         Return strOrderBy

@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
       ' Only word characters, brackets, whitespace, commas and dots pass, e.g. "[RMSTransactionNo]
       ' DESC, [ID]". The text goes into the SQL as it stands, so quotes, semicolons and dashes are
       ' refused here.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then _
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
        Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       Dim strSql As String = "SELECT [ID], [ProvencoTransNo], [RMSTransactionNo], [RctData], [ProFlag]" &
        " FROM [NORLELIA_ProvencoTrans]"
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
       End If
       ' Checked only after the filter is built, so a bad parameter name is reported before a bad
       ' sort expression.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then _
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
        Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       strSql &= " ORDER BY " & strOrderBy
 
@@ -371,7 +371,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_ProvencoTrans
       If lstConditions.Count > 0 Then
         strSql &= " WHERE " & Join(lstConditions.ToArray(), " AND ")
       End If
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then _
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
        Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       strSql &= " ORDER BY " & strOrderBy
 

@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
             ' semicolons, dashes or parentheses is rejected before a connection is opened. The
             ' ApplicationException thrown here is caught by the general handler below and wrapped
             ' again with the retrieval message.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") _
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") _
              Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 cn.Open()
@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
             End If
             ' WHERE must come before ORDER BY, so the sort is appended only after the filter
             ' clauses.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") _
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") _
              Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
@@ -285,7 +285,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
             If lst.Count > 0 Then
                 strSql &= " WHERE " & Join(lst.ToArray, " AND ")
             End If
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") _
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") _
              Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 

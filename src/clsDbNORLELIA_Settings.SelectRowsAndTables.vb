@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
             ' Only letters, digits, underscores, square brackets, whitespace, commas and dots
             ' pass, so "[ReceiptName] DESC, Mask" is accepted. An empty string fails the pattern,
             ' and Nothing makes IsMatch throw; both end up wrapped by the general catch.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
 
@@ -395,7 +395,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
             ' The expression is joined to the SQL text directly because column names cannot be
             ' passed as parameters. Parameter names are checked first, so a bad name is reported
             ' before a bad sort expression.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             strSQL &= " ORDER BY " & strOrderBy
@@ -533,7 +533,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_Settings
                 strSQL &= " WHERE " & Join(lstCriteria.ToArray(), " AND ")
             End If
 
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             strSQL &= " ORDER BY " & strOrderBy

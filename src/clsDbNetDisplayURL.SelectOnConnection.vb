@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbNetDisplayURL
 		' commas and dots, and needs at least one character. "[OrderPosition] DESC, [ID]" passes,
 		' while Nothing, an empty string, or anything with quotes, semicolons, dashes or
 		' parentheses returns False.
-		Return strOrderBy IsNot Nothing AndAlso Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]+$")
+		Return strOrderBy IsNot Nothing AndAlso Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$")
 	End Function	'IsSafeOrderBy
 
 	''' <summary>

@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class clsDbNonTenderTransaction
         ' An empty string fails the match because "+" needs at least one character, and a null
         ' value makes IsMatch throw. "[Time] DESC, ID" passes, while anything containing ';',
         ' quotes, parentheses or '-' is rejected.
-        If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+        If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
         Return strOrderBy
     End Function
 #End If

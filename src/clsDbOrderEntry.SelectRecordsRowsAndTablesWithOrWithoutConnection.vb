@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
       ' parentheses are rejected. For example, "[OrderID], [ID] DESC" passes. An empty string also
       ' passes and leaves "ORDER BY" with nothing after it, which the server rejects and the catch
       ' wraps.
-      If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException(
          "Invalid sort expression: " & strOrderBy)
       End If
@@ -705,7 +705,7 @@ Partial Friend NotInheritable Class clsDbOrderEntry
 
       ' Same character rule as the other sort method. It is checked after the WHERE clause is
       ' built, but a rejected expression still throws before anything reaches the server.
-      If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException(
          "Invalid sort expression: " & strOrderBy)
       End If

@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbPIC_Order
       ' Add ORDER BY clause.
       '-------------------------------------------------------------------------------------------
       If strOrderBy IsNot Nothing AndAlso _
-          Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then _
+          Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' The check above admits only word characters, whitespace, square brackets, commas and
       ' periods. "[OrderID] DESC, [ID]" passes, but any text containing quotes, parentheses,
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class clsDbPIC_Order
       ' Add ORDER BY clause.
       '-------------------------------------------------------------------------------------------
       If strOrderBy IsNot Nothing AndAlso _
-          Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then _
+          Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' This is the same character check as in GetDataSetSort. A rejected clause throws before the
       ' command is created, and the outer Catch wraps that exception like any other failure.
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class clsDbPIC_Order
       ' Create the query.
       '-------------------------------------------------------------------------------------------
       If strOrderBy IsNot Nothing AndAlso _
-          Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then _
+          Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       ' The ORDER BY text is checked before it is joined to the query, so a rejected clause never
       ' reaches the server.

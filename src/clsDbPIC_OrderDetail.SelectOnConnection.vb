@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderDetail
 #If False Then
     Private Shared Function CheckOrderBy(ByVal strOrderBy As String) As String
         If strOrderBy Is Nothing OrElse _
-            Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$") Then
+            Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ArgumentException("Invalid ORDER BY clause.")
         End If
         Return strOrderBy

@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 			' The pattern allows only letters, digits, underscores, spaces, brackets, commas and
 			' dots, because the sort text is placed into the SQL as is. Appending "" turns Nothing
 			' into an empty string before the test.
-			If Not RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
 			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
@@ -159,7 +159,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
 
 			If lstSqlParams.Count > 0 Then strSql &= " WHERE " & Join(lstSqlParams.ToArray, " AND ")
 
-			If Not RegularExpressions.Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not RegularExpressions.Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
 			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 

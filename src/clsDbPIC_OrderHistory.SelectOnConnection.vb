@@ -573,7 +573,7 @@ Partial Friend NotInheritable Class clsDbPIC_OrderHistory
         ' Only letters, digits, underscores, brackets, whitespace, commas and dots may appear,
         ' e.g. "[DateOut] DESC, [ID]"; parentheses, quotes and operators are refused. Nothing and
         ' an empty string pass this check, and the callers then leave ORDER BY out.
-        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
         End If
     End Sub

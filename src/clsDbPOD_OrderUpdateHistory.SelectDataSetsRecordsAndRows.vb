@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
 			' whitespace. "[LastUpdated] DESC, [ID]" passes, while quotes, semicolons, parentheses
 			' and dashes are rejected before any SQL is built. If() turns Nothing into "" so
 			' Regex.IsMatch is never handed a null input.
-			If (Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.,\s]*$")) Then
+			If (Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$")) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
 
 			' The sort text is checked by the same pattern as GetDataSetSort. ORDER BY is appended
 			' after WHERE because SQL requires that order.
-			If (Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.,\s]*$")) Then
+			If (Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$")) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
 				strSQL &= " WHERE " & Join(slParams.ToArray, " AND ")
 			End If
 
-			If (Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.,\s]*$")) Then
+			If (Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$")) Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 

@@ -272,7 +272,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
         Try
 
             'Only column names, brackets, commas, dots and spaces may be used in the sort order.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' The pattern accepts an empty string, which leaves a bare ORDER BY that fails as
             ' a SQL syntax error. A Nothing value makes IsMatch throw. Both end up wrapped in
             ' the ApplicationException below. A value such as "[LastUpdated] DESC, [ID]"
@@ -349,7 +349,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
             Next
             If WhereConditions.Count > 0 Then SQLstmt &= " WHERE " & Join(WhereConditions.ToArray, " AND ")
             'Only column names, brackets, commas, dots and spaces may be used in the sort order.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' The sort order is checked after the WHERE clause is built but before the command
             ' exists, so a rejected value throws without touching the database. An empty sort
             ' order fails here as a SQL syntax error, as in the overload without parameters.
@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
             Next
             If WhereConditions.Count > 0 Then SQLstmt &= " WHERE " & Join(WhereConditions.ToArray, " AND ")
             'Only column names, brackets, commas, dots and spaces may be used in the sort order.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' Same rule as GetDataTableSort: the sort order must pass the pattern check above,
             ' and an empty value produces a bare ORDER BY that the server rejects.
             SQLstmt &= " ORDER BY " & strOrderBy

@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class clsDbPOD_OrderUpdateHistory
     ' ';', quote or parenthesis fails.
     Try
       'Check that the sort expression holds only column names, directions and separators.
-      If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+      If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
         ' Nothing and "" are both rejected, because the pattern needs at least one character.
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If

@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
             ' passes, while quotes, semicolons, dashes or parentheses are rejected. An empty
             ' string fails because the pattern needs at least one character. Nothing makes
             ' Regex.IsMatch throw, and that is wrapped below.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' This exception is thrown inside the Try, so the caller receives it wrapped
                 ' inside a second ApplicationException.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
             End If
             ' The same ORDER BY character check as in GetDataTableSort. It runs after the WHERE
             ' clause is built but before any connection is opened.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             strSQL &= " ORDER BY " & strOrderBy
@@ -370,7 +370,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
             If astrWheres.Count > 0 Then
                 strSQL &= " WHERE " & Join(astrWheres.ToArray, " AND ")
             End If
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             strSQL &= " ORDER BY " & strOrderBy
@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
         Dim dtPOH_ReqBatch As clsDtPOH_ReqBatch
 
         Try
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             Dim strSQL As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch] WHERE [ID] = @ID ORDER BY " & strOrderBy
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbPOH_ReqBatch
         Try
             ' The same ORDER BY character check as the table versions. It runs before the
             ' connection is opened, so invalid sort text never reaches the database.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             Dim strSQL As String = "SELECT [ID], [LastUpdated], [Code], [Name], [Inactive] FROM [POH_ReqBatch] ORDER BY " & strOrderBy

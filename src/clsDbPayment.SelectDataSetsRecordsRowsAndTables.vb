@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class clsDbPayment
     ''' empty value passes the check and is returned unchanged.
     ''' </summary>
     Private Shared Function ValidatedOrderBy(ByVal strOrderBy As String) As String
-        If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+        If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         Return strOrderBy
     End Function
 

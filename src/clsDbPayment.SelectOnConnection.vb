@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class clsDbPayment
             ' "[Time] DESC, [ID]" passes, while anything containing ";", quotes or "--" is
             ' refused. An empty string fails because the pattern needs at least one character.
             ' Nothing throws inside IsMatch and is wrapped below.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' The sort text is appended as it is. The check above is the only guard on it.
             Dim strSQL As String = "SELECT [ID], [BatchNumber], [CashierID], [StoreID], [CustomerID], [Time], [Amount], [Comment], [DBTimeStamp] FROM [Payment] ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class clsDbPayment
                 alstWhere.Add("[" & sp.ParameterName.Trim("@"c) & "] = " & sp.ParameterName)
             Next
             If alstWhere.Count > 0 Then strSQL &= " WHERE " & Join(alstWhere.ToArray(), " AND ")
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             ' ORDER BY must follow the WHERE clause, so it is appended last.
             strSQL &= " ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbPayment
                 End If
             Next
             If alstWhere.Count > 0 Then strSQL &= " WHERE " & Join(alstWhere.ToArray(), " AND ")
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class clsDbPayment
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal intID As Integer) As clsDtPayment
         Dim dtPayment As clsDtPayment
         Try
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT [ID], [BatchNumber], [CashierID], [StoreID], [CustomerID], [Time], [Amount], [Comment], [DBTimeStamp] FROM [Payment] WHERE [ID] = @ID ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class clsDbPayment
     Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection) As clsDsPayment
         Dim dsPayment As clsDsPayment
         Try
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT [ID], [BatchNumber], [CashierID], [StoreID], [CustomerID], [Time], [Amount], [Comment], [DBTimeStamp] FROM [Payment] ORDER BY " & strOrderBy
             Using scCommand As New SqlCommand(strSQL, scConnection)
                 scCommand.CommandTimeout = 15

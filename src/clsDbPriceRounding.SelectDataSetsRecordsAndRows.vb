@@ -789,7 +789,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
 		' commas and dots, so "[PriceFrom] DESC, ID" passes while "ID;" or "LEN(ID)" throws.
 		' Nothing skips the check and, like an empty string, leaves "ORDER BY " with no column
 		' list, which the server then rejects.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 			Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 		End If
 		' The text is returned as given, not re-quoted, and callers splice it straight after ORDER

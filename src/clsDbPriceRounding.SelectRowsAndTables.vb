@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
             ' An empty string fails because the pattern needs at least one character. The check
             ' sits inside the Try, so a rejection arrives wrapped in the table-error exception.
             ' The SQL is assembled above but is not run until this check passes.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Using cnMain As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 cnMain.Open()
                 Using cmMain As New SqlClient.SqlCommand(sSQL, cnMain)
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         Try
             ' The same rule applies as in the unfiltered sort: only the ORDER BY text is checked
             ' here. Parameter names were already checked before the Try.
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Using cnMain As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 cnMain.Open()
                 Using cmMain As New SqlClient.SqlCommand(sSQL, cnMain)
@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class clsDbPriceRounding
         sSQL &= " ORDER BY " & strOrderBy
 
         Try
-            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Using cnMain As New SqlClient.SqlConnection(modDeclarations.Settings.RmsConnectionString)
                 cnMain.Open()
                 Using cmMain As New SqlClient.SqlCommand(sSQL, cnMain)

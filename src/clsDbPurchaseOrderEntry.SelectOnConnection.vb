@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             ' Add the where statement to our sql statement
             If lstWhereSQL.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereSQL.ToArray, " AND ")
             ' Only allow column names in the sort expression
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
             ' The check above lets through only letters, digits, underscore, whitespace, square
             ' brackets, commas and dots. "[StoreID], [ItemID] DESC" is accepted, while
             ' parentheses, quotes, semicolons and dashes are rejected. An empty or Nothing
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             Dim strSQL As String
 
             ' Only allow column names in the sort expression
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 
             ' The sort expression is appended after the WHERE on [ID]. The regex check above must
             ' run before this line builds the text.
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             Dim strSQL As String
 
             ' Only allow column names in the sort expression
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 
             ' Every row is returned, ordered by the checked expression. An empty or Nothing
             ' expression leaves a bare ORDER BY.
@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             ' Add the where statement to our sql statement
             If lstWhereSQL.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereSQL.ToArray, " AND ")
             ' Only allow column names in the sort expression
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
             ' The sort check runs after the WHERE is built but before the command exists, so a bad
             ' expression sends nothing to the server.
             strSQL &= " ORDER BY " & strOrderBy
@@ -520,7 +520,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             ' Add the where statement to our sql statement
             If lstWhereSQL.Count > 0 Then strSQL &= " WHERE " & Join(lstWhereSQL.ToArray, " AND ")
             ' Only allow column names in the sort expression
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
             ' The regex above accepts only word characters, whitespace, brackets, commas and dots,
             ' and also accepts an empty expression.
             strSQL &= " ORDER BY " & strOrderBy
@@ -606,7 +606,7 @@ Partial Friend NotInheritable Class clsDbPurchaseOrderEntry
             Dim strSQL As String
 
             ' Only allow column names in the sort expression
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 
             ' The WHERE on [ID] comes before ORDER BY, which is the order SQL requires.
             strSQL = "SELECT [ItemDescription], [LastUpdated], [QuantityReceivedToDate], [StoreID], [ID]" & _

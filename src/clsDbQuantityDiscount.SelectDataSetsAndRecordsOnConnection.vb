@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class clsDbQuantityDiscount
 		' dots. "[Quantity1] DESC, [ID]" passes, but a semicolon, quote, dash or parenthesis fails
 		' the match. The resulting ArgumentException is wrapped in ApplicationException by each
 		' caller's catch.
-		If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+		If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 			Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
 		End If
 		Return strOrderBy

@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
             End If
 
             'Only field names, brackets, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' If() turns a Nothing sort order into "", and the + in the pattern needs at least
                 ' one character, so a Nothing or empty order throws here instead of producing a
                 ' bare ORDER BY. Letters, digits, underscores, brackets, whitespace, commas and
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
         ' more than one row shares that ID.
         Try
             'Only field names, brackets, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' A Nothing or empty sort order, or one with any character outside word
                 ' characters, brackets, whitespace, commas and dots, ends here.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
         ' validated before the SQL is built.
         Try
             'Only field names, brackets, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' A Nothing or empty sort order, or one with a disallowed character, is rejected
                 ' before any database access.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
             End If
 
             'Only field names, brackets, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' Checked after the WHERE clauses are built; the same character rule applies as in
                 ' the other sorted queries.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -686,7 +686,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
             End If
 
             'Only field names, brackets, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' A Nothing or empty sort order fails here because the pattern requires at least
                 ' one allowed character.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -794,7 +794,7 @@ Partial Friend NotInheritable Class clsDbQuoteTenderEntry
         ' no match gives an empty table.
         Try
             'Only field names, brackets, commas and sort directions are allowed in the sort order
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' Any character outside word characters, brackets, whitespace, commas and dots, or
                 ' an empty order, stops the call here.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)

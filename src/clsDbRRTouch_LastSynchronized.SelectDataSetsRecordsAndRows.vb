@@ -51,7 +51,7 @@ Partial Friend Class clsDbRRTouch_LastSynchronized
 			' commas and periods, so "[TableName] DESC, ID" passes and anything with quotes,
 			' semicolons or dashes is rejected before it reaches the SQL text. An empty string
 			' also matches.
-			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim strSql As String = "SELECT [ID], [TableName], [LastUpdated], [DBTimeStamp] " & _
@@ -154,7 +154,7 @@ Partial Friend Class clsDbRRTouch_LastSynchronized
 			End If
 			' The sort text is checked only after the WHERE clause is built, but always before it
 			' is appended to the SQL.
-			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then
@@ -255,7 +255,7 @@ Partial Friend Class clsDbRRTouch_LastSynchronized
 			If lstWhere.Count > 0 Then
 				strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			End If
-			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			If strOrderBy IsNot Nothing AndAlso strOrderBy.Trim().Length > 0 Then

@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 		Try
 			' An empty or Nothing sort text passes this check but leaves "ORDER BY" with no
 			' expression, so the query then fails on the server.
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				' Thrown inside the Try, so callers receive it wrapped in an ApplicationException,
 				' not as an ArgumentException.
 				Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
@@ -336,7 +336,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				lstWhere.Add("[" & spParam.ParameterName.Trim("@"c) & "] = " & spParam.ParameterName)
 			Next
 			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
 			strSQL &= " ORDER BY " & strOrderBy
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class clsDbRR_AppRole
 				End If
 			Next
 			If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
-			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,\.]*$") Then
+			If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ArgumentException("Invalid sort expression.", "strOrderBy")
 			End If
 			strSQL &= " ORDER BY " & strOrderBy

@@ -453,7 +453,7 @@ Partial Friend NotInheritable Class clsDbRR_Privileges
         ' "ORDER BY", which the server rejects, so callers must pass a non-empty clause.
         ' "[RoleID] DESC, [ID]" passes; anything with parentheses, quotes or semicolons is
         ' rejected.
-        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+        If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         Return strOrderBy
     End Function
     ''' <summary>

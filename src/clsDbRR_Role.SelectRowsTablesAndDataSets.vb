@@ -492,15 +492,16 @@ Partial Friend NotInheritable Class clsDbRR_Role
     End Function
 
     ''' <summary>
-    ''' Rejects sort clauses that contain anything other than column names, brackets, dots, commas and whitespace.
+    ''' Rejects sort clauses that are anything other than column names with an optional ASC or DESC, separated by commas.
     ''' </summary>
 #If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-        ' Only word characters, whitespace, square brackets, commas and dots are allowed. So "Name
-        ' ASC, ID DESC" and "[Role Name] DESC" pass, while quotes, semicolons, hyphens and
-        ' parentheses are rejected. A Nothing or empty string also passes, because the pattern
+        ' Only column names, plain or in square brackets and optionally dotted, each with an
+        ' optional ASC or DESC, separated by commas, are allowed. So "Name ASC, ID DESC" and "[Role
+        ' Name] DESC" pass, while a further word, quotes, semicolons, hyphens and parentheses are
+        ' rejected. A Nothing or empty string also passes, because the pattern
         ' allows zero characters. The query then ends in a bare ORDER BY and fails at the server.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub

@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 			' The sort text is concatenated into the SQL rather than passed as a parameter, so it
 			' is limited to word characters, brackets, dots, commas and whitespace. "[Name] DESC,
 			' [ID]" passes, while anything with quotes, semicolons, dashes or parentheses throws.
-			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort expression.")
 			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 			If aList.Count > 0 Then strSql &= " WHERE " & Join(aList.ToArray, " AND ")
 			' The sort text is checked after the WHERE clause is built, but before anything runs.
 			' A bad sort expression throws without touching the database.
-			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort expression.")
 			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 				End If
 			Next
 			If aList.Count > 0 Then strSql &= " WHERE " & Join(aList.ToArray, " AND ")
-			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort expression.")
 			If Not String.IsNullOrEmpty(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' </summary>
 	Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal intID As Integer) As clsDtRR_User
 		Try
-			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort expression.")
 			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User] WHERE [ID] = @ID" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class clsDbRR_User
 	''' </summary>
 	Friend Shared Function GetDataSetSort(ByVal strOrderBy As String, ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction) As clsDsRR_User
 		Try
-			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]+$") Then Throw New ApplicationException("Invalid sort expression.")
+			If Not String.IsNullOrEmpty(strOrderBy) AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort expression.")
 			Dim strSql As String = "SELECT [ID], [HQID], [Number], [StoreID], [Password], [Name], [Telephone], [EmailID], [Deleted], [LastUpdated], [DBTimeStamp], [Privileges], [Inactive] FROM [RR_User]" & If(String.IsNullOrEmpty(strOrderBy), "", " ORDER BY " & strOrderBy)
 
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)

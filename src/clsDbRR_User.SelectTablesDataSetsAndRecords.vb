@@ -670,7 +670,7 @@ Partial Friend NotInheritable Class clsDbRR_User
     ' pattern allows only word characters, whitespace, dots, commas and square brackets. For
     ' example, "[Name] DESC, [ID]" passes, but "Name--" fails on the hyphens.
     If strOrderBy IsNot Nothing AndAlso _
-        Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\.,\[\]]*$") Then
+        Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
       Throw New ApplicationException("Invalid ORDER BY expression: " & strOrderBy)
     End If
   End Sub

@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class clsDbRegister
             ' quotes, semicolons, parentheses and hyphens fail. An empty string also matches,
             ' because of the *, and then no ORDER BY is added. Nothing makes IsMatch throw, which
             ' ends up as ApplicationException.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' This is thrown inside the Try, so the caller receives it wrapped in
                 ' ApplicationException, not as ArgumentException.
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class clsDbRegister
             End If
             ' The sort text is checked after the WHERE is built but before the connection opens,
             ' so a bad sort never reaches the server.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             ' ORDER BY is appended last because it must follow WHERE in a SELECT.
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class clsDbRegister
             If lst.Count > 0 Then
                 strSQL = strSQL & " WHERE " & Join(lst.ToArray, " AND ")
             End If
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSQL = strSQL & " ORDER BY " & strOrderBy
@@ -462,7 +462,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
             ' Same rule as GetDataSetSort: only word characters, brackets, whitespace, commas and
             ' dots pass, and an empty string adds no ORDER BY.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 

@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class clsDbRegister
       ' Only word characters, whitespace, commas, square brackets and dots are allowed, so
       ' "[Number] DESC, [ID]" passes. If() turns Nothing into "" because Regex.IsMatch throws on a
       ' null input.
-      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$") Then
+      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
@@ -135,7 +135,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
       ' The sort text is checked only after the filter is built. Either check can throw before any
       ' database call is made.
-      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$") Then
+      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql &= " ORDER BY " & strOrderBy
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class clsDbRegister
 
       ' The sort text is validated before it is concatenated into the SQL, using the same
       ' character set as the other sort methods.
-      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\[\]\.]*$") Then
+      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
 

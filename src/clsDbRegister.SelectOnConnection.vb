@@ -984,7 +984,7 @@ Partial Friend NotInheritable Class clsDbRegister
    ''' </summary>
 #If False Then
    Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)
-      If strOrderBy IsNot Nothing AndAlso Text.RegularExpressions.Regex.IsMatch(strOrderBy, ";|--|/\*|'") Then
+      If strOrderBy IsNot Nothing AndAlso Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
          Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
    End Sub

@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class clsDbRegister
       ' brackets, commas and dots are accepted. "[Number] DESC, [ID]" passes, but "[Number]-1" is
       ' rejected because of the '-'. An empty or Nothing value also passes, and then no ORDER BY
       ' is added, so the rows come back unsorted.
-      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+      If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       End If
       Dim strSql As String

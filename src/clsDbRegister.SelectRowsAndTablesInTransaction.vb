@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class clsDbRegister
 			' Only word characters, square brackets, dots, commas and whitespace get through.
 			' "[Number] DESC, [ID]" passes, while "LEN([Number])" fails on its parentheses. A null
 			' clause is checked as an empty string.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.,\s]*$") Then
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause.")
 			End If
 			Dim strSql As String = "SELECT [Description], [PoleDisplayEnabled], [Receipt2ID], [ScaleEnabled], [ScaleTimeout], [ScannerEnabled], [ZZBatchNumber], [ID], [Number], [CurrentBatchNumber], [Receipt1ID], [PoleDisplayMessageID], [Printer1Name], [Printer1Options], [Printer2Name], [Printer2Options], [ChannelID], [NetDisplayEnabled], [DBTimeStamp], [DefaultPriceLevel], [PoleDisplayName], [ScaleName], [ScannerName], [Printer1Type], [Printer2Type], [CashDrawer1Name], [CashDrawer1Enabled], [CashDrawer1WaitForClose], [CashDrawer1OpenTimeout], [CashDrawer2Name], [CashDrawer2Enabled], [CashDrawer2WaitForClose], [CashDrawer2OpenTimeout], [StoreID], [MICRName], [MICREnabled], [MICRTimeout], [MSRName], [MSREnabled], [SignatureCaptureName], [SignatureCaptureEnabled], [SignatureCaptureFormName], [TouchScreenEnabled], [KeyboardID], [DefaultServiceID], [PINPadEnabled], [PINPadName], [PINPadSystem], [TransactionHost], [RealTimeSigCap], [Printer1GiftOptions], [Printer2GiftOptions], [POSTaskpad] FROM [Register]" & _
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbRegister
 			End If
 			' The same character check as the unfiltered sort. Parameter names are checked first,
 			' so a bad name is reported before a bad ORDER BY.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.,\s]*$") Then
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause.")
 			End If
 			' ORDER BY has to follow the WHERE clause, so the order text is appended only after

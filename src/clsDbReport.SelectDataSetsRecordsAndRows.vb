@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbReport
 			' Only word characters, whitespace, square brackets, commas and periods pass. So
 			' "[Description] DESC, [ID]" is accepted, while any quote, semicolon, dash or
 			' parenthesis, or an empty string, throws before a connection is opened.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
 			Dim listPairs As New List(Of String)
 			Dim strSQL As String = "SELECT [ID]" & _
 			 ", [ReportFilename]" & _
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class clsDbReport
 		''	aspParams - pairs of field names and values used to filter the records returned
 		''Returns:	a populated DataSet
 		Try
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
 			Dim listPairs As New List(Of String)
 			Dim strSQL As String = "SELECT [ID]" & _
 			 ", [ReportFilename]" & _
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class clsDbReport
     Try
       ' strSQL above already contains the order clause, but nothing runs against the server until
       ' this check passes.
-      If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
+      If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid order by clause: " & strOrderBy)
       Using scConnection As New SqlConnection(Settings.RmsConnectionString)
         scConnection.Open()
 

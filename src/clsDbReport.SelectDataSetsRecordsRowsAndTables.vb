@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class clsDbReport
     Try
 
       ' Only allow column names, brackets and sort keywords in the sort order
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
       ' Create the SQL command
       Dim strSql As String = _
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class clsDbReport
     Try
 
       ' Only allow column names, brackets and sort keywords in the sort order
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
       ' Create the SQL command
       Dim strSql As String = _
@@ -787,7 +787,7 @@ Partial Friend NotInheritable Class clsDbReport
       End If
 
       ' Only allow column names, brackets and sort keywords in the sort order
-      If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+      If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 
       ' Add the sort order
       strSql &= (" ORDER BY " & strOrderBy)

@@ -643,7 +643,7 @@ Partial Friend NotInheritable Class clsDbReport
 		' DESC, ID" passes, but quotes, semicolons, hyphens and parentheses are refused, so
 		' expressions cannot be used as sort keys. Nothing throws. An empty string passes, leaving
 		' a bare ORDER BY that the server rejects.
-		If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[A-Za-z0-9_\[\]\.,\s]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+		If strOrderBy Is Nothing OrElse Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 		' The text is returned unchanged and concatenated into the SQL. Column names are not
 		' checked against the table here, so an unknown column fails at the server.
 		Return strOrderBy

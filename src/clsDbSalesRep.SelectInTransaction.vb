@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 			' digits, underscores, whitespace, brackets, commas and dots. "[Name] DESC, [ID]"
 			' passes. Quotes, semicolons, parentheses or hyphens are rejected. An empty string
 			' fails, and Nothing makes IsMatch throw, which the handler below wraps.
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], [DBTimeStamp], [Telephone] FROM [SalesRep] ORDER BY " & strOrderBy
 			Using scmData As New SqlCommand(strSql, scConnection, stTransaction)
 				scmData.CommandTimeout = 15
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 
 			' The sort text is checked after the WHERE clause is built but before anything runs.
 			' The same character rules apply, and an empty string is rejected.
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			strSql &= " ORDER BY " & strOrderBy
 
 			Using scmData As New SqlCommand(strSql, scConnection, stTransaction)
@@ -352,7 +352,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 				strSql &= " WHERE " & Join(aWheres.ToArray, " AND ")
 			End If
 
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			strSql &= " ORDER BY " & strOrderBy
 
 			Using scmData As New SqlCommand(strSql, scConnection, stTransaction)
@@ -406,7 +406,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 		Try
 			' The sort text is checked before the SQL string is built, using the same character
 			' rules as the other sorted reads.
-			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+			If Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			Dim strSql As String = "SELECT [HQID], [LastUpdated], [Number], [StoreID], [ID], [Name], [PercentOfSale], [PercentOfProfit], [FixedRate], [EmailAddress], [DBTimeStamp], [Telephone] FROM [SalesRep] WHERE [ID] = @ID ORDER BY " & strOrderBy
 			Using scmData As New SqlCommand(strSql, scConnection, stTransaction)
 				scmData.CommandTimeout = 15

@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
         ' "[Name] DESC, [ID]" is accepted, while any quote, semicolon, dash or parenthesis raises
         ' ArgumentException. Nothing skips the check, and an empty string passes because the
         ' pattern allows zero characters.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then _
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
               Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
     End Sub
 #End If

@@ -628,7 +628,7 @@ Partial Friend NotInheritable Class clsDbSalesRep
 		' [StoreID]" is accepted, while anything containing a quote, semicolon, dash or
 		' parenthesis throws. An empty string also matches, because the pattern allows zero
 		' characters.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$") Then
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 			' Callers invoke this inside their Try blocks, so this ArgumentException reaches them
 			' wrapped in an ApplicationException, with itself as the inner exception.
 			Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)

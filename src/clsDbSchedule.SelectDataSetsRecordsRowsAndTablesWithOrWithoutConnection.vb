@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class clsDbSchedule
             ' in the sort text. "[Description] DESC, ID" passes; "ID(1)" fails. An empty string
             ' also passes, but it leaves ORDER BY with no column, and the server rejects the
             ' statement.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New System.ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New System.ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             ' Retrieve data from table
@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class clsDbSchedule
         Try
             ' This ArgumentException is raised inside the Try. The caller receives it wrapped in
             ' ApplicationException, not as ArgumentException.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New System.ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New System.ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] FROM [Schedule] WHERE [ID] = @ID" & " ORDER BY " & strOrderBy
 
             ' Retrieve data from table
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class clsDbSchedule
     ''' </summary>
     Friend Shared Function GetDataTableSort(ByVal strOrderBy As String, ByVal scConnection As System.Data.SqlClient.SqlConnection) As Global.ValtaVio.clsDbSchedule.clsDtSchedule
         Try
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New System.ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New System.ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSQL As String = "SELECT [ID], [HQID], [Description], [Increment], [DBTimeStamp] FROM [Schedule]" & " ORDER BY " & strOrderBy
 
             ' Retrieve data from table

@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
     Try
 
       ' Only column names, commas and sort directions are allowed in ORDER BY.
-      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         ' Reached for Nothing or any character outside word characters, brackets, whitespace,
         ' commas and dots. For example, "[StartDay] DESC, StartTime" passes, while "ABS(StartDay)"
         ' fails on the parentheses. An empty string passes the pattern, so callers must supply at
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
       If aslParams.Count > 0 Then strSql += " WHERE " & Join(aslParams.ToArray, " AND ")
 
       ' Only column names, commas and sort directions are allowed in ORDER BY.
-      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         ' The sort is checked after the WHERE clause is built but before any connection opens, so
         ' an invalid sort never reaches the server.
         Throw New ApplicationException("Invalid sort expression: " + strOrderBy)
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
       If aslParams.Count > 0 Then strSql += " WHERE " & Join(aslParams.ToArray, " AND ")
 
       ' Only column names, commas and sort directions are allowed in ORDER BY.
-      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort expression: " + strOrderBy)
       End If
 
@@ -659,7 +659,7 @@ Partial Friend NotInheritable Class clsDbScheduleSegment
     Try
 
       ' Only column names, commas and sort directions are allowed in ORDER BY.
-      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort expression: " + strOrderBy)
       End If
 

@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class clsDbSerial
             ' semicolons, dashes and parentheses are refused. Appending "" turns Nothing into an
             ' empty string so IsMatch never gets a null input. An empty order passes this check,
             ' but ORDER BY still needs a column after it.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strSQL = "SELECT [HQID], [LastUpdated], [SerialNumber2], [SerialNumber3], [StoreID], [TransactionEntryID], [ID], [ItemID], [SerialNumber], [DBTimeStamp], [Status] FROM [Serial] ORDER BY " & strOrderBy
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
@@ -322,7 +322,7 @@ Partial Friend NotInheritable Class clsDbSerial
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' The order is checked before the connection opens, so a rejected order costs no round
             ' trip to the server.
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class clsDbSerial
                 End If
             Next
             If lstWhere.Count > 0 Then strSQL &= " WHERE " & Join(lstWhere.ToArray, " AND ")
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
             Using scConnection As New SqlConnection(Settings.RmsConnectionString)
                 scConnection.Open()

@@ -726,7 +726,7 @@ Partial Friend NotInheritable Class clsDbSerial
 		' unknown name fails only at the server. "[StoreID] DESC, [ID]" passes, but "ID;" or
 		' "ID--" is rejected because ';' and '-' are not in the set. \w accepts letters, digits
 		' and underscore.
-		If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+		If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 			Throw New System.ArgumentException("Invalid sort expression: " & strOrderBy, "strOrderBy")
 		End If
 		Return strOrderBy

@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class clsDbShipTo
 		' digits, underscores, brackets, whitespace, commas and dots. So "[Name] DESC, City"
 		' passes, while quotes, semicolons, dashes or parentheses throw before the text is pasted
 		' into ORDER BY.
-		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+		If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 	End Sub
 
 #Region " GetDataTable "

@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 				End If
 
 				' Only allow column names, brackets, commas and sort directions
-				If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+				If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 					' The pattern accepts only word characters, whitespace, square brackets,
 					' commas and dots. "[Variable] DESC, [ID]" passes; anything holding a quote,
 					' semicolon, parenthesis or dash is rejected before it reaches SQL text.
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbShippingWebPair
 				End If
 
 				' Only allow column names, brackets, commas and sort directions
-				If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+				If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 					Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 				End If
 

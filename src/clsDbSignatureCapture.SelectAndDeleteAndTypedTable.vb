@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 			' The sort text is joined into the SQL as it stands, so only word characters, spaces,
 			' square brackets, commas and dots are let through. Nothing is checked as an empty
 			' string, and blank text leaves out the ORDER BY.
-			If Not Regex.IsMatch(If(strOrderBy, String.Empty), "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(If(strOrderBy, String.Empty), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			If Not String.IsNullOrWhiteSpace(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 			Using scCommand As New SqlCommand(strSql, scConnection, stTransaction)
 				scCommand.CommandTimeout = 15

@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 			' commas or periods. "[DBTimeStamp] DESC, [ID]" passes. Text with a semicolon, quote
 			' or dash fails, and so does an empty string. A null string makes Regex throw, and
 			' that error is wrapped below.
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			' Added after the WHERE clause, as SQL requires ORDER BY to follow it.
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 
             ' Same order-text pattern as GetDataSetSort. It is checked after the WHERE clause is
             ' built but before any SQL is sent.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             strSql &= " ORDER BY " & strOrderBy
@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class clsDbSignatureCapture
 
             '   '   '   '   '
 
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 ' The order text is checked before the SQL string is built, and it is only pasted
                 ' in after passing the pattern.
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)

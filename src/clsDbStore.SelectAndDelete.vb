@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class clsDbStore
             Dim strSQL As String
 
             ' Only allow column names, directions and separators in the order by clause
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' Reached when strOrderBy holds any character other than word characters,
                 ' whitespace, square brackets, commas and dots. "[Name] DESC, [ID]" passes, while
                 ' "LEN([Name])" or anything with a quote, semicolon or dash does not. Appending ""
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class clsDbStore
             End If
 
             ' Only allow column names, directions and separators in the order by clause
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' Thrown inside the Try, so it reaches the caller wrapped like every other
                 ' failure.
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
@@ -429,7 +429,7 @@ Partial Friend NotInheritable Class clsDbStore
             End If
 
             ' Only allow column names, directions and separators in the order by clause
-            If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],\.]*$") Then
+            If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 

@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class clsDbStore
             ' semicolons, dashes and parentheses are rejected. An empty string fails because the
             ' pattern needs at least one character. A Nothing value makes IsMatch throw, and that
             ' error is wrapped below like any other failure.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New System.ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             ' The check comes before the connection is opened, so a rejected sort order never
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class clsDbStore
             If lstClauses.Count > 0 Then
                 strSql &= " WHERE " & Join(lstClauses.ToArray, " AND ")
             End If
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New System.ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             strSql &= " ORDER BY " & strOrderBy
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbStore
 
             ' The order text is checked before the SQL is built, the same way as in
             ' GetDataTableSort. With no WHERE clause here, the ORDER BY follows FROM directly.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New System.ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             Dim strSql As String = "SELECT [ID], [Name], [StoreCode], [Region], [Address1], [Address2], [City], [Country], [FaxNumber], [PhoneNumber], [State], [Zip], [ParentStoreID], [ScheduleHourMask1], [ScheduleHourMask2], [ScheduleHourMask3], [ScheduleHourMask4], [ScheduleHourMask5], [ScheduleHourMask6], [ScheduleHourMask7], [ScheduleMinute], [RetryCount], [RetryDelay], [LastUpdated], [AccountName], [Password], [DBTimeStamp], [Inactive], [SyncedStoreStatus] FROM [Store] ORDER BY " & strOrderBy
@@ -484,7 +484,7 @@ Partial Friend NotInheritable Class clsDbStore
             If lstClauses.Count > 0 Then
                 strSql &= " WHERE " & Join(lstClauses.ToArray, " AND ")
             End If
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New System.ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
             strSql &= " ORDER BY " & strOrderBy

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
             ' dots, commas and spaces are allowed, one or more of them. For example "[ItemID]
             ' DESC, ID" passes, while Nothing, an empty string, or any text with a quote,
             ' semicolon, hyphen or parenthesis is rejected.
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]+$") Then
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             strSQL = "SELECT [ID], [ItemID], [SubstituteItemID], [DBTimeStamp]" & _
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
         '// Build the SQL Select statement and load into data table
         '//---------------------------------------------------------
         Try
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]+$") Then
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             strSQL = "SELECT [ID], [ItemID], [SubstituteItemID], [DBTimeStamp]" & _
@@ -582,7 +582,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
             ' The sort text is checked after the WHERE clause is built, so a bad parameter name is
             ' reported before a bad sort order. This throw is inside the Try, so callers receive
             ' it wrapped in the outer ApplicationException with the method prefix.
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\., ]+$") Then
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             strSQL &= " ORDER BY " & strOrderBy

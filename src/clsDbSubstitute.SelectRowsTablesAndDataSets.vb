@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
         Try
 
             ' Only column names are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
             End If
 
             ' Only column names are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
             End If
 
             ' Only column names are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
         Try
 
             ' Only column names are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -516,7 +516,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
         Try
 
             ' Only column names are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 
@@ -632,7 +632,7 @@ Partial Friend NotInheritable Class clsDbSubstitute
             End If
 
             ' Only column names are allowed in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
                 Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             End If
 

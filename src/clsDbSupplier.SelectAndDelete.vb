@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 			If lstrFilter.Count > 0 Then strSQL &= " WHERE " & Join(lstrFilter.ToArray(), " AND ")
 
 			' Only column names, brackets, commas and sort directions are allowed in the sort expression
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			End If
 			' The check above accepts expressions such as "[SupplierName] DESC, [ID]". It

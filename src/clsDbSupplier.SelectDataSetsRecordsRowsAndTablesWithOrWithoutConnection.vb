@@ -34,7 +34,7 @@ Partial Friend Class clsDbSupplier
 		' ArgumentException.
 		Try
 			' check sort expression
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 				' Only word characters, square brackets, dots, whitespace and commas are allowed.
 				' "[SupplierName] DESC, [ID]" passes; anything with a semicolon, quote,
 				' parenthesis or hyphen fails. An empty string fails because at least one
@@ -850,7 +850,7 @@ Partial Friend Class clsDbSupplier
 
 		Try
 			' check sort expression
-			If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]+$") Then
+			If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 				' This exception is caught by the general handler below and reaches the caller
 				' wrapped in an ApplicationException.
 				Throw New ArgumentException("Invalid sort expression: " & strOrderBy)

@@ -500,7 +500,7 @@ Partial Friend NotInheritable Class clsDbSupplier
       ' "[SupplierName] DESC, ID" is accepted, while quotes, semicolons, '-' and parentheses are
       ' rejected, which also rules out functions such as ISNULL(...). The text is concatenated
       ' rather than bound because column names can't be passed as parameters.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         ' This is thrown inside the Try, so callers receive it wrapped in the outer
         ' ApplicationException, with this one as InnerException.
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -631,7 +631,7 @@ Partial Friend NotInheritable Class clsDbSupplier
 
       ' Validation runs before the connection is opened, so a rejected clause costs no round trip.
       ' Unlike the WHERE conditions, the ORDER BY text is not bound.
-      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
       End If
 

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class clsDbTax
             ' Only letters, digits, underscore, whitespace, square brackets, commas and dots pass,
             ' e.g. "[Code] DESC, [ID]". Quotes, parentheses, semicolons and dashes are rejected
             ' before the text goes into the SQL. Nothing is checked as an empty string.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             If If(strOrderBy, "").Trim().Length > 0 Then
@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class clsDbTax
             End If
             ' Same sort check as GetDataSetSort; it must run before strOrderBy is appended to the
             ' SQL.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],\.]*$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
             End If
             If If(strOrderBy, "").Trim().Length > 0 Then

@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class clsDbTax
 			' the ORDER BY is left out, so the rows come back in the server's order. This
 			' exception is thrown inside the Try, so it reaches callers wrapped
 			' with the common "Error retrieving data" prefix.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 
 			' Same column list as GetDataRow; only the ORDER BY tail differs.
 			Dim strSql As String _
@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class clsDbTax
 			' Checked after the WHERE loop, so a parameter missing its '@' is reported before a
 			' bad sort expression. The same pattern and empty-string rule apply as in
 			' GetDataTableSort.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow WHERE in SQL, so it is appended last.
 			If If(strOrderBy, "").Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class clsDbTax
 			If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
 			' Checked after the WHERE loop, so a parameter missing its '@' is reported first. An
 			' empty expression passes the pattern, and then the ORDER BY is left out.
-			If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s\[\],.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+			If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
 			' ORDER BY must follow WHERE in SQL, so it is appended last.
 			If If(strOrderBy, "").Trim().Length > 0 Then strSql &= " ORDER BY " & strOrderBy
 

@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
             If astrParams.Count > 0 Then strSql &= " WHERE " & Join(astrParams.ToArray, " AND ")
 
             ' Only allow column names and sort directions in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w ,.\[\]]+$") Then Throw New ApplicationException( _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException( _
              "Invalid sort order: " & strOrderBy)
             ' The check above admits only word characters, spaces, commas, dots and square
             ' brackets, so "[Date] DESC, [ID]" passes and anything with a quote, semicolon or dash
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
             If astrParams.Count > 0 Then strSql &= " WHERE " & Join(astrParams.ToArray, " AND ")
 
             ' Only allow column names and sort directions in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w ,.\[\]]+$") Then Throw New ApplicationException( _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException( _
              "Invalid sort order: " & strOrderBy)
             ' This runs after the WHERE text is built, so a bad parameter name is reported before
             ' a bad sort order.
@@ -414,7 +414,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
         ' Catch below.
         Try
             ' Only allow column names and sort directions in the ORDER BY clause
-            If Not Regex.IsMatch(strOrderBy, "^[\w ,.\[\]]+$") Then Throw New ApplicationException( _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException( _
              "Invalid sort order: " & strOrderBy)
 
             ' Initialise our command string and parameter list

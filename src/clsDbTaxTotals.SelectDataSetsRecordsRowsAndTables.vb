@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
             ' empty string also passes the pattern, yet the bare ORDER BY it leaves is rejected by
             ' the server. Nothing makes IsMatch throw. Both cases reach the caller wrapped by the
             ' handler below.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid order-by column set: " & strOrderBy)
             End If
             strSQL = strSQL & " ORDER BY " & strOrderBy
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 
             ' Same pattern and limits as in GetDataSetSort. The query has not run at this point,
             ' so checking after the WHERE clause is built changes nothing.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid order-by column set: " & strOrderBy)
             End If
             strSQL = strSQL & " ORDER BY " & strOrderBy
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
         Try
             ' Checked before the SQL text is built, with the same pattern and limits as the
             ' parameter form of GetDataSetSort.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid order-by column set: " & strOrderBy)
             End If
             Dim strSQL As String = "SELECT [ID], [Date], [StoreID], [BatchNumber], [TaxID], [Total], [DBTimeStamp] " & _

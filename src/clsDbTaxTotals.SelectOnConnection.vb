@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 			' for example "[Date] DESC, [ID]". Quotes, semicolons, dashes and parentheses are
 			' refused. Appending "" turns Nothing into a string, because Regex.IsMatch throws on
 			' Nothing.
-			If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then
+			If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim strSelect As String = "SELECT [ID], [Date], [StoreID], [BatchNumber], [TaxID], [Total], [DBTimeStamp] FROM [TaxTotals] ORDER BY " & strOrderBy
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 
 		Try
 			' This is the same sort check as above, done before any SQL is built.
-			If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then
+			If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim aryWheres As New List(Of String)
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 		Dim dtReturn As clsDtTaxTotals
 
 		Try
-			If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then
+			If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim aryWheres As New List(Of String)
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 		Dim dtReturn As clsDtTaxTotals
 
 		Try
-			If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then
+			If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim strSelect As String = "SELECT [ID], [Date], [StoreID], [BatchNumber], [TaxID], [Total], [DBTimeStamp] FROM [TaxTotals] WHERE [ID] = @ID ORDER BY " & strOrderBy
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class clsDbTaxTotals
 		Dim dsReturn As clsDsTaxTotals
 
 		Try
-			If Not Regex.IsMatch(strOrderBy & "", "^[\w\s\[\],.]*$") Then
+			If Not Regex.IsMatch(strOrderBy & "", "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			Dim strSelect As String = "SELECT [ID], [Date], [StoreID], [BatchNumber], [TaxID], [Total], [DBTimeStamp] FROM [TaxTotals] ORDER BY " & strOrderBy

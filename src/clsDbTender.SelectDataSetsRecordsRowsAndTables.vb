@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class clsDbTender
             ' characters, whitespace, square brackets, commas and periods. "[DisplayOrder],
             ' Description DESC" passes, while text containing a quote, semicolon, dash or
             ' parenthesis is refused. An empty string also passes and leaves the ORDER BY out.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class clsDbTender
 
         Try
             ' Same whitelist as GetDataSetLikeSort, checked here before the SQL is built.
-            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+            If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
 

@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class clsDbTender
          ' while anything with quotes, semicolons, dashes or parentheses is rejected. This check
          ' must stay ahead of the concatenation. An empty string passes and leaves the ORDER BY
          ' out.
-         If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+         If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
          If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmd &= " ORDER BY " & strOrderBy
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class clsDbTender
 
          ' The sort text is validated after the WHERE clause is built but before it is appended,
          ' so the same character rules apply here.
-         If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+         If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
          If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmd &= " ORDER BY " & strOrderBy
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class clsDbTender
       Try
          ' Validated before the command text is built, because the sort text is appended directly
          ' after "ORDER BY".
-         If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+         If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
          Dim strCmd As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender] WHERE [ID] = @ID" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class clsDbTender
       Try
          ' Same character rules as the other sort methods. A rejected string throws before any
          ' connection is opened.
-         If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+         If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
          Dim strCmd As String = "SELECT [HQID], [PreventOverTendering], [VerificationType], [VerifyViaEDC], [ID], [Description], [AdditionalDetailType], [PrinterValidation], [ValidationLine1], [ValidationLine2], [ValidationLine3], [GLAccount], [ScanCode], [RoundToValue], [Code], [MaximumAmount], [DBTimeStamp], [DoNotPopCashDrawer], [CurrencyID], [DisplayOrder], [ValidationMask], [SignatureRequired], [AllowMultipleEntries], [DebitSurcharge], [SupportCashBack], [CashBackLimit], [CashBackFee], [Inactive] FROM [Tender]" & If(String.IsNullOrWhiteSpace(strOrderBy), "", " ORDER BY " & strOrderBy)
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class clsDbTender
 
          ' The sort text is checked after the filter is built and before it is concatenated. An
          ' empty string passes the check and leaves the ORDER BY out.
-         If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+         If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
          If Not String.IsNullOrWhiteSpace(strOrderBy) Then strCmd &= " ORDER BY " & strOrderBy
 
          Using cn As New SqlConnection(modDeclarations.Settings.RmsConnectionString)

@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 			If aslstWhere.Count > 0 Then strSQL &= " WHERE " & Join(aslstWhere.ToArray, " AND ")
 
 			' Allow only column names, brackets, commas and sort keywords
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				' The pattern admits word characters, whitespace, brackets, commas and dots. An
 				' empty string also passes, and the ORDER BY is then left out.
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -571,7 +571,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
 
 		Try
 			' Allow only column names, brackets, commas and sort keywords
-			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then
+			If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
 				Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 			End If
 			Dim strSQL As String = "SELECT [StoreID], [BatchNumber], [TenderID], [Open], [Shift]" _

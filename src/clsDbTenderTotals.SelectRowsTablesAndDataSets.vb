@@ -684,7 +684,7 @@ Partial Friend NotInheritable Class clsDbTenderTotals
         ' DESC, [BatchNumber]" is accepted while quotes, semicolons, parentheses and hyphens are
         ' rejected. This pattern is the only check on sort text that is concatenated straight into
         ' the SQL, since a column name in ORDER BY cannot be passed as a SqlParameter.
-        If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+        If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid sort order: " & strOrderBy)
         End If
     End Sub

@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
             ' Only letters, digits, underscores, brackets, whitespace, commas and dots pass. For
             ' example, "[TimeIn] DESC, [ID]" is accepted, while anything holding quotes,
             ' semicolons, dashes or parentheses is refused. Nothing and "" are refused too.
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             Dim strSql As String = "SELECT [StoreID], [ID], [CashierID], [RegisterID], [TimeIn], [TimeOut], [Hours], [DBTimeStamp], [CashierProfile] FROM [TimeCard] ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSql, scConnection)
@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
             ' Same pattern check as the unfiltered sort. It runs before the command is built, so a
             ' bad clause never reaches the server.
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSql, scConnection)
@@ -422,7 +422,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
             Next
             Dim strSql As String = "SELECT [StoreID], [ID], [CashierID], [RegisterID], [TimeIn], [TimeOut], [Hours], [DBTimeStamp], [CashierProfile] FROM [TimeCard]"
             If lstWhere.Count > 0 Then strSql &= " WHERE " & Join(lstWhere.ToArray, " AND ")
-            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]+$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+            If strOrderBy Is Nothing OrElse Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSql &= " ORDER BY " & strOrderBy
 
             Using scCommand As New SqlCommand(strSql, scConnection)

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
             ' containing a quote, semicolon, dash or parenthesis throws before any connection is
             ' opened.
             If strOrderBy IsNot Nothing AndAlso _
-             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' This throw is inside the Try, so the caller receives it wrapped, as
                 ' "clsDbTimeCard.GetDataTable: Error retrieving data from table "TimeCard":
                 ' Invalid sort order: ...".
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
             ' Applies the same sort-order character rule as the unfiltered overload; the check
             ' runs before the WHERE text is built.
             If strOrderBy IsNot Nothing AndAlso _
-             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim dtTimeCard As clsDtTimeCard = Nothing
@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
      As clsDbTimeCard.clsDtTimeCard
         Try
             If strOrderBy IsNot Nothing AndAlso _
-             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim dtTimeCard As clsDtTimeCard = Nothing
@@ -469,7 +469,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
      As clsDsTimeCard
         Try
             If strOrderBy IsNot Nothing AndAlso _
-             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim dsTimeCard As clsDsTimeCard = Nothing
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
      As clsDsTimeCard
         Try
             If strOrderBy IsNot Nothing AndAlso _
-             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim dsTimeCard As clsDsTimeCard = Nothing
@@ -752,7 +752,7 @@ Partial Friend NotInheritable Class clsDbTimeCard
      As clsDsTimeCard
         Try
             If strOrderBy IsNot Nothing AndAlso _
-             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then
+             Not Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             End If
             Dim dsTimeCard As clsDsTimeCard = Nothing

@@ -650,7 +650,7 @@ Partial Friend NotInheritable Class clsDbTimeClock
         ' [FldB] DESC" passes, while text with quotes, semicolons, parentheses or hyphens is
         ' rejected before it can be joined into SQL text. Nothing skips the check and is returned
         ' as Nothing.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid Order-By clause: " & strOrderBy)
         End If
         ' The clause is validated, not escaped or rewritten, so what passes is placed into the

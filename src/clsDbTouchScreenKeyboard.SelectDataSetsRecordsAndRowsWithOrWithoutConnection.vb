@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
             End If
 
             'Only column names, brackets, commas and sort directions are allowed in the ORDER BY clause
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\] ,.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             ' The sort text is appended verbatim. The check above accepts only word characters,
             ' square brackets, spaces, commas and dots. "Name DESC, [ID]" passes, while "Name-1"
             ' fails on the '-'. An empty string fails because at least one character is required.
@@ -255,7 +255,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
             End If
 
             'Only column names, brackets, commas and sort directions are allowed in the ORDER BY clause
-            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\] ,.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+            If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
             strSQL &= " ORDER BY " & strOrderBy
 
             'Open a connection to the database
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
 
 		Try
 			'Only column names, brackets, commas and sort directions are allowed in the ORDER BY clause
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\] ,.]+$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then Throw New ApplicationException("Invalid sort order: " & strOrderBy)
 			' The sort text is checked before it is concatenated. The ID filter stays fixed, so
 			' only the ordering of the matching rows changes.
 			strSQL = "SELECT [ID], [Name], [LastUpdated], [DBTimeStamp] FROM [TouchScreenKeyboard] WHERE [ID] = @ID" & " ORDER BY " & strOrderBy

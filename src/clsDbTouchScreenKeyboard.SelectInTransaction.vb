@@ -1036,7 +1036,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
         ' least one column or the server rejects the bare ORDER BY. The pattern admits only
         ' letters, digits, underscore, brackets, dots, commas and whitespace, so "[Name] DESC, ID"
         ' passes while "ID;" or "Name--" fails.
-        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.\s,]*$") Then
+        If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             ' Every caller calls this inside its outer Try, so this ArgumentException reaches them
             ' wrapped in an ApplicationException, with this one kept as the inner exception.
             Throw New ArgumentException("Invalid ORDER BY clause: " & strOrderBy)

@@ -518,7 +518,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboard
         ' example, "[Name] DESC, ID" passes, while anything with a quote, semicolon, parenthesis
         ' or dash is rejected. Nothing is treated as an empty string, and an empty string matches,
         ' so this check does not demand a sort column.
-        If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\.\s,]*$") Then
+        If Not Text.RegularExpressions.Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
     End Sub

@@ -437,7 +437,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 			' ORDER BY text cannot be parameterised, so it is limited to letters, digits,
 			' underscores, brackets, spaces, commas and periods; e.g. "[OrderPosition], Caption
 			' DESC" passes, while quotes, semicolons, dashes and parentheses are rejected.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 				' An empty string also fails the pattern, which needs at least one character;
 				' Nothing makes Regex.IsMatch throw, and that is wrapped by the catch below.
 				Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
 			End If
 			' The sort text is checked before any connection is opened, so an invalid order costs
 			' no database round trip.
-			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]+$") Then
+			If Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*$") Then
 				Throw New System.ApplicationException("Invalid sort order: " & strOrderBy)
 			End If
 			' ORDER BY has to follow the WHERE clause, so it is appended after the filter.

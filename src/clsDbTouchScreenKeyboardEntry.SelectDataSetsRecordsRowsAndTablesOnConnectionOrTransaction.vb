@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
             ' semicolon, hyphen or parenthesis is refused. An empty string also passes and leaves
             ' ORDER BY with no columns, which the server rejects. Nothing makes Regex.IsMatch
             ' throw. Both cases end in the catch below.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
              Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         Try
             ' Same ORDER BY character check as GetDataSetSort; an empty string passes and the
             ' server then rejects the SQL.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],.]*$") Then _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
              Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
             strSQL = "SELECT [ID], [TouchScreenKeyboardID], [OrderPosition], [KeyCode], [Caption], [Color], [ColorDown]" _
              & ", [Picture], [LastUpdated], [DBTimeStamp], [Style]" _

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class clsDbTouchScreenKeyboardEntry
         ' Only letters, digits, underscores, whitespace, commas, dots and square brackets pass.
         ' "[Caption] DESC, OrderPosition" passes, while any quote, semicolon, dash or parenthesis
         ' is rejected before it reaches the SQL text.
-        If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\s,\.\[\]]*$") Then
+        If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
         End If
         ' The text is returned unchanged and is then joined straight into the statement after

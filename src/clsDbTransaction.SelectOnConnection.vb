@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class clsDbTransaction
             ' word characters, square brackets, whitespace, commas and dots are allowed. "[Time]
             ' DESC, [TransactionNumber]" passes. Anything with quotes, semicolons, parentheses or
             ' dashes is rejected.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
             strSql += " ORDER BY " + strOrderBy
 
             Using scmdCommand As New SqlCommand(strSql, scConnection)
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class clsDbTransaction
             If slNames.Count > 0 Then strSql += " WHERE " + Join(slNames.ToArray(), " AND ")
             ' Checked after the WHERE text is built but before the command is created. A rejected
             ' clause throws without touching the database.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
             strSql += " ORDER BY " + strOrderBy
 
             Using scmdCommand As New SqlCommand(strSql, scConnection)
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class clsDbTransaction
         Try
             ' Same character check as the other sorted overloads. It must stay ahead of the
             ' concatenation below, since strOrderBy is appended to the SQL text directly.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
             Dim strSql As String = "SELECT " & _
              "[ShipToID]" & ", " & _
              "[StoreID]" & ", " & _
@@ -354,7 +354,7 @@ Partial Friend NotInheritable Class clsDbTransaction
     ''' </summary>
     Friend Shared Function GetDataSetSort(strOrderBy As String, scConnection As SqlConnection) As clsDsTransaction
         Try
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
             Dim strSql As String = "SELECT " & _
              "[ShipToID]" & ", " & _
              "[StoreID]" & ", " & _
@@ -481,7 +481,7 @@ Partial Friend NotInheritable Class clsDbTransaction
                 slNames.Add("[" + spParam.ParameterName.Trim("@"c) + "] = " + spParam.ParameterName)
             Next
             If slNames.Count > 0 Then strSql += " WHERE " + Join(slNames.ToArray(), " AND ")
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
             strSql += " ORDER BY " + strOrderBy
 
             Using scmdCommand As New SqlCommand(strSql, scConnection)
@@ -597,7 +597,7 @@ Partial Friend NotInheritable Class clsDbTransaction
                 End If
             Next
             If slNames.Count > 0 Then strSql += " WHERE " + Join(slNames.ToArray(), " AND ")
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " + strOrderBy)
             strSql += " ORDER BY " + strOrderBy
 
             Using scmdCommand As New SqlCommand(strSql, scConnection)

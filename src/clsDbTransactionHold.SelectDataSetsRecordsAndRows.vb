@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         Try
 
             ' Only field lists may be used for sorting
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' The sort text is concatenated straight into the SQL, so it is checked before
                 ' anything is built. Only letters, digits, underscores, brackets, whitespace,
                 ' commas and dots pass. For example, "[TransactionTime] DESC, ID" passes, while
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
         Try
 
             ' Only field lists may be used for sorting
-            If Not Regex.IsMatch(If(strOrderBy, ""), "^[\w\[\]\s,.]*$") Then
+            If Not Regex.IsMatch(If(strOrderBy, ""), "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
                 ' Same check as in GetDataSetLikeSort. strOrderBy is concatenated after the ID
                 ' filter, so it must be a plain field list.
                 Throw New ApplicationException("Invalid sort order: " & strOrderBy)

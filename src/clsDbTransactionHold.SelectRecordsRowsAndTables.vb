@@ -495,7 +495,7 @@ Partial Friend NotInheritable Class clsDbTransactionHold
 			' allowed. For example, "[TransactionTime] DESC, [ID]" passes, while quotes,
 			' semicolons, hyphens and parentheses are rejected. A Nothing value skips the check.
 			If strOrderBy IsNot Nothing AndAlso _
-			  Not Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then _
+			  Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
 			  Throw New ApplicationException( _
 			  "Invalid ORDER BY clause: " & strOrderBy)
 

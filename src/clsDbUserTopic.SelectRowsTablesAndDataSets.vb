@@ -878,7 +878,7 @@ Partial Friend NotInheritable Class clsDbUserTopic
       ' parenthesis is rejected. Nothing skips the test, and an empty string passes because the
       ' pattern allows zero characters.
       If strOrderBy IsNot Nothing AndAlso _
-        Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+        Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
     End Sub

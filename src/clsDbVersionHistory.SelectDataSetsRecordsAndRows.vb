@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
       ' Only word characters, brackets, spaces, commas and dots pass. "[Date] DESC, [ID]" is
       ' allowed, while quotes, semicolons, dashes or parentheses are rejected before any SQL runs.
       ' A Nothing value skips the check.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' With Nothing or an empty string no ORDER BY is added and the rows come back unsorted.
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
         strSql &= " WHERE " & Join(aslstWhere.ToArray, " AND ")
       End If
       ' This uses the same character check as GetDataSetSort.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' As in GetDataSetSort, Nothing or an empty string adds no ORDER BY.
@@ -286,7 +286,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
     Try
       ' The sort text is checked before any SQL is built, using the same pattern as the other
       ' sorted methods.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
         Throw New ApplicationException("Invalid sort order: " & strOrderBy)
       End If
       ' Nothing or an empty string adds no ORDER BY.

@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 				' commas and dots. "[Version] DESC, [Date]" passes, while quotes, semicolons,
 				' parentheses and dashes are rejected. The accepted text is pasted into the SQL as
 				' is.
-				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 					End If
 				Next
 				If lstWhereColumns.Count > 0 Then strSql = strSql & " WHERE " & Join(lstWhereColumns.ToArray, " AND ")
-				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 
 
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class clsDbVersionHistory
 			Try
 				' The clause is checked before the statement is built, so a rejected clause never
 				' reaches the server.
-				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "^[\w\s\[\],\.]*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
+				If strOrderBy IsNot Nothing AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
 				Dim strSql As String = "SELECT [ID], [Version], [Description], [Date], [DBTimeStamp], [StoreID] FROM [VersionHistory] WHERE [ID] = @ID"
 				If Not String.IsNullOrEmpty(strOrderBy) Then strSql = strSql & " ORDER BY " & strOrderBy
 

@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
             ' parenthesis is refused, so the text cannot close the statement or start another. The
             ' check must run before the text is joined to the SQL. A Nothing argument makes Regex
             ' throw, and that is wrapped like any other failure.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
              Throw New ApplicationException("Invalid ORDER BY clause.")
 
             Using scmdSelect As New SqlCommand(_cstrSql & strOrderBy, _
@@ -153,7 +153,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
 
         Try
             ' Same pattern check as GetDataTableSort, done before any SQL is built.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
              Throw New ApplicationException("Invalid ORDER BY clause.")
 
             Using scmdSelect As New SqlCommand(_cstrSql & strOrderBy, scConnection, stTransaction)
@@ -269,7 +269,7 @@ Partial Friend NotInheritable Class clsDbVisaNetAuthorization
 
             ' The check runs after the WHERE part is built but before anything touches the
             ' database. A refused sort text therefore never reaches the server.
-            If Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,.]*$") Then _
+            If Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then _
              Throw New ApplicationException("Invalid ORDER BY clause.")
 
             ' An empty string passes the pattern and leaves "ORDER BY" with nothing after it,

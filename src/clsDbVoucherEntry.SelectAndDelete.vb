@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
          End If
 
          ' only column names, brackets, commas and sort directions are allowed in the sort clause
-         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then
+         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             ' For example "[Date] DESC, ID" passes the pattern, while text containing quotes,
             ' semicolons, dashes or parentheses is rejected before any SQL runs.
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class clsDbVoucherEntry
          End If
 
          ' only column names, brackets, commas and sort directions are allowed in the sort clause
-         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\.,\s]*$") Then
+         If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "(?i)^\s*(?:(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w ]+\]|\w+)(?:\.(?:\[[\w ]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*)?\s*$") Then
             Throw New ApplicationException("Invalid ORDER BY clause: " & strOrderBy)
          End If
 
