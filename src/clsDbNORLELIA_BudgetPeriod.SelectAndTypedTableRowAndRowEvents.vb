@@ -234,8 +234,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
         ''' <summary>
         ''' Columns are added in the order ID, EFTType, BGID, BudgetPeriod, LastUpdated,
-        ''' DBTimeStamp. ItemArray assignment depends on this order. ID and DBTimeStamp do not allow
-        ''' DBNull.
+        ''' DBTimeStamp. ItemArray assignment depends on this order. ID does not allow DBNull.
         ''' </summary>
         Private Sub InitClass()
             Me.m_dcID = New DataColumn("ID", GetType(Integer), Nothing, MappingType.Element)
@@ -254,7 +253,7 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
             Me.m_dcLastUpdated.AllowDBNull = True
             Me.Columns.Add(Me.m_dcLastUpdated)
             Me.m_dcDBTimeStamp = New DataColumn("DBTimeStamp", GetType(Byte()), Nothing, MappingType.Element)
-            Me.m_dcDBTimeStamp.AllowDBNull = False
+            Me.m_dcDBTimeStamp.AllowDBNull = True
             Me.Columns.Add(Me.m_dcDBTimeStamp)
         End Sub
 
@@ -416,8 +415,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_BudgetPeriod
 
         Public Property DBTimeStamp() As Byte()
             Get
-                ' DBTimeStamp does not allow DBNull and is returned as the byte array stored in
-                ' the row.
+                ' DBTimeStamp is returned as the byte array stored in the row. A row not yet
+                ' saved holds DBNull there, and the cast then throws InvalidCastException.
                 Return CType(Me(Me.m_dtNORLELIA_BudgetPeriod.DBTimeStampColumn), Byte())
             End Get
             Set(ByVal value As Byte())
