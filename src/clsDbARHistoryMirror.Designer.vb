@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class clsDbARHistoryMirror
             Me.m_dcIsProcessed.AllowDBNull = false
             MyBase.Columns.Add(Me.m_dcIsProcessed)
             Me.m_dcDBTimeStamp = New Global.System.Data.DataColumn("DBTimeStamp", GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
-            Me.m_dcDBTimeStamp.AllowDBNull = false
+            Me.m_dcDBTimeStamp.AllowDBNull = true
             MyBase.Columns.Add(Me.m_dcDBTimeStamp)
         End Sub
         
