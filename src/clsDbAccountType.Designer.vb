@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsDbAccountType
 				ByVal Code As String,  _
 				ByVal HQID As Integer) As clsDbAccountType.clsDrAccountType
 			Dim rowclsDrAccountType As clsDbAccountType.clsDrAccountType = CType(Me.NewRow, clsDbAccountType.clsDrAccountType)
-			Dim columnValuesArray() As Object = New Object() {ID, Description, DateDueType, GracePeriod, MinimumFinanceCharge, AnnualInterestRate, ApplyFinanceChargesOnFinanceCharges, MinimumPayment, Code, HQID}
+			Dim columnValuesArray() As Object = New Object() {ID, Description, DateDueType, GracePeriod, MinimumFinanceCharge, AnnualInterestRate, ApplyFinanceChargesOnFinanceCharges, MinimumPayment, Nothing, Code, HQID}
 			rowclsDrAccountType.ItemArray = columnValuesArray
 			Me.Rows.Add(rowclsDrAccountType)
 			Return rowclsDrAccountType
