@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class clsDbInventoryOffline
 
         Public Overloads Function AddInventoryOfflineRow(ByVal ID As Integer, ByVal StoreID As Integer, ByVal ItemID As Integer, ByVal DetailID As Integer, ByVal ReasonCodeID As Integer, ByVal Quantity As Double, ByVal Comment As String, ByVal PurchaseOrderID As Integer, ByVal [Date] As DateTime) As clsDrInventoryOffline
             Dim rowclsDrInventoryOffline As clsDrInventoryOffline = CType(Me.NewRow, clsDrInventoryOffline)
-            Dim columnValuesArray() As Object = New Object() {ID, StoreID, ItemID, DetailID, ReasonCodeID, Quantity, Comment, PurchaseOrderID, [Date]}
+            Dim columnValuesArray() As Object = New Object() {ID, StoreID, ItemID, DetailID, ReasonCodeID, Quantity, Comment, Nothing, PurchaseOrderID, [Date]}
             rowclsDrInventoryOffline.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrInventoryOffline)
             Return rowclsDrInventoryOffline
