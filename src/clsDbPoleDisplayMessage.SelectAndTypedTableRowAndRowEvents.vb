@@ -235,7 +235,7 @@ Partial Friend NotInheritable Class clsDbPoleDisplayMessage
 
         Public Overloads Function AddPoleDisplayMessageRow(ByVal ID As Integer, ByVal Description As String, ByVal MessageLine1 As String, ByVal EffectLine1 As Short, ByVal UpdateRateLine1 As Short, ByVal DateAndTimeLine1 As Boolean, ByVal ScrollChangeSizeLine1 As Short, ByVal MessageLine2 As String, ByVal EffectLine2 As Short, ByVal UpdateRateLine2 As Short, ByVal DateAndTimeLine2 As Boolean, ByVal ScrollChangeSizeLine2 As Short, ByVal StoreID As Integer) As clsDrPoleDisplayMessage
             Dim rowclsDrPoleDisplayMessage As clsDrPoleDisplayMessage = DirectCast(Me.NewRow, clsDrPoleDisplayMessage)
-            Dim columnValuesArray() As Object = New Object() {ID, Description, MessageLine1, EffectLine1, UpdateRateLine1, DateAndTimeLine1, ScrollChangeSizeLine1, MessageLine2, EffectLine2, UpdateRateLine2, DateAndTimeLine2, ScrollChangeSizeLine2, StoreID}
+            Dim columnValuesArray() As Object = New Object() {ID, Description, MessageLine1, EffectLine1, UpdateRateLine1, DateAndTimeLine1, ScrollChangeSizeLine1, MessageLine2, EffectLine2, UpdateRateLine2, DateAndTimeLine2, ScrollChangeSizeLine2, Nothing, StoreID}
             rowclsDrPoleDisplayMessage.ItemArray = columnValuesArray
             Me.Rows.Add(rowclsDrPoleDisplayMessage)
             Return rowclsDrPoleDisplayMessage
