@@ -245,7 +245,7 @@ Partial Friend NotInheritable Class clsDbSerial
             ' here.
             Dim drRowSerial As clsDrSerial = CType(Me.NewRow, clsDrSerial)
 
-            Dim columnValuesArray() As Object = New Object() {HQID, LastUpdated, SerialNumber2, SerialNumber3, StoreID, TransactionEntryID, ID, ItemID, SerialNumber, Status}
+            Dim columnValuesArray() As Object = New Object() {HQID, LastUpdated, SerialNumber2, SerialNumber3, StoreID, TransactionEntryID, ID, ItemID, SerialNumber, Nothing, Status}
             ' ItemArray fills the columns by position in the order InitClass added them, not by
             ' name.
             drRowSerial.ItemArray = columnValuesArray
