@@ -331,7 +331,7 @@ Partial Friend Class clsDbShippingService
                  Interpolate, Value1, Charge1, Value2, Charge2, Value3, Charge3, Value4, Charge4, _
                  Value5, Charge5, Value6, Charge6, Value7, Charge7, Value8, Charge8, Value9, Charge9, _
                  Value10, Charge10, Value11, Charge11, Value12, Charge12, Value13, Charge13, Value14, _
-                 Charge14, Value15, Charge15, LastUpdated, HQID, Code}
+                 Charge14, Value15, Charge15, LastUpdated, Nothing, HQID, Code}
             rowclsDrShippingService.ItemArray = columnValuesArray
             ' Adding the row checks the table's constraints and raises its row-change events, so a
             ' constraint violation throws here.
