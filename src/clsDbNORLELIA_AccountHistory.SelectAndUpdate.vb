@@ -269,7 +269,8 @@ Partial Friend NotInheritable Class clsDbNORLELIA_AccountHistory
         End Try
     End Sub
     ''' <summary>
-    ''' Update the row with the given ID in the NORLELIA_AccountHistory table within the specified transaction.
+    ''' Update the row with the given ID in the NORLELIA_AccountHistory table within the specified
+    ''' transaction.
     ''' </summary>
     ''' <param name="scConnection">A SqlConnection object.</param>
     ''' <param name="stTransaction">A SqlTransaction object that will apply to this operation.</param>

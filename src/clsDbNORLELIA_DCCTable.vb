@@ -434,8 +434,8 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ByVal strCardReadMethod As String, _
          ByVal strCustCurrNumericCode As String)
 
-      ' Every column of the row with the given TransactionNo is written from the arguments. Nothing for an
-      ' optional column sets it to NULL rather than leaving its current value.
+      ' Every column of the row with the given TransactionNo is written from the arguments.
+      ' Nothing for an optional column sets it to NULL rather than leaving its current value.
       Const strSql As String = "UPDATE [NORLELIA_DCCTable] SET " & _
             "[TransactionNo] = @TransactionNo, " & _
             "[EPSReferenceNumber] = @EPSReferenceNumber, " & _
@@ -643,8 +643,8 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ByVal strCardReadMethod As String, _
          ByVal strCustCurrNumericCode As String)
 
-      ' Every column of the row with the given TransactionNo is overwritten. An optional argument passed as
-      ' Nothing sets that column to NULL.
+      ' Every column of the row with the given TransactionNo is overwritten. An optional argument
+      ' passed as Nothing sets that column to NULL.
       Const strSql As String = "UPDATE [NORLELIA_DCCTable] SET " & _
             "[TransactionNo] = @TransactionNo, " & _
             "[EPSReferenceNumber] = @EPSReferenceNumber, " & _
@@ -827,8 +827,8 @@ Partial NotInheritable Class clsDbNORLELIA_DCCTable
          ByVal strCardReadMethod As String, _
          ByVal strCustCurrNumericCode As String)
 
-      ' Every column of the row with the given TransactionNo is overwritten. An optional argument passed as
-      ' Nothing sets that column to NULL.
+      ' Every column of the row with the given TransactionNo is overwritten. An optional argument
+      ' passed as Nothing sets that column to NULL.
       Const strSql As String = "UPDATE [NORLELIA_DCCTable] SET " & _
             "[TransactionNo] = @TransactionNo, " & _
             "[EPSReferenceNumber] = @EPSReferenceNumber, " & _

@@ -191,7 +191,8 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
     ''' ----------------------------------------------------------------------------------------------------
     ''' <summary>
-    ''' Updates the record with the given ID in the table "POP_FilterDetails" using default connection credentials.
+    ''' Updates the record with the given ID in the table "POP_FilterDetails" using default connection
+    ''' credentials.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal intID As Integer, _
                                     ByVal intFilterType As Integer, _
@@ -323,7 +324,8 @@ Partial Friend NotInheritable Class clsDbPOP_FilterDetails
 
     ''' ----------------------------------------------------------------------------------------------------
     ''' <summary>
-    ''' Updates the record with the given ID in the table "POP_FilterDetails" using the specified database connection.
+    ''' Updates the record with the given ID in the table "POP_FilterDetails" using the specified
+    ''' database connection.
     ''' </summary>
     Friend Overloads Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
                                     ByVal intID As Integer, _

@@ -209,7 +209,8 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     ' 
     Friend Shared Sub Update(ByVal intId As Int32, ByVal strName As String, ByVal strConfiguration As String, ByVal strLocalConfiguration As String, ByVal intLayoutStyle As Int32, ByVal intMenuNumbers As Int32, ByVal dtLastUpdated As Date)
 
-        ' purpose: sets the supplied field values on the record with the given Id in the RRTouch_LocalLayout table
+        ' purpose: sets the supplied field values on the record with the given Id in the
+        ' RRTouch_LocalLayout table
         ' arguments: the field values to set
         ' return: nil
 
@@ -358,7 +359,8 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
     Friend Shared Sub Update(ByVal scConnection As SqlClient.SqlConnection, _
         ByVal intId As Int32, ByVal strName As String, ByVal strConfiguration As String, ByVal strLocalConfiguration As String, ByVal intLayoutStyle As Int32, ByVal intMenuNumbers As Int32, ByVal dtLastUpdated As Date)
 
-        ' purpose: sets the supplied field values on the record with the given Id in the RRTouch_LocalLayout table
+        ' purpose: sets the supplied field values on the record with the given Id in the
+        ' RRTouch_LocalLayout table
         ' arguments: the field values to set
         ' return: nil
 
@@ -482,7 +484,8 @@ Partial Friend NotInheritable Class clsDbRRTouch_LocalLayout
                              ByVal stTransaction As SqlClient.SqlTransaction, _
                              ByVal intId As Int32, ByVal strName As String, ByVal strConfiguration As String, ByVal strLocalConfiguration As String, ByVal intLayoutStyle As Int32, ByVal intMenuNumbers As Int32, ByVal dtLastUpdated As Date)
 
-        ' purpose: sets the supplied field values on the record with the given Id in the RRTouch_LocalLayout table
+        ' purpose: sets the supplied field values on the record with the given Id in the
+        ' RRTouch_LocalLayout table
         ' arguments: the field values to set
         ' return: nil
 

@@ -492,7 +492,8 @@ Partial Friend NotInheritable Class clsDbRR_Role
     End Function
 
     ''' <summary>
-    ''' Rejects sort clauses that are anything other than column names with an optional ASC or DESC, separated by commas.
+    ''' Rejects sort clauses that are anything other than column names with an optional ASC or DESC,
+    ''' separated by commas.
     ''' </summary>
 #If False Then
     Private Shared Sub CheckOrderBy(ByVal strOrderBy As String)

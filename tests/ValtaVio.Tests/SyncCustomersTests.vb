@@ -122,7 +122,8 @@ Public Class SyncCustomersTests
         Assert.Equal("0/1/1", Counts(Entry(RunSync(), "CustomersToRms")))
         Assert.Equal(75.25D, CDec(CustomerRow("[Company] = 'Harbour Cafe'")("AccountBalance")))
 
-        ' Without it a changed balance alone is skipped, and an update for another field keeps RMS's balance.
+        ' Without it a changed balance alone is skipped, and an update for another field keeps the
+        ' balance RMS holds.
         stSettings.IncludeAccountBalance = False
         clsStandIns.CompanyExecute("UPDATE Customers SET CurrentBalance = 10 WHERE Name = 'Harbour Cafe'")
         Assert.Equal("0/0/2", Counts(Entry(RunSync(), "CustomersToRms")))
